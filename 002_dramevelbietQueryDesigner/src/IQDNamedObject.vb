@@ -1,0 +1,8 @@
+''' <exclude/>
+Friend Interface IQDNamedObject
+    Inherits IQDCollectionEntry
+
+    '' wenn sich der Text geändert hat 
+    Event RedisplayNecessary(ByVal iSource As Object, ByVal iEventArgs As QDaChangeDetailEventArgs)
+
+End Interface ' IQDNamedObject

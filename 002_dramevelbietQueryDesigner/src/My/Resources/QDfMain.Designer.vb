@@ -1,0 +1,92 @@
+Option Strict On
+Option Explicit On
+
+Imports System
+
+Namespace My.Resources
+    
+    '''<summary>
+    '''  Eine stark typisierte Ressourcenklasse zum Suchen von lokalisierten Zeichenfolgen usw.
+    '''</summary>
+    <Global.System.CodeDom.Compiler.GeneratedCodeAttribute("System.Resources.Tools.StronglyTypedResourceBuilder", "2.0.0.0"),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Friend Class QDfMain
+        
+        Private Shared resourceMan As Global.System.Resources.ResourceManager
+        
+        Private Shared resourceCulture As Global.System.Globalization.CultureInfo
+        
+        Friend Sub New()
+            MyBase.New()
+        End Sub
+        
+        '''<summary>
+        '''  Gibt die zwischengespeicherte ResourceManager-Instanz zurück, die von dieser Klasse verwendet wird.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If Object.ReferenceEquals(resourceMan, Nothing) Then
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("dramevel.bi.et.QueryDesigner.QDfMain", GetType(QDfMain).Assembly)
+                    resourceMan = temp
+                End If
+                Return resourceMan
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Überschreibt die CurrentUICulture-Eigenschaft des aktuellen Threads für alle
+        '''  Ressourcenzuordnungen, die diese stark typisierte Ressourcenklasse verwenden.
+        '''</summary>
+        <Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)>  _
+        Friend Shared Property Culture() As Global.System.Globalization.CultureInfo
+            Get
+                Return resourceCulture
+            End Get
+            Set
+                resourceCulture = value
+            End Set
+        End Property
+        
+        Friend Shared ReadOnly Property oContextMenu_TrayLocation() As System.Drawing.Point
+            Get
+                Dim obj As Object = ResourceManager.GetObject("oContextMenu.TrayLocation", resourceCulture)
+                Return CType(obj,System.Drawing.Point)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property oEventDispatcher_TrayLocation() As System.Drawing.Point
+            Get
+                Dim obj As Object = ResourceManager.GetObject("oEventDispatcher.TrayLocation", resourceCulture)
+                Return CType(obj,System.Drawing.Point)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property oMenuManager_BarPositionInfo() As System.IO.UnmanagedMemoryStream
+            Get
+                Return ResourceManager.GetStream("oMenuManager.BarPositionInfo", resourceCulture)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property oMenuManager_TrayLocation() As System.Drawing.Point
+            Get
+                Dim obj As Object = ResourceManager.GetObject("oMenuManager.TrayLocation", resourceCulture)
+                Return CType(obj,System.Drawing.Point)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property oPopupMenusManager_TrayLocation() As System.Drawing.Point
+            Get
+                Dim obj As Object = ResourceManager.GetObject("oPopupMenusManager.TrayLocation", resourceCulture)
+                Return CType(obj,System.Drawing.Point)
+            End Get
+        End Property
+        
+        Friend Shared ReadOnly Property pToolTip_TrayLocation() As System.Drawing.Point
+            Get
+                Dim obj As Object = ResourceManager.GetObject("pToolTip.TrayLocation", resourceCulture)
+                Return CType(obj,System.Drawing.Point)
+            End Get
+        End Property
+    End Class
+End Namespace

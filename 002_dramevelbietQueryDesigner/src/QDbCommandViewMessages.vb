@@ -1,0 +1,20 @@
+Friend Class QDbCommandViewMessages
+    Inherits QDbCommandViewBase
+
+    Protected Overrides Sub Init()
+        Init("ViewMessages", QDgConstants.IconId.Messages, "038", "Messages", QDeAreaType.Message)
+    End Sub
+    Public Sub New(ByVal iApplicationData As QDbApplicationData)
+        MyBase.New(iApplicationData)
+    End Sub
+    Public Sub New(ByVal iCommand As QDbCommandBase)
+        MyBase.New(iCommand)
+    End Sub
+
+    ''' <summary>
+    ''' Always visible and enabled, including without a query, unlike the base.
+    ''' </summary>
+    Public Overrides Sub UpdateVisibleState(Optional ByVal iForce As Boolean = False)
+        SetVisibility(True, True, iForce)
+    End Sub
+End Class

@@ -1,0 +1,15 @@
+''' <exclude />
+<Flags()> Friend Enum QDeAccess
+
+    ''' <summary>
+    ''' Flags: Nil (0) sets no bit, and it is not the same as None, which is its own bit.
+    ''' </summary>
+    Nil = &H0
+
+    None = &H1
+    Display = &H2
+    Use = &H4
+    Edit = &H8
+    Delete = &H10
+
+End Enum

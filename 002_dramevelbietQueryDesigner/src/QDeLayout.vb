@@ -1,0 +1,9 @@
+Friend Enum QDeLayout
+
+
+    [Default] = 0
+    ''' <summary>
+    ''' QD3xStyle is 1 implicitly; Default (0) applies when the layout is unset.
+    ''' </summary>
+    QD3xStyle
+End Enum

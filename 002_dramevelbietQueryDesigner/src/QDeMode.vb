@@ -1,0 +1,16 @@
+''' <exclude />
+Friend Enum QDeMode
+
+    '' only this node
+    [Single] = 1
+
+    '' this node and all sub 1 level 
+    Flat
+
+    '' this node and all subs
+    FlatWithRoot
+
+    '' this and all subnodes with subnodes
+    Deep
+
+End Enum

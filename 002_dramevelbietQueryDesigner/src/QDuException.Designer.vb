@@ -1,0 +1,33 @@
+Partial Friend Class QDuException
+    Inherits System.Windows.Forms.UserControl
+
+#Region " Vom Windows Form Designer generierter Code "
+
+    'UserControl overrides dispose to clean up the component list.
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        '
+        'QDuException
+        '
+        Me.Name = "QDuException"
+        Me.Size = New System.Drawing.Size(488, 472)
+
+    End Sub
+
+#End Region
+
+End Class

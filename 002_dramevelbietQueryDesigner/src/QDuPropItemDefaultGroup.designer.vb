@@ -1,0 +1,43 @@
+Partial Class QDuPropItemDefaultGroup
+    Inherits QDuPropItemBase
+
+    'Form overrides dispose to clean up the component list.
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        CType(Me.oDefault, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'oLabel
+        '
+        Me.oLabel.BackColor = System.Drawing.Color.Transparent
+        Me.oLabel.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        '
+        'oDefault
+        '
+        Me.oDefault.BackColor = System.Drawing.Color.Transparent
+        Me.oDefault.UseVisualStyleBackColor = False
+        '
+        'QDuPropItemDefaultGroup
+        '
+        Me.Padding = New System.Windows.Forms.Padding(0, 0, 0, 0)
+        CType(Me.oDefault, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,43 @@
+Namespace BExObjects
+
+    ''' <summary>
+    ''' Members are numbered by position, so inserting or reordering changes their numbers.
+    ''' Undefined is 0, the default value.
+    ''' </summary>
+    Public Enum BExObjectType
+        Undefined
+
+        BExAggrLevel
+        BExWebItem
+        BExWebTemplate
+        'New
+        BExReportElement
+        BExReport
+
+        '/New
+        WebTemplate3x
+        WebItem3x
+        WebLibrary3x
+        InfoProvider
+        BExPlanningSequence
+        BExPlanningFunc
+        Query
+        QueryView
+        QueryView3x
+        ExcelWorkbook
+        BExFilterView
+        BExFilter
+        BExVariable
+        InfoArea
+        InfoCube
+
+        Alert
+        Crystal
+        PortalRole
+        Miniapp
+        URL
+        PortalCatalog
+
+    End Enum
+
+End Namespace

@@ -1,0 +1,3 @@
+namespace dramevel.bi.et.common.BExControls2
+{
+}

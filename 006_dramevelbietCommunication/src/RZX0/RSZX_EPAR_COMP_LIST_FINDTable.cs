@@ -1,0 +1,55 @@
+namespace dramevel.bi.et.Communication.RZX0{
+    
+    
+    /// <summary>
+    /// Typed list of RSZX_EPAR_COMP_LIST_FIND rows; each row carries only the one-character DUMMY
+    /// field, and the indexer cast fails on an entry of any other type.
+    /// </summary>
+    [System.SerializableAttribute()]
+    public class RSZX_EPAR_COMP_LIST_FINDTable : SAP.Connector.SAPTable {
+        
+        public override System.Type GetElementType() {
+            return typeof(RSZX_EPAR_COMP_LIST_FIND);
+        }
+        
+        /// <summary>
+        /// Must match GetElementType so rows created while filling the table pass the indexer cast.
+        /// </summary>
+        public override object CreateNewRow() {
+            return new RSZX_EPAR_COMP_LIST_FIND();
+        }
+        
+        public RSZX_EPAR_COMP_LIST_FIND this[int index] {
+            get {
+                return ((RSZX_EPAR_COMP_LIST_FIND)(this.List[index]));
+            }
+            set {
+                this.List[index] = value;
+            }
+        }
+        
+        public int Add(RSZX_EPAR_COMP_LIST_FIND value) {
+            return this.List.Add(value);
+        }
+        
+        public void Insert(int index, RSZX_EPAR_COMP_LIST_FIND value) {
+            this.List.Insert(index, value);
+        }
+        
+        public int IndexOf(RSZX_EPAR_COMP_LIST_FIND value) {
+            return this.List.IndexOf(value);
+        }
+        
+        public bool Contains(RSZX_EPAR_COMP_LIST_FIND value) {
+            return this.List.Contains(value);
+        }
+        
+        public void Remove(RSZX_EPAR_COMP_LIST_FIND value) {
+            this.List.Remove(value);
+        }
+        
+        public void CopyTo(RSZX_EPAR_COMP_LIST_FIND[] array, int index) {
+            ((System.Collections.ICollection)(this.List)).CopyTo(array, index);
+        }
+    }
+}

@@ -1,0 +1,97 @@
+''' <summary>
+''' Typed wrapper over BExCWCollectionBase for BExCWItemParam. The Overloads members accept and
+''' return only this type.
+''' </summary>
+Public Class BExCWItemParams
+    Inherits BExCWCollectionBase
+
+    ''' <summary>
+    ''' The debug id is "dummy" when none is given.
+    ''' </summary>
+    Public Sub New(Optional ByVal iDebugId As String = "dummy")
+        MyBase.New(iDebugId)
+    End Sub
+
+    Public Overloads Function Add(ByVal iValue As BExCWItemParam) As Integer
+        Return MyBase.Add(iValue)
+    End Function
+
+    Public Overloads Sub Remove(ByVal iValue As BExCWItemParam)
+        MyBase.Remove(iValue)
+    End Sub
+
+    Public Overloads Function Contains(ByVal iValue As BExCWItemParam) As Boolean
+        Return MyBase.Contains(iValue)
+    End Function
+
+    Public Overloads Sub Insert(ByVal iIndex As Integer, ByVal iValue As BExCWItemParam)
+        MyBase.Insert(iIndex, iValue)
+    End Sub
+    Default Public Overloads Property Item(ByVal iIndex As Integer) As BExCWItemParam
+        Get
+            Return MyBase.Item(iIndex)
+        End Get
+        Set(ByVal Value As BExCWItemParam)
+            MyBase.Item(iIndex) = Value
+        End Set
+    End Property
+    ''' <summary>
+    ''' The string overload looks up an entry by key rather than by position.
+    ''' </summary>
+    Default Public Overloads Property Item(ByVal iKey As String) As BExCWItemParam
+        Get
+            Return MyBase.Item(iKey)
+        End Get
+        Set(ByVal Value As BExCWItemParam)
+            MyBase.Item(iKey) = Value
+        End Set
+    End Property
+    ''' <summary>
+    ''' This uses the base Item indexed by the value itself, not a separate base IndexOf.
+    ''' </summary>
+    Public ReadOnly Property IndexOf(ByVal iValue As BExCWItemParam) As Integer
+        Get
+            Return MyBase.Item(iValue)
+        End Get
+    End Property
+
+#Region "Compatibility methods in C# Style"
+
+    ''' <summary>
+    ''' The numbered aliases give each overload its own name and add no behaviour.
+    ''' </summary>
+    Public Sub Add1(ByVal iSelNodeValue As BExCWItemParam)
+        Me.Add(iSelNodeValue)
+    End Sub
+
+    ''' <summary>
+    ''' A string argument does not match the typed Contains, so this resolves to the base key
+    ''' lookup.
+    ''' </summary>
+    Public Function Contains1(ByVal iKey As String) As Boolean
+        Return Me.Contains(iKey)
+    End Function
+
+    Public ReadOnly Property Item1(ByVal iIndex As Integer) As BExCWItemParam
+        Get
+            Return Me.Item(iIndex)
+        End Get
+    End Property
+
+    Public ReadOnly Property Item2(ByVal iKey As String) As BExCWItemParam
+        Get
+            Return Me.Item(iKey)
+        End Get
+    End Property
+    Public ReadOnly Property Count1() As Integer
+        Get
+            Return Count
+        End Get
+    End Property
+    Public Sub Remove1(ByVal iSelectionValue As BExCWItemParam)
+        Me.Remove(iSelectionValue)
+    End Sub
+#End Region
+
+
+End Class

@@ -1,0 +1,35 @@
+Imports System.Windows.Forms
+
+Public Class BExCommandWizard
+
+	Private pCommands As BExCWCommands
+
+	Public Sub New(ByVal iCommands As BExCWCommands, ByVal iItem As BExItemButton)
+		pCommands = iCommands
+		' The button is stored in shared context, so creating another wizard replaces it for
+		' every open wizard.
+		BExCWContext.Item = iItem
+	End Sub
+
+	''' <summary>
+	''' Returns True only when the overview dialog closes with OK. Cancel or closing the window
+	''' return False.
+	''' </summary>
+	Public Function ShowWizard() As Boolean
+		Dim lFormCommandStart As New BExCWFormCommandOverview(pCommands)
+		Dim lResult As DialogResult
+		lResult = lFormCommandStart.ShowDialog
+		If lResult = DialogResult.OK Then
+			Return True
+		Else
+			Return False
+		End If
+	End Function
+
+	Public ReadOnly Property Commands() As BExCWCommands
+		Get
+			Return pCommands
+		End Get
+	End Property
+
+End Class
