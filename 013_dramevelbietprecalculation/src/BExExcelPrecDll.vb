@@ -2,7 +2,7 @@ Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
 Imports System.Data
 Imports System.IO
-Imports dramevel.bi.et.precalculation.dramevel.bi.et.common
+Imports dramevel.bi.et.common
 
 
 ''' <summary>

@@ -5,7 +5,7 @@ Imports System.String
 
 #End Region
 
-Namespace dramevel.bi.et.common
+Namespace Global.dramevel.bi.et.common
 ' Provide helper functions to work with GUID in BI
 Public Class BExGUID
 
