@@ -1,0 +1,554 @@
+// Stand-in for the commercial Windows Forms control library (tree view with nodes, selection, editing,
+// painting events), drawn by itself on a plain Windows Forms control; it is not the real library.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Windows.Forms;
+using Syncfusion.Drawing;
+
+namespace Syncfusion.Windows.Forms.Tools
+{
+    public enum TreeSelectionMode { Single, MultiSelectSameLevel, MultiSelectAll, MultiSelectMultiLevel }
+    [Flags] public enum TreeViewDropPositions { None = 0, AboveNode = 1, OnNode = 2, BelowNode = 4 }
+    public enum TreeNodeAdvSortType { Text, Custom }
+    public enum TreeViewAdvAction { Unknown, ByMouse, ByKeyboard }
+
+    public class TreeNodeAdvStyleInfo
+    {
+        public bool EnsureDefaultOptionedChild { get; set; }
+        public bool ThemesEnabled { get; set; }
+        public Font Font { get; set; }
+    }
+
+    public class StyleNamePair
+    {
+        public StyleNamePair(string name, TreeNodeAdvStyleInfo style) { Name = name; Style = style; }
+        public string Name { get; }
+        public TreeNodeAdvStyleInfo Style { get; }
+    }
+
+    public class TreeViewAdvNodeEventArgs : EventArgs
+    {
+        public TreeViewAdvNodeEventArgs(TreeNodeAdv node) { Node = node; }
+        public TreeNodeAdv Node { get; }
+    }
+    public class TreeViewAdvCancelableNodeEventArgs : CancelEventArgs
+    {
+        public TreeViewAdvCancelableNodeEventArgs(TreeNodeAdv node) { Node = node; }
+        public TreeNodeAdv Node { get; }
+    }
+    public class TreeViewAdvCancelableSelectionEventArgs : CancelEventArgs
+    {
+        public TreeViewAdvCancelableSelectionEventArgs(SelectedNodesCollection nodes, TreeViewAdvAction action) { SelectedNodes = nodes; Action = action; }
+        public SelectedNodesCollection SelectedNodes { get; }
+        public TreeViewAdvAction Action { get; }
+    }
+    public class TreeNodeAdvPaintEventArgs : EventArgs
+    {
+        public TreeNodeAdvPaintEventArgs(TreeNodeAdv node, Graphics g, Rectangle bounds, bool selected, bool active)
+        { Node = node; Graphics = g; Bounds = bounds; Selected = selected; Active = active; }
+        public TreeNodeAdv Node { get; }
+        public Graphics Graphics { get; }
+        public Rectangle Bounds { get; }
+        public bool Selected { get; }
+        public bool Active { get; set; }
+        public bool Handled { get; set; }
+        public bool HandledText { get; set; }
+    }
+    public class TreeNodeAdvBeforeEditEventArgs : CancelEventArgs
+    {
+        public TreeNodeAdvBeforeEditEventArgs(TreeNodeAdv node) { Node = node; }
+        public TreeNodeAdv Node { get; }
+    }
+    public class TreeNodeAdvEditEventArgs : EventArgs
+    {
+        public TreeNodeAdvEditEventArgs(TreeNodeAdv node, string label) { Node = node; Label = label; }
+        public TreeNodeAdv Node { get; }
+        public string Label { get; set; }
+    }
+    public class TreeNodeAdvCancelableEditEventArgs : TreeNodeAdvEditEventArgs
+    {
+        public TreeNodeAdvCancelableEditEventArgs(TreeNodeAdv node, string label) : base(node, label) { }
+        public bool Cancel { get; set; }
+        public bool ContinueEditing { get; set; }
+    }
+    public class QueryAllowedPositionsEventArgs : EventArgs
+    {
+        public QueryAllowedPositionsEventArgs(TreeNodeAdv node, TreeViewDropPositions position)
+        { HighlightNode = node; NewDropPosition = position; AllowedPositions = TreeViewDropPositions.AboveNode | TreeViewDropPositions.OnNode | TreeViewDropPositions.BelowNode; ShowSelectionHighlight = true; }
+        public TreeNodeAdv HighlightNode { get; }
+        public TreeViewDropPositions NewDropPosition { get; }
+        public TreeViewDropPositions AllowedPositions { get; set; }
+        public bool ShowSelectionHighlight { get; set; }
+    }
+    public delegate void TreeViewAdvNodeEventHandler(object sender, TreeViewAdvNodeEventArgs e);
+    public delegate void TreeViewAdvCancelableNodeEventHandler(object sender, TreeViewAdvCancelableNodeEventArgs e);
+    public delegate void TreeViewAdvCancelableSelectionEventHandler(object sender, TreeViewAdvCancelableSelectionEventArgs e);
+    public delegate void TreeNodeAdvPaintEventHandler(object sender, TreeNodeAdvPaintEventArgs e);
+    public delegate void TreeNodeAdvBeforeEditEventHandler(object sender, TreeNodeAdvBeforeEditEventArgs e);
+    public delegate void TreeNodeAdvEditEventHandler(object sender, TreeNodeAdvEditEventArgs e);
+    public delegate void TreeNodeAdvCancelableEditEventHandler(object sender, TreeNodeAdvCancelableEditEventArgs e);
+    public delegate void QueryAllowedPositionsEventHandler(object sender, QueryAllowedPositionsEventArgs e);
+
+    public class SelectedNodesCollection : ArrayList
+    {
+        public new TreeNodeAdv this[int index] { get => (TreeNodeAdv)base[index]; set => base[index] = value; }
+    }
+
+    public class TreeNodeAdvCollection : Syncfusion.Collections.ArrayListExt
+    {
+        readonly TreeNodeAdv owner;
+        public TreeNodeAdvCollection(TreeNodeAdv owner) { this.owner = owner; }
+        public new TreeNodeAdv this[int index] { get => (TreeNodeAdv)base[index]; set { base[index] = value; Adopt(value); } }
+        void Adopt(object o) { if (o is TreeNodeAdv n) { n.parent?.Nodes.Detach(n); n.parent = owner; } owner.TreeView?.Changed(); }
+        void Detach(TreeNodeAdv n) { base.Remove(n); n.parent = null; }
+        public override int Add(object value) { Adopt(value); return base.Add(value); }
+        public override void AddRange(ICollection c) { foreach (var o in c) Adopt(o); base.AddRange(c); }
+        public override void Insert(int index, object value) { Adopt(value); base.Insert(Math.Min(index, Count), value); }
+        public override void Remove(object obj) { var t = owner.TreeView; base.Remove(obj); if (obj is TreeNodeAdv n) { n.parent = null; t?.Forget(n); } }
+        public override void RemoveAt(int index) => Remove(base[index]);
+        public override void Clear()
+        {
+            var t = owner.TreeView;
+            foreach (TreeNodeAdv n in this) { n.parent = null; t?.Forget(n); }
+            base.Clear(); t?.Changed();
+        }
+    }
+
+    public class TreeNodeAdv
+    {
+        internal TreeNodeAdv parent;
+        internal TreeViewAdv tree;
+        string text = "";
+        bool expanded;
+        public TreeNodeAdv() { Nodes = new TreeNodeAdvCollection(this); }
+        public TreeNodeAdv(string text) : this() { this.text = text; }
+        public TreeNodeAdvCollection Nodes { get; }
+        public TreeNodeAdv Parent => parent;
+        public TreeViewAdv TreeView => parent != null ? parent.TreeView : tree;
+        public string Text { get => text; set { text = value ?? ""; TreeView?.Changed(); } }
+        public object Tag { get; set; }
+        public Font Font { get => NodeStyle.Font ?? TreeView?.Font; set => NodeStyle.Font = value; }
+        public Color TextColor { get; set; } = SystemColors.WindowText;
+        public TreeNodeAdvStyleInfo NodeStyle { get; } = new TreeNodeAdvStyleInfo();
+        public int LeftImageIndex { get; set; } = -1;
+        public bool Checked { get; set; }
+        public TreeViewDropPositions AllowedDropPositions { get; set; } = TreeViewDropPositions.AboveNode | TreeViewDropPositions.OnNode | TreeViewDropPositions.BelowNode;
+        public int Level => parent == null ? 0 : parent.Level + 1;
+        public int Index => parent == null ? -1 : parent.Nodes.IndexOf(this);
+        public virtual bool HasChildren => Nodes.Count > 0;
+        public bool IsSelected => TreeView != null && TreeView.SelectedNodes.Contains(this);
+        public TreeNodeAdv NextNode => parent != null && Index + 1 < parent.Nodes.Count ? parent.Nodes[Index + 1] : null;
+        public TreeNodeAdv PrevNode => parent != null && Index > 0 ? parent.Nodes[Index - 1] : null;
+        public TreeNodeAdv LastNode => Nodes.Count > 0 ? Nodes[Nodes.Count - 1] : null;
+        public TreeNodeAdv FirstNode => Nodes.Count > 0 ? Nodes[0] : null;
+        public Rectangle Bounds => TreeView?.NodeBounds(this, false) ?? Rectangle.Empty;
+        public Rectangle TextBounds => TreeView?.NodeBounds(this, true) ?? Rectangle.Empty;
+        public int StateImageX => TreeView?.ImageX(this) ?? 0;
+        public bool Expanded
+        {
+            get => expanded || parent == null;
+            set { if (value) Expand(); else Collapse(); }
+        }
+        public void Expand()
+        {
+            var t = TreeView;
+            if (expanded) return;
+            if (t != null && !t.Raise(this, true)) return;
+            expanded = true; t?.Changed(); t?.Raised(this, true);
+        }
+        public void Collapse()
+        {
+            var t = TreeView;
+            if (!expanded) return;
+            if (t != null && !t.Raise(this, false)) return;
+            expanded = false; t?.Changed(); t?.Raised(this, false);
+        }
+        public void ExpandAll() { Expand(); foreach (TreeNodeAdv n in Nodes) n.ExpandAll(); }
+        public void CollapseAll() { foreach (TreeNodeAdv n in Nodes) n.CollapseAll(); if (parent != null) Collapse(); }
+        public void EnsureVisible() { for (var p = parent; p != null && p.parent != null; p = p.parent) p.Expand(); TreeView?.ScrollTo(this); }
+        public void BringIntoView() => EnsureVisible();
+        public void RecalculateAllDimensions() => TreeView?.Changed();
+        public override string ToString() => text;
+    }
+
+    /// A tree drawn by itself: rows of nodes with expand boxes, images and text; single and multiple
+    /// selection, label editing, drag start and the paint events.
+    public class TreeViewAdv : ScrollableControl, ISupportInitialize
+    {
+        readonly TreeNodeAdv root = new TreeNodeAdv();
+        readonly SelectedNodesCollection selected = new SelectedNodesCollection();
+        readonly List<TreeNodeAdv> rows = new List<TreeNodeAdv>();
+        TreeNodeAdv baseNode, editNode;
+        TextBox editor;
+        int updating, itemHeight = 17, indent = 16;
+        bool dirty = true, dragReady;
+        Point downAt;
+
+        public TreeViewAdv()
+        {
+            root.tree = this;
+            SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable | ControlStyles.UserPaint, true);
+            AutoScroll = true;
+            BackColor = SystemColors.Window;
+        }
+
+        public TreeNodeAdv Root => root;
+        public TreeNodeAdvCollection Nodes => root.Nodes;
+        public SelectedNodesCollection SelectedNodes => selected;
+        public virtual TreeSelectionMode SelectionMode { get; set; }
+        public int ItemHeight { get => itemHeight; set { itemHeight = Math.Max(4, value); Changed(); } }
+        public int Indent { get => indent; set { indent = value; Changed(); } }
+        public bool LabelEdit { get; set; }
+        public bool FullRowSelect { get; set; }
+        public bool HideSelection { get; set; }
+        public bool ShowLines { get; set; } = true;
+        public bool ShowPlusMinus { get; set; } = true;
+        public bool ShowRootLines { get; set; } = true;
+        public bool KeepDottedSelection { get; set; }
+        public bool AllowMouseBasedSelection { get; set; } = true;
+        public bool OwnerDrawNodes { get; set; }
+        public bool ThemesEnabled { get; set; }
+        public bool IgnoreThemeBackground { get; set; }
+        public bool HasControlFocus => ContainsFocus;
+        public bool Updating => updating > 0;
+        public Color LineColor { get; set; } = SystemColors.GrayText;
+        public BrushInfo BackgroundColor { get; set; } = new BrushInfo(SystemColors.Window);
+        public BrushInfo SelectedNodeBackground { get; set; } = new BrushInfo(SystemColors.Highlight);
+        public BrushInfo InactiveSelectedNodeBackground { get; set; } = new BrushInfo(SystemColors.ControlDark);
+        public ImageList StateImageList { get; set; }
+        public ImageList LeftImageList { get; set; }
+        public ToolTipAdv ToolTipControl { get; }
+        public ToolTipAdv HelpTextControl { get; }
+        public List<StyleNamePair> BaseStylePairs { get; } = new List<StyleNamePair>();
+        public virtual TreeNodeAdv RMouseDownNode { get; set; }
+
+        public virtual TreeNodeAdv SelectedNode
+        {
+            get => selected.Count > 0 ? selected[0] : null;
+            set
+            {
+                var list = new ArrayList();
+                if (value != null) list.Add(value);
+                baseNode = value;
+                SetSelectedNode(list, selected, TreeViewAdvAction.Unknown, true, true);
+            }
+        }
+
+        public event TreeViewAdvCancelableNodeEventHandler BeforeExpand, BeforeCollapse;
+        public event TreeViewAdvNodeEventHandler AfterExpand, AfterCollapse;
+        public event TreeViewAdvCancelableSelectionEventHandler BeforeSelect;
+        public event EventHandler AfterSelect;
+        public event TreeNodeAdvPaintEventHandler BeforeNodePaint, AfterNodePaint;
+        public event TreeNodeAdvBeforeEditEventHandler BeforeEdit;
+        public event TreeNodeAdvCancelableEditEventHandler NodeEditorValidating, NodeEditorValidateString;
+        public event TreeNodeAdvEditEventHandler NodeEditorValidated;
+        public event ItemDragEventHandler ItemDrag;
+        public event ScrollEventHandler HorizontalScroll, VerticalScroll;
+
+        public void BeginInit() { }
+        public void EndInit() => Changed();
+        public void BeginUpdate() => updating++;
+        public void EndUpdate() { if (updating > 0) updating--; if (updating == 0) Changed(); }
+
+        internal void Changed()
+        {
+            dirty = true;
+            if (updating == 0) Invalidate();
+        }
+        internal void Forget(TreeNodeAdv n)
+        {
+            if (selected.Contains(n)) { selected.Remove(n); OnAfterSelect(EventArgs.Empty); }
+            foreach (TreeNodeAdv c in n.Nodes) Forget(c);
+            Changed();
+        }
+        internal bool Raise(TreeNodeAdv n, bool expand)
+        {
+            var e = new TreeViewAdvCancelableNodeEventArgs(n);
+            if (expand) OnBeforeExpand(e); else OnBeforeCollapse(e);
+            return !e.Cancel;
+        }
+        internal void Raised(TreeNodeAdv n, bool expand)
+        {
+            var e = new TreeViewAdvNodeEventArgs(n);
+            if (expand) OnAfterExpand(e); else OnAfterCollapse(e);
+        }
+
+        void Layout()
+        {
+            if (!dirty) return;
+            dirty = false;
+            rows.Clear();
+            void Add(TreeNodeAdv p) { foreach (TreeNodeAdv n in p.Nodes) { rows.Add(n); if (n.Expanded) Add(n); } }
+            Add(root);
+            AutoScrollMinSize = new Size(0, rows.Count * itemHeight);
+        }
+        int Top(int row) => row * itemHeight + AutoScrollPosition.Y;
+        internal int ImageX(TreeNodeAdv n) => 2 + (n.Level - (ShowRootLines ? 0 : 1)) * indent + AutoScrollPosition.X;
+        int TextX(TreeNodeAdv n)
+        {
+            int x = ImageX(n);
+            var list = LeftImageList ?? StateImageList;
+            return list != null && n.LeftImageIndex >= 0 ? x + list.ImageSize.Width + 3 : x;
+        }
+        internal Rectangle NodeBounds(TreeNodeAdv n, bool text)
+        {
+            Layout();
+            int r = rows.IndexOf(n);
+            if (r < 0) return Rectangle.Empty;
+            int x = text ? TextX(n) : ImageX(n);
+            int w = text ? TextRenderer.MeasureText(n.Text, n.Font ?? Font).Width : ClientSize.Width - x;
+            return new Rectangle(x, Top(r), w, itemHeight);
+        }
+        internal void ScrollTo(TreeNodeAdv n)
+        {
+            Layout();
+            int r = rows.IndexOf(n);
+            if (r < 0) return;
+            int y = r * itemHeight;
+            if (y < -AutoScrollPosition.Y || y + itemHeight > -AutoScrollPosition.Y + ClientSize.Height)
+                AutoScrollPosition = new Point(-AutoScrollPosition.X, Math.Max(0, y - ClientSize.Height / 2));
+            Invalidate();
+        }
+
+        public TreeNodeAdv GetNodeAtPoint(int x, int y) => GetNodeAtPoint(new Point(x, y));
+        public TreeNodeAdv GetNodeAtPoint(Point p)
+        {
+            Layout();
+            if (p.Y < 0) return null;
+            int r = (p.Y - AutoScrollPosition.Y) / itemHeight;
+            return r >= 0 && r < rows.Count ? rows[r] : null;
+        }
+        public Point NodeToPoint(TreeNodeAdv n) => NodeBounds(n, true).Location;
+        public int NodeToRowIndex(TreeNodeAdv n) { Layout(); return rows.IndexOf(n); }
+        public int GetNodeCount(bool includeSubTrees)
+        {
+            int Count(TreeNodeAdv p) { int c = 0; foreach (TreeNodeAdv n in p.Nodes) c += 1 + (includeSubTrees ? Count(n) : 0); return c; }
+            return Count(root);
+        }
+        public void ExpandAll() => root.ExpandAll();
+        public void CollapseAll() => root.CollapseAll();
+        public void EnsureVisible(TreeNodeAdv n) => n.EnsureVisible();
+
+        public void SetSelectionBaseNode(TreeNodeAdv node) => baseNode = node;
+        public void SetSelectedNode(ArrayList nodes, ArrayList oldNodes, TreeViewAdvAction action, bool raiseEvents, bool updateView)
+        {
+            var next = new SelectedNodesCollection();
+            foreach (TreeNodeAdv n in nodes) if (n != null && !next.Contains(n)) next.Add(n);
+            if (raiseEvents)
+            {
+                var e = new TreeViewAdvCancelableSelectionEventArgs(next, action);
+                OnBeforeSelect(e);
+                if (e.Cancel) return;
+            }
+            selected.Clear();
+            selected.AddRange(next);
+            if (updateView) { if (selected.Count > 0) ScrollTo(selected[0]); Invalidate(); }
+            if (raiseEvents) OnAfterSelect(EventArgs.Empty);
+        }
+
+        void ClickSelect(TreeNodeAdv n, Keys mods)
+        {
+            var list = new ArrayList();
+            bool multi = SelectionMode != TreeSelectionMode.Single;
+            if (multi && (mods & Keys.Control) != 0)
+            {
+                list.AddRange(selected);
+                if (list.Contains(n)) list.Remove(n);
+                else if (SelectionMode != TreeSelectionMode.MultiSelectSameLevel || list.Count == 0 || ((TreeNodeAdv)list[0]).Parent == n.Parent) list.Add(n);
+                else { list.Clear(); list.Add(n); }
+            }
+            else if (multi && (mods & Keys.Shift) != 0 && baseNode != null && rows.Contains(baseNode))
+            {
+                int a = rows.IndexOf(baseNode), b = rows.IndexOf(n);
+                for (int i = Math.Min(a, b); i <= Math.Max(a, b); i++)
+                    if (SelectionMode != TreeSelectionMode.MultiSelectSameLevel || rows[i].Parent == baseNode.Parent) list.Add(rows[i]);
+            }
+            else { list.Add(n); baseNode = n; }
+            SetSelectedNode(list, selected, TreeViewAdvAction.ByMouse, true, true);
+        }
+
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            if (editor != null) EndEdit(false);
+            Focus();
+            base.OnMouseDown(e);
+            var n = GetNodeAtPoint(e.Location);
+            if (e.Button == MouseButtons.Right) RMouseDownNode = n;
+            if (n == null) return;
+            int box = ImageX(n) - indent;
+            if (e.Button == MouseButtons.Left && n.HasChildren && e.X >= box && e.X < box + indent && e.Clicks == 1) { n.Expanded = !n.Expanded; return; }
+            if (e.Button == MouseButtons.Left && e.Clicks == 2 && n.HasChildren) n.Expanded = !n.Expanded;
+            if (AllowMouseBasedSelection && !(e.Button == MouseButtons.Right && selected.Contains(n))) ClickSelect(n, ModifierKeys);
+            dragReady = e.Button == MouseButtons.Left; downAt = e.Location;
+        }
+        protected override void OnMouseMove(MouseEventArgs e)
+        {
+            base.OnMouseMove(e);
+            if (dragReady && e.Button == MouseButtons.Left && (Math.Abs(e.X - downAt.X) > SystemInformation.DragSize.Width || Math.Abs(e.Y - downAt.Y) > SystemInformation.DragSize.Height))
+            {
+                dragReady = false;
+                if (SelectedNode != null) OnItemDrag(new ItemDragEventArgs(e.Button, selected.ToArray(typeof(TreeNodeAdv))));
+            }
+        }
+        protected override void OnMouseUp(MouseEventArgs e) { dragReady = false; base.OnMouseUp(e); }
+        protected override bool IsInputKey(Keys keyData) => (keyData & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right || base.IsInputKey(keyData);
+        protected override void OnKeyDown(KeyEventArgs e)
+        {
+            base.OnKeyDown(e);
+            if (e.Handled) return;
+            Layout();
+            var n = SelectedNode;
+            int r = n == null ? -1 : rows.IndexOf(n);
+            switch (e.KeyCode)
+            {
+                case Keys.Down: if (r + 1 < rows.Count) ClickSelect(rows[r + 1], e.Modifiers); break;
+                case Keys.Up: if (r > 0) ClickSelect(rows[r - 1], e.Modifiers); break;
+                case Keys.Right: if (n != null) n.Expand(); break;
+                case Keys.Left: if (n != null) { if (n.Expanded && n.HasChildren) n.Collapse(); else if (n.Parent != root && n.Parent != null) ClickSelect(n.Parent, Keys.None); } break;
+                case Keys.F2: if (LabelEdit) BeginEdit(); break;
+                default: return;
+            }
+            e.Handled = true;
+        }
+        protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Invalidate(); }
+        protected override void OnLostFocus(EventArgs e) { base.OnLostFocus(e); Invalidate(); }
+        protected override void OnScroll(ScrollEventArgs se)
+        {
+            base.OnScroll(se);
+            if (se.ScrollOrientation == ScrollOrientation.VerticalScroll) VerticalScroll?.Invoke(this, se); else HorizontalScroll?.Invoke(this, se);
+            Invalidate();
+        }
+        protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); Invalidate(); }
+
+        public void BeginEdit() => BeginEdit(SelectedNode);
+        public void BeginEdit(TreeNodeAdv node)
+        {
+            if (node == null || editor != null) return;
+            var e = new TreeNodeAdvBeforeEditEventArgs(node);
+            OnBeforeEdit(e);
+            if (e.Cancel) return;
+            editNode = node;
+            var b = NodeBounds(node, true);
+            editor = new TextBox { Text = node.Text, Bounds = new Rectangle(b.X, b.Y, Math.Max(100, ClientSize.Width - b.X), b.Height) };
+            editor.KeyDown += (s, k) => { if (k.KeyCode == Keys.Enter) { EndEdit(false); k.Handled = true; } else if (k.KeyCode == Keys.Escape) { EndEdit(true); k.Handled = true; } };
+            editor.LostFocus += (s, a) => { if (editor != null) EndEdit(false); };
+            Controls.Add(editor);
+            editor.Focus();
+            editor.SelectAll();
+        }
+        public bool IsEditing => editor != null;
+        public virtual void EndEdit(bool cancel)
+        {
+            if (editor == null) return;
+            var box = editor; var node = editNode;
+            if (!cancel)
+            {
+                var v = new TreeNodeAdvCancelableEditEventArgs(node, box.Text);
+                NodeEditorValidateString?.Invoke(this, v);
+                if (!v.Cancel) NodeEditorValidating?.Invoke(this, v);
+                if (v.ContinueEditing) return;
+                if (!v.Cancel) { node.Text = v.Label; OnNodeEditorValidated(new TreeNodeAdvEditEventArgs(node, node.Text)); }
+            }
+            editor = null; editNode = null;
+            Controls.Remove(box); box.Dispose();
+            Focus();
+        }
+
+        protected virtual void OnBeforeExpand(TreeViewAdvCancelableNodeEventArgs e) => BeforeExpand?.Invoke(this, e);
+        protected virtual void OnAfterExpand(TreeViewAdvNodeEventArgs e) => AfterExpand?.Invoke(this, e);
+        protected virtual void OnBeforeCollapse(TreeViewAdvCancelableNodeEventArgs e) => BeforeCollapse?.Invoke(this, e);
+        protected virtual void OnAfterCollapse(TreeViewAdvNodeEventArgs e) => AfterCollapse?.Invoke(this, e);
+        protected virtual void OnBeforeSelect(TreeViewAdvCancelableSelectionEventArgs e) => BeforeSelect?.Invoke(this, e);
+        protected virtual void OnAfterSelect(EventArgs e) => AfterSelect?.Invoke(this, e);
+        protected virtual void OnBeforeNodePaint(TreeNodeAdvPaintEventArgs e) => BeforeNodePaint?.Invoke(this, e);
+        protected virtual void OnAfterNodePaint(TreeNodeAdvPaintEventArgs e) => AfterNodePaint?.Invoke(this, e);
+        protected virtual void OnBeforeEdit(TreeNodeAdvBeforeEditEventArgs e) => BeforeEdit?.Invoke(this, e);
+        protected virtual void OnNodeEditorValidated(TreeNodeAdvEditEventArgs e) => NodeEditorValidated?.Invoke(this, e);
+        protected virtual void OnItemDrag(ItemDragEventArgs e) => ItemDrag?.Invoke(this, e);
+        protected virtual void OnScrollbarsVisibleChanged(EventArgs e) { }
+
+        protected virtual void DrawBackground(PaintEventArgs e)
+        {
+            BrushPaint.FillRectangle(e.Graphics, ClientRectangle, BackgroundColor ?? new BrushInfo(BackColor));
+        }
+        protected virtual void ThemedPaintBackground(Graphics g, Rectangle bounds, Rectangle clip) { }
+
+        protected override void OnPaint(PaintEventArgs e)
+        {
+            Layout();
+            using (var back = new SolidBrush(BackColor)) e.Graphics.FillRectangle(back, ClientRectangle);
+            DrawBackground(e);
+            if (ThemesEnabled) ThemedPaintBackground(e.Graphics, ClientRectangle, e.ClipRectangle);
+            int first = Math.Max(0, -AutoScrollPosition.Y / itemHeight);
+            using (var pen = new Pen(LineColor))
+                for (int r = first; r < rows.Count && Top(r) < ClientSize.Height; r++)
+                {
+                    var n = rows[r];
+                    int y = Top(r), x = ImageX(n);
+                    var bounds = new Rectangle(x, y, ClientSize.Width - x, itemHeight);
+                    bool sel = selected.Contains(n);
+                    var pe = new TreeNodeAdvPaintEventArgs(n, e.Graphics, bounds, sel, sel && Focused);
+                    OnBeforeNodePaint(pe);
+                    if (!pe.Handled) PaintNode(e.Graphics, n, pe, pen, y);
+                    OnAfterNodePaint(pe);
+                }
+            base.OnPaint(e);
+        }
+
+        void PaintNode(Graphics g, TreeNodeAdv n, TreeNodeAdvPaintEventArgs pe, Pen pen, int y)
+        {
+            int x = ImageX(n), mid = y + itemHeight / 2;
+            if (ShowPlusMinus && n.HasChildren)
+            {
+                var box = new Rectangle(x - indent / 2 - 5, mid - 4, 8, 8);
+                g.DrawRectangle(pen, box);
+                g.DrawLine(pen, box.Left + 2, mid, box.Right - 2, mid);
+                if (!n.Expanded) g.DrawLine(pen, box.Left + 4, box.Top + 2, box.Left + 4, box.Bottom - 2);
+            }
+            var list = LeftImageList ?? StateImageList;
+            if (list != null && n.LeftImageIndex >= 0 && n.LeftImageIndex < list.Images.Count)
+                g.DrawImage(list.Images[n.LeftImageIndex], x, y + (itemHeight - list.ImageSize.Height) / 2, list.ImageSize.Width, list.ImageSize.Height);
+            if (pe.HandledText) return;
+            var tb = NodeBounds(n, true);
+            var color = n.TextColor;
+            if (pe.Selected && (Focused || !HideSelection))
+            {
+                var brush = Focused || pe.Active ? SelectedNodeBackground : InactiveSelectedNodeBackground;
+                BrushPaint.FillRectangle(g, FullRowSelect ? pe.Bounds : tb, brush);
+                color = DrawingUtils.AdjustForeColorBrightnessForBackColor(color, brush.BackColor, 0.75f);
+            }
+            TextRenderer.DrawText(g, n.Text, n.Font ?? Font, tb, color, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.NoPrefix);
+        }
+    }
+
+    /// Tracks the node under the mouse while dragging and works out where a drop would go.
+    public class TreeViewAdvDragHighlightTracker
+    {
+        readonly TreeViewAdv tree;
+        public TreeViewAdvDragHighlightTracker(TreeViewAdv tree) { this.tree = tree; }
+        public int WaitTimeBeforeExpand { get; set; }
+        public int EdgeSensitivityOnTop { get; set; }
+        public int EdgeSensitivityAtBottom { get; set; }
+        public TreeNodeAdv HighlightNode { get; private set; }
+        public TreeViewDropPositions DropPosition { get; private set; }
+        public event QueryAllowedPositionsEventHandler QueryAllowedPositionsForNode;
+        public void SetHighlightNode(TreeNodeAdv node, Point clientPoint)
+        {
+            if (node == null) { ClearHighlightNode(); return; }
+            var b = node.Bounds;
+            int top = EdgeSensitivityOnTop, bottom = EdgeSensitivityAtBottom;
+            var pos = clientPoint.Y < b.Top + top ? TreeViewDropPositions.AboveNode
+                : clientPoint.Y >= b.Bottom - bottom ? TreeViewDropPositions.BelowNode : TreeViewDropPositions.OnNode;
+            var e = new QueryAllowedPositionsEventArgs(node, pos);
+            e.AllowedPositions = node.AllowedDropPositions;
+            QueryAllowedPositionsForNode?.Invoke(this, e);
+            if ((e.AllowedPositions & pos) == 0) { ClearHighlightNode(); return; }
+            HighlightNode = node; DropPosition = pos;
+            tree.Invalidate();
+        }
+        public void ClearHighlightNode() { HighlightNode = null; DropPosition = TreeViewDropPositions.None; tree.Invalidate(); }
+    }
+}
