@@ -6,7 +6,6 @@ namespace dramevel.bi.et.Communication.RZX0 {
     using SAP.Connector;
     
     
-    [System.Serializable]
     [System.Web.Services.WebServiceBindingAttribute(Name="dummy.Binding", Namespace="urn:sap-com:document:sap:rfc:functions")]
     public partial class BExGeneratedRZX0 : SAPClient {
 

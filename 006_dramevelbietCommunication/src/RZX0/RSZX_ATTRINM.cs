@@ -1,7 +1,6 @@
 namespace dramevel.bi.et.Communication.RZX0{
     using System.Xml.Serialization;
     using SAP.Connector;
-    using dramevel.bi.et.Infrastructure;
     using dramevel.bi.et.Communication;
     
     

@@ -1,0 +1,29 @@
+// Stand-in for the remote data-warehouse server (not the real server): the table of served functions.
+using System;
+using System.Collections.Generic;
+
+namespace DataWarehouseServer
+{
+    /// <summary>
+    /// One handler per function name. To serve a function, write a handler (Session, RfcCall) in a *Functions
+    /// class and add one Register line below.
+    /// </summary>
+    public static class Functions
+    {
+        private static readonly Dictionary<string, Action<Session, RfcCall>> msTable =
+            new Dictionary<string, Action<Session, RfcCall>>(StringComparer.OrdinalIgnoreCase);
+
+        static Functions()
+        {
+            Register("FUNCTION_EXISTS", SystemFunctions.FunctionExists);
+        }
+
+        public static void Register(string function, Action<Session, RfcCall> handler) { msTable[function] = handler; }
+
+        public static Action<Session, RfcCall> Find(string function)
+        {
+            Action<Session, RfcCall> handler;
+            return msTable.TryGetValue(function, out handler) ? handler : null;
+        }
+    }
+}
