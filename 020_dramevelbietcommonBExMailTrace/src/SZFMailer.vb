@@ -129,6 +129,7 @@ Partial Public Class SZFMailer
         Public Sub New(ByVal iSetting As SZFSettings, ByVal iFrmSendErrorLog As FrmSendErrorLog, ByVal iMsg As String, ByVal iEx As Exception, Optional ByVal iWithDump As Boolean = True, Optional ByVal iSubject As String = "Error", Optional ByVal iFeedback As Boolean = False)
             mSetting = iSetting
             mMsg = iMsg
+            mEx = iEx
             mFrm = iFrmSendErrorLog
             mWithDump = iWithDump
             mSubject = iSubject
