@@ -48,7 +48,7 @@ Public Class QueryDesignerFormulaTests
     Public Sub ParsesOperatorsBracketsFunctionsAndOperands()
         Dim lRoot As SYMBOL = New Q.syntax().Parse(Tokens("F MAX", "(", "A", ",", "B", ")", "2 +", "U -", "C", "3 *", "(", "D", "2 -", "E", ")"))
         Assert.Equal("(MAX(A, B) + ((-C) * (D - E)))", Show(lRoot))
-        Assert.Equal("(SQRT((A + B)))", "(" & Show(New Q.syntax().Parse(Tokens("F SQRT", "(", "A", "2 +", "B", ")"))) & ")")
+        Assert.Equal("SQRT((A + B))", Show(New Q.syntax().Parse(Tokens("F SQRT", "(", "A", "2 +", "B", ")"))))
     End Sub
 
     <Fact>

@@ -15,7 +15,7 @@ namespace dramevel.bi.et.BExCommon.FormulaParser
 	}
 
 	/// <summary>One cell of the parse table: a shift (or goto) to next, or a reduce of depth symbols to lhs.</summary>
-	public class ParserEntry
+	internal class ParserEntry
 	{
 		public int next = -1;
 		public int depth;
