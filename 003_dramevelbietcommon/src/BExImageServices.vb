@@ -161,7 +161,7 @@ Public Class BExImageServices
                     sxGUIImageList = CreateObject("SAPGUIResources.SAPGUIImages.1")
                 Catch ex As Exception
                     BExTrace.WriteExceptionADMIN("SAPGUIResources.SAPGUIImages.1  not found/registered", ex)
-                    Trace.Assert(True, "Failed to create sapgui image list")
+                    System.Diagnostics.Trace.Assert(True, "Failed to create sapgui image list")
                     MsgBox("SAPGUIResources.SAPGUIImages.1 not found/registered?")
                 End Try
             End If

@@ -368,7 +368,7 @@ Public Class TableServices
 
 		' Passed as Nothing. The overload creates the writer and returns it through ByRef.
 		TableOutput(itTable, tTextWriter)
-      Trace.WriteLine(tTextWriter.ToString)
+      System.Diagnostics.Trace.WriteLine(tTextWriter.ToString)
    End Sub
 
    '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
