@@ -175,7 +175,7 @@ Public Class BExBCTextBox
     ''' </summary>
     Private Sub FixText()
         Dim lText As String = Me.Text
-        Dim lTextLength = lText.Length
+        Dim lTextLength As Integer = lText.Length
         Dim lSelectionStartBeforeTextChanged As Integer = Me.SelectionStart
         Dim lSelectionLengthBeforeTextChanged As Integer = Me.SelectionLength
 

@@ -265,6 +265,13 @@ Public Class BExHEditDoNotUSE
 
     End Sub
 
+    Private Sub ocxCombo_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+        Dim KeyCode As Short = eventArgs.KeyCode
+        Dim Shift As Short = eventArgs.KeyData \ &H10000
+        RaiseEvent KeyDown(KeyCode, Shift)
+        If KeyCode = 0 Then eventArgs.Handled = True
+    End Sub
+
     ''' <summary>
     ''' Returns the 1-based position of the first item that starts with the current text, or 0 when
     ''' none does. The list is most recent first, so the newest match wins.

@@ -22,6 +22,8 @@ Public Enum BExApps
     QueryDesigner
     ReportDesigner
     WebApplicationDesigner
+    BEx_Addin = Analyzer
+    eBExDesktop = Analyzer
 End Enum
 #End Region
 
@@ -40,6 +42,12 @@ Public Module BExControlsConst
         ModeSetGet = 3          'control investigates registry when ? and writes
         ModeGet = 1             'control only investigates registry when ?
         ModeSet = 2             'control only changes the registry when ?
+        None = ModeExplicit
+        eNone = ModeExplicit
+        ModeReadOnly = ModeGet
+        ModeWriteOnly = ModeSet
+        ModeRW = ModeSetGet
+        eLoadAndSave = ModeSetGet
     End Enum
 
 End Module

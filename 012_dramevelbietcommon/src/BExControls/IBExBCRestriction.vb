@@ -27,6 +27,14 @@ Public Interface IBExBCRestriction
         [Integer]
         Escaped
         UpperLowerCaseAZ09
+        eNone = None
+        NoRestriction = None
+        RestrictionModeNone = None
+        All = None
+        Lower = None
+        BExUpperCase = Uppercase
+        TextRestriction = UppercaseAZnoleading_09
+        BIS_BW = UppercaseAZnoleading_09
     End Enum
 
     ''' <summary>

@@ -84,6 +84,15 @@ Namespace BExHTMLBrowser
             AddHandler AxWebBrowser1.DocumentComplete, AddressOf theDocument_onload
         End Sub
 
+        ''' <summary>
+        ''' A design mode asked for with Navigate is set again once the document has loaded.
+        ''' </summary>
+        Private Sub theDocument_onload(ByVal sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_DocumentCompleteEvent)
+            If mDesignModeQueue Then
+                BrowserDesignMode = True
+            End If
+        End Sub
+
         Private Sub Browser_Created(ByVal sender As Object, ByVal evArgs As System.EventArgs) Handles AxWebBrowser1.HandleCreated
 
             Application.DoEvents()

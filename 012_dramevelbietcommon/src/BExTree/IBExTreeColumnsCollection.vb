@@ -6,10 +6,11 @@ Public Interface IBExTreeColumnsCollection
     ''' </summary>
     Default Property Item(ByVal iKey As String) As IBExTreeColumn
     Default Property Item(ByVal iIndex As Integer) As IBExTreeColumn
-    Sub AddColumns(ByVal iNames() As String)
+    Sub AddColumns(ByVal ParamArray iNames() As String)
     Sub SetSize(ByVal iSize As Integer)
     Function GetIndexByKey(ByVal iKey As String) As Integer
     Sub Clear()
     Sub Add(ByVal Name As String)
+    ReadOnly Property Count() As Integer
 End Interface
 End Namespace

@@ -509,7 +509,7 @@ Public Class NBExTableTree
     End Property
     Public Shadows ReadOnly Property Nodes() As IBExTreeNodesCollection Implements IBExTableTree.Nodes
         Get
-            Return Nothing
+            Return New NBexTreeNodesCollection(MyBase.Nodes)
         End Get
 
     End Property
