@@ -16,11 +16,25 @@ Public Enum SELTCaller
     Restriction
     StructureMemberSelection
     ValueHelpTool
+    AddSelection = QueryDefinition
+    SELCallerHierarchyChooser = QueryDefinition
+    eAnalyzer = AnalyzerFilter
+    eAnalyzerSingleValue = AnalyzerFilter
+    SELC_CALLED_FROM_ANALYZER = AnalyzerFilter
+    BExVariables = VariableFilter
+    VARIABLE_SCREEN = VariableFilter
+    eMember = StructureMemberSelection
+    EXG = ValueHelpTool
+    DropDownListDialog = ValueHelpTool
+    SingleList = ValueHelpTool
+    Hierarchy_Name = ValueHelpTool
+    Hierarchy_Version = ValueHelpTool
 End Enum
 Public Enum SELTExecutionMode
     Independent
     DesignTime
     RunTime
+    Browser = 3
 End Enum
 Public Enum SELTReadMode
     [Default]
@@ -29,6 +43,17 @@ Public Enum SELTReadMode
     Query
     Trex
     Attributes
+    None = [Default]
+    undefined = [Default]
+    Display = [Default]
+    Standard = [Default]
+    Master = MasterData
+    eReadModeAllIncludingText = MasterData
+    eReadModeText = MasterData
+    ON_DEMAND = Query
+    READ_NAV_INFO = Query
+    SELC_READMODE_DIALOG = Query
+    Dynamic_Hierarchy = 6
 End Enum
 ''' <summary>
 ''' Here Key is 1, KeyText 2, TextKey 3 and Text 4. QDeTechnicalNamePresentation numbers the
@@ -41,12 +66,30 @@ Public Enum SELTPresentation
     KeyText
     TextKey
     Text
+    None = [Default]
+    undefined = [Default]
+    SelDefault = [Default]
+    Keys = Key
+    SELPresentKey = Key
+    KeysAndTexts = KeyText
+    KeyAndText = KeyText
+    Both = KeyText
+    SELPresentIdAndText = KeyText
+    TextsAndKeys = TextKey
+    TextAndKey = TextKey
+    SELPresentTextAndId = TextKey
+    Texts = Text
+    SELPresentText = Text
 End Enum
 Public Enum SELTTextType
     None
     ShortText
     MediumText
     LongText
+    [Short] = ShortText
+    Medium = MediumText
+    [Long] = LongText
+    Both = 4
 End Enum
 ''' <summary>
 ''' Values 0 to 5 carry the same names as QDeLowHighFlag, so the two line up integer for
@@ -59,6 +102,26 @@ Public Enum SELTLowHighFlag
     Variable
     InfoObject
     Constant
+    Undefined = [Nil]
+    Unassigned = [Nil]
+    Empty = [Nil]
+    LH_EQ = [Nil]
+    Low = Value
+    High = Value
+    ValueFlag = Value
+    INT_VALUE = Value
+    SelOption = Value
+    Hierarchy = Value
+    BothType = Value
+    eValueFlagNode = Value
+    SELC_ONLY_THIS = Value
+    LH_VAR = Value
+    LowVariable = Variable
+    VariableFlag = Variable
+    VariableValue = Variable
+    BT = Variable
+    SELC_ONLY_THIS_WITH_HIER = Variable
+    HierarchyFlag = InfoObject
 End Enum
 ''' <summary>
 ''' Equal is 0 here but 1 in QDeOpt, and NotEqual is 7 here but 2 there. Map operators by name
@@ -74,6 +137,30 @@ Public Enum SELTOperatorType
     LessThan
     NotEqual
     NotBetween
+    UnDef = -1
+    Unknown = UnDef
+    None = Equal
+    SELTO_OPERATOR_NONE = Equal
+    SELOPTYPE_UNAVAILABLE = Equal
+    EQ = Equal
+    EqualTo = Equal
+    Betw = Between
+    SELOPTYPE_InclBetween = Between
+    CP = ContainsPattern
+    Contains_pattern = ContainsPattern
+    Pattern = ContainsPattern
+    SELOPTYPE_InclGreaterThanOrEqual = GreaterEqual
+    SELOPTYPE_InclLessThanOrEqual = LessEqual
+    GT = GreaterThan
+    Greater = GreaterThan
+    SELOPTYPE_GreaterThan = GreaterThan
+    LT = LessThan
+    Less = LessThan
+    SELOPTYPE_LessThan = LessThan
+    NotEqualTo = NotEqual
+    NP = 9
+    UpperCeiling = 10
+    LowerCeiling = 11
 End Enum
 ''' <summary>
 ''' Including is 0 here, while QDeSign.Include is 1 because QDeSign keeps 0 for Nil.
@@ -81,18 +168,43 @@ End Enum
 Public Enum SELTSignType
     Including
     Excluding
+    I = Including
+    Include = Including
+    Unknown = Including
+    SELTS_SIGN_NONE = Including
+    SELSIGN_UNDEFINED = Including
+    E = Excluding
+    Exclude = Excluding
 End Enum
 ''' <summary>
-''' Nil to SelectOption match QDeParameterSelection at 0 to 3. MultipleSingle is 4 here but 6
-''' there.
+''' Nil to SelectOption and MultipleSingle match QDeParameterSelection and the codes of
+''' SELConvert ("M" is 6).
 ''' </summary>
 Public Enum SELTParameterSelection
     [Nil]
     SingleValue
     Interval
     SelectOption
-    MultipleSingle
-    All  ' only for variable analysis...
+    MultipleSingle = 6
+    All = 5  ' only for variable analysis...
+    UnDef = [Nil]
+    Arithmetic = SingleValue
+    [Single] = SingleValue
+    P = SingleValue
+    SelTParameterSingleValue = SingleValue
+    SELTST_SINGLE = SingleValue
+    Intervals = Interval
+    I = Interval
+    SelTParameterInterval = Interval
+    MultipleIntervals = SelectOption
+    S = SelectOption
+    SelTParameterSelOptions = SelectOption
+    M = MultipleSingle
+    SelTParameterMultiple = MultipleSingle
+    SELTST_MULTIPLE = All
+    All_Types = 7
+    SELPAR_SELECTION_ALL = All_Types
+    FlaClnOrVar = All_Types
 End Enum
 ''' <summary>
 ''' Characteristic (1) and HierarchyNode (2) match QDeVariableType. Hierarchy, Text and Formula
@@ -105,21 +217,77 @@ Public Enum SELTVariableType
     Hierarchy
     Text
     Formula
+    UnDef = CharAndNode
+    SELTV_VARIABLE = CharAndNode
+    InputValue = Characteristic
+    SELTV_FLAT_VARIABLE_LIST = Characteristic
+    VariablesForHierarchyVariables = Characteristic
+    InputHierarchies = HierarchyNode
+    SELTV_HIER_NODE_VARIABLE_LIST = HierarchyNode
+    SELTV_HIERARCHY_VARIABLE = Hierarchy
+    VariablesForHierNodeVariables = Hierarchy
+    SELTV_TEXT_VARIABLE_LIST = Text
+    SELTV_FORMULA_VARIABLE_LIST = Formula
+    NewInfoObject = 6
+    NewText = 7
+    NewFormula = 8
+    NewGlobalInfoObject = 9
+    NewHierarchy = 10
+    VariableText = 11
+    VariableText_ExitSAPOS = 12
+    VariableText_InfoObjKey = 13
+    VariableSelection = 14
+    VariableSelection_ExitSAPOS = 15
 End Enum
 Public Enum SELTProcessResult
     Success
     Abort
     ProcessDefault
+    OK = Success
+    PROCESS_OK = Success
+    CompletedSuccessfully = Success
+    Failed = Abort
+    PROCESS_NODATA = Abort
+    NotExecuted = ProcessDefault
+    UsingDefault = ProcessDefault
+    PROCESS_DEFAULT = ProcessDefault
+    NotSupported = ProcessDefault
 End Enum
 Public Enum SELTSupport
     DefaultSupport
     Yes
     No
+    SELTS_DEFAULT = DefaultSupport
+    Full = Yes
+    Supported = Yes
+    SupportsDirectly = Yes
+    SELSUPPORT_SUPP = Yes
+    SELTS_TRUE = Yes
+    Normal = Yes
+    Required = Yes
+    NotSupported = No
+    NOT_SUPPORTED = No
+    DoesNotSupport = No
+    [Nothing] = No
+    SELSUPPORT_NOTSUPP = No
+    SELTS_FALSE = No
 End Enum
 Public Enum SELTMultiplicity
     None
     [Single]
     Multiple
+    NoAllowed = None
+    No_Option = None
+    One = [Single]
+    SINGLE_VALUE = [Single]
+    SingleValue = [Single]
+    Exactly_one = [Single]
+    Multi = Multiple
+    MULTI_0_N = Multiple
+    MultipleValues = Multiple
+    MULTIPLE_VALUES = Multiple
+    Several = Multiple
+    eMultiValueOrder = Multiple
 End Enum
 Public Enum SELTPresFormat
     None
@@ -132,6 +300,10 @@ Public Enum SELTPresFormat
     MediumText
     LongText
     SID
+    ByInternalKey = Internal
+    PlainText = Internal
+    ShortId = External
+    LongId = NC_External
 End Enum
 Public Enum SELTPersValFlag
     [Nil]
@@ -140,10 +312,18 @@ Public Enum SELTPersValFlag
     HierNode
     PersValueSet
     ConcatenatedValue
+    Texts = Value
+    Hierarchy = HierNode
+    Compound = PersValueSet
+    IsFavsParentSet = PersValueSet
+    SELPVAL_FLAG_VALUESET_GROUP = PersValueSet
+    ConcatenatedTexts = ConcatenatedValue
 End Enum
 Public Enum SELTDisplayType
     [Default]
     Calendar
+    Normal = [Default]
+    [Date] = Calendar
 End Enum
 Public Enum SELTSelectorType
     Simple
@@ -151,6 +331,19 @@ Public Enum SELTSelectorType
     DropDown
     HierarchySimple
     VariableHierarchy
+    STANDARD_SELECT = Simple
+    SingleSelection = Simple
+    Generic = Simple
+    eValuehelp = Simple
+    FULL = Advanced
+    MultiSelection = Advanced
+    RANGE_VALUES = Advanced
+    eRange = Advanced
+    HIERARCHY = HierarchySimple
+    SingleHierarchy = HierarchySimple
+    Variable = 5
+    SELECTED_VALUES = 6
+    StructureElement = 7
 End Enum
 Public Enum SELTStartMode
     [Default]
@@ -159,6 +352,12 @@ Public Enum SELTStartMode
     Olap
     Restrictions
     AllValues
+    [Single] = [Default]
+    Changed = [Default]
+    GUI = [Default]
+    FavLastUsed = Favourites
+    HistoryList = History
+    SelDefault = 6
 End Enum
 #End Region
 

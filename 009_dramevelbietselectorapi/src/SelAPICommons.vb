@@ -423,7 +423,7 @@ Partial Friend Class SelAttributes
         MyBase.Remove(iValue)
     End Sub
 
-    Public Shadows Function Contains(ByVal iValue As SelAttribute) As Boolean
+    Public Overloads Function Contains(ByVal iValue As SelAttribute) As Boolean
         Return MyBase.Contains(iValue)
     End Function
 

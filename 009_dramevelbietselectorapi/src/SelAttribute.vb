@@ -1,6 +1,6 @@
 Imports SITS = dramevel.bi.et.selector.interfaces.SELSTypes
 Imports ITS = dramevel.bi.et.selector.interfaces.SELTypes
-Imports BExDeSer_MetaData = dramevel.bi.et.selector.serializing.BExSelectorDeSer_MetaData
+Imports BExDeSer_MetaData = dramevel.bi.et.selector.api.BExSelectorDeSer_MetaData
 
 
 ''' <summary>

@@ -7,7 +7,13 @@ Public MustInherit Class SelCollectionEntryBase
     Public Sub New()
     End Sub
 
-    Public MustOverride ReadOnly Property Key() As String Implements ISelCollectionEntry.Key
+    Protected MustOverride ReadOnly Property _Key() As String
+
+    Public ReadOnly Property Key() As String Implements ISelCollectionEntry.Key
+        Get
+            Return _Key
+        End Get
+    End Property
 
     ' event handling
     Public Event KeyChanged As ISelCollectionEntry.KeyChangedEventHandler Implements ISelCollectionEntry.KeyChanged

@@ -93,7 +93,7 @@ Public Class SelGetMetaData
         iParamVars.VERSVARS = "X"
         iParamVars.INFOCUBE = iInfoProviderName
         iParamVars.SELECTOR_VERSION = "01"
-        iParamVars.VARTYP = dramevel.bi.et.common.SELConvert.ToAbap(SELTVariableType.CharAndNode)
+        iParamVars.VARTYP = SELConvert.ToAbap(SELTVariableType.CharAndNode)
 
         itParams.Add(iParamVars)
     End Sub
@@ -119,7 +119,7 @@ Public Class SelGetMetaData
         iParamVars.VERSVARS = ""
         iParamVars.INFOCUBE = iSelObject.InfoProviderName
         iParamVars.SELECTOR_VERSION = "01"
-        iParamVars.VARTYP = dramevel.bi.et.common.SELConvert.ToAbap(SELTVariableType.CharAndNode)
+        iParamVars.VARTYP = SELConvert.ToAbap(SELTVariableType.CharAndNode)
 
         itParams.Add(iParamVars)
     End Sub
@@ -136,7 +136,7 @@ Public Class SelGetMetaData
         End If
 
         'Creates a new variable collection to store all the variables
-        Dim lVariables As New SelVariables("Dummy")
+        Dim lVariables As ISelVariables = New SelVariables("Dummy")
 
         ' MultipleSingle also takes SingleValue variables, and SelectOption also takes
         ' Interval variables. SingleValue and Interval take only their own kind. Input order
@@ -357,8 +357,8 @@ Public Class SelGetMetaData
         cVariable.Uid = isVar.VARUNIID
         cVariable.TechName = isVar.VNAM
         cVariable.LongText = isVar.TEXT
-        cVariable.ParameterSelection = dramevel.bi.et.common.SELConvert.ToParameterSelection(isVar.VPARSEL)
-        cVariable.IsContextFree = dramevel.bi.et.common.SELConvert.ToBoolean(isVar.CONTEXT_FREE)
+        cVariable.ParameterSelection = SELConvert.ToParameterSelection(isVar.VPARSEL)
+        cVariable.IsContextFree = SELConvert.ToBoolean(isVar.CONTEXT_FREE)
     End Sub
 
     '// //////////////////////////////////////////////////////////////////////////////////////////////////////////
@@ -412,7 +412,7 @@ Public Class SelGetMetaData
         lHierNode.NodeIObjName = iHierNodeDetail.NIOBJNM
         ' HasChildren is only ever set True here; a leaf keeps the value a new node starts
         ' with.
-        If dramevel.bi.et.common.SELConvert.ToBoolean(iHierNodeDetail.IS_NODE) = True Then
+        If SELConvert.ToBoolean(iHierNodeDetail.IS_NODE) = True Then
             lHierNode.HasChildren = True
         End If
 
@@ -436,17 +436,17 @@ Public Class SelGetMetaData
         lOtherMetaData = lMetaDataTables.OtherMetaData
 
         'Update cInfoObject with important information
-        cInfoObject.AllowedReadModes = dramevel.bi.et.common.SELConvert.ToAllowedReadModes(lAllowedReadMode)
-        dramevel.bi.et.common.SELConvert.SetReadMode(cInfoObject, cInfoObject.ReadMode)
+        cInfoObject.AllowedReadModes = SELConvert.ToAllowedReadModes(lAllowedReadMode)
+        SELConvert.SetReadMode(cInfoObject, cInfoObject.ReadMode)
         ' These casts need the concrete SelInfoObject; any other ISelInfoObject throws
         ' InvalidCastException.
         CType(cInfoObject, SelInfoObject).BaseCharName = lOtherMetaData.CHABASNM
-        CType(cInfoObject, SelInfoObject).IsTimeDependent = dramevel.bi.et.common.SELConvert.ToBoolean(lOtherMetaData.HIENMTFL)
-        CType(cInfoObject, SelInfoObject).IsStructureTimeDependent = dramevel.bi.et.common.SELConvert.ToBoolean(lOtherMetaData.HIENDTFL)
-        CType(cInfoObject, SelInfoObject).IsVersionDependent = dramevel.bi.et.common.SELConvert.ToBoolean(lOtherMetaData.HIEVERFL)
-        CType(cInfoObject, SelInfoObject).AllowHierarchies = dramevel.bi.et.common.SELConvert.ToBoolean(lOtherMetaData.HIETABFL)
-        CType(cInfoObject, SelInfoObject).IsTempHierJoinAllowed = dramevel.bi.et.common.SELConvert.ToBoolean(lOtherMetaData.HIETJOINFL)
-        CType(cInfoObject, SelInfoObject).AllowVariableOffset = dramevel.bi.et.common.SELConvert.ToVarOffsetAllowed(lOtherMetaData.DATATP)
+        CType(cInfoObject, SelInfoObject).IsTimeDependent = SELConvert.ToBoolean(lOtherMetaData.HIENMTFL)
+        CType(cInfoObject, SelInfoObject).IsStructureTimeDependent = SELConvert.ToBoolean(lOtherMetaData.HIENDTFL)
+        CType(cInfoObject, SelInfoObject).IsVersionDependent = SELConvert.ToBoolean(lOtherMetaData.HIEVERFL)
+        CType(cInfoObject, SelInfoObject).AllowHierarchies = SELConvert.ToBoolean(lOtherMetaData.HIETABFL)
+        CType(cInfoObject, SelInfoObject).IsTempHierJoinAllowed = SELConvert.ToBoolean(lOtherMetaData.HIETJOINFL)
+        CType(cInfoObject, SelInfoObject).AllowVariableOffset = SELConvert.ToVarOffsetAllowed(lOtherMetaData.DATATP)
 
         'Process the meta data and depending on the type call the corresponding methods to fill it
         lMetaData = lMetaDataTables.MetaData
@@ -533,7 +533,7 @@ Public Class SelGetMetaData
                 cInfoObject.SupportedSearchFormat = SELTPresFormat.NC_External
             End If
             cInfoObject.LongText = iDeSer_ObjMetaData.IOBJ_TEXT
-            cInfoObject.IsCompoundCharacteristic = dramevel.bi.et.common.SELConvert.ToBoolean(iDeSer_ObjMetaData.IS_COMPOUND)
+            cInfoObject.IsCompoundCharacteristic = SELConvert.ToBoolean(iDeSer_ObjMetaData.IS_COMPOUND)
             'Call method for filling text details
             cInfoObject.FillTextTypes(iDeSer_ObjMetaData)
             ' AllowTrex is only ever raised here, never cleared.
@@ -823,9 +823,9 @@ Public Class SelGetMetaData
             For i = 0 To iSelConditions.Length - 1
                 lCurrPersFilterConditions = iSelConditions(i)
                 If lCurrPersFilterConditions.ValueFlag <> SELTPersValFlag.Nil Then
-                    iParameter.Add("PERS_LOW_FLAG", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lCurrPersFilterConditions.ValueFlag))
-                    iParameter.Add("PERS_PARSEL", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lCurrPersFilterConditions.ParameterSelection))
-                    iParameter.Add("FILTER_SIGN", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lCurrPersFilterConditions.Sign))
+                    iParameter.Add("PERS_LOW_FLAG", i + 1, SELConvert.ToAbap(lCurrPersFilterConditions.ValueFlag))
+                    iParameter.Add("PERS_PARSEL", i + 1, SELConvert.ToAbap(lCurrPersFilterConditions.ParameterSelection))
+                    iParameter.Add("FILTER_SIGN", i + 1, SELConvert.ToAbap(lCurrPersFilterConditions.Sign))
                     If lCurrPersFilterConditions.ValueFlag = SELTPersValFlag.HierNode Then
                         lHierNodeAvailable = True
                     End If
@@ -857,9 +857,9 @@ Public Class SelGetMetaData
 
                 iParameter.Add("FILTER_IOBJNM", iCount, lCurrSelCondition.ObjName)
                 iParameter.Add("FILTER_SIGN", iCount, "I")
-                iParameter.Add("FILTER_OPTION", iCount, dramevel.bi.et.common.SELConvert.ToAbap(lCurrSelCondition.Operator))
+                iParameter.Add("FILTER_OPTION", iCount, SELConvert.ToAbap(lCurrSelCondition.Operator))
                 iParameter.Add("FILTER_VALUE_LOW_EXT", iCount, lCurrSelCondition.LowValue)
-                iParameter.Add("FILTER_VALUE_PRES_FORMAT", iCount, dramevel.bi.et.common.SELConvert.ToAbap(lCurrSelCondition.PresentationFormat))
+                iParameter.Add("FILTER_VALUE_PRES_FORMAT", iCount, SELConvert.ToAbap(lCurrSelCondition.PresentationFormat))
 
                 iCount = iCount + 1
             Next
@@ -874,13 +874,13 @@ Public Class SelGetMetaData
         ' Hidden ones use no index.
         Dim lCounter As Integer = 1
         iParameter.Add("ATTRIB_NAME", lCounter, iInfoObject.TechName)
-        iParameter.Add("PRSNT_TYPE", lCounter, dramevel.bi.et.common.SELConvert.ToAbap(iInfoObject.UserSetPresentationType, iInfoObject.TextType))
+        iParameter.Add("PRSNT_TYPE", lCounter, SELConvert.ToAbap(iInfoObject.UserSetPresentationType, iInfoObject.TextType))
         lCounter = lCounter + 1
         Dim lAttr As ISelAttribute
         For Each lAttr In iInfoObject.Attributes
             If lAttr.Visible Then
                 iParameter.Add("ATTRIB_NAME", lCounter, lAttr.TechName)
-                iParameter.Add("PRSNT_TYPE", lCounter, dramevel.bi.et.common.SELConvert.ToAbap(lAttr.PresentationType, lAttr.TextType))
+                iParameter.Add("PRSNT_TYPE", lCounter, SELConvert.ToAbap(lAttr.PresentationType, lAttr.TextType))
                 lCounter = lCounter + 1
             End If
         Next
@@ -958,7 +958,7 @@ Public Class SelGetMetaData
         ' MAX_ROWS goes through Integer.Parse, so an empty or non-numeric value throws
         ' FormatException.
         cInfoObject.MaxRows = Integer.Parse(lUserSettings.MAX_ROWS)
-        cInfoObject.UserSetReadMode = dramevel.bi.et.common.SELConvert.ToReadMode(lUserSettings.F4MODE)
+        cInfoObject.UserSetReadMode = SELConvert.ToReadMode(lUserSettings.F4MODE)
         Dim lAttrSettings As SelSelectorDeSer_AttrSettings()
         'Get the infoobject settings. element
         lAttrSettings = lUserSettings.AttrSettings
@@ -999,7 +999,7 @@ Public Class SelGetMetaData
             cInfoObject.Attributes.Remove(lAttribute)
             lAttribute.Visible = True
             lAttribute.Position = iPosition
-            dramevel.bi.et.common.SELConvert.ToPresentationType(iDeSer_Attr.PRSNT, lAttribute.PresentationType, lAttribute.TextType)
+            SELConvert.ToPresentationType(iDeSer_Attr.PRSNT, lAttribute.PresentationType, lAttribute.TextType)
             cInfoObject.Attributes.Insert(iPosition - 1, lAttribute)
         End If
     End Sub
@@ -1008,7 +1008,7 @@ Public Class SelGetMetaData
     'Handles the infoobject settings
     '///////////////////////////////////////////////////////////////////////////////
     Private Sub FillInfoObjectSettings(ByVal iDeSer_Attr As SelSelectorDeSer_AttrSettings, ByVal cInfoObject As ISelInfoObject)
-        dramevel.bi.et.common.SELConvert.ToPresentationType(iDeSer_Attr.PRSNT, cInfoObject.PresentationType, cInfoObject.TextType)
+        SELConvert.ToPresentationType(iDeSer_Attr.PRSNT, cInfoObject.PresentationType, cInfoObject.TextType)
     End Sub
 
     '////////////////////////////////////////////////////////////////////////////////////
@@ -1069,10 +1069,10 @@ Public Class SelGetMetaData
             lFavourite.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lFavourite.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lFavourite.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lFavourite.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lFavourite.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lFavourite.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lFavourite.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lFavourite.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lFavourite.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lFavourite.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lFavourite.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             lFavourite.HierarchyName = lPersSet.HIENM
             lFavourite.NodeIObjName = lPersSet.NODE_IOBJNM
             lFavourite.TechName = lPersSet.LOW_EXT
@@ -1132,10 +1132,10 @@ Public Class SelGetMetaData
             lFavourite.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lFavourite.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lFavourite.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lFavourite.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lFavourite.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lFavourite.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lFavourite.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lFavourite.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lFavourite.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lFavourite.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lFavourite.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             lFavourite.HierarchyName = lPersSet.HIENM
             lFavourite.NodeIObjName = lPersSet.NODE_IOBJNM
             lFavourite.TechName = lPersSet.LOW_EXT
@@ -1200,11 +1200,11 @@ Public Class SelGetMetaData
             ' HIGH_EXT.
             lSelPersonalValue.HighExternalValue = lSelPersValueSet.NODE_IOBJNM
             lSelPersonalValue.HighExternalValueNC = lSelPersValueSet.NODE_IOBJNM
-            lSelPersonalValue.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lSelPersValueSet.LOW_FLAG)
-            lSelPersonalValue.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lSelPersValueSet.HIGH_FLAG)
-            lSelPersonalValue.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lSelPersValueSet.OPT)
+            lSelPersonalValue.LowFlag = SELConvert.ToPersValFlag(lSelPersValueSet.LOW_FLAG)
+            lSelPersonalValue.HighFlag = SELConvert.ToPersValFlag(lSelPersValueSet.HIGH_FLAG)
+            lSelPersonalValue.Operator = SELConvert.ToOperatorType(lSelPersValueSet.OPT)
             lSelPersonalValue.TechName = lSelPersValueSet.LOW_EXT
-            lSelPersonalValue.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lSelPersValueSet.SIGN)
+            lSelPersonalValue.Sign = SELConvert.ToSignType(lSelPersValueSet.SIGN)
             lSelPersonalValue.NodeIObjName = lSelPersValueSet.NODE_IOBJNM
             lSelPersonalValue.HierarchyName = lSelPersValueSet.HIENM
             lSelPersonalValue.UID = lSelPersValueSet.PERS_ID
@@ -1259,10 +1259,10 @@ Public Class SelGetMetaData
             lPersonalValue.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lPersonalValue.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lPersonalValue.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lPersonalValue.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lPersonalValue.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lPersonalValue.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lPersonalValue.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lPersonalValue.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lPersonalValue.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lPersonalValue.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lPersonalValue.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             lPersonalValue.HierarchyName = lPersSet.HIENM
             lPersonalValue.NodeIObjName = lPersSet.NODE_IOBJNM
             lPersonalValue.TechName = lPersSet.LOW_EXT
@@ -1284,7 +1284,7 @@ Public Class SelGetMetaData
             lPersonalValue.ValueSetText = lPersSet.VALUESET_TEXT
 
             'Call the helper function for converting a personalised value into a selection value
-            lValue = dramevel.bi.et.common.SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, iHierarchy)
+            lValue = SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, iHierarchy)
             cValues.Add(lValue)
         Next
     End Sub
@@ -1328,10 +1328,10 @@ Public Class SelGetMetaData
             lPersonalValue.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lPersonalValue.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lPersonalValue.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lPersonalValue.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lPersonalValue.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lPersonalValue.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lPersonalValue.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lPersonalValue.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lPersonalValue.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lPersonalValue.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lPersonalValue.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             lPersonalValue.HierarchyName = lPersSet.HIENM
             lPersonalValue.NodeIObjName = lPersSet.NODE_IOBJNM
             lPersonalValue.TechName = lPersSet.LOW_EXT
@@ -1353,7 +1353,7 @@ Public Class SelGetMetaData
             lPersonalValue.ValueSetText = lPersSet.VALUESET_TEXT
 
             'Call the helper function for converting a personalised value into a selection value
-            lValue = dramevel.bi.et.common.SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, iHierarchy)
+            lValue = SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, iHierarchy)
             eValues.Add(lValue)
         Next
 
@@ -1412,10 +1412,10 @@ Public Class SelGetMetaData
             lPersonalValue.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lPersonalValue.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lPersonalValue.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lPersonalValue.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lPersonalValue.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lPersonalValue.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lPersonalValue.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lPersonalValue.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lPersonalValue.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lPersonalValue.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lPersonalValue.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             ' No hierarchy is used in this overload. HierarchyName and NodeIObjName are never
             ' set, and TechName is set only for ranges.
             lPersonalValue.DisplayText = lPersonalValue.LowText
@@ -1436,7 +1436,7 @@ Public Class SelGetMetaData
             lPersonalValue.ValueSetText = lPersSet.VALUESET_TEXT
 
             'Call the helper function for converting a personalised value into a selection value
-            lValue = dramevel.bi.et.common.SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, Nothing)
+            lValue = SELConvert.ToSelectedValue(lPersonalValue, iInfoObject, Nothing)
             ' Nothing results from the conversion are dropped.
             If (Not lValue Is Nothing) Then
                 eValues.Add(lValue)
@@ -1508,10 +1508,10 @@ Public Class SelGetMetaData
             lHistory.HighExternalValueNC = lPersSet.HIGH_EXT_NC
             lHistory.LowText = GetLongestText(lPersSet.LOW_TEXT, lPersSet.LOW_EXT)
             lHistory.HighText = GetLongestText(lPersSet.HIGH_TEXT, lPersSet.HIGH_EXT)
-            lHistory.LowFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
-            lHistory.HighFlag = dramevel.bi.et.common.SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
-            lHistory.Operator = dramevel.bi.et.common.SELConvert.ToOperatorType(lPersSet.OPT)
-            lHistory.Sign = dramevel.bi.et.common.SELConvert.ToSignType(lPersSet.SIGN)
+            lHistory.LowFlag = SELConvert.ToPersValFlag(lPersSet.LOW_FLAG)
+            lHistory.HighFlag = SELConvert.ToPersValFlag(lPersSet.HIGH_FLAG)
+            lHistory.Operator = SELConvert.ToOperatorType(lPersSet.OPT)
+            lHistory.Sign = SELConvert.ToSignType(lPersSet.SIGN)
             lHistory.HierarchyName = lPersSet.HIENM
             lHistory.NodeIObjName = lPersSet.NODE_IOBJNM
             lHistory.TechName = lPersSet.LOW_EXT
@@ -1653,16 +1653,16 @@ Public Class SelGetMetaData
         lParameter.Add("IOBJNM", iInfoObject.TechName)
         ' F4MODE combines the object's read mode with the user's choice through
         ' ToCorrectReadMode.
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         lParameter.Add("INFO_PROVIDER", iInfoObject.InfoProviderName)
         lParameter.Add("APPLICATION", "SELECTOR")
         lParameter.Add("CMD", "GET_VALUE_STRUCTURE")
         ' These casts need the concrete SelInfoObject, and throw InvalidCastException for any
         ' other ISelInfoObject.
-        lParameter.Add("LONG_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.LongTextExist))
-        lParameter.Add("MEDIUM_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.MediumTextExist))
-        lParameter.Add("SHORT_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.ShortTextExist))
+        lParameter.Add("LONG_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.LongTextExist))
+        lParameter.Add("MEDIUM_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.MediumTextExist))
+        lParameter.Add("SHORT_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.ShortTextExist))
 
         'Code to add the search conditions
         FillSelectionConditions(lParameter, iSelectionConditions)
@@ -1979,8 +1979,8 @@ Public Class SelGetMetaData
                 End If
             End If
 
-            lParameter.Add("FILTER_OPTION", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Operator))
-            lParameter.Add("FILTER_SIGN", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Sign))
+            lParameter.Add("FILTER_OPTION", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Operator))
+            lParameter.Add("FILTER_SIGN", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Sign))
             If iCurrentValue.UID Is Nothing Then
                 iCurrentValue.UID = ""
             End If
@@ -1993,8 +1993,8 @@ Public Class SelGetMetaData
                 iCurrentValue.HierarchyName = ""
             End If
             lParameter.Add("HIENM", iCounter + 1, iCurrentValue.HierarchyName)
-            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.LowFlag))
-            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.HighFlag))
+            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.LowFlag))
+            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.HighFlag))
 
             'just to be consistent also set the valueset info to empty
             If iCurrentValue.LowFlag <> SELTPersValFlag.PersValueSet Then
@@ -2081,8 +2081,8 @@ Public Class SelGetMetaData
                     End If
                 End If
 
-                lParameter.Add("FILTER_OPTION", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Operator))
-                lParameter.Add("FILTER_SIGN", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Sign))
+                lParameter.Add("FILTER_OPTION", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Operator))
+                lParameter.Add("FILTER_SIGN", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Sign))
                 If iCurrentValue.UID Is Nothing Then
                     iCurrentValue.UID = ""
                 End If
@@ -2095,8 +2095,8 @@ Public Class SelGetMetaData
                     iCurrentValue.HierarchyName = ""
                 End If
                 lParameter.Add("HIENM", iCounter + 1, iCurrentValue.HierarchyName)
-                lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.LowFlag))
-                lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.HighFlag))
+                lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.LowFlag))
+                lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.HighFlag))
 
                 lParameter.Add("PERS_SET_ID", iCounter + 1, iValueSetId)
                 lParameter.Add("PERS_SET_TEXT", iCounter + 1, iValueSetText)
@@ -2145,8 +2145,8 @@ Public Class SelGetMetaData
                 End If
                 lParameter.Add("FILTER_VALUE_HIGH_INT_NC", i + 1, lDeletedValue.HighValueNC)
                 lParameter.Add("FILTER_VALUE_HIGH_INT", i + 1, lDeletedValue.HighValue)
-                lParameter.Add("FILTER_OPTION", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lDeletedValue.Operator))
-                lParameter.Add("FILTER_SIGN", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lDeletedValue.Sign))
+                lParameter.Add("FILTER_OPTION", i + 1, SELConvert.ToAbap(lDeletedValue.Operator))
+                lParameter.Add("FILTER_SIGN", i + 1, SELConvert.ToAbap(lDeletedValue.Sign))
                 If lDeletedValue.UID Is Nothing Then
                     lDeletedValue.UID = ""
                 End If
@@ -2159,8 +2159,8 @@ Public Class SelGetMetaData
                     lDeletedValue.HierarchyName = ""
                 End If
                 lParameter.Add("HIENM", i + 1, lDeletedValue.HierarchyName)
-                lParameter.Add("PERS_LOW_FLAG", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lDeletedValue.LowFlag))
-                lParameter.Add("PERS_HIGH_FLAG", i + 1, dramevel.bi.et.common.SELConvert.ToAbap(lDeletedValue.HighFlag))
+                lParameter.Add("PERS_LOW_FLAG", i + 1, SELConvert.ToAbap(lDeletedValue.LowFlag))
+                lParameter.Add("PERS_HIGH_FLAG", i + 1, SELConvert.ToAbap(lDeletedValue.HighFlag))
                 lParameter.Add("PERS_SET_ID", i + 1, lDeletedValue.ValueSetId)
                 If lDeletedValue.ValueSetText Is Nothing Then
                     lDeletedValue.ValueSetText = String.Empty
@@ -2324,8 +2324,8 @@ Public Class SelGetMetaData
                 End If
             End If
 
-            lParameter.Add("FILTER_OPTION", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Operator))
-            lParameter.Add("FILTER_SIGN", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Sign))
+            lParameter.Add("FILTER_OPTION", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Operator))
+            lParameter.Add("FILTER_SIGN", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Sign))
             If iCurrentValue.UID Is Nothing Then
                 iCurrentValue.UID = ""
             End If
@@ -2338,8 +2338,8 @@ Public Class SelGetMetaData
                 iCurrentValue.HierarchyName = ""
             End If
             lParameter.Add("HIENM", iCounter + 1, iCurrentValue.HierarchyName)
-            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.LowFlag))
-            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.HighFlag))
+            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.LowFlag))
+            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.HighFlag))
             If iCurrentValue.LowFlag <> SELTPersValFlag.PersValueSet Then
                 lParameter.Add("PERS_SET_ID", iCounter + 1, "")
                 lParameter.Add("PERS_SET_TEXT", iCounter + 1, "")
@@ -2449,8 +2449,8 @@ Public Class SelGetMetaData
                 End If
             End If
 
-            lParameter.Add("FILTER_OPTION", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Operator))
-            lParameter.Add("FILTER_SIGN", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.Sign))
+            lParameter.Add("FILTER_OPTION", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Operator))
+            lParameter.Add("FILTER_SIGN", iCounter + 1, SELConvert.ToAbap(iCurrentValue.Sign))
             If iCurrentValue.UID Is Nothing Then
                 iCurrentValue.UID = ""
             End If
@@ -2463,8 +2463,8 @@ Public Class SelGetMetaData
                 iCurrentValue.HierarchyName = ""
             End If
             lParameter.Add("HIENM", iCounter + 1, iCurrentValue.HierarchyName)
-            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.LowFlag))
-            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(iCurrentValue.HighFlag))
+            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.LowFlag))
+            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(iCurrentValue.HighFlag))
             If iCurrentValue.LowFlag <> SELTPersValFlag.PersValueSet Then
                 lParameter.Add("PERS_SET_ID", iCounter + 1, "")
                 lParameter.Add("PERS_SET_TEXT", iCounter + 1, "")
@@ -2523,9 +2523,9 @@ Public Class SelGetMetaData
         lParameter.Add("CMD", "SAVE_USER_SETTINGS")
         ' F4MODE saves the user's own choice, not the combined mode that the value requests
         ' send.
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(iInfoObject.UserSetReadMode))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(iInfoObject.UserSetReadMode))
         lParameter.Add("MAX_ROWS", iInfoObject.MaxRows.ToString)
-        lParameter.Add("START_MODE", dramevel.bi.et.common.SELConvert.ToAbap(iInfoObject.StartMode))
+        lParameter.Add("START_MODE", SELConvert.ToAbap(iInfoObject.StartMode))
         ' Row 1 is the object itself; visible attributes follow.
         FillSettingsInParam(lParameter, iInfoObject)
         Dim iNewBinData() As Byte  'Not used in this application
@@ -2618,7 +2618,7 @@ Public Class SelGetMetaData
             ' search results are not paged by FetchValues.
             lParameter.Add("RETURN_DATA", "X")
             lParameter.Add("IOBJNM", iInfoObject.TechName)
-            lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+            lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
             lParameter.Add("HANDLE", iInfoObject.SessionHandle)
             If iInfoObject.InfoProviderName Is Nothing Then
                 iInfoObject.InfoProviderName = ""
@@ -2626,9 +2626,9 @@ Public Class SelGetMetaData
             lParameter.Add("INFO_PROVIDER", iInfoObject.InfoProviderName)
             lParameter.Add("APPLICATION", "SELECTOR")
             lParameter.Add("CMD", "GET_VALUE_STRUCTURE")
-            lParameter.Add("LONG_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.LongTextExist))
-            lParameter.Add("MEDIUM_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.MediumTextExist))
-            lParameter.Add("SHORT_TEXT", dramevel.bi.et.common.SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.ShortTextExist))
+            lParameter.Add("LONG_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.LongTextExist))
+            lParameter.Add("MEDIUM_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.MediumTextExist))
+            lParameter.Add("SHORT_TEXT", SELConvert.ToAbap(CType(iInfoObject, SelInfoObject).TextObject.ShortTextExist))
 
 
             'Code to add the search conditions
@@ -2685,7 +2685,7 @@ Public Class SelGetMetaData
             ' ParentNodeId is sent as "".
             For Each lCurrSelCondition In iSelectionConditions
                 lParameter.Add("FILTER_IOBJNM", iCounter, lCurrSelCondition.ObjName)
-                lParameter.Add("FILTER_OPTION", iCounter, dramevel.bi.et.common.SELConvert.ToAbap(lCurrSelCondition.Operator))
+                lParameter.Add("FILTER_OPTION", iCounter, SELConvert.ToAbap(lCurrSelCondition.Operator))
                 lParameter.Add("SEARCH_VALUE", iCounter, lCurrSelCondition.LowValue)
                 If lCurrSelCondition.ParentNodeId Is Nothing Then
                     lCurrSelCondition.ParentNodeId = ""
@@ -2702,7 +2702,7 @@ Public Class SelGetMetaData
             lParameter.Add("HIER_SID", iHierarchy.HierSID)
             lParameter.Add("HIER_SVER", iHierarchy.HierSVER)
             lParameter.Add("IOBJNM", iInfoObject.TechName)
-            lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+            lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
             lParameter.Add("HANDLE", iInfoObject.SessionHandle)
             ' A blank or whitespace provider name is sent as "".
             If iInfoObject.InfoProviderName Is Nothing OrElse Trim(iInfoObject.InfoProviderName).Length = 0 Then
@@ -2765,12 +2765,12 @@ Public Class SelGetMetaData
         lParameter.Add("HIER_SID", iHierarchy.HierSID)
         lParameter.Add("HIER_SVER", iHierarchy.HierSVER)
         lParameter.Add("IOBJNM", iInfoObject.TechName)
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         If iInfoObject.InfoProviderName Is Nothing OrElse Trim(iInfoObject.InfoProviderName).Length = 0 Then
             iInfoObject.InfoProviderName = ""
         End If
-        lParameter.Add("REST_NODE", dramevel.bi.et.common.SELConvert.ToAbap(iWithRestNodes))
+        lParameter.Add("REST_NODE", SELConvert.ToAbap(iWithRestNodes))
         lParameter.Add("INFO_PROVIDER", iInfoObject.InfoProviderName)
         lParameter.Add("APPLICATION", "SELECTOR")
         lParameter.Add("CMD", "GET_INITIAL_NODES")
@@ -2795,7 +2795,7 @@ Public Class SelGetMetaData
             iInfoObject.InfoProviderName = ""
         End If
         lParameter.Add("IOBJNM", iInfoObject.TechName)
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         lParameter.Add("INFO_PROVIDER", iInfoObject.InfoProviderName)
         lParameter.Add("APPLICATION", "SELECTOR")
@@ -2824,7 +2824,7 @@ Public Class SelGetMetaData
         lParameter.Add("APPLICATION", "SELECTOR")
         lParameter.Add("CMD", "VALIDATE_HIER_NODES")
         lParameter.Add("IOBJNM", iInfoObject.TechName)
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         If iInfoObject.InfoProviderName Is Nothing OrElse Trim(iInfoObject.InfoProviderName).Length = 0 Then
             iInfoObject.InfoProviderName = ""
@@ -2850,8 +2850,8 @@ Public Class SelGetMetaData
             lParameter.Add("FILTER_VALUE_LOW_INT_NC", iCounter + 1, lSelValue.ValueLowIntNC)
             lParameter.Add("FILTER_OPTION", iCounter + 1, lSelValue.ValueOperator)
             lParameter.Add("FILTER_SIGN", iCounter + 1, lSelValue.ValueSign)
-            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(CType(lSelValue.LowFlag, Integer)))
-            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(CType(lSelValue.HighFlag, Integer)))
+            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(CType(lSelValue.LowFlag, Integer)))
+            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(CType(lSelValue.HighFlag, Integer)))
             lParameter.Add("FILTER_VALUE_HIGH_EXT", iCounter + 1, lSelValue.ValueHighExt)
             lParameter.Add("FILTER_VALUE_HIGH_INT", iCounter + 1, lSelValue.ValueHighInt)
             ' With HighFlag InfoObject, ValueHighExt holds a node object name and is also sent
@@ -2885,7 +2885,7 @@ Public Class SelGetMetaData
         lParameter.Add("APPLICATION", "SELECTOR")
         lParameter.Add("CMD", "VALIDATE_FLAT_VALUES")
         lParameter.Add("IOBJNM", iInfoObject.TechName)
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         If iInfoObject.InfoProviderName Is Nothing OrElse Trim(iInfoObject.InfoProviderName).Length = 0 Then
             iInfoObject.InfoProviderName = ""
@@ -2899,8 +2899,8 @@ Public Class SelGetMetaData
             lParameter.Add("FILTER_VALUE_LOW_INT_NC", iCounter + 1, lSelValue.ValueLowInt)
             lParameter.Add("FILTER_OPTION", iCounter + 1, lSelValue.ValueOperator)
             lParameter.Add("FILTER_SIGN", iCounter + 1, lSelValue.ValueSign)
-            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(CType(lSelValue.LowFlag, Integer)))
-            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, dramevel.bi.et.common.SELConvert.ToAbap(CType(lSelValue.HighFlag, Integer)))
+            lParameter.Add("PERS_LOW_FLAG", iCounter + 1, SELConvert.ToAbap(CType(lSelValue.LowFlag, Integer)))
+            lParameter.Add("PERS_HIGH_FLAG", iCounter + 1, SELConvert.ToAbap(CType(lSelValue.HighFlag, Integer)))
             iCounter = iCounter + 1
         Next
         'Calling the function deifined in SELRFCInterface for serialsing the method call.
@@ -2917,7 +2917,7 @@ Public Class SelGetMetaData
         lParameter.Add("APPLICATION", "SELECTOR")
         lParameter.Add("CMD", "VALIDATE_VALUE_STRING")
         lParameter.Add("IOBJNM", iInfoObject.TechName)
-        lParameter.Add("F4MODE", dramevel.bi.et.common.SELConvert.ToAbap(dramevel.bi.et.common.SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
+        lParameter.Add("F4MODE", SELConvert.ToAbap(SELConvert.ToCorrectReadMode(iInfoObject.ReadMode, iInfoObject.UserSetReadMode)))
         lParameter.Add("HANDLE", iInfoObject.SessionHandle)
         If iInfoObject.InfoProviderName Is Nothing OrElse Trim(iInfoObject.InfoProviderName).Length = 0 Then
             iInfoObject.InfoProviderName = ""

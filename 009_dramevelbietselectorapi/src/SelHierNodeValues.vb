@@ -52,7 +52,7 @@ Class SelHierNodeValues
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Function Contains(ByVal iValue As SelHierNodeValue) As Boolean
+  Public Overloads Function Contains(ByVal iValue As SelHierNodeValue) As Boolean
     Return MyBase.Contains(iValue)
   End Function
 

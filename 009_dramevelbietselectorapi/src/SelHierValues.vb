@@ -48,7 +48,7 @@ Public Class SelHierValues
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Function Contains(ByVal iValue As SelHierValue) As Boolean
+  Public Overloads Function Contains(ByVal iValue As SelHierValue) As Boolean
     Return MyBase.Contains(iValue)
   End Function
 

@@ -70,7 +70,7 @@ Class SelHierarchies
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Function Contains(ByVal iValue As SelHierarchy) As Boolean
+  Public Overloads Function Contains(ByVal iValue As SelHierarchy) As Boolean
     Return MyBase.Contains(iValue)
   End Function
 

@@ -51,7 +51,7 @@ Class SelInfoObjects
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Function Contains(ByVal iValue As SelInfoObject) As Boolean
+  Public Overloads Function Contains(ByVal iValue As SelInfoObject) As Boolean
     Return MyBase.Contains(iValue)
   End Function
 

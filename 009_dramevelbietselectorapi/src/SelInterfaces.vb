@@ -33,6 +33,9 @@ Public Interface ISelCollectionEntry
     ''' </summary>
     Delegate Sub KeyChangedEventHandler(ByVal iSender As ISelCollectionEntry, ByVal iEventArgs As SelKeyChangedEventArgs)
 
+    Event IsDisposing As IsDisposingEventHandler
+    Event KeyChanged As KeyChangedEventHandler
+
 End Interface
 
 ''' <summary>

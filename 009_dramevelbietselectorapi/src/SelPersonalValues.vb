@@ -44,7 +44,7 @@ Public Class SelPersonalValues
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Sub Remove(ByVal iValue As SelPersonalValue)
+  Public Overloads Sub Remove(ByVal iValue As SelPersonalValue)
     MyBase.Remove(iValue)
   End Sub
 
@@ -54,7 +54,7 @@ Public Class SelPersonalValues
   ' Takes selection values as parameters
   '
   '----------------------------------------
-  Public Shadows Function Contains(ByVal iValue As SelPersonalValue) As Boolean
+  Public Overloads Function Contains(ByVal iValue As SelPersonalValue) As Boolean
     Return MyBase.Contains(iValue)
   End Function
 

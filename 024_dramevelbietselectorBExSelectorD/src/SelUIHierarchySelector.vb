@@ -29,16 +29,15 @@ Public Class SelUIHierarchySelector
     ''' Requests a context from the client.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Event ContextNeeded() Implements api.ISelSelector.ContextNeeded
+    Public Event ContextNeeded(ByVal iSender As Object) Implements api.ISelSelector.ContextNeeded
 
     ''' <summary>
     ''' Indicates that the selection has changed while calculating the dialog.
     ''' During calculation the dialog only works on a snapshot of the selection.
-    ''' If ShowSelector returns True, you can get the new selection by accessing the Selections property or
-    ''' on the iSelectionTool parameter of SelectionChangedEventArgs
+    ''' If ShowSelector returns True, you can get the new selection by accessing the Selections property.
     ''' </summary>
     ''' <remarks></remarks>
-    Public Event SelectionChanged(ByVal sender As Object, ByVal e As api.SelectionChangedEventArgs) Implements api.ISelSelector.SelectionChanged
+    Public Event SelectionChanged(ByVal iSender As Object) Implements api.ISelSelector.SelectionChanged
 #End Region
 
 #Region "public properties"
