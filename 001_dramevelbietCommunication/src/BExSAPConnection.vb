@@ -53,6 +53,11 @@ Public Class BExSAPConnection
 
     '---------------------------------------------------------------------------
 #Region "Constructors / Destructors"
+    ''' <summary>An empty Destination; the session comes later through SetCOMConnection.</summary>
+    Friend Sub New()
+        Me.New(New SAP.Connector.Destination)
+    End Sub
+
     ''' <summary>Kontruktor der privat aufgerufen wird aus dem Kreierer</summary>
     ''' <param name="iDest">SAPConnection to use</param>
     Friend Sub New(ByVal iDest As SAP.Connector.Destination)

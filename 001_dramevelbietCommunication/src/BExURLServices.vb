@@ -223,6 +223,34 @@ Public Class BExURLServices
         SELMainDialog
         SELSettingsDialog
         SELSearchView
+        SystemProperties
+        AnalysisGridProperties
+        Properties
+        _ExceptionsPopup
+        ClientPropertiesDialogKF
+        bilInstallation
+        ERR
+        docu_analysis_edit
+        CustomizeBEx
+        ProvProperties
+        CharacteristicProperties
+        Attributes
+        AnalysisInWorkbookProperties
+        EditFilterProperties
+        CreateNavigationPane
+        AddInGui
+        BExA
+        RradioProperties
+        DialogBoxDisplayOfDropDownBox
+        Add_Help_BExButtonPropertyDialog
+        cDefaultDialogs
+        DisplayAttr
+        VariableScreen
+        Documentation
+        SELECTOR
+        SELECTOR_FORM
+        SELECTOR_SETTINGS
+        SELECTOR_SEARCHVIEW
     End Enum
 
     ''' <summary>

@@ -726,7 +726,7 @@ Public Class CommunicationFactory
                         Dim lRZX0 As New RZX0rfc
                         lRZX0.InitPrepare()
                     Case EnumFuncGroup.RZX2
-                        Dim lRZX2 As New RZX2rfc
+                        Dim lRZX2 As New RZX2standalone
                         lRZX2.InitPrepare()
                     Case EnumFuncGroup.RSWAD
                         Dim lRSWAD As New RSWADrfc
@@ -1087,7 +1087,7 @@ Public Class CommunicationFactory
                           "GUI", "RZX2")
                     Case BExCommunicationMethod.RFC
                         If psRZX2 Is Nothing Then
-                            psRZX2 = New RZX2rfc
+                            psRZX2 = New RZX2standalone
                         End If
                         psRZX2.SAPConnection = psConnection
                     Case BExCommunicationMethod.SOAP

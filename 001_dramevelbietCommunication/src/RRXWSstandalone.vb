@@ -21,7 +21,7 @@ Public Class RRXWSstandalone
     pFUGR = New Communication.RRXWS.BExGeneratedRRXWS
   End Sub
 
-  Public Property SAPConnection() As BExSAPConnection
+  Public Property SAPConnection() As BExSAPConnection Implements IRRXWS.SAPConnection
     Get
       Return pConnection
     End Get
@@ -45,7 +45,7 @@ Public Class RRXWSstandalone
 
 
   'Table Initializer, standard to Web Reporting
-  Public Sub InitPrepare()
+  Public Sub InitPrepare() Implements IRRXWS.InitPrepare
   Dim it_VAR As New RRXWS.RRX_VARTable
   it_VAR.Clear()
 End Sub

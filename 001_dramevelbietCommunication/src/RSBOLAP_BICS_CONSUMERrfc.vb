@@ -5,7 +5,7 @@ Imports dramevel.bi.et.Communication.RSBOLAP_BICS_CONSUMER
 Friend Class RSBOLAP_BICS_CONSUMERrfc
     Implements IRSBOLAP_BICS_CONSUMER
 
-    Private pFUGR As BExGeneratedRSBOLAP_BICS_CONSUMER
+    Private pFUGR As BExGeneratedRSBOLAP_BICS_CONSUMER_2
     Private pConnection As BExSAPConnection
 
     Public Property SAPConnection() As BExSAPConnection Implements IRSBOLAP_BICS_CONSUMER.SAPConnection
@@ -29,7 +29,7 @@ Friend Class RSBOLAP_BICS_CONSUMERrfc
     End Sub
 
     Public Sub New()
-        pFUGR = New BExGeneratedRSBOLAP_BICS_CONSUMER
+        pFUGR = New BExGeneratedRSBOLAP_BICS_CONSUMER_2
     End Sub
 
     Public Sub BICS_CONS_GET_VIEW_DEFINITION(ByVal iApplySampleVariables As String, ByRef eDefinition As Byte(), ByRef eMaxMessageType As String, ByRef eHasInputVariables As String, ByRef eRequiresVariableInput As String, ByRef etMessage As BICS_PROV_MESSAGETable, ByRef itServiceDescProperties As RSBOLAP_S_NAME_VALUETable, ByRef itStatisticInfo As RSSTA_S_EVENTINPUTTable) Implements IRSBOLAP_BICS_CONSUMER.BICS_CONS_GET_VIEW_DEFINITION

@@ -5,11 +5,11 @@ Imports dramevel.bi.et.Communication.RSOBJS_RFC_INTERFACE
 ''' </summary>
 Friend Class RSOBJS_RFC_INTERFACErfc
     Implements IRSOBJS_RFC_INTERFACE
-    Private pFUGR As BExGeneratedRSOBJS_RFC_INTERFACE
+    Private pFUGR As BExGeneratedRSOBJS_RFC_INTERFACE_2
     Private pConnection As BExSAPConnection
 
     Public Sub New()
-        pFUGR = New BExGeneratedRSOBJS_RFC_INTERFACE
+        pFUGR = New BExGeneratedRSOBJS_RFC_INTERFACE_2
     End Sub
 
 

@@ -18,9 +18,9 @@ Friend Class RSR_XLS_RFCrfc
        ''' Shared by all instances, so assigning SAPConnection on any instance changes the
        ''' connection used by all of them.
        ''' </summary>
-       Private Shared psFUGR As RSR_XLS_RFC.BExGeneratedRSR_XLS_RFC
+       Private Shared psFUGR As RSR_XLS_RFC.BExGeneratedRSR_XLS_RFC_RAW
        Private pConnection As BExSAPConnection
-       Public Property SAPConnection() As BExSAPConnection
+       Public Property SAPConnection() As BExSAPConnection Implements IRSR_XLS_RFC.SAPConnection
            Get
                Return pConnection
            End Get
@@ -47,7 +47,7 @@ Friend Class RSR_XLS_RFCrfc
        Friend Shared Sub Init()
            SyncLock GetType(RSR_XLS_RFCrfc)
                If psFUGR Is Nothing Then
-                   psFUGR = New RSR_XLS_RFC.BExGeneratedRSR_XLS_RFC
+                   psFUGR = New RSR_XLS_RFC.BExGeneratedRSR_XLS_RFC_RAW
                End If
            End SyncLock
        End Sub

@@ -6,7 +6,7 @@ Public Class RSWADrfc
     Implements IRSWAD
 
     ' RSWAD Generated Function Module
-    Private pFUGR As New RSWAD.BExGeneratedRSWAD
+    Private pFUGR As New RSWAD.BExGeneratedRSWAD_2
 
     ''' <summary>
     ''' pConnection and pFUGR.Connection are kept in step only by the setter below, so don't assign

@@ -5,7 +5,7 @@ Imports dramevel.bi.et.Communication.RS_BEX_REPORT
 ''' </summary>
 Public Class RS_BEX_REPORT_RFCrfc
     Implements IRS_BEX_REPORT_RFC
-    Private pFUGR As BExGeneratedRS_BEX_REPORT
+    Private pFUGR As BExGeneratedRS_BEX_REPORT_2
     Private pConnection As BExSAPConnection
 
     Public Overloads Sub InitPrepare() Implements IRS_BEX_REPORT_RFC.InitPrepare
@@ -37,7 +37,7 @@ Public Class RS_BEX_REPORT_RFCrfc
     End Property
 
     Public Sub New()
-        pFUGR = New BExGeneratedRS_BEX_REPORT
+        pFUGR = New BExGeneratedRS_BEX_REPORT_2
     End Sub
 
     Public Sub RS_BEX_REPORT_LOAD_RFC(ByVal iParamsIn As RSER_IPAR_OBJGET, ByRef eReportDesignXML As String, _

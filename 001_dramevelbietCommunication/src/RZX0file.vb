@@ -38,7 +38,7 @@ Public Class RZX0file
 #End Region
 
 #Region "SimulateQueryDesignerInit"
-    Public Sub SimulateQueryDesignerInit() Implements IRZX0.SimulateQueryDesignerInit
+    Public Sub SimulateQueryDesignerInit()
         ' The instance is published to BExCompatibility.OperatorTable before it is passed for
         ' loading, so both refer to the same table object.
         Dim tOpTree As New RZX0.RSZ_X_TREECONTENTTable()

@@ -28,7 +28,7 @@ Public Class RZX0rfc
     ''' inner connection is replaced later, the proxy keeps the old one until this property is
     ''' set again. Assigning Nothing detaches the proxy.
     ''' </summary>
-    Public Property SAPConnection() As BExSAPConnection
+    Public Property SAPConnection() As BExSAPConnection Implements IRZX0.SAPConnection
         Get
             Return mConnection
         End Get

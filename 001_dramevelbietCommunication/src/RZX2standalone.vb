@@ -18,7 +18,7 @@ Public Class RZX2standalone
   ' Properties
 
   '''<summary>Define the connection or set it to NULL if connection lost. Note, that the connection is not owned and not disposed!</summary>
-  Public Property SAPConnection() As BExSAPConnection
+  Public Property SAPConnection() As BExSAPConnection Implements IRZX2.SAPConnection
     Get
       Return pConnection
     End Get
