@@ -1,0 +1,50 @@
+Imports dramevel.bi.et.common.BExDiffViewer
+
+Public Class ReplayTestForm
+    Inherits ReplayFormBase
+
+    Public Box As New TextBox
+
+    Public Sub New()
+        Name = "ReplayTestForm"
+        Box.Name = "txtName"
+        Controls.Add(Box)
+    End Sub
+End Class
+
+Public Class ReplayDiffTests
+
+    <Fact>
+    Public Sub ReplayControllerRestoresARecordedChangeFromItsFile()
+        Dim lForm As New ReplayTestForm
+        Dim lFile As String = IO.Path.Combine(NewTempDir(), "steps.trpc")
+        lForm.Box.Text = "recorded"
+        ReplayController.RecordPropertyChange(lForm.Box, "Text")
+        ReplayController.SaveToFile(lFile)
+        lForm.Box.Text = "changed"
+
+        Assert.True(ReplayController.LoadFromFile(lFile, ""))
+        ReplayController.ShowReplayForm()
+        Application.DoEvents()
+        ReplayController.ReplayTo(9999)
+        ReplayController.HideReplayForm()
+
+        Assert.Equal("recorded", lForm.Box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DiffViewerShowsTheChangedLinesOfTwoTexts()
+        BExFileServices.CurrentRootFN = NewTempDir()
+        Using lForm As New frmDiff
+            lForm.Diff(New String() {"one" & vbCrLf & "two" & vbCrLf & "three", "one" & vbCrLf & "TWO" & vbCrLf & "three"}, New String() {"Left", "Right"})
+            Dim lPages() As String = IO.Directory.GetFiles(BExFileServices.ResolveFilename("scratch"))
+            Dim lHtml As String = IO.File.ReadAllText(lPages(lPages.Length - 1))
+            Assert.Contains("two", lHtml)
+            Assert.Contains("TWO", lHtml)
+            Assert.Contains("mismatch1", lHtml)
+            lForm.Show()
+            Application.DoEvents()
+        End Using
+    End Sub
+
+End Class
