@@ -9,7 +9,7 @@ namespace DataWarehouseServer
 {
     /// <summary>
     /// Reads the data files. Each file is a root element holding rows; a row's attributes and child elements
-    /// with plain text are its fields. The folder is data/ beside this assembly, or DWSERVER_DATA if set.
+    /// with plain text are its fields. The folder is DataWarehouseServer/ beside this assembly (copied from data/), or DWSERVER_DATA if set.
     /// </summary>
     public static class Data
     {
@@ -21,7 +21,7 @@ namespace DataWarehouseServer
             {
                 string env = Environment.GetEnvironmentVariable("DWSERVER_DATA");
                 if (!string.IsNullOrEmpty(env)) return env;
-                return Path.Combine(Path.GetDirectoryName(typeof(Data).Assembly.Location), "data");
+                return Path.Combine(Path.GetDirectoryName(typeof(Data).Assembly.Location), "DataWarehouseServer");
             }
         }
 
@@ -51,9 +51,15 @@ namespace DataWarehouseServer
         private static Row ToRow(XElement e)
         {
             var row = new Row();
-            foreach (XAttribute a in e.Attributes()) row[a.Name.LocalName] = a.Value;
-            foreach (XElement c in e.Elements().Where(c => !c.HasElements)) row[c.Name.LocalName] = c.Value;
+            foreach (XAttribute a in e.Attributes()) row[a.Name.LocalName] = Resolve(a.Value);
+            foreach (XElement c in e.Elements().Where(c => !c.HasElements)) row[c.Name.LocalName] = Resolve(c.Value);
             return row;
+        }
+
+        /// <summary>"{HOST}" in a value stands for this machine's name.</summary>
+        public static string Resolve(string value)
+        {
+            return value.Replace("{HOST}", Environment.MachineName.ToLowerInvariant());
         }
 
         /// <summary>The system's own data: first row of system.xml.</summary>

@@ -16,6 +16,10 @@ namespace DataWarehouseServer
         static Functions()
         {
             Register("FUNCTION_EXISTS", SystemFunctions.FunctionExists);
+            Register("RS_SYSTEM_INFORMATION", SystemFunctions.RsSystemInformation);
+            Register("RSR_NET_INTERFACE", NetInterface.Call);
+            Register("RSWAD_URL_GET", UrlFunctions.UrlGet);
+            Register("RSFEC_DATA_WRITE", FrontendFunctions.DataWrite);
         }
 
         public static void Register(string function, Action<Session, RfcCall> handler) { msTable[function] = handler; }

@@ -28,20 +28,30 @@ namespace SAP.Connector
         {
             if (mConnection == null || !mConnection.IsOpen)
                 throw new RfcCommunicationException("No open connection for " + methodName);
-            MethodInfo method = FindMethod(methodName);
+            MethodInfo method = FindMethod(methodName, methodParamsIn == null ? 0 : methodParamsIn.Length);
             if (method == null)
                 throw new RfcSystemException("No proxy method for " + methodName + " in " + GetType().Name);
             return Server.Invoke(mConnection, method, methodParamsIn ?? new object[0]);
         }
 
-        private MethodInfo FindMethod(string name)
+        /// <summary>The method with that [RfcMethod] name; of several (overloads), the one that sends inputCount values.</summary>
+        private MethodInfo FindMethod(string name, int inputCount)
         {
+            MethodInfo found = null;
             foreach (MethodInfo m in GetType().GetMethods(BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance))
             {
                 var attr = (RfcMethodAttribute)Attribute.GetCustomAttribute(m, typeof(RfcMethodAttribute));
-                if (attr != null && string.Equals(attr.AbapName, name, StringComparison.OrdinalIgnoreCase)) return m;
+                if (attr == null || !string.Equals(attr.AbapName, name, StringComparison.OrdinalIgnoreCase)) continue;
+                int inputs = 0;
+                foreach (ParameterInfo p in m.GetParameters())
+                {
+                    var pa = (RfcParameterAttribute)Attribute.GetCustomAttribute(p, typeof(RfcParameterAttribute));
+                    if (pa != null && pa.Direction != RFCINOUT.OUT) inputs++;
+                }
+                if (inputs == inputCount) return m;
+                if (found == null) found = m;
             }
-            return null;
+            return found;
         }
     }
 }
