@@ -284,7 +284,7 @@ Public Class BExMessages
 			Return CType(pList.Item(iIndex), IBExMessage)
 		End Get
 	End Property
-	Public ReadOnly Property Count() As Integer
+	Public ReadOnly Property Count() As Integer Implements IBExMessages.Count
 		Get
 			Return pList.Count
 		End Get

@@ -17,6 +17,8 @@ Namespace BExMsg
 		''' <returns>highst messagetype (level) of all messages</returns>
 		Function MaxMessageType() As BExMessageType
 
+		ReadOnly Property Count() As Integer
+
 	End Interface
 
 
