@@ -591,7 +591,12 @@ Error_:
         ' SetDefaultFont always gets a real window handle.
         Dim lhWnd As Integer = mImageListForm.Handle.ToInt32
 
-        SetDefaultFont(lhWnd)
+        ' Without the Windows GDI (under Mono) the face name is that of the default GUI font.
+        Try
+            SetDefaultFont(lhWnd)
+        Catch ex As TypeLoadException
+            mFontName = System.Drawing.SystemFonts.DefaultFont.Name
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
