@@ -891,7 +891,7 @@ Public Class BExSAPConnection
             'Backup original workbookname to restore it in some case (can be overwritten later by user/system settings )
             Me.mSystemInfo.ORIGINAL_DEFAULT_WORKBOOK = Me.mSystemInfo.DEFAULT_WORKBOOK
 
-            For Each lPropertyEntry In Me.mSystemInfo.PROPERTY_BAG
+            For Each lPropertyEntry As PropertyEntry In Me.mSystemInfo.PROPERTY_BAG
                 ' StringDictionary keys are case-insensitive, and Add throws ArgumentException
                 ' when a key already exists. IDs that differ only in case, or a second load
                 ' into the same instance, fail here. If the reply has no PROPERTY_BAG element

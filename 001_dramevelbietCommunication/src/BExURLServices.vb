@@ -185,7 +185,7 @@ Public Class BExURLServices
     Public Shared Function LaunchWebBrowser(ByVal iUrl As String, Optional ByVal iBrowserSessionHandle As Integer = 1) As Boolean
         ' The URL, or a local path, is handed to BExGlobal.Execute with the "open" verb and a
         ' normally shown window.
-        BExGlobal.Execute(iUrl, "", "", 0, "open", BExGlobal.tShowWindow.SW_SHOWNORMAL)
+        BExGlobal.Execute(iUrl, "", "", 0, "open", BExGlobal.tShowWindow.swNormal)
         ' The result does not depend on Execute, so callers get True once the call returns.
         Return True
     End Function

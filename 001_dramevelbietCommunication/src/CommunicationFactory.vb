@@ -714,7 +714,7 @@ Public Class CommunicationFactory
         Friend fFunctionGroups() As EnumFuncGroup
         Public Sub PrepareExec()
             BExTrace.WriteLine("$ Load Started")
-            For Each lGroup In fFunctionGroups
+            For Each lGroup As EnumFuncGroup In fFunctionGroups
                 Select Case lGroup
                     Case EnumFuncGroup.RRXWS
                         Dim lRRXWS As New RRXWSrfc
@@ -799,7 +799,7 @@ Public Class CommunicationFactory
     ''' if the current method does not support the group.
     ''' </summary>
     Public Sub SetConnection(ByVal iFGroups() As EnumFuncGroup)
-        For Each lGroup In iFGroups
+        For Each lGroup As EnumFuncGroup In iFGroups
             Select Case lGroup
                 Case EnumFuncGroup.RRXWS
                     RRXWS.SAPConnection = psConnection
