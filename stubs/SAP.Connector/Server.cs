@@ -15,7 +15,7 @@ namespace SAP.Connector
         {
             try
             {
-                return Srv.Logon(d.Client.ToString("000"), d.Username, d.Password, d.Language, d.MySAP_SSO2);
+                return Srv.Logon(d.Client == 0 ? "" : d.Client.ToString("000"), d.Username, d.Password, d.Language, d.MySAP_SSO2);
             }
             catch (LogonError ex) { throw new RfcCommunicationException(ex.Message); }
         }
