@@ -7,6 +7,8 @@ Public Class SelSelectedValues
   Inherits SelCollectionBase
   Implements ISelFullSelectedValues
 
+  Public Const C_NULL As String = ""
+
   Public Sub New(Optional ByVal iDebugId As String = "dummy")
     MyBase.New(iDebugId)
   End Sub

@@ -413,13 +413,13 @@ Friend Class SelUIDialogController
         Select Case iStartMode
             Case SELTStartMode.HistoryList
                 If mContext.SelectionObject.AllowHistory Then
-                    mCurrentTool = mTools.Tool(SelUIToolType.History)
+                    mCurrentTool = mTools.Item(SelUIToolType.History)
                 Else
                     SelectCurrentTool(SELTStartMode.Single)
                 End If
             Case SELTStartMode.FavLastUsed
                 If mContext.SelectionObject.AllowFavourites And mAllowMultiSelection Then
-                    mCurrentTool = mTools.Tool(SelUIToolType.Favorites)
+                    mCurrentTool = mTools.Item(SelUIToolType.Favorites)
                 Else
                     SelectCurrentTool(SELTStartMode.Single)
                 End If
@@ -427,9 +427,9 @@ Friend Class SelUIDialogController
                 ' These conditions mirror those in CreateTools. If they drift apart, Tool may
                 ' be asked for a type that was never added.
                 If (mContext.SelectionObject.ValueMultiplicity > 0 OrElse mContext.SelectionObject.HierMultiplicity > 0) AndAlso mContext.SelectionObject.AllowValues Then
-                    mCurrentTool = mTools.Tool(SelUIToolType.SingleValues)
+                    mCurrentTool = mTools.Item(SelUIToolType.SingleValues)
                 ElseIf mContext.SelectionObject.RangeMultiplicity > 0 AndAlso mContext.SelectionObject.AllowValues Then
-                    mCurrentTool = mTools.Tool(SelUIToolType.ValueRanges)
+                    mCurrentTool = mTools.Item(SelUIToolType.ValueRanges)
                 Else
                     SelectCurrentTool(SELTStartMode.SelDefault)
                 End If

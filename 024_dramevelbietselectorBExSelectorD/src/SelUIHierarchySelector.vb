@@ -88,7 +88,7 @@ Public Class SelUIHierarchySelector
     ''' </summary>
     ''' <returns>True if the selection was changed, False otherwise</returns>
     ''' <remarks></remarks>
-    Public Function ShowSelector() As Boolean
+    Public Function ShowSelector() As Boolean Implements api.ISelSelector.ShowSelector
         Dim rChanged As Boolean = False
         ' Context and selections are pushed just before showing, so the values set last are the
         ' ones used.

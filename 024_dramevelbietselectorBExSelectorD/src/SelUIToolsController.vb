@@ -324,6 +324,25 @@ Friend Class SelUIToolPersonalSelectionController
     End Get
   End Property
 
+  ''' <summary>
+  ''' Value-set groups are remembered as used; every other node becomes a selection item.
+  ''' </summary>
+  Public Function GetSelectionFromTreeNodes(ByVal pNodes As SelUITreeNodes) As SelUISelection
+    Dim lSelection As New SelUISelection
+    For Each lNode As SelUITreeNode In pNodes
+      Dim lPersValue As ISelPersonalValue = GetPersonalValue(lNode)
+      If IsValueSet(lPersValue) Then
+        RememberUsedValueSet(lPersValue)
+      Else
+        Dim lValue As ISelFullSelectedValue = SELConvert.ToSelectedValue(lPersValue, mContext.SelectionObject, mContext.SelectionObject.ActiveHierarchy)
+        If Not lValue Is Nothing Then
+          lSelection.Add(SelUIUtil.ToSelectionItem(lValue, mContext.SelectionObject.UseConcatenatedValue, mContext.SelectionObject.IsCompoundCharacteristic))
+        End If
+      End If
+    Next
+    Return lSelection
+  End Function
+
   Public Sub DeleteFavorite(ByVal pSelectedNodes As SelUITreeNodes)
     Dim lNodeDeleted As Boolean = False
     Dim lHistoryDeleted As Boolean = False
