@@ -29,22 +29,22 @@ namespace Syncfusion.Windows.Forms
         public bool UseVisualStyle { get; set; }
     }
 
-    /// A tooltip window that shows the text it is given.
-    public class ToolTipAdv : Component
+    /// A tooltip label; a tree shows its text for a node before it pops up, unless BeforePopup cancels.
+    public class ToolTipAdv : Label
     {
         readonly ToolTip tip = new ToolTip();
-        public ToolTipAdv() { }
-        public ToolTipAdv(Control parent) { Parent = parent; }
-        public Control Parent { get; set; }
         public Syncfusion.Drawing.BrushInfo BackgroundColor { get; set; }
+        public Border3DStyle Border3DStyle { get; set; }
+        public ButtonBorderStyle BorderSingle { get; set; }
+        public bool IgnoreKeys { get; set; }
+        public int RestrictWidth { get; set; }
         public event CancelEventHandler BeforePopup;
-        public void ShowPopup(string text, Point screenPoint)
+        internal void ShowPopup(Control owner, string text, Point clientPoint)
         {
+            Text = text;
             var e = new CancelEventArgs(); BeforePopup?.Invoke(this, e);
-            if (e.Cancel || Parent == null) return;
-            tip.Show(text, Parent, Parent.PointToClient(screenPoint), 5000);
+            if (!e.Cancel) tip.Show(Text, owner, clientPoint.X, clientPoint.Y + 16, 5000);
         }
-        public void HidePopup() { if (Parent != null) tip.Hide(Parent); }
         protected override void Dispose(bool disposing) { if (disposing) tip.Dispose(); base.Dispose(disposing); }
     }
 }

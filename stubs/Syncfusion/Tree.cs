@@ -20,6 +20,9 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool EnsureDefaultOptionedChild { get; set; }
         public bool ThemesEnabled { get; set; }
         public Font Font { get; set; }
+        public int OpenImgIndex { get; set; } = -1;
+        public int ClosedImgIndex { get; set; } = -1;
+        public int NoChildrenImgIndex { get; set; } = -1;
     }
 
     public class StyleNamePair
@@ -133,7 +136,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public Font Font { get => NodeStyle.Font ?? TreeView?.Font; set => NodeStyle.Font = value; }
         public Color TextColor { get; set; } = SystemColors.WindowText;
         public TreeNodeAdvStyleInfo NodeStyle { get; } = new TreeNodeAdvStyleInfo();
-        public int LeftImageIndex { get; set; } = -1;
+        internal int ImageIndex => !HasChildren ? NodeStyle.NoChildrenImgIndex : Expanded ? NodeStyle.OpenImgIndex : NodeStyle.ClosedImgIndex;
         public bool Checked { get; set; }
         public TreeViewDropPositions AllowedDropPositions { get; set; } = TreeViewDropPositions.AboveNode | TreeViewDropPositions.OnNode | TreeViewDropPositions.BelowNode;
         public int Level => parent == null ? 0 : parent.Level + 1;
@@ -220,10 +223,16 @@ namespace Syncfusion.Windows.Forms.Tools
         public BrushInfo InactiveSelectedNodeBackground { get; set; } = new BrushInfo(SystemColors.ControlDark);
         public ImageList StateImageList { get; set; }
         public ImageList LeftImageList { get; set; }
-        public ToolTipAdv ToolTipControl { get; }
-        public ToolTipAdv HelpTextControl { get; }
+        public ToolTipAdv ToolTipControl { get; } = new ToolTipAdv { Visible = false };
+        public ToolTipAdv HelpTextControl { get; } = new ToolTipAdv { Visible = false };
         public List<StyleNamePair> BaseStylePairs { get; } = new List<StyleNamePair>();
         public virtual TreeNodeAdv RMouseDownNode { get; set; }
+        public Color BorderColor { get; set; }
+        public bool HorizontalThumbTrack { get; set; }
+        public bool VerticalThumbTrack { get; set; }
+        public bool KeepDragCapturePoint { get; set; }
+        public bool SmartSizeBox { get; set; }
+        public int VScrollPos { get => -AutoScrollPosition.Y / itemHeight; set => AutoScrollPosition = new Point(-AutoScrollPosition.X, Math.Max(0, value) * itemHeight); }
 
         public virtual TreeNodeAdv SelectedNode
         {
@@ -291,7 +300,7 @@ namespace Syncfusion.Windows.Forms.Tools
         {
             int x = ImageX(n);
             var list = LeftImageList ?? StateImageList;
-            return list != null && n.LeftImageIndex >= 0 ? x + list.ImageSize.Width + 3 : x;
+            return list != null && n.ImageIndex >= 0 ? x + list.ImageSize.Width + 3 : x;
         }
         internal Rectangle NodeBounds(TreeNodeAdv n, bool text)
         {
@@ -394,6 +403,13 @@ namespace Syncfusion.Windows.Forms.Tools
             }
         }
         protected override void OnMouseUp(MouseEventArgs e) { dragReady = false; base.OnMouseUp(e); }
+        protected override void OnMouseHover(EventArgs e)
+        {
+            base.OnMouseHover(e);
+            var p = PointToClient(MousePosition);
+            var n = GetNodeAtPoint(p);
+            if (n != null && NodeBounds(n, true).Right > ClientSize.Width) ToolTipControl.ShowPopup(this, n.Text, p);
+        }
         protected override bool IsInputKey(Keys keyData) => (keyData & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right || base.IsInputKey(keyData);
         protected override void OnKeyDown(KeyEventArgs e)
         {
@@ -509,8 +525,8 @@ namespace Syncfusion.Windows.Forms.Tools
                 if (!n.Expanded) g.DrawLine(pen, box.Left + 4, box.Top + 2, box.Left + 4, box.Bottom - 2);
             }
             var list = LeftImageList ?? StateImageList;
-            if (list != null && n.LeftImageIndex >= 0 && n.LeftImageIndex < list.Images.Count)
-                g.DrawImage(list.Images[n.LeftImageIndex], x, y + (itemHeight - list.ImageSize.Height) / 2, list.ImageSize.Width, list.ImageSize.Height);
+            if (list != null && n.ImageIndex >= 0 && n.ImageIndex < list.Images.Count)
+                g.DrawImage(list.Images[n.ImageIndex], x, y + (itemHeight - list.ImageSize.Height) / 2, list.ImageSize.Width, list.ImageSize.Height);
             if (pe.HandledText) return;
             var tb = NodeBounds(n, true);
             var color = n.TextColor;

@@ -36,7 +36,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
     {
         string text = ""; bool enabled = true, visible = true, check; int image = -1; Shortcut shortcut; object tag;
         internal event EventHandler Changed;
-        internal BarManager Manager;
+        public BarManager Manager { get; set; }
         public event EventHandler Click;
         public event EventHandler Selected;
 
@@ -79,11 +79,14 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         internal void RaiseSelected() => Selected?.Invoke(this, EventArgs.Empty);
     }
 
-    public class BarItems : List<BarItem>
+    public class BarItems : ArrayList
     {
-        public BarItem FindItem(string id) => Find(b => b.ID == id);
+        public new BarItem this[int index] { get => (BarItem)base[index]; set => base[index] = value; }
+        public BarItem FindItem(string id) { foreach (BarItem b in this) if (b.ID == id) return b; return null; }
     }
 
+
+    public class BarItemsDesignTime : BarItems { }
 
     public class ParentBarItem : BarItem
     {
@@ -91,6 +94,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public ParentBarItem(string text) : base(text) { }
         public BarItems Items { get; } = new BarItems();
         public List<int> SeparatorIndices { get; } = new List<int>();
+        public void RemoveItem(BarItem item) => Items.Remove(item);
         public ParentBarItemStyle ParentStyle { get; set; }
         public VisualStyle Style { get; set; }
         public PaintStyle PaintStyle { get; set; }
@@ -124,6 +128,12 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
     {
         public Bar() { }
         public Bar(BarManager manager, string name) { Manager = manager; BarName = name; }
+        public Bar(BarManager manager, string name, BarStyle style, BarItemsDesignTime items, int[] separators) : this(manager, name)
+        {
+            BarStyle = style;
+            if (items != null) Items.AddRange(items);
+            if (separators != null) SeparatorIndices.AddRange(separators);
+        }
         public string BarName { get; set; }
         public string Caption { get; set; }
         public BarStyle BarStyle { get; set; }
@@ -138,7 +148,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
     /// Builds ToolStrip items for bar items; menus are rebuilt each time they open.
     static class Strips
     {
-        internal static void Fill(ToolStripItemCollection target, IList<BarItem> items, IList<int> seps, bool toolbar, BarManager manager)
+        internal static void Fill(ToolStripItemCollection target, BarItems items, IList<int> seps, bool toolbar, BarManager manager)
         {
             target.Clear();
             for (int i = 0; i < items.Count; i++)
@@ -226,11 +236,12 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public int PartialMenusResetDelay { get; set; }
         public string CurrentBaseFormType { get; set; }
         public System.IO.MemoryStream BarPositionInfo { get; set; }
+        public Bar MainMenuBar => Bars.Find(b => (b.BarStyle & BarStyle.IsMainMenu) != 0);
 
         public void BeginInit() { }
         public virtual void EndInit()
         {
-            foreach (var i in Items) i.Manager = this;
+            foreach (BarItem i in Items) i.Manager = this;
             if (Form == null) return;
             foreach (var b in Bars)
             {
