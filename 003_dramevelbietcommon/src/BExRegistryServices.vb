@@ -34,7 +34,6 @@ Public Class BExRegistryServices
             If lKey Is Nothing Then
                 Return iDefault
             End If
-            iValueName = iValueName & Chr(0)
 
             ' A value that cannot be converted to String throws here. The exception is caught and
             ' bOk stays False, so the default is returned.
@@ -85,7 +84,6 @@ Public Class BExRegistryServices
             If lKey Is Nothing Then
                 Return iDefault
             End If
-            iValueName = iValueName & Chr(0)
 
             ' Without a default, GetValue returns Nothing for a missing value. That leaves bOk
             ' False, so the default is used.
@@ -122,7 +120,6 @@ Public Class BExRegistryServices
             If lKey Is Nothing Then
                 Return iDefault
             End If
-            iValueName = iValueName & Chr(0)
 
             lValueString = lKey.GetValue(iValueName)
             If lValueString IsNot Nothing Then
