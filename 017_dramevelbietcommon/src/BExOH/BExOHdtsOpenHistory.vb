@@ -22,6 +22,7 @@ Namespace BExOH
 
         Public Class dtaBExOHDataTable
             Inherits DataTable
+            Implements IEnumerable
 
             Public Sub New()
                 MyBase.New("dtaBExOH")
@@ -52,6 +53,10 @@ Namespace BExOH
 
             Protected Overrides Function CreateInstance() As DataTable
                 Return New dtaBExOHDataTable
+            End Function
+
+            Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+                Return Rows.GetEnumerator()
             End Function
 
             Protected Overrides Function GetRowType() As Type

@@ -1,0 +1,139 @@
+Imports dramevel.bi.et.Communication
+Imports dramevel.bi.et.common.BExMsg
+Imports dramevel.bi.et.common.BExSB
+Imports dramevel.bi.et.common.BExOH
+Imports dramevel.bi.et.common.BExControls
+
+Public Class MessageTests
+
+    <Fact>
+    Public Sub MessageBoxListsEveryMessage()
+        Dim lMessages As New BExMessages
+        lMessages.Append(New BExMessage(BExMessageType.Error, "first problem"))
+        lMessages.Append(New BExMessage(BExMessageType.Warning, "second problem"))
+        Dim lRows As New Collections.Generic.List(Of String)
+        CloseOpenFormsSoon(Sub(f)
+                               Dim lList As ListView = CType(Find(f, "ListView1"), ListView)
+                               For Each lItem As ListViewItem In lList.Items
+                                   lRows.Add(lItem.SubItems(3).Text)
+                               Next
+                           End Sub)
+
+        BExMessageGlobal.BExMsgBox(lMessages, "Summary", "Title")
+
+        Assert.Equal(New String() {"first problem", "second problem"}, lRows.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub MostSevereMessageTypeWinsAndAFailedCallGetsAnError()
+        Dim lMessages As New BExMessages
+        lMessages.Append(New BExMessage(BExMessageType.Warning, "w"))
+        lMessages.Append(New BExMessage(BExMessageType.Error, "e"))
+        lMessages.Append(New BExMessage(BExMessageType.Information, "i"))
+        Assert.Same(BExMessageType.Error, lMessages.MaxMessageType)
+
+        Dim lFailed As New BExMessages(New ArrayList, False)
+        Assert.Equal(1, lFailed.Count)
+        Assert.True(lFailed.MaxMessageType.IsCriticalError)
+    End Sub
+
+    <Fact>
+    Public Sub RfcMessageListShowsTheMessages()
+        Using lForm As New BExfrmRFCMessages
+            lForm.MsgInfo = "Server said"
+            lForm.MsgArray = New String() {"one", "two"}
+            lForm.Show()
+            Application.DoEvents()
+            Assert.Equal(2, CType(Find(lForm, "lstRFCMsg"), ListBox).Items.Count)
+        End Using
+    End Sub
+
+End Class
+
+Public Class StatusBarTests
+
+    <Fact>
+    Public Sub StatusBarShowsTheMessageOnOneLine()
+        Using lForm As New Form
+            Dim lBar As New BExStatusBar
+            lBar.Dock = DockStyle.Bottom
+            lForm.Controls.Add(lBar)
+            lForm.Show()
+            Application.DoEvents()
+
+            BExSBMgr.SetSBMessage(New BExSBMsg(BExSBMsg.EnumBEXSBState.eWarning, "first" & vbCrLf & "second"))
+
+            Assert.Equal("first; second", Find(lBar, "pnlText").Text)
+            lBar.Terminate()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PromptBoxAnswersWithTheDefaultButton()
+        CloseOpenFormsSoon(Sub(f) CType(f.AcceptButton, Button).PerformClick())
+        Assert.Equal(DialogResult.No, FrmBExPrompt.PromptBox("Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Question"))
+    End Sub
+
+End Class
+
+Public Class OpenHistoryTests
+
+    <Fact>
+    Public Sub ReopenedDocumentMovesToTheTopOfTheMenu()
+        BExOpenHistory.RecordDocumentOpen("QUERY_ONE", "Query one", BExObjects.BExObjectType.BExReport)
+        Threading.Thread.Sleep(20)
+        BExOpenHistory.RecordDocumentOpen("QUERY_TWO", "Query two", BExObjects.BExObjectType.BExReport)
+        Threading.Thread.Sleep(20)
+        BExOpenHistory.RecordDocumentOpen("QUERY_ONE", "Query one", BExObjects.BExObjectType.BExReport)
+
+        Dim lList = BExOpenHistory.GetCurrentList()
+        Assert.Equal("QUERY_ONE", lList.Rows(0)("TECHNAME"))
+        Dim lMenu As New MenuItem
+        BExOpenHistory.SetMenuOH(lMenu)
+        Assert.StartsWith("1 ", lMenu.MenuItems(0).Text)
+        Assert.Contains("Query one", lMenu.MenuItems(0).Text)
+
+        Using lForm As New Form
+            Dim lView As New BExOHLinkListView
+            lForm.Controls.Add(lView)
+            lView.Init(BExObjects.BExObjectType.BExReport)
+            lForm.Show()
+            Application.DoEvents()
+        End Using
+    End Sub
+
+End Class
+
+Public Class SplashTests
+
+    <Fact>
+    Public Sub SplashScreenShowsAndHidesAndAboutBoxOpens()
+        Dim lVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(GetType(BExSplashScreen).Assembly.Location)
+        BExSplashScreen.ShowSplashScreen(BExApps.Analyzer, lVersion, "")
+        Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) f.Visible AndAlso f.GetType.Name = "BExFormSplashScreen")
+        BExSplashScreen.HideSplashScreen()
+        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) f.GetType.Name = "BExFormSplashScreen")
+
+        Dim lSeen = CloseOpenFormsSoon()
+        BExSplashScreen.ShowAboutBox(BExApps.QueryDesigner, lVersion, "", Nothing, Nothing)
+        Assert.Contains("BExFormSplashScreen", lSeen)
+    End Sub
+
+End Class
+
+Public Class ServerDialogTests
+
+    <Fact>
+    Public Sub SystemInformationShowsTheLoggedOnUser()
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Dim lUser As String = Nothing
+            CloseOpenFormsSoon(Sub(f) lUser = Find(f, "txtUserName").Text)
+            BExSystemProperties.ShowSystemInformation()
+            Assert.Equal("TESTUSER", lUser.ToUpper)
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+End Class
