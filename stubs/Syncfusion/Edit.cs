@@ -62,8 +62,8 @@ namespace Syncfusion.Windows.Forms.Edit.Implementation.Config
         public ConfigFormat Format { get; } = new ConfigFormat();
         public List<ConfigLexem> Lexems { get; } = new List<ConfigLexem>();
     }
-    /// Holds the languages of an edit control; Open reads a configuration document.
-    public class Configurator
+    /// The configuration of an edit control: its languages; Open reads a configuration document.
+    public class Config
     {
         readonly Dictionary<string, ConfigLanguage> languages = new Dictionary<string, ConfigLanguage>();
         public ConfigLanguage DefaultLanguage { get; internal set; } = new ConfigLanguage("default_language");
@@ -101,7 +101,7 @@ namespace Syncfusion.Windows.Forms.Edit
     public class EditControl : RichTextBox, ISupportInitialize
     {
         public EditControl() { Multiline = true; DetectUrls = false; }
-        public Configurator Configurator { get; } = new Configurator();
+        public Config Configurator { get; set; } = new Config();
         public object Parser { get; } = new Syncfusion.Windows.Forms.Edit.Implementation.Parser.LexemParser();
         public StatusBarSettings StatusBarSettings { get; } = new StatusBarSettings();
         public Encoding Encoding { get; private set; } = Encoding.UTF8;
@@ -138,6 +138,11 @@ namespace Syncfusion.Windows.Forms.Edit
             Select(Math.Min(a, b), Math.Abs(b - a));
         }
         public void SelectionCancel() => SelectionLength = 0;
+        public void StopSelection() => Capture = false;
+        public bool ContextMenuEnabled { get; set; } = true;
+        public bool DropAllFiles { get; set; }
+        public string[] FileExtensions { get; set; }
+        public bool ShowIndicatorMargin { get; set; }
 
         /// The boundary between characters nearest to the point, as (offset, line).
         public Point PointToVirtualPosition(Point p)

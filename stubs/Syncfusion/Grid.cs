@@ -450,8 +450,12 @@ namespace Syncfusion.Windows.Forms.Grid
         public event GridSelectionChangedEventHandler SelectionChanged;
         public event GridCutPasteEventHandler ClipboardCanCopy, ClipboardCanCut, ClipboardCanPaste;
 
-        public void BeginInit() { }
-        public void EndInit() { foreach (var b in BaseStylesMap) b.StyleInfo.Grid = this; Invalidate(); }
+        public bool Initializing { get; private set; }
+        public void BeginInit() => Initializing = true;
+        public void EndInit() { Initializing = false; foreach (var b in BaseStylesMap) b.StyleInfo.Grid = this; Invalidate(); }
+        public void Clear(bool clearStyle) => ClearCells(GridRangeInfo.Cells(0, 0, RowCount, ColCount), clearStyle);
+        public int MinResizeColSize { get; set; }
+        public int MinResizeRowSize { get; set; }
         public void BeginUpdate() => SuspendLayout();
         public void EndUpdate() { ResumeLayout(); Invalidate(); }
 

@@ -157,6 +157,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool GetDockVisibility(Control c) => entries.TryGetValue(c, out var e) ? e.Visible : c.Visible;
         public void SetCloseButtonVisibility(Control c, bool visible) { if (entries.TryGetValue(c, out var e)) e.CloseButton = visible; }
         public bool GetCloseButtonVisibility(Control c) => entries.TryGetValue(c, out var e) && e.CloseButton;
+        public bool GetAutoHideMode(Control c) => false;
         public void SetEnableDocking(Control c, bool enable)
         {
             if (enable || !entries.TryGetValue(c, out var e)) return;
@@ -341,7 +342,7 @@ namespace Syncfusion.Windows.Forms.Tools
         }
     }
 
-    public class XPTaskPage : Panel
+    public class XPTaskPage : WizardPage
     {
         public BrushInfo BackgroundColor { get; set; }
         public Color BorderColor { get; set; }
@@ -351,33 +352,40 @@ namespace Syncfusion.Windows.Forms.Tools
         public XPTaskPage PreviousPage { get; set; }
     }
 
-    /// A pane that shows one of its task pages at a time under a header.
+    /// A pane with a header that shows the title of the task page selected in its page container.
     public class XPTaskPane : Panel
     {
         XPTaskPage selected;
-        XPTaskPage[] pages = new XPTaskPage[0];
+        WizardContainer container;
         public XPTaskPane()
         {
-            HeaderLabel = new Label { Dock = DockStyle.Top, Height = 22 };
-            TaskPanePageContainer = new Panel { Dock = DockStyle.Fill };
-            Controls.Add(TaskPanePageContainer); Controls.Add(HeaderLabel);
-            Header = HeaderLabel;
+            Controls.Add(DownScroll); Controls.Add(UpScroll); Controls.Add(Header);
+            Header.Controls.Add(HeaderLabel);
         }
-        public Control Header { get; set; }
-        public Label HeaderLabel { get; set; }
-        public object HeaderMenuItem { get; set; }
-        public object UpScroll { get; set; }
-        public object DownScroll { get; set; }
-        public Panel TaskPanePageContainer { get; set; }
-        public XPTaskPage[] TaskPages
+        public Panel Header { get; } = new Panel { Dock = DockStyle.Top, Height = 22 };
+        public Label HeaderLabel { get; } = new Label { Dock = DockStyle.Fill, TextAlign = ContentAlignment.MiddleLeft };
+        public ParentBarItem HeaderMenuItem { get; } = new ParentBarItem();
+        public Panel UpScroll { get; } = new Panel { Visible = false };
+        public Panel DownScroll { get; } = new Panel { Visible = false };
+        public XPTaskPage[] TaskPages { get; set; } = new XPTaskPage[0];
+        public WizardContainer TaskPanePageContainer
         {
-            get => pages;
-            set { pages = value ?? new XPTaskPage[0]; foreach (var p in pages) { p.Dock = DockStyle.Fill; p.Visible = p == selected; if (p.Parent != TaskPanePageContainer) TaskPanePageContainer.Controls.Add(p); } }
+            get => container;
+            set
+            {
+                if (container != null) container.AfterPageSelect -= Relay;
+                container = value;
+                if (value != null) value.AfterPageSelect += Relay;
+                SelectedPage = selected;
+            }
         }
+        void Relay(object sender, WizardPageSelectEventArgs e) { if (e.Page is XPTaskPage p) { selected = p; HeaderLabel.Text = p.Title; } AfterPageSelect?.Invoke(this, e); }
+        public WizardPage[] WizardPages => container?.WizardPages ?? new WizardPage[0];
+        public event WizardPageSelectEventHandler AfterPageSelect;
         public XPTaskPage SelectedPage
         {
             get => selected;
-            set { selected = value; foreach (var p in pages) p.Visible = p == value; if (value != null) HeaderLabel.Text = value.Title; }
+            set { selected = value; if (value != null) { HeaderLabel.Text = value.Title; if (container != null) container.SelectedPage = value; } }
         }
     }
 

@@ -20,6 +20,8 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool EnsureDefaultOptionedChild { get; set; }
         public bool ThemesEnabled { get; set; }
         public Font Font { get; set; }
+        public Color TextColor { get; set; } = SystemColors.WindowText;
+        public void ResetTextColor() => TextColor = SystemColors.WindowText;
         public int OpenImgIndex { get; set; } = -1;
         public int ClosedImgIndex { get; set; } = -1;
         public int NoChildrenImgIndex { get; set; } = -1;
@@ -59,11 +61,13 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool Active { get; set; }
         public bool Handled { get; set; }
         public bool HandledText { get; set; }
+        public bool HandledStateImageList { get; set; }
     }
     public class TreeNodeAdvBeforeEditEventArgs : CancelEventArgs
     {
-        public TreeNodeAdvBeforeEditEventArgs(TreeNodeAdv node) { Node = node; }
+        public TreeNodeAdvBeforeEditEventArgs(TreeNodeAdv node, TextBox box) { Node = node; TextBox = box; }
         public TreeNodeAdv Node { get; }
+        public TextBox TextBox { get; }
     }
     public class TreeNodeAdvEditEventArgs : EventArgs
     {
@@ -112,6 +116,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public override void Insert(int index, object value) { Adopt(value); base.Insert(Math.Min(index, Count), value); }
         public override void Remove(object obj) { var t = owner.TreeView; base.Remove(obj); if (obj is TreeNodeAdv n) { n.parent = null; t?.Forget(n); } }
         public override void RemoveAt(int index) => Remove(base[index]);
+        internal void Reorder(List<TreeNodeAdv> order) { for (int i = 0; i < order.Count; i++) base[i] = order[i]; owner.TreeView?.Changed(); }
         public override void Clear()
         {
             var t = owner.TreeView;
@@ -134,7 +139,19 @@ namespace Syncfusion.Windows.Forms.Tools
         public string Text { get => text; set { text = value ?? ""; TreeView?.Changed(); } }
         public object Tag { get; set; }
         public Font Font { get => NodeStyle.Font ?? TreeView?.Font; set => NodeStyle.Font = value; }
-        public Color TextColor { get; set; } = SystemColors.WindowText;
+        public Color TextColor { get => NodeStyle.TextColor; set => NodeStyle.TextColor = value; }
+        public bool Enabled { get; set; } = true;
+        public string HelpText { get; set; }
+        public SortOrder SortOrder { get; set; }
+        int height;
+        public int Height { get => height > 0 ? height : TreeView?.ItemHeight ?? 17; set { height = value; TreeView?.Changed(); } }
+        public void Sort(TreeNodeAdvSortType type)
+        {
+            if (SortOrder == SortOrder.None || type != TreeNodeAdvSortType.Text) return;
+            var list = new List<TreeNodeAdv>(); foreach (TreeNodeAdv n in Nodes) list.Add(n);
+            list.Sort((a, b) => string.Compare(a.Text, b.Text, StringComparison.CurrentCulture) * (SortOrder == SortOrder.Descending ? -1 : 1));
+            Nodes.Reorder(list);
+        }
         public TreeNodeAdvStyleInfo NodeStyle { get; } = new TreeNodeAdvStyleInfo();
         internal int ImageIndex => !HasChildren ? NodeStyle.NoChildrenImgIndex : Expanded ? NodeStyle.OpenImgIndex : NodeStyle.ClosedImgIndex;
         public bool Checked { get; set; }
@@ -184,6 +201,7 @@ namespace Syncfusion.Windows.Forms.Tools
         readonly TreeNodeAdv root = new TreeNodeAdv();
         readonly SelectedNodesCollection selected = new SelectedNodesCollection();
         readonly List<TreeNodeAdv> rows = new List<TreeNodeAdv>();
+        readonly List<int> tops = new List<int>();
         TreeNodeAdv baseNode, editNode;
         TextBox editor;
         int updating, itemHeight = 17, indent = 16;
@@ -233,6 +251,11 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool KeepDragCapturePoint { get; set; }
         public bool SmartSizeBox { get; set; }
         public int VScrollPos { get => -AutoScrollPosition.Y / itemHeight; set => AutoScrollPosition = new Point(-AutoScrollPosition.X, Math.Max(0, value) * itemHeight); }
+        public bool DragOnText { get; set; }
+        public bool EnsureVisibleSelectedNode { get; set; } = true;
+        public string PathSeparator { get; set; } = "\\";
+        public string ScrollTipFormat { get; set; }
+        public ScrollBars AutoScrolling { get => AutoScroll ? ScrollBars.Both : ScrollBars.None; set => AutoScroll = value != ScrollBars.None; }
 
         public virtual TreeNodeAdv SelectedNode
         {
@@ -289,12 +312,13 @@ namespace Syncfusion.Windows.Forms.Tools
         {
             if (!dirty) return;
             dirty = false;
-            rows.Clear();
-            void Add(TreeNodeAdv p) { foreach (TreeNodeAdv n in p.Nodes) { rows.Add(n); if (n.Expanded) Add(n); } }
+            rows.Clear(); tops.Clear();
+            int y = 0;
+            void Add(TreeNodeAdv p) { foreach (TreeNodeAdv n in p.Nodes) { rows.Add(n); tops.Add(y); y += n.Height; if (n.Expanded) Add(n); } }
             Add(root);
-            AutoScrollMinSize = new Size(0, rows.Count * itemHeight);
+            AutoScrollMinSize = new Size(0, y);
         }
-        int Top(int row) => row * itemHeight + AutoScrollPosition.Y;
+        int Top(int row) => tops[row] + AutoScrollPosition.Y;
         internal int ImageX(TreeNodeAdv n) => 2 + (n.Level - (ShowRootLines ? 0 : 1)) * indent + AutoScrollPosition.X;
         int TextX(TreeNodeAdv n)
         {
@@ -308,16 +332,16 @@ namespace Syncfusion.Windows.Forms.Tools
             int r = rows.IndexOf(n);
             if (r < 0) return Rectangle.Empty;
             int x = text ? TextX(n) : ImageX(n);
-            int w = text ? TextRenderer.MeasureText(n.Text, n.Font ?? Font).Width : ClientSize.Width - x;
-            return new Rectangle(x, Top(r), w, itemHeight);
+            int w = text ? TextRenderer.MeasureText(n.Text, n.Font ?? Font).Width + 2 : ClientSize.Width - x;
+            return new Rectangle(x, Top(r), w, n.Height);
         }
         internal void ScrollTo(TreeNodeAdv n)
         {
             Layout();
             int r = rows.IndexOf(n);
             if (r < 0) return;
-            int y = r * itemHeight;
-            if (y < -AutoScrollPosition.Y || y + itemHeight > -AutoScrollPosition.Y + ClientSize.Height)
+            int y = tops[r];
+            if (y < -AutoScrollPosition.Y || y + n.Height > -AutoScrollPosition.Y + ClientSize.Height)
                 AutoScrollPosition = new Point(-AutoScrollPosition.X, Math.Max(0, y - ClientSize.Height / 2));
             Invalidate();
         }
@@ -326,9 +350,9 @@ namespace Syncfusion.Windows.Forms.Tools
         public TreeNodeAdv GetNodeAtPoint(Point p)
         {
             Layout();
-            if (p.Y < 0) return null;
-            int r = (p.Y - AutoScrollPosition.Y) / itemHeight;
-            return r >= 0 && r < rows.Count ? rows[r] : null;
+            int y = p.Y - AutoScrollPosition.Y;
+            for (int r = 0; r < rows.Count; r++) if (y >= tops[r] && y < tops[r] + rows[r].Height) return rows[r];
+            return null;
         }
         public Point NodeToPoint(TreeNodeAdv n) => NodeBounds(n, true).Location;
         public int NodeToRowIndex(TreeNodeAdv n) { Layout(); return rows.IndexOf(n); }
@@ -354,7 +378,7 @@ namespace Syncfusion.Windows.Forms.Tools
             }
             selected.Clear();
             selected.AddRange(next);
-            if (updateView) { if (selected.Count > 0) ScrollTo(selected[0]); Invalidate(); }
+            if (updateView) { if (selected.Count > 0 && EnsureVisibleSelectedNode) ScrollTo(selected[0]); Invalidate(); }
             if (raiseEvents) OnAfterSelect(EventArgs.Empty);
         }
 
@@ -443,12 +467,13 @@ namespace Syncfusion.Windows.Forms.Tools
         public void BeginEdit(TreeNodeAdv node)
         {
             if (node == null || editor != null) return;
-            var e = new TreeNodeAdvBeforeEditEventArgs(node);
-            OnBeforeEdit(e);
-            if (e.Cancel) return;
-            editNode = node;
             var b = NodeBounds(node, true);
-            editor = new TextBox { Text = node.Text, Bounds = new Rectangle(b.X, b.Y, Math.Max(100, ClientSize.Width - b.X), b.Height) };
+            var box = new TextBox { Text = node.Text, Bounds = new Rectangle(b.X, b.Y, Math.Max(100, ClientSize.Width - b.X), b.Height) };
+            var e = new TreeNodeAdvBeforeEditEventArgs(node, box);
+            OnBeforeEdit(e);
+            if (e.Cancel) { box.Dispose(); return; }
+            editNode = node;
+            editor = box;
             editor.KeyDown += (s, k) => { if (k.KeyCode == Keys.Enter) { EndEdit(false); k.Handled = true; } else if (k.KeyCode == Keys.Escape) { EndEdit(true); k.Handled = true; } };
             editor.LostFocus += (s, a) => { if (editor != null) EndEdit(false); };
             Controls.Add(editor);
@@ -498,13 +523,13 @@ namespace Syncfusion.Windows.Forms.Tools
             using (var back = new SolidBrush(BackColor)) e.Graphics.FillRectangle(back, ClientRectangle);
             DrawBackground(e);
             if (ThemesEnabled) ThemedPaintBackground(e.Graphics, ClientRectangle, e.ClipRectangle);
-            int first = Math.Max(0, -AutoScrollPosition.Y / itemHeight);
             using (var pen = new Pen(LineColor))
-                for (int r = first; r < rows.Count && Top(r) < ClientSize.Height; r++)
+                for (int r = 0; r < rows.Count && Top(r) < ClientSize.Height; r++)
                 {
                     var n = rows[r];
                     int y = Top(r), x = ImageX(n);
-                    var bounds = new Rectangle(x, y, ClientSize.Width - x, itemHeight);
+                    if (y + n.Height < 0) continue;
+                    var bounds = new Rectangle(x, y, ClientSize.Width - x, n.Height);
                     bool sel = selected.Contains(n);
                     var pe = new TreeNodeAdvPaintEventArgs(n, e.Graphics, bounds, sel, sel && Focused);
                     OnBeforeNodePaint(pe);
@@ -525,18 +550,18 @@ namespace Syncfusion.Windows.Forms.Tools
                 if (!n.Expanded) g.DrawLine(pen, box.Left + 4, box.Top + 2, box.Left + 4, box.Bottom - 2);
             }
             var list = LeftImageList ?? StateImageList;
-            if (list != null && n.ImageIndex >= 0 && n.ImageIndex < list.Images.Count)
+            if (!pe.HandledStateImageList && list != null && n.ImageIndex >= 0 && n.ImageIndex < list.Images.Count)
                 g.DrawImage(list.Images[n.ImageIndex], x, y + (itemHeight - list.ImageSize.Height) / 2, list.ImageSize.Width, list.ImageSize.Height);
             if (pe.HandledText) return;
             var tb = NodeBounds(n, true);
-            var color = n.TextColor;
+            var color = n.Enabled ? n.TextColor : SystemColors.GrayText;
             if (pe.Selected && (Focused || !HideSelection))
             {
                 var brush = Focused || pe.Active ? SelectedNodeBackground : InactiveSelectedNodeBackground;
                 BrushPaint.FillRectangle(g, FullRowSelect ? pe.Bounds : tb, brush);
                 color = DrawingUtils.AdjustForeColorBrightnessForBackColor(color, brush.BackColor, 0.75f);
             }
-            TextRenderer.DrawText(g, n.Text, n.Font ?? Font, tb, color, TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.NoPrefix);
+            TextRenderer.DrawText(g, n.Text, n.Font ?? Font, tb, color, TextFormatFlags.Top | TextFormatFlags.Left | TextFormatFlags.NoPrefix);
         }
     }
 
