@@ -193,18 +193,27 @@ Public Class BExBCHistTextBox
         Ascending = 1
         Descending = 2
         RecentTop = 3
+        AlphaNumericDesacending = Descending
+        SortedByAging = RecentTop
+        InMemoryLast = RecentTop
     End Enum
 
     Enum EnumHistoryRegistryMergeOrder
         Blended = 1
         Top = 2
         Bottom = 3
+        InMemoryLast = Top
+        MergeJustOrderedByAging = Blended
+        RegistryLCRM = Blended
     End Enum
 
     Enum EnumHistoryAutoFilter
         Off = 0
         FilterOnDropDown = 1 'filter the dopdown table according to the current edit field entry
         DropdownDuringEdit = 2
+        None = Off
+        Begin = FilterOnDropDown
+        [Char] = DropdownDuringEdit
     End Enum
 
     Public Property RegKeyAppKey() As String Implements IBExBCRegSetGet.RegKeyAppKey
@@ -509,7 +518,7 @@ Public Class BExBCHistTextBox
         iSectionID = SectionID()
 
         Dim SettingList(,) As String
-        SettingList = GetAllSettings(RegKeyAppKey, iSectionID)
+        SettingList = HistorySettings.InSaveOrder(GetAllSettings(RegKeyAppKey, iSectionID))
 
         'no history (no entries)
         If IsNothing(SettingList) Then Exit Sub

@@ -150,7 +150,7 @@ Public Function GetColor(ByVal iColorName As String) As String
     ' The chosen color reaches the control through the text box, which stores it and raises
     ' ColorChanged.
     Me.txtColorString.Text = ColorConversion.ColorToHTMLColor(Me.OpenColorDialog1.Color, False)
-
+    Return Me.txtColorString.Text
 End Function
 
 Public Shared Function GetColor(ByVal OpenColorDialog1 As ColorDialog, ByVal iColor As String) As String

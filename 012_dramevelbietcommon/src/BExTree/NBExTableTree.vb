@@ -281,7 +281,7 @@ Public Class NBExTableTree
         If m_ExpandingNode Then
             Exit Sub
         Else
-            If Not e.Node.FirstNode Is Nothing OrElse CType(e.Node.FirstNode, NBExTreeNode).IsFakeChild Then
+            If Not e.Node.FirstNode Is Nothing AndAlso CType(e.Node.FirstNode, NBExTreeNode).IsFakeChild Then
                 ' The previous flag value is restored rather than cleared, so a nested call does
                 ' not reset the guard of an outer one.
                 Dim iTemp As Boolean = m_ExpandingNode

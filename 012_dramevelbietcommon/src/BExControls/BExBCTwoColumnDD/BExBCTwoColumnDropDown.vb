@@ -188,6 +188,7 @@ Public Class BExBCTwoColumnDropDown
         KeyOnly = 1
         KeyValue = 0
         TwoColumn = 2
+        Key = KeyOnly
     End Enum
 
     ''' <summary>

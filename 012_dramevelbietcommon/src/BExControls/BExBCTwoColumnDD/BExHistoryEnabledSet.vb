@@ -209,7 +209,7 @@ Public Class BExHistoryEnabledSet
             Return
         End If
 
-        Dim lsettings As String(,) = BExRegistryServices.GetAllSettings(RegKeyAppKey, SectionID)
+        Dim lsettings As String(,) = HistorySettings.InSaveOrder(BExRegistryServices.GetAllSettings(RegKeyAppKey, SectionID))
 
         ' At most one stored value, or no section at all, counts as empty history.
         If IsNothing(lsettings) OrElse UBound(lsettings, 1) < 1 Then
