@@ -129,7 +129,7 @@ Friend Class RSR_XLS_RFCrfc
 
            ' Both proxies use the same connection, so calls from different threads must not
            ' overlap.
-           SyncLock CommunicationFactory.SAPConnection.LockObject()
+           SyncLock CommunicationFactory.SAPConnection.LockObject
                If CommunicationFactory.SAPConnection.CustomPropertyGet(cAnaUseInputTable) = cBoolTrue Then
                    psFUGR.Rsr_Net_Interface(tmpInput, tmpInputLen, "", eOutput, tmpOutputLen, tmpMaxcolumn, etMessage, tmpBufferTable, tmpOutputRaw, tmpInputTable, i_t_statistic_info)
                Else
@@ -234,7 +234,7 @@ Friend Class RSR_XLS_RFCrfc
 
            CommunicationFactory.RaiseRFCStarted("Rsr_Net_Resultset_Get", Nothing)
 
-           SyncLock CommunicationFactory.SAPConnection.LockObject()
+           SyncLock CommunicationFactory.SAPConnection.LockObject
                psFUGR.Rsr_Net_Resultset_Get(iApplicationName, iDataProviderName, eEditable, eMaxX, eMaxY, etDummy, etGrid, etMessage, etRanges, etSymbols, etText, etTextSymbols, Nothing)
            End SyncLock
            CommunicationFactory.RaiseRFCEnded("Rsr_Net_Interface", Nothing)
@@ -266,7 +266,7 @@ Friend Class RSR_XLS_RFCrfc
 
            CommunicationFactory.RaiseRFCStarted("Rsr_Net_Resultset_Get", Nothing)
 
-           SyncLock CommunicationFactory.SAPConnection.LockObject()
+           SyncLock CommunicationFactory.SAPConnection.LockObject
                psFUGR.Rsr_Net_Resultset_Get_S(iApplicationName, iDataProviderName, eEditable, eMaxX, eMaxY, etDummy, etGridCha, etGridChavl, etGridData, etGridError, etGridFormat, etMessage, etRanges, etSymbols, etText, etTextSymbols, Nothing)
            End SyncLock
            CommunicationFactory.RaiseRFCEnded("Rsr_Net_Interface", Nothing)
@@ -293,7 +293,7 @@ Friend Class RSR_XLS_RFCrfc
            If CommunicationFactory.Connected Then
                CommunicationFactory.RaiseRFCStarted("Rsr_Net_Interface", Nothing)
 
-               SyncLock CommunicationFactory.SAPConnection.LockObject()
+               SyncLock CommunicationFactory.SAPConnection.LockObject
                    psFUGR.Rsr_Net_Interface("", 0, "X", "", tmpMaxrows, tmpMaxcolumns, etMessage, Nothing, Nothing, Nothing, itStatistikInformation)
                End SyncLock
 
