@@ -87,12 +87,6 @@ namespace SAP.Connector
         public abstract Type GetElementType();
         public abstract object CreateNewRow();
 
-        public object this[int index]
-        {
-            get { return List[index]; }
-            set { List[index] = value; }
-        }
-
         public int Add(object row) { return List.Add(row); }
 
         public SAPStructure AddNew()
