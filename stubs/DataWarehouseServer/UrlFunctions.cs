@@ -28,7 +28,7 @@ namespace DataWarehouseServer
             foreach (var p in new[] { Tuple.Create("OBJTYPE", "I_OBJTYPE"), Tuple.Create("TECHNAME", "I_TECHNAME"),
                                       Tuple.Create("SERVICE", "I_SERVICE_35"), Tuple.Create("SUFFIX", "I_SUFFIX_35") })
                 if (call.Text(p.Item2) != "") query.Add(p.Item1 + "=" + Uri.EscapeDataString(call.Text(p.Item2)));
-            string additional = call.Text("I_ADDITIONAL_QUERY_STRING").TrimStart('&');
+            string additional = call.Text("I_ADDITIONAL_QUERY_STRING");
             if (additional != "") query.Add(additional);
             call.Set("E_URL", url.Text("PATH") + (query.Count > 0 ? "?" + string.Join("&", query) : ""));
             call.Set("E_SUBRC", 0);
