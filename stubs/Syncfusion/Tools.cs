@@ -216,9 +216,7 @@ namespace Syncfusion.Windows.Forms.Tools
             int fixedWidth = 0, justify = 0;
             foreach (Control c in Controls) if (c.Visible) { if (c is StatusBarAdvPanel p && p.HAlign == HorzFlowAlign.Justify) justify++; else fixedWidth += c.Width + Spacing.Width; }
             int x = r.Left, free = Math.Max(0, r.Width - fixedWidth);
-            var list = new List<Control>(); foreach (Control c in Controls) list.Add(c);
-            list.Reverse();
-            foreach (var c in list)
+            foreach (Control c in Controls)
             {
                 if (!c.Visible) continue;
                 int w = c is StatusBarAdvPanel p && p.HAlign == HorzFlowAlign.Justify ? free / Math.Max(1, justify) - Spacing.Width : c.Width;
@@ -323,15 +321,19 @@ namespace Syncfusion.Windows.Forms.Tools
         }
     }
 
-    public class XPTaskBar : Panel
+    public class XPTaskBar : Panel, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public bool AutoPersistStates { get; set; }
         public bool ThemesEnabled { get; set; }
         protected override void OnControlAdded(ControlEventArgs e) { e.Control.Dock = DockStyle.Top; e.Control.SendToBack(); base.OnControlAdded(e); }
     }
 
-    public class GradientPanel : Panel
+    public class GradientPanel : Panel, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public BrushInfo BackgroundColor { get; set; }
         public Color BorderColor { get; set; }
         public Border3DStyle Border3DStyle { get; set; }
@@ -342,8 +344,10 @@ namespace Syncfusion.Windows.Forms.Tools
         }
     }
 
-    public class XPTaskPage : WizardPage
+    public class XPTaskPage : WizardPage, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         public BrushInfo BackgroundColor { get; set; }
         public Color BorderColor { get; set; }
         public string LayoutName { get; set; }
@@ -353,8 +357,10 @@ namespace Syncfusion.Windows.Forms.Tools
     }
 
     /// A pane with a header that shows the title of the task page selected in its page container.
-    public class XPTaskPane : Panel
+    public class XPTaskPane : Panel, ISupportInitialize
     {
+        public void BeginInit() { }
+        public void EndInit() { }
         XPTaskPage selected;
         WizardContainer container;
         public XPTaskPane()

@@ -559,7 +559,7 @@ namespace Syncfusion.Windows.Forms.Tools
             {
                 var brush = Focused || pe.Active ? SelectedNodeBackground : InactiveSelectedNodeBackground;
                 BrushPaint.FillRectangle(g, FullRowSelect ? pe.Bounds : tb, brush);
-                color = DrawingUtils.AdjustForeColorBrightnessForBackColor(color, brush.BackColor, 0.75f);
+                color = color == SystemColors.WindowText ? SystemColors.HighlightText : DrawingUtils.AdjustForeColorBrightnessForBackColor(color, brush.BackColor, 0.75f);
             }
             TextRenderer.DrawText(g, n.Text, n.Font ?? Font, tb, color, TextFormatFlags.Top | TextFormatFlags.Left | TextFormatFlags.NoPrefix);
         }

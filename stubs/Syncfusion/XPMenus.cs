@@ -243,8 +243,9 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         {
             foreach (BarItem i in Items) i.Manager = this;
             if (Form == null) return;
-            foreach (var b in Bars)
+            for (int i = Bars.Count - 1; i >= 0; i--)
             {
+                var b = Bars[i];
                 if (controls.ContainsKey(b)) { controls[b].Rebuild(); continue; }
                 var c = new CommandBar(b);
                 controls[b] = c;
@@ -263,8 +264,9 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         }
         public void LoadBarState(Syncfusion.Runtime.Serialization.AppStateSerializer state)
         {
-            foreach (var b in Bars)
+            for (int i = Bars.Count - 1; i >= 0; i--)
             {
+                var b = Bars[i];
                 var v = state.DeserializeObject("Bar." + b.BarName);
                 var c = GetBarControl(b);
                 if (v != null && c != null) c.Visible = Convert.ToBoolean(v);
