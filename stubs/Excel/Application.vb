@@ -10,8 +10,6 @@ Namespace Excel
 
     ''' <summary>What the model needs of the window that shows it.</summary>
     Friend Interface IHostWindow
-        ReadOnly Property InvokeRequired() As Boolean
-        Function Invoke(ByVal iMethod As [Delegate], ByVal ParamArray iArgs() As Object) As Object
         Function CellAtScreenPoint(ByVal x As Integer, ByVal y As Integer, ByRef oCell As Point) As Boolean
         Sub ModelChanged()
         Sub CloseHost()
@@ -214,23 +212,11 @@ Namespace Excel
                             Optional ByRef Arg3 As Object = Nothing, Optional ByRef Arg4 As Object = Nothing,
                             Optional ByRef Arg5 As Object = Nothing, Optional ByRef Arg6 As Object = Nothing) As Object
             Dim lArgs As Object() = {Arg1, Arg2, Arg3, Arg4, Arg5, Arg6}
-            Dim n As Integer = lArgs.Length
-            While n > 0 AndAlso lArgs(n - 1) Is Nothing
-                n -= 1
-            End While
-            Array.Resize(lArgs, n)
             Dim lResult As Object
-            If Host IsNot Nothing AndAlso Host.InvokeRequired Then
-                lResult = Host.Invoke(New Func(Of String, Object(), Object)(AddressOf RunMacro), CStr(Macro), lArgs)
-            Else
-                lResult = RunMacro(CStr(Macro), lArgs)
-            End If
-            If n > 0 Then Arg1 = lArgs(0)
-            If n > 1 Then Arg2 = lArgs(1)
-            If n > 2 Then Arg3 = lArgs(2)
-            If n > 3 Then Arg4 = lArgs(3)
-            If n > 4 Then Arg5 = lArgs(4)
-            If n > 5 Then Arg6 = lArgs(5)
+            ' Runs on the calling thread: the add-in's worker threads call while the window thread may wait for them.
+            lResult = RunMacro(CStr(Macro), lArgs)
+            Arg1 = lArgs(0) : Arg2 = lArgs(1) : Arg3 = lArgs(2)
+            Arg4 = lArgs(3) : Arg5 = lArgs(4) : Arg6 = lArgs(5)
             Return lResult
         End Function
 

@@ -135,7 +135,7 @@ Namespace Excel
                 Case "selectpicture"
                     Book(a(0)).Sheets(a(1)).Shapes(a(2)).Select()
                 Case "setballoontext"
-                    psWindow.ShowBalloon(String.Join(" ", From t In a Where t IsNot Nothing AndAlso CStr(t) <> "" Select CStr(t)))
+                    psWindow.ShowBalloon(String.Join(" ", From t In a.Take(4) Where t IsNot Nothing AndAlso CStr(t) <> "" Select CStr(t)))
                 Case "setcolor"
                     Book(a(0)).Colors(CInt(a(1))) = CInt(a(2))
                 Case "setrange"
@@ -167,10 +167,10 @@ Namespace Excel
                     psApp.RightClick(psApp.ActiveCell)
                 Case Else
                     Dim m As MethodInfo = If(psConnect Is Nothing, Nothing, psConnect.GetType().GetMethod(lName, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase))
-                    If m Is Nothing OrElse Not lName.StartsWith("Menu", StringComparison.OrdinalIgnoreCase) OrElse m.GetParameters().Length <> a.Length Then
+                    If m Is Nothing OrElse Not lName.StartsWith("Menu", StringComparison.OrdinalIgnoreCase) Then
                         Throw New COMException("The macro '" & iMacro & "' cannot be found.")
                     End If
-                    Return m.Invoke(psConnect, a)
+                    Return m.Invoke(psConnect, a.Take(m.GetParameters().Length).ToArray())
             End Select
             Return Nothing
         End Function

@@ -62,16 +62,6 @@ Namespace Excel
 
         ' ---- IHostWindow ----
 
-        Private ReadOnly Property IsInvokeRequired() As Boolean Implements IHostWindow.InvokeRequired
-            Get
-                Return InvokeRequired
-            End Get
-        End Property
-
-        Private Function InvokeOnWindow(ByVal iMethod As [Delegate], ByVal ParamArray iArgs() As Object) As Object Implements IHostWindow.Invoke
-            Return Invoke(iMethod, iArgs)
-        End Function
-
         Friend Function CellAtScreenPoint(ByVal x As Integer, ByVal y As Integer, ByRef oCell As Point) As Boolean Implements IHostWindow.CellAtScreenPoint
             Dim p As Point = pGrid.PointToClient(New Point(x, y))
             Dim h As DataGridView.HitTestInfo = pGrid.HitTest(p.X, p.Y)
