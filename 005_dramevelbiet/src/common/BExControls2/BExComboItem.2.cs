@@ -1,3 +1,0 @@
-namespace dramevel.bi.et.common.BExControls2
-{
-}
