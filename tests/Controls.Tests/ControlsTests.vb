@@ -159,4 +159,21 @@ Public Class ControlsTests
         Assert.Same(lFolder, lTree.GetNodeByKey("SALES"))
     End Sub
 
+    <Fact>
+    Public Sub BrowserShowsLastDocumentItWasSent()
+        Dim lBrowser As New BExHTMLBrowser.BExHTMLBrowser4
+        Dim lForm As Form = ShowOn(lBrowser)
+        lBrowser.Navigate("about:blank", False)
+        lBrowser.SetHTML("<html><body><p>Query changed</p></body></html>")
+        Dim lUntil As DateTime = DateTime.Now.AddSeconds(2)
+        While DateTime.Now < lUntil
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Dim lHtml As String = lBrowser.GetHTML()
+        lForm.Close()
+
+        Assert.Contains("Query changed", lHtml)
+    End Sub
+
 End Class

@@ -138,7 +138,7 @@ Namespace BExHTMLBrowser
         Private WithEvents mQueueTimer As Timer    'XXXqueue timer to wait when busy
 
         Public Sub Navigate(ByVal url As String, Optional ByVal iDesignMode As Boolean = False)
-            If Me.AxWebBrowser1.Busy Or Me.iFirst = True Then
+            If Me.AxWebBrowser1.Busy Or Me.iFirst = True Or mQueueTimer.Enabled Then
 
                 mURLQueue = url
                 mDesignModeQueue = iDesignMode
