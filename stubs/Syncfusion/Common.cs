@@ -67,7 +67,7 @@ namespace Syncfusion.Collections
         {
             CollectionChanged?.Invoke(this, new CollectionChangeEventArgs(action, item));
         }
-        public void RaiseItemPropertyChanged(object sender, Syncfusion.ComponentModel.SyncfusionPropertyChangedEventArgs e)
+        internal void RaiseItemPropertyChanged(object sender, Syncfusion.ComponentModel.SyncfusionPropertyChangedEventArgs e)
         {
             ItemPropertyChanged?.Invoke(sender, e);
         }
@@ -87,10 +87,7 @@ namespace Syncfusion.ComponentModel
     public class SyncfusionPropertyChangedEventArgs : PropertyChangedEventArgs
     {
         public SyncfusionPropertyChangedEventArgs(PropertyChangeEffect effect, string name, object oldValue, object newValue) : base(name)
-        { Effect = effect; OldValue = oldValue; NewValue = newValue; }
-        public PropertyChangeEffect Effect { get; }
-        public object OldValue { get; }
-        public object NewValue { get; }
+        { }
     }
 
     /// Converts a value to and from its binary-serialized bytes.
@@ -131,8 +128,8 @@ namespace Syncfusion.Runtime.Serialization
             }
             catch (XmlException) { }
         }
-        public object DeserializeObject(string key) => values[key];
-        public void SerializeObject(string key, object value) => values[key] = value == null ? null : Convert.ToString(value);
+        internal object DeserializeObject(string key) => values[key];
+        internal void SerializeObject(string key, object value) => values[key] = value == null ? null : Convert.ToString(value);
         public void PersistNow()
         {
             var doc = new XmlDocument();

@@ -20,10 +20,7 @@ namespace Syncfusion.Windows.Forms.Edit.Enums
 
 namespace Syncfusion.Windows.Forms.Edit.Interfaces
 {
-    public interface ISnippetFormat
-    {
-        Color UnderlineColor { get; }
-    }
+    public interface ISnippetFormat { }
 }
 
 namespace Syncfusion.Windows.Forms.Edit.Implementation
@@ -104,7 +101,7 @@ namespace Syncfusion.Windows.Forms.Edit
         public Config Configurator { get; set; } = new Config();
         public object Parser { get; } = new Syncfusion.Windows.Forms.Edit.Implementation.Parser.LexemParser();
         public StatusBarSettings StatusBarSettings { get; } = new StatusBarSettings();
-        public Encoding Encoding { get; private set; } = Encoding.UTF8;
+        Encoding encoding = Encoding.UTF8;
         public bool ShowOutliningCollapsers { get; set; }
         public bool ShowLineNumbers { get; set; }
         public bool ShowSelectionMargin { get; set; }
@@ -113,7 +110,7 @@ namespace Syncfusion.Windows.Forms.Edit
         public bool ShowVerticalSplitters { get; set; }
         public bool SaveOnClose { get; set; }
         public bool LoadConfigFile { get; set; }
-        public void SetEncoding(Encoding encoding) => Encoding = encoding;
+        public void SetEncoding(Encoding value) => encoding = value;
         public void ApplyConfiguration(string name)
         {
             Configurator.DefaultLanguage = Configurator[name];
@@ -167,7 +164,7 @@ namespace Syncfusion.Windows.Forms.Edit
             int a = Index(start.Column, start.Line), b = Index(end.Column, end.Line);
             Select(Math.Min(a, b), Math.Abs(b - a));
             SelectionFont = new Font(Font, FontStyle.Underline);
-            SelectionColor = format.UnderlineColor;
+            SelectionColor = ((SnippetFormat)format).UnderlineColor;
             Select(s, l);
         }
 

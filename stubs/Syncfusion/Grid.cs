@@ -491,11 +491,6 @@ namespace Syncfusion.Windows.Forms.Grid
             for (int r = 0; r < row; r++) y += RowHeight(r);
             return new Rectangle(x, y, ColWidth(col), RowHeight(row));
         }
-        public Rectangle RangeInfoToRectangle(GridRangeInfo range)
-        {
-            var a = CellRect(range.Top, range.Left); var b = CellRect(range.Bottom, Math.Min(range.Right, ColCount));
-            return Rectangle.Union(a, b);
-        }
         public bool PointToRowCol(Point p, out int row, out int col)
         {
             row = col = -1;

@@ -267,7 +267,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public object Tag { get; set; }
         public string ToolTipText { get; set; }
         public bool Visible { get; set; } = true;
-        public event Syncfusion.ComponentModel.SyncfusionPropertyChangedEventHandler PropertyChanged;
+        internal event Syncfusion.ComponentModel.SyncfusionPropertyChangedEventHandler PropertyChanged;
         protected virtual void OnPropertyChanged(Syncfusion.ComponentModel.SyncfusionPropertyChangedEventArgs e) => PropertyChanged?.Invoke(this, e);
     }
 

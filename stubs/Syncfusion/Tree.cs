@@ -240,7 +240,6 @@ namespace Syncfusion.Windows.Forms.Tools
         public BrushInfo SelectedNodeBackground { get; set; } = new BrushInfo(SystemColors.Highlight);
         public BrushInfo InactiveSelectedNodeBackground { get; set; } = new BrushInfo(SystemColors.ControlDark);
         public ImageList StateImageList { get; set; }
-        public ImageList LeftImageList { get; set; }
         public ToolTipAdv ToolTipControl { get; } = new ToolTipAdv { Visible = false };
         public ToolTipAdv HelpTextControl { get; } = new ToolTipAdv { Visible = false };
         public List<StyleNamePair> BaseStylePairs { get; } = new List<StyleNamePair>();
@@ -271,7 +270,6 @@ namespace Syncfusion.Windows.Forms.Tools
 
         public event TreeViewAdvCancelableNodeEventHandler BeforeExpand, BeforeCollapse;
         public event TreeViewAdvNodeEventHandler AfterExpand, AfterCollapse;
-        public event TreeViewAdvCancelableSelectionEventHandler BeforeSelect;
         public event EventHandler AfterSelect;
         public event TreeNodeAdvPaintEventHandler BeforeNodePaint, AfterNodePaint;
         public event TreeNodeAdvBeforeEditEventHandler BeforeEdit;
@@ -323,7 +321,7 @@ namespace Syncfusion.Windows.Forms.Tools
         int TextX(TreeNodeAdv n)
         {
             int x = ImageX(n);
-            var list = LeftImageList ?? StateImageList;
+            var list = StateImageList;
             return list != null && n.ImageIndex >= 0 ? x + list.ImageSize.Width + 3 : x;
         }
         internal Rectangle NodeBounds(TreeNodeAdv n, bool text)
@@ -502,7 +500,7 @@ namespace Syncfusion.Windows.Forms.Tools
         protected virtual void OnAfterExpand(TreeViewAdvNodeEventArgs e) => AfterExpand?.Invoke(this, e);
         protected virtual void OnBeforeCollapse(TreeViewAdvCancelableNodeEventArgs e) => BeforeCollapse?.Invoke(this, e);
         protected virtual void OnAfterCollapse(TreeViewAdvNodeEventArgs e) => AfterCollapse?.Invoke(this, e);
-        protected virtual void OnBeforeSelect(TreeViewAdvCancelableSelectionEventArgs e) => BeforeSelect?.Invoke(this, e);
+        protected virtual void OnBeforeSelect(TreeViewAdvCancelableSelectionEventArgs e) { }
         protected virtual void OnAfterSelect(EventArgs e) => AfterSelect?.Invoke(this, e);
         protected virtual void OnBeforeNodePaint(TreeNodeAdvPaintEventArgs e) => BeforeNodePaint?.Invoke(this, e);
         protected virtual void OnAfterNodePaint(TreeNodeAdvPaintEventArgs e) => AfterNodePaint?.Invoke(this, e);
@@ -549,7 +547,7 @@ namespace Syncfusion.Windows.Forms.Tools
                 g.DrawLine(pen, box.Left + 2, mid, box.Right - 2, mid);
                 if (!n.Expanded) g.DrawLine(pen, box.Left + 4, box.Top + 2, box.Left + 4, box.Bottom - 2);
             }
-            var list = LeftImageList ?? StateImageList;
+            var list = StateImageList;
             if (!pe.HandledStateImageList && list != null && n.ImageIndex >= 0 && n.ImageIndex < list.Images.Count)
                 g.DrawImage(list.Images[n.ImageIndex], x, y + (itemHeight - list.ImageSize.Height) / 2, list.ImageSize.Width, list.ImageSize.Height);
             if (pe.HandledText) return;

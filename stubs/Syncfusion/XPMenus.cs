@@ -99,18 +99,28 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public VisualStyle Style { get; set; }
         public PaintStyle PaintStyle { get; set; }
         public event CancelEventHandler BeforePopup;
-        public event EventHandler PopupClosed;
         internal bool RaiseBeforePopup() { var e = new CancelEventArgs(); BeforePopup?.Invoke(this, e); return !e.Cancel; }
-        public virtual void OnPopupClosed(EventArgs args) => PopupClosed?.Invoke(this, args);
-        /// Adds the items of another parent item, in the order of their MergeOrder.
+        public virtual void OnPopupClosed(EventArgs args) { }
+        /// Adds the items of another parent item that are not there yet and orders all by MergeOrder;
+        /// an item that starts a group (has a separator before it) keeps its separator.
         public void MergeItems(ParentBarItem other)
         {
-            int start = Items.Count;
+            var starts = new HashSet<BarItem>();
+            for (int i = 0; i < Items.Count; i++) if (SeparatorIndices.Contains(i)) starts.Add(Items[i]);
             for (int i = 0; i < other.Items.Count; i++)
             {
-                if (other.SeparatorIndices.Contains(i) && Items.Count > 0) SeparatorIndices.Add(Items.Count);
-                Items.Add(other.Items[i]);
+                var item = other.Items[i];
+                if (Items.Contains(item)) continue;
+                Items.Add(item);
+                if (other.SeparatorIndices.Contains(i)) starts.Add(item);
             }
+            var order = new List<BarItem>();
+            foreach (BarItem b in Items) order.Add(b);
+            var sorted = new List<BarItem>(order);
+            sorted.Sort((a, b) => a.MergeOrder != b.MergeOrder ? a.MergeOrder.CompareTo(b.MergeOrder) : order.IndexOf(a).CompareTo(order.IndexOf(b)));
+            Items.Clear(); Items.AddRange(sorted);
+            SeparatorIndices.Clear();
+            for (int i = 0; i < sorted.Count; i++) if (starts.Contains(sorted[i])) SeparatorIndices.Add(i);
         }
     }
 
@@ -297,7 +307,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public event CancelMouseEventHandler BeforePopup;
         public bool IsShowing => strip != null && strip.Visible;
         public void Hide() => strip?.Close();
-        public void Show(Control control, Point location)
+        internal void Show(Control control, Point location)
         {
             var e = new CancelMouseEventArgs(new MouseEventArgs(MouseButtons.Right, 1, location.X, location.Y, 0));
             BeforePopup?.Invoke(this, e);
