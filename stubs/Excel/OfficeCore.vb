@@ -300,6 +300,12 @@ Namespace Microsoft.Office.Core
         End Property
     End Class
 
+    ''' <summary>A script block of a sheet; the add-in keeps its saved state in one.</summary>
+    Public Class Script
+        Public Property Id() As String
+        Public Property ScriptText() As String
+    End Class
+
 End Namespace
 
 Namespace Microsoft.Office.Interop.Excel

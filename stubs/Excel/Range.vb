@@ -455,7 +455,14 @@ Namespace Excel
             Sheet.Book.App.SetSelection(Me)
         End Sub
 
+        ''' <summary>Merged cells are not drawn as one by this stand-in.</summary>
         Public Sub Merge(Optional ByVal Across As Object = Nothing)
+        End Sub
+
+        ''' <summary>Subtotals are not made by this stand-in; it refuses as the host does when it cannot.</summary>
+        Public Sub Subtotal(ByVal GroupBy As Integer, ByVal [Function] As Integer, ByVal TotalList As Object, Optional ByVal Replace As Object = Nothing,
+                            Optional ByVal PageBreaks As Object = Nothing, Optional ByVal SummaryBelowData As Object = Nothing)
+            Throw New Runtime.InteropServices.COMException("Subtotal is not available in this host.")
         End Sub
 
         ''' <summary>Columns get the width of their longest text (in characters), at least the standard width.</summary>

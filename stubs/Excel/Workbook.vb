@@ -62,7 +62,11 @@ Namespace Excel
         Public Function Add(Optional ByVal Template As Object = Nothing) As Workbook
             pApp.BookCounter += 1
             Dim b As New Workbook(pApp, "Book" & pApp.BookCounter, "")
-            b.Sheets.Add()
+            Dim lSheets As New Sheets(b)
+            For i As Integer = 1 To 3
+                lSheets.Add(After:=If(i = 1, Nothing, b.SheetList(i - 2)))
+            Next
+            b.ActiveSheetIndex = 0
             pApp.OpenBook(b)
             Return b
         End Function
@@ -294,7 +298,7 @@ Namespace Excel
             End If
             pBook.SheetList.Insert(lAt, s)
             pBook.ActiveSheetIndex = lAt
-            s.CodeName = "Tabelle" & pBook.SheetList.Count
+            s.CodeName = "Sheet" & pBook.SheetList.Count
             While pBook.Project.Find(s.CodeName) IsNot Nothing
                 s.CodeName &= "_"
             End While

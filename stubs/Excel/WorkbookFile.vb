@@ -3,6 +3,7 @@
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.Xml.Linq
+Imports Microsoft.Office.Core
 
 Namespace Excel
 
@@ -70,7 +71,9 @@ Namespace Excel
             Dim b As New Workbook(iApp, IO.Path.GetFileName(iFile), IO.Path.GetDirectoryName(iFile))
             Dim x As XElement = Nothing
             Try
-                If New IO.FileInfo(iFile).Length > 0 Then x = XElement.Load(iFile)
+                ' A copied resource may end in zero bytes.
+                Dim lText As String = IO.File.ReadAllText(iFile).TrimEnd(ChrW(0))
+                If lText.Trim() <> "" Then x = XElement.Parse(lText)
             Catch ex As Xml.XmlException
             End Try
             If x Is Nothing OrElse x.Name <> "workbook" Then

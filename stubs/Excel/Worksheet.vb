@@ -2,6 +2,7 @@
 Imports System.Collections.Generic
 Imports System.Globalization
 Imports System.Runtime.InteropServices
+Imports Microsoft.Office.Core
 
 Namespace Excel
 
@@ -42,8 +43,21 @@ Namespace Excel
             End Set
         End Property
         Public Property CodeName() As String
-        ''' <summary>-1 visible, 0 hidden, 2 very hidden.</summary>
-        Public Property Visible() As Object = -1
+        Private pVisible As Integer = -1
+        ''' <summary>-1 visible, 0 hidden, 2 very hidden; a hidden active sheet hands activation to the first visible one.</summary>
+        Public Property Visible() As Object
+            Get
+                Return pVisible
+            End Get
+            Set(ByVal value As Object)
+                pVisible = If(TypeOf value Is Boolean, If(CBool(value), -1, 0), CInt(value))
+                If pVisible <> -1 AndAlso Book.ActiveSheet Is Me Then
+                    Dim lFirst As Worksheet = Book.SheetList.Find(Function(s) CInt(s.Visible) = -1)
+                    If lFirst IsNot Nothing Then Book.ActiveSheetIndex = Book.SheetList.IndexOf(lFirst)
+                End If
+                Changed()
+            End Set
+        End Property
         Public ReadOnly Property Index() As Integer
             Get
                 Return Book.SheetList.IndexOf(Me) + 1
@@ -285,11 +299,6 @@ Namespace Excel
                 Throw NotFound("Script " & CStr(Index))
             End Get
         End Property
-    End Class
-
-    Public Class Script
-        Public Property Id() As String
-        Public Property ScriptText() As String
     End Class
 
     Public Class Shapes
