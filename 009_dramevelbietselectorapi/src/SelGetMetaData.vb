@@ -2257,13 +2257,13 @@ Public Class SelGetMetaData
         Dim lResult As String
         Dim i As Integer = 0
         Dim lTmpCondition As SelPersFilterCondition
-        lResult = iInfoObject.TechName
+        lResult = iInfoObject.TechName & ":History"
         If Not iSelConditions Is Nothing AndAlso iSelConditions.Length > 0 Then
             For i = 0 To iSelConditions.Length - 1
                 lTmpCondition = iSelConditions(i)
                 If lTmpCondition.ValueFlag <> SELTPersValFlag.Nil Then
                     ' Enums are joined as numbers. TechName "MAT" with one condition whose
-                    ' flag, selection and sign are 2, 1 and 0 gives "MAT:2:1:0". Nil
+                    ' flag, selection and sign are 2, 1 and 0 gives "MAT:History:2:1:0". Nil
                     ' conditions are left out, as in FillPersValueFilter.
                     lResult = lResult & ":" & lTmpCondition.ValueFlag & ":" & lTmpCondition.ParameterSelection & ":" & lTmpCondition.Sign
                 End If
