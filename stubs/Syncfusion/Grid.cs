@@ -91,7 +91,7 @@ namespace Syncfusion.Windows.Forms.Grid
         GridStyleInfo BaseOf()
         {
             if (Grid == null) return null;
-            string name = values["BaseStyle"] as string ?? (CellIdentity != null ? "Standard" : null);
+            string name = values["BaseStyle"] as string ?? (CellIdentity == null ? null : CellIdentity.RowIndex == 0 ? "Column Header" : CellIdentity.ColIndex == 0 ? "Row Header" : "Standard");
             var b = name == null ? null : Grid.BaseStylesMap[name];
             return b == null || b.StyleInfo == this ? null : b.StyleInfo;
         }
@@ -143,7 +143,6 @@ namespace Syncfusion.Windows.Forms.Grid
         internal void ModifyStyle(GridStyleInfo o)
         {
             foreach (DictionaryEntry d in o.values) values[d.Key] = d.Value;
-            if (!o.values.ContainsKey("BaseStyle")) values.Remove("BaseStyle");
             o.Borders.CopyTo(Borders);
             if (o.Font.bold.HasValue) Font.bold = o.Font.bold;
             if (o.Font.face != null) Font.face = o.Font.face;
@@ -158,11 +157,31 @@ namespace Syncfusion.Windows.Forms.Grid
         public GridStyleInfo StyleInfo { get; } = new GridStyleInfo();
     }
 
+    /// The named base styles of a grid; it starts with Standard, Header, Row Header and Column Header.
     public class GridBaseStylesMap : List<GridBaseStyle>
     {
-        internal GridControl Grid;
+        internal GridBaseStylesMap(GridControl grid)
+        {
+            foreach (var n in new[] { "Standard", "Header", "Row Header", "Column Header" })
+            {
+                var b = new GridBaseStyle { Name = n };
+                b.StyleInfo.Grid = grid;
+                if (n != "Standard") b.StyleInfo.Interior = new BrushInfo(SystemColors.Control);
+                if (n.EndsWith(" Header")) b.StyleInfo.BaseStyle = "Header";
+                Add(b);
+            }
+        }
         public GridBaseStyle this[string name] => Find(b => b.Name == name);
-        public new void AddRange(IEnumerable<GridBaseStyle> styles) { foreach (var s in styles) { s.StyleInfo.Grid = Grid; Add(s); } }
+        /// A style whose name is already there is merged into the existing one.
+        public new void AddRange(IEnumerable<GridBaseStyle> styles)
+        {
+            foreach (var s in styles)
+            {
+                var old = this[s.Name];
+                if (old != null) old.StyleInfo.ModifyStyle(s.StyleInfo);
+                else { s.StyleInfo.Grid = this[0].StyleInfo.Grid; Add(s); }
+            }
+        }
     }
 
     public class GridColWidth
@@ -392,7 +411,7 @@ namespace Syncfusion.Windows.Forms.Grid
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.ResizeRedraw | ControlStyles.Selectable | ControlStyles.UserPaint, true);
             AutoScroll = true;
             BackColor = SystemColors.Window;
-            BaseStylesMap = new GridBaseStylesMap { Grid = this };
+            BaseStylesMap = new GridBaseStylesMap(this);
             Selections = new GridSelections(this);
             CurrentCell = new GridCurrentCell(this);
             Rows = new GridRowColCollection(this);
@@ -452,7 +471,7 @@ namespace Syncfusion.Windows.Forms.Grid
 
         public bool Initializing { get; private set; }
         public void BeginInit() => Initializing = true;
-        public void EndInit() { Initializing = false; foreach (var b in BaseStylesMap) b.StyleInfo.Grid = this; Invalidate(); }
+        public void EndInit() { Initializing = false; Invalidate(); }
         public void Clear(bool clearStyle) => ClearCells(GridRangeInfo.Cells(0, 0, RowCount, ColCount), clearStyle);
         public int MinResizeColSize { get; set; }
         public int MinResizeRowSize { get; set; }

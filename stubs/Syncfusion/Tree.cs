@@ -175,14 +175,14 @@ namespace Syncfusion.Windows.Forms.Tools
         public void Expand()
         {
             var t = TreeView;
-            if (expanded) return;
+            if (expanded || tree != null) return;
             if (t != null && !t.Raise(this, true)) return;
             expanded = true; t?.Changed(); t?.Raised(this, true);
         }
         public void Collapse()
         {
             var t = TreeView;
-            if (!expanded) return;
+            if (!expanded || tree != null) return;
             if (t != null && !t.Raise(this, false)) return;
             expanded = false; t?.Changed(); t?.Raised(this, false);
         }
