@@ -244,6 +244,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public ToolTipAdv HelpTextControl { get; } = new ToolTipAdv { Visible = false };
         public List<StyleNamePair> BaseStylePairs { get; } = new List<StyleNamePair>();
         public virtual TreeNodeAdv RMouseDownNode { get; set; }
+        internal TreeViewAdvDragHighlightTracker Tracker;
         public Color BorderColor { get; set; }
         public bool HorizontalThumbTrack { get; set; }
         public bool VerticalThumbTrack { get; set; }
@@ -533,6 +534,12 @@ namespace Syncfusion.Windows.Forms.Tools
                     OnBeforeNodePaint(pe);
                     if (!pe.Handled) PaintNode(e.Graphics, n, pe, pen, y);
                     OnAfterNodePaint(pe);
+                    if (Tracker != null && Tracker.ShowHighlight && Tracker.HighlightNode == n)
+                    {
+                        var b = NodeBounds(n, true);
+                        if (Tracker.DropPosition == TreeViewDropPositions.OnNode) e.Graphics.DrawRectangle(SystemPens.Highlight, b.X, b.Y, b.Width - 1, b.Height - 1);
+                        else { int ly = Tracker.DropPosition == TreeViewDropPositions.AboveNode ? b.Top : b.Bottom - 1; e.Graphics.DrawLine(SystemPens.WindowText, b.X, ly, ClientSize.Width, ly); }
+                    }
                 }
             base.OnPaint(e);
         }
@@ -567,7 +574,8 @@ namespace Syncfusion.Windows.Forms.Tools
     public class TreeViewAdvDragHighlightTracker
     {
         readonly TreeViewAdv tree;
-        public TreeViewAdvDragHighlightTracker(TreeViewAdv tree) { this.tree = tree; }
+        public TreeViewAdvDragHighlightTracker(TreeViewAdv tree) { this.tree = tree; tree.Tracker = this; }
+        internal bool ShowHighlight;
         public int WaitTimeBeforeExpand { get; set; }
         public int EdgeSensitivityOnTop { get; set; }
         public int EdgeSensitivityAtBottom { get; set; }
@@ -584,8 +592,11 @@ namespace Syncfusion.Windows.Forms.Tools
             var e = new QueryAllowedPositionsEventArgs(node, pos);
             e.AllowedPositions = node.AllowedDropPositions;
             QueryAllowedPositionsForNode?.Invoke(this, e);
-            if ((e.AllowedPositions & pos) == 0) { ClearHighlightNode(); return; }
-            HighlightNode = node; DropPosition = pos;
+            var allowed = e.AllowedPositions;
+            if (allowed == TreeViewDropPositions.None) { ClearHighlightNode(); return; }
+            if ((allowed & pos) == 0)
+                pos = (allowed & TreeViewDropPositions.BelowNode) != 0 ? TreeViewDropPositions.BelowNode : (allowed & TreeViewDropPositions.OnNode) != 0 ? TreeViewDropPositions.OnNode : TreeViewDropPositions.AboveNode;
+            HighlightNode = node; DropPosition = pos; ShowHighlight = e.ShowSelectionHighlight;
             tree.Invalidate();
         }
         public void ClearHighlightNode() { HighlightNode = null; DropPosition = TreeViewDropPositions.None; tree.Invalidate(); }

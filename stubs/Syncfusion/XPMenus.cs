@@ -158,14 +158,14 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
     /// Builds ToolStrip items for bar items; menus are rebuilt each time they open.
     static class Strips
     {
-        internal static void Fill(ToolStripItemCollection target, BarItems items, IList<int> seps, bool toolbar, BarManager manager)
+        internal static void Fill(ToolStripItemCollection target, BarItems items, IList<int> seps, bool toolbar, BarManager manager, bool skipHidden = true)
         {
             target.Clear();
             for (int i = 0; i < items.Count; i++)
             {
                 var b = items[i];
                 if (manager != null && b.Manager == null) b.Manager = manager;
-                if (!b.Visible) continue;
+                if (skipHidden && !b.Visible) continue;
                 if (seps.Contains(i) && target.Count > 0) target.Add(new ToolStripSeparator());
                 if (b is ListBarItem l)
                 {
@@ -345,7 +345,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public VisualStyle Style { get; set; }
         public Syncfusion.Drawing.BrushInfo BackgroundColor { get; set; }
         public ImageList ImageList { get; set; }
-        void Rebuild() => Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, true, bar.Manager);
+        void Rebuild() => Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, true, bar.Manager, false);
         protected override void OnCreateControl() { Rebuild(); base.OnCreateControl(); }
         protected override void OnVisibleChanged(EventArgs e) { if (Visible && IsHandleCreated) Rebuild(); base.OnVisibleChanged(e); }
     }
@@ -369,7 +369,7 @@ namespace Syncfusion.Windows.Forms.Tools
             Height = strip.PreferredSize.Height;
             Rebuild();
         }
-        internal void Rebuild() => Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, !(strip is MenuStrip), bar.Manager);
+        internal void Rebuild() => Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, !(strip is MenuStrip), bar.Manager, false);
         public bool OccupyFullRow { get; set; }
         public int RowIndex { get; set; }
         public int RowOffset { get; set; }
