@@ -221,7 +221,7 @@ Namespace Excel
         End Function
 
         Private Function RunMacro(ByVal iMacro As String, ByVal iArgs As Object()) As Object
-            If MacroRunner Is Nothing Then Throw New COMException("The macro '" & iMacro & "' cannot be found.")
+            If MacroRunner Is Nothing Then Throw New COMException("The macro '" & iMacro & "' cannot be found.", &H800A03EC)
             Return MacroRunner(iMacro, iArgs)
         End Function
 

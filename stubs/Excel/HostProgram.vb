@@ -99,7 +99,7 @@ Namespace Excel
             Dim lBang As Integer = iMacro.LastIndexOf("!"c)
             If lBang >= 0 Then
                 If Not iMacro.Substring(0, lBang).Trim("'"c).Equals(cMacroBook, StringComparison.OrdinalIgnoreCase) Then
-                    Throw New COMException("The macro '" & iMacro & "' cannot be found.")
+                    Throw New COMException("The macro '" & iMacro & "' cannot be found.", &H800A03EC)
                 End If
                 lName = iMacro.Substring(lBang + 1)
             End If
@@ -168,7 +168,7 @@ Namespace Excel
                 Case Else
                     Dim m As MethodInfo = If(psConnect Is Nothing, Nothing, psConnect.GetType().GetMethod(lName, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase))
                     If m Is Nothing OrElse Not lName.StartsWith("Menu", StringComparison.OrdinalIgnoreCase) Then
-                        Throw New COMException("The macro '" & iMacro & "' cannot be found.")
+                        Throw New COMException("The macro '" & iMacro & "' cannot be found.", &H800A03EC)
                     End If
                     Return m.Invoke(psConnect, a.Take(m.GetParameters().Length).ToArray())
             End Select

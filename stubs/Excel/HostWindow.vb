@@ -224,11 +224,35 @@ Namespace Excel
                         Process.Start(s.Hyperlink.Address)
                     End If
                 ElseIf ControlEventRunner IsNot Nothing Then
-                    ControlEventRunner(pApp.ActiveSheet, DirectCast(o, OLEObject))
+                    UseControl(DirectCast(o, OLEObject))
                 End If
             Catch ex As Exception
                 HostProgram.Report(ex)
             End Try
+        End Sub
+
+        ''' <summary>A drop-down lets the user pick an entry, a check box toggles, an option button is set; then the control's event.</summary>
+        Private Sub UseControl(ByVal iControl As OLEObject)
+            Dim lSheet As Worksheet = pApp.ActiveSheet
+            Dim lControl As FormsControl = iControl.Object
+            If iControl.ClassType.IndexOf("ComboBox", StringComparison.OrdinalIgnoreCase) >= 0 Then
+                Dim lMenu As New ContextMenuStrip With {.Name = "DropDown"}
+                For i As Integer = 0 To lControl.Items.Count - 1
+                    Dim lIndex As Integer = i
+                    lMenu.Items.Add(lControl.Items(i), Nothing, Sub(s, e)
+                                                                    lControl.ListIndex = lIndex
+                                                                    lControl.Text = lControl.Items(lIndex)
+                                                                    ControlEventRunner(lSheet, iControl)
+                                                                End Sub)
+                Next
+                lMenu.Show(pObjects, New Point(0, pObjects.Height \ 2))
+                Return
+            ElseIf iControl.ClassType.IndexOf("CheckBox", StringComparison.OrdinalIgnoreCase) >= 0 Then
+                lControl.Value = Not CBool(lControl.Value)
+            ElseIf iControl.ClassType.IndexOf("OptionButton", StringComparison.OrdinalIgnoreCase) >= 0 Then
+                lControl.Value = True
+            End If
+            ControlEventRunner(lSheet, iControl)
         End Sub
 
         ' ---- grid ----

@@ -349,6 +349,12 @@ Namespace Excel
             End Get
         End Property
 
+        Public ReadOnly Property AddressLocal(Optional ByVal RowAbsolute As Object = Nothing, Optional ByVal ColumnAbsolute As Object = Nothing) As String
+            Get
+                Return Address(RowAbsolute, ColumnAbsolute)
+            End Get
+        End Property
+
         ''' <summary>One value, or a 1-based two-dimensional array for more than one cell.</summary>
         Public Property Value(Optional ByVal RangeValueDataType As Object = Nothing) As Object
             Get

@@ -157,6 +157,7 @@ Namespace Excel
                 Return New Collection(Of Object)(New List(Of Object))
             End Get
         End Property
+        Public ReadOnly Property PageSetup() As PageSetup = New PageSetup()
         Public ReadOnly Property Scripts() As Scripts
             Get
                 Return New Scripts(Me)
@@ -271,6 +272,12 @@ Namespace Excel
         Friend Sub Changed()
             Book.App.Changed()
         End Sub
+    End Class
+
+    Public Class PageSetup
+        Public Property PrintArea() As String = ""
+        Public Property PrintTitleRows() As String = ""
+        Public Property PrintTitleColumns() As String = ""
     End Class
 
     Public Class Scripts
@@ -476,6 +483,8 @@ Namespace Excel
                 Return pObject
             End Get
         End Property
+        Public Sub Activate()
+        End Sub
         Public Sub Delete()
             Sheet.ControlList.Remove(Me)
             Sheet.Changed()
