@@ -1,20 +1,27 @@
 Namespace BExControls
 
     ''' <summary>
-    ''' Splash screen while an application starts, and its About box, both shown in
-    ''' BExFormSplashScreen on a blank placeholder picture with the application and version written
-    ''' on it.
+    ''' Splash screen while an application starts, and its About box, both shown in BExControls'
+    ''' splash form on a blank placeholder picture with the application and version written on it.
+    ''' The splash form and its Context enum are Friend in BExControls, so the form is created by
+    ''' name and its Context and Image are set late-bound.
     ''' </summary>
     Public NotInheritable Class BExSplashScreen
 
         Private Sub New()
         End Sub
 
-        Private Shared sSplash As BExFormSplashScreen
+        ''' <summary>
+        ''' Values of BExControls' Friend enum Context.
+        ''' </summary>
+        Private Const cContextAbout As Integer = 0
+        Private Const cContextSplashScreen As Integer = 1
+
+        Private Shared sSplash As Form
 
         Public Shared Sub ShowSplashScreen(ByVal iApp As BExApps, ByVal iVersionInfo As FileVersionInfo, ByVal iAppInfo As String)
             HideSplashScreen()
-            sSplash = NewForm(Context.SplashScreen, iApp, iVersionInfo, iAppInfo, Nothing)
+            sSplash = NewForm(cContextSplashScreen, iApp, iVersionInfo, iAppInfo, Nothing)
             sSplash.Show()
             sSplash.Refresh()
         End Sub
@@ -28,14 +35,14 @@ Namespace BExControls
 
         Public Shared Sub ShowAboutBox(ByVal iApp As BExApps, ByVal iVersionInfo As FileVersionInfo, Optional ByVal iAppInfo As String = "", _
                                        Optional ByVal iOwner As IWin32Window = Nothing, Optional ByVal iImage As Image = Nothing)
-            Using lForm As BExFormSplashScreen = NewForm(Context.About, iApp, iVersionInfo, iAppInfo, iImage)
+            Using lForm As Form = NewForm(cContextAbout, iApp, iVersionInfo, iAppInfo, iImage)
                 lForm.ShowDialog(iOwner)
             End Using
         End Sub
 
-        Private Shared Function NewForm(ByVal iContext As Context, ByVal iApp As BExApps, ByVal iVersionInfo As FileVersionInfo, _
-                                        ByVal iAppInfo As String, ByVal iImage As Image) As BExFormSplashScreen
-            Dim lForm As New BExFormSplashScreen
+        Private Shared Function NewForm(ByVal iContext As Integer, ByVal iApp As BExApps, ByVal iVersionInfo As FileVersionInfo, _
+                                        ByVal iAppInfo As String, ByVal iImage As Image) As Form
+            Dim lForm As Form = CType(Activator.CreateInstance(GetType(BExApps).Assembly.GetType("dramevel.bi.et.common.BExControls.BExFormSplashScreen"), True), Form)
             Dim lImage As New Bitmap(lForm.ClientSize.Width, lForm.ClientSize.Height)
             Using lGraphics As Graphics = Graphics.FromImage(lImage), lFont As New Font("Arial", 10)
                 lGraphics.Clear(Color.White)
@@ -45,8 +52,9 @@ Namespace BExControls
                 If Not String.IsNullOrEmpty(iAppInfo) Then lText &= vbCrLf & iAppInfo
                 lGraphics.DrawString(lText, lFont, Brushes.Black, 15, 150)
             End Using
-            lForm.Context = iContext
-            lForm.Image = lImage
+            Dim lLateBound As Object = lForm
+            lLateBound.Context = iContext
+            lLateBound.Image = lImage
             Return lForm
         End Function
 
