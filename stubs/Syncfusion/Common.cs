@@ -1,4 +1,4 @@
-// Stand-in for the commercial Windows Forms control library (drawing, collections, serializer, buttons),
+// Stand-in for the commercial Windows Forms control library (drawing, collections, state serializer, type converter),
 // written on plain Windows Forms from what the program calls; it is not the real library.
 using System;
 using System.Collections;

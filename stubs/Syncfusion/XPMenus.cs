@@ -38,7 +38,6 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         internal event EventHandler Changed;
         public BarManager Manager { get; set; }
         public event EventHandler Click;
-        public event EventHandler Selected;
 
         public BarItem() { }
         public BarItem(string text) { this.text = text; }
@@ -76,7 +75,6 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
                 return list != null && image >= 0 && image < list.Images.Count ? list.Images[image] : null;
             }
         }
-        internal void RaiseSelected() => Selected?.Invoke(this, EventArgs.Empty);
     }
 
     public class BarItems : ArrayList
@@ -167,6 +165,16 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
                 if (manager != null && b.Manager == null) b.Manager = manager;
                 if (skipHidden && !b.Visible) continue;
                 if (seps.Contains(i) && target.Count > 0) target.Add(new ToolStripSeparator());
+                if (b is ToolbarListBarItem && b.Manager != null)
+                {
+                    foreach (var bar in b.Manager.Bars)
+                    {
+                        var c = b.Manager.GetBarControl(bar);
+                        if (c == null || (bar.BarStyle & BarStyle.IsMainMenu) != 0) continue;
+                        target.Add(new ToolStripMenuItem(bar.BarName, null, (s, e) => c.Visible = !c.Visible) { Checked = c.Visible });
+                    }
+                    continue;
+                }
                 if (b is ListBarItem l)
                 {
                     for (int j = 0; j < l.ChildCaptions.Count; j++)
@@ -185,7 +193,8 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
             ToolStripItem t;
             if (b is ParentBarItem p)
             {
-                ToolStripDropDownItem d = toolbar ? (ToolStripDropDownItem)new ToolStripDropDownButton() : new ToolStripMenuItem();
+                ToolStripDropDownItem d = !toolbar ? new ToolStripMenuItem() : p.ParentStyle == ParentBarItemStyle.DropDown ? new ToolStripSplitButton() : (ToolStripDropDownItem)new ToolStripDropDownButton();
+                if (d is ToolStripSplitButton split) split.ButtonClick += (s, e) => b.Clicked(0);
                 d.DropDownItems.Add(new ToolStripMenuItem(" "));
                 d.DropDownOpening += (s, e) =>
                 {
@@ -200,7 +209,6 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
                 t = toolbar ? (ToolStripItem)new ToolStripButton() : new ToolStripMenuItem();
                 t.Click += (s, e) => b.Clicked(0);
             }
-            t.MouseEnter += (s, e) => b.RaiseSelected();
             EventHandler sync = (s, e) =>
             {
                 t.Text = b.Text; t.Enabled = b.Enabled; t.Visible = b.Visible; t.ToolTipText = b.Tooltip; t.Image = b.Image;
