@@ -204,7 +204,7 @@ Public Class BExCheckFrontend
         ' Adds exactly one FI row per call, even when the file is missing.
         Try
             Dim fvi As System.Diagnostics.FileVersionInfo
-            fvi = System.Diagnostics.FileVersionInfo.GetVersionInfo(strFilePath + "\\" + strFileName)
+            fvi = System.Diagnostics.FileVersionInfo.GetVersionInfo(strFilePath + "\" + strFileName)
             strFileVersion = fvi.FileVersion
 
             Dim fi As FileInfo
@@ -213,7 +213,7 @@ Public Class BExCheckFrontend
             ' example 24576.
             If strFileVersion Is Nothing Then
                 ' Use filesize instead
-                fi = New FileInfo(strFilePath + "\\" + strFileName)
+                fi = New FileInfo(strFilePath + "\" + strFileName)
                 strFileVersion = fi.Length.ToString
                 strFileSize = fi.Length.ToString
                 ' CreationTime is formatted with the current culture, so the text differs
@@ -221,7 +221,7 @@ Public Class BExCheckFrontend
                 strFileDate = fi.CreationTime.ToString
             Else
                 ' Get filesize
-                fi = New FileInfo(strFilePath + "\\" + strFileName)
+                fi = New FileInfo(strFilePath + "\" + strFileName)
                 strFileSize = fi.Length.ToString
                 strFileDate = fi.CreationTime.ToString
             End If

@@ -1343,7 +1343,7 @@ Public Class BExSAPConnection
     ''' names must match the reply's element names exactly, including case.
     ''' </summary>
     <XmlRoot("OUTPUT")>
-    Private Structure GetDebugLevelReturnType
+    Public Structure GetDebugLevelReturnType
         Public user_setting As String
         Public current_probclass As String
     End Structure

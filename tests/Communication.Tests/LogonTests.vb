@@ -96,6 +96,19 @@ Public Class LogonTests
     End Sub
 
     <Fact>
+    Public Sub DebugLevelSetOnTheServerIsReadBack()
+        Dim lConnection As BExSAPConnection = CommunicationFactory.LogOn(TestDestination("test1234"))
+        Try
+            lConnection.SetDebugLevel(BExSAPConnection.BExDebugLevel.sapDebug)
+            lConnection.GetDebugLevelSettings()
+            Assert.Equal(BExSAPConnection.BExDebugLevel.sapDebug, lConnection.CurrentDebugSetting)
+            Assert.Equal(BExSAPConnection.BExDebugLevel.endUser, lConnection.UserDebugSetting)
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LogOffClosesTheConnectionAndRaisesMainConnectionChanged()
         Dim lConnection As BExSAPConnection = CommunicationFactory.LogOn(TestDestination("test1234"))
         Dim lSapConnection As SAP.Connector.Connection = lConnection.Connection
