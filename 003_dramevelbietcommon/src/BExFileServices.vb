@@ -119,7 +119,8 @@ Public Class BExFileServices
         If (sTempPath Is Nothing) OrElse (sTempPath = String.Empty) Then
             ' Der folgende Aufruf ist teuer... daher versuche vorher....
             itempfn = System.IO.Path.GetTempPath
-            GetTempPathFN = GetLongFilename(itempfn)
+            ' Short (8.3) names and drive letters exist only on Windows; elsewhere the path is kept.
+            GetTempPathFN = If(System.IO.Path.DirectorySeparatorChar = "\"c, GetLongFilename(itempfn), itempfn)
             ' Falls safe lang und nicht kurz ergibt: aber erst jetzt Zuweisen um zu kosten zu sparen
             ' Vista no longer owns an orig "\" in front
             If GetTempPathFN <> itempfn Then ' Unsafe Path.GetTempPath
