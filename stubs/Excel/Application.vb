@@ -55,11 +55,6 @@ Namespace Excel
                 Return Me
             End Get
         End Property
-        Public ReadOnly Property Name() As String
-            Get
-                Return "Microsoft Excel"
-            End Get
-        End Property
         Public ReadOnly Property Version() As String
             Get
                 Return "11.0"
@@ -235,10 +230,6 @@ Namespace Excel
                 Next
             Next
             Changed()
-        End Sub
-
-        Public Sub Calculate()
-            CalculateFull()
         End Sub
 
         Public Sub Quit()

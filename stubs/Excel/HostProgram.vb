@@ -130,7 +130,9 @@ Namespace Excel
                 Case "renderborders"
                     Dim lSheet As Worksheet = Book(a(0)).Sheets(a(1))
                     For Each lAddress As Object In DirectCast(a(2), Array)
-                        lSheet.Range(lAddress).Borders.LineStyle = 1
+                        For lEdge As Integer = 7 To 10
+                            lSheet.Range(lAddress).Borders(lEdge).LineStyle = 1
+                        Next
                     Next
                 Case "selectpicture"
                     Book(a(0)).Sheets(a(1)).Shapes(a(2)).Select()

@@ -156,39 +156,6 @@ Namespace Excel
         End Function
     End Class
 
-    ''' <summary>The four edges of a range or style; Borders(i) gives one edge, setting LineStyle here sets all four.</summary>
-    Public Class Borders
-        Private ReadOnly pHolder As IFormatHolder
-        Friend Sub New(ByVal iHolder As IFormatHolder)
-            pHolder = iHolder
-        End Sub
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Format
-            Get
-                Return New Format(pHolder, Format.BorderKey(Index))
-            End Get
-        End Property
-        Public Property LineStyle() As Object
-            Get
-                Return Item(7).LineStyle
-            End Get
-            Set(ByVal value As Object)
-                For i As Integer = 7 To 10
-                    Item(i).LineStyle = value
-                Next
-            End Set
-        End Property
-        Public Property Weight() As Object
-            Get
-                Return Item(7).Weight
-            End Get
-            Set(ByVal value As Object)
-                For i As Integer = 7 To 10
-                    Item(i).Weight = value
-                Next
-            End Set
-        End Property
-    End Class
-
     ''' <summary>
     ''' A range: one or more rectangular areas of a sheet. Kind tells whether Count and the index run over
     ''' cells, rows or columns (Range.Rows and Range.Columns).
@@ -308,17 +275,6 @@ Namespace Excel
             End Get
         End Property
 
-        Public Function Offset(Optional ByVal RowOffset As Object = Nothing, Optional ByVal ColumnOffset As Object = Nothing) As Range
-            Dim a As Rectangle = First
-            a.Offset(If(ColumnOffset Is Nothing, 0, CInt(ColumnOffset)), If(RowOffset Is Nothing, 0, CInt(RowOffset)))
-            Return New Range(Sheet, a)
-        End Function
-
-        Public Function Resize(Optional ByVal RowSize As Object = Nothing, Optional ByVal ColumnSize As Object = Nothing) As Range
-            Return New Range(Sheet, New Rectangle(First.Left, First.Top,
-                If(ColumnSize Is Nothing, First.Width, CInt(ColumnSize)), If(RowSize Is Nothing, First.Height, CInt(RowSize))))
-        End Function
-
         Public ReadOnly Property Areas(Optional ByVal Index As Object = Nothing) As Object
             Get
                 If Index Is Nothing Then
@@ -365,15 +321,6 @@ Namespace Excel
             End Set
         End Property
 
-        Public Property Value2() As Object
-            Get
-                Return Read(False)
-            End Get
-            Set(ByVal value As Object)
-                Write(value, False)
-            End Set
-        End Property
-
         Public Property Formula() As Object
             Get
                 Return Read(True)
@@ -381,19 +328,6 @@ Namespace Excel
             Set(ByVal value As Object)
                 Write(value, True)
             End Set
-        End Property
-
-        Public ReadOnly Property Text() As String
-            Get
-                Return Sheet.GetText(First.Top, First.Left)
-            End Get
-        End Property
-
-        Public ReadOnly Property HasFormula() As Boolean
-            Get
-                Dim c As Cell = Sheet.GetCell(First.Top, First.Left, False)
-                Return c IsNot Nothing AndAlso c.Formula IsNot Nothing
-            End Get
         End Property
 
         Private Function Read(ByVal iFormula As Boolean) As Object
@@ -454,10 +388,6 @@ Namespace Excel
         End Sub
 
         Public Sub [Select]()
-            Sheet.Book.App.SetSelection(Me)
-        End Sub
-
-        Public Sub Activate()
             Sheet.Book.App.SetSelection(Me)
         End Sub
 
@@ -554,9 +484,8 @@ Namespace Excel
                 Return New Format(Me, "Interior.")
             End Get
         End Property
-        Public ReadOnly Property Borders(Optional ByVal Index As Object = Nothing) As Object
+        Public ReadOnly Property Borders(ByVal Index As Object) As Format
             Get
-                If Index Is Nothing Then Return New Borders(Me)
                 Return New Format(Me, Format.BorderKey(Index))
             End Get
         End Property
@@ -586,22 +515,6 @@ Namespace Excel
             End Get
             Set(ByVal value As Object)
                 SetFmt("NumberFormat", value)
-            End Set
-        End Property
-        Public Property HorizontalAlignment() As Object
-            Get
-                Return GetFmt("HorizontalAlignment")
-            End Get
-            Set(ByVal value As Object)
-                SetFmt("HorizontalAlignment", value)
-            End Set
-        End Property
-        Public Property VerticalAlignment() As Object
-            Get
-                Return GetFmt("VerticalAlignment")
-            End Get
-            Set(ByVal value As Object)
-                SetFmt("VerticalAlignment", value)
             End Set
         End Property
         Public Property IndentLevel() As Object

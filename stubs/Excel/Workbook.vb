@@ -118,11 +118,6 @@ Namespace Excel
                 Return App
             End Get
         End Property
-        Public ReadOnly Property Parent() As Application
-            Get
-                Return App
-            End Get
-        End Property
         Public ReadOnly Property Name() As String
             Get
                 Return pName
@@ -133,11 +128,6 @@ Namespace Excel
                 Return pPath
             End Get
         End Property
-        Public ReadOnly Property FullName() As String
-            Get
-                Return If(pPath = "", pName, IO.Path.Combine(pPath, pName))
-            End Get
-        End Property
         Public Property Title() As Object
             Get
                 Return BuiltIn.Value("Title")
@@ -146,13 +136,7 @@ Namespace Excel
                 BuiltIn.Value("Title") = value
             End Set
         End Property
-        Public Property Saved() As Boolean
         Public Property UpdateLinks() As Object
-        Public ReadOnly Property IsAddin() As Boolean
-            Get
-                Return Me Is App.MacroBook
-            End Get
-        End Property
 
         Public ReadOnly Property Sheets(Optional ByVal Index As Object = Nothing) As Object
             Get
@@ -238,15 +222,10 @@ Namespace Excel
             End Set
         End Property
 
-        Public Sub Activate()
-            App.ActivateBook(Me)
-        End Sub
-
         Public Sub Save()
             If pPath = "" Then pPath = App.DefaultFilePath
             App.RaiseBeforeSave(Me)
-            WorkbookFile.Save(Me, FullName)
-            Saved = True
+            WorkbookFile.Save(Me, IO.Path.Combine(pPath, pName))
         End Sub
 
         Public Sub SaveAs(Optional ByVal Filename As Object = Nothing, Optional ByVal FileFormat As Object = Nothing)
@@ -256,7 +235,6 @@ Namespace Excel
             pName = IO.Path.GetFileName(lFull)
             App.RaiseBeforeSave(Me)
             WorkbookFile.Save(Me, lFull)
-            Saved = True
             If lOld <> pName Then App.Changed()
         End Sub
 
@@ -338,19 +316,6 @@ Namespace Excel
         ''' <summary>The reference as text, "=Sheet1!$A$1:$B$2".</summary>
         Public Property Value() As String
         Public Property Visible() As Boolean = True
-        Public Property RefersTo() As String
-            Get
-                Return Value
-            End Get
-            Set(ByVal value As String)
-                Me.Value = value
-            End Set
-        End Property
-        Public ReadOnly Property RefersToRange() As Range
-            Get
-                Return pBook.App.ResolveRange(Value, pBook)
-            End Get
-        End Property
         Public Sub Delete()
             pBook.NameList.Remove(Me)
         End Sub
@@ -414,9 +379,8 @@ Namespace Excel
                 Return New Format(Me, "Interior.")
             End Get
         End Property
-        Public ReadOnly Property Borders(Optional ByVal Index As Object = Nothing) As Object
+        Public ReadOnly Property Borders(ByVal Index As Object) As Format
             Get
-                If Index Is Nothing Then Return New Borders(Me)
                 Return New Format(Me, Format.BorderKey(Index))
             End Get
         End Property
@@ -452,22 +416,6 @@ Namespace Excel
                 SetFmt("AddIndent", value)
             End Set
         End Property
-        Public Property NumberFormat() As Object
-            Get
-                Return GetFmt("NumberFormat")
-            End Get
-            Set(ByVal value As Object)
-                SetFmt("NumberFormat", value)
-            End Set
-        End Property
-        Public Property WrapText() As Object
-            Get
-                Return GetFmt("WrapText")
-            End Get
-            Set(ByVal value As Object)
-                SetFmt("WrapText", value)
-            End Set
-        End Property
     End Class
 
     ''' <summary>A window of a workbook; the host window shows the active workbook's first window.</summary>
@@ -489,7 +437,6 @@ Namespace Excel
         Public Property Visible() As Boolean = True
         Public Property DisplayGridlines() As Boolean = True
         Public Property ScrollRow() As Integer = 1
-        Public Property ScrollColumn() As Integer = 1
         ''' <summary>The cell under a screen point of the host window, or Nothing.</summary>
         Public Function RangeFromPoint(ByVal x As Integer, ByVal y As Integer) As Object
             Dim lCell As Point
@@ -658,9 +605,6 @@ Namespace Excel
         End Sub
         Public Sub ReplaceLine(ByVal Line As Integer, ByVal Code As String)
             LineList(Line - 1) = Code
-        End Sub
-        Public Sub DeleteLines(ByVal StartLine As Integer, Optional ByVal Count As Integer = 1)
-            LineList.RemoveRange(StartLine - 1, Count)
         End Sub
         Public ReadOnly Property Lines(ByVal StartLine As Integer, ByVal Count As Integer) As String
             Get

@@ -58,37 +58,17 @@ Namespace Excel
                 Changed()
             End Set
         End Property
-        Public ReadOnly Property Index() As Integer
-            Get
-                Return Book.SheetList.IndexOf(Me) + 1
-            End Get
-        End Property
-        Public ReadOnly Property ProtectContents() As Boolean
-            Get
-                Return Protected_
-            End Get
-        End Property
-        Friend Protected_ As Boolean
-
+        ''' <summary>Sheet protection is not enforced by this stand-in.</summary>
         Public Sub Protect(Optional ByVal Password As Object = Nothing, Optional ByVal DrawingObjects As Object = Nothing,
                            Optional ByVal Contents As Object = Nothing, Optional ByVal Scenarios As Object = Nothing,
                            Optional ByVal UserInterfaceOnly As Object = Nothing)
-            Protected_ = Contents Is Nothing OrElse CBool(Contents)
         End Sub
         Public Sub Unprotect(Optional ByVal Password As Object = Nothing)
-            Protected_ = False
         End Sub
 
         Public Sub Activate()
             Book.ActiveSheetIndex = Book.SheetList.IndexOf(Me)
             Book.App.ActivateBook(Book)
-        End Sub
-        Public Sub [Select](Optional ByVal Replace As Object = Nothing)
-            Activate()
-        End Sub
-        Public Sub Delete()
-            Book.SheetList.Remove(Me)
-            Book.App.Changed()
         End Sub
 
         ''' <summary>Range("A1:B2"), Range("Name"), Range(cell1, cell2): the rectangle spanning both.</summary>
@@ -115,24 +95,9 @@ Namespace Excel
             Return lAll.Item(RowIndex, ColumnIndex)
         End Function
 
-        Public Function Rows(Optional ByVal Index As Object = Nothing) As Range
-            Return Cells().Rows(Index)
-        End Function
         Public Function Columns(Optional ByVal Index As Object = Nothing) As Range
             Return Cells().Columns(Index)
         End Function
-
-        Public ReadOnly Property UsedRange() As Range
-            Get
-                If CellMap.Count = 0 Then Return New Range(Me, New Rectangle(1, 1, 1, 1))
-                Dim r1 As Integer = Integer.MaxValue, c1 As Integer = Integer.MaxValue, r2 As Integer, c2 As Integer
-                For Each k As Long In CellMap.Keys
-                    Dim r As Integer = CInt(k \ 1000), c As Integer = CInt(k Mod 1000)
-                    r1 = Math.Min(r1, r) : c1 = Math.Min(c1, c) : r2 = Math.Max(r2, r) : c2 = Math.Max(c2, c)
-                Next
-                Return New Range(Me, New Rectangle(c1, r1, c2 - c1 + 1, r2 - r1 + 1))
-            End Get
-        End Property
 
         Public ReadOnly Property Shapes() As Shapes
             Get
@@ -521,9 +486,6 @@ Namespace Excel
         Public Sub Clear()
             Items.Clear()
             ListIndex = -1
-        End Sub
-        Public Sub AddItem(ByVal Item As Object)
-            Items.Add(CStr(Item))
         End Sub
     End Class
 
