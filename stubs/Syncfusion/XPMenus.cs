@@ -231,12 +231,13 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
     public class BarManager : Component, ISupportInitialize
     {
         internal readonly Dictionary<Bar, CommandBar> controls = new Dictionary<Bar, CommandBar>();
-        public BarManager() { }
-        public BarManager(IContainer container, Form form) { container?.Add(this); Form = form; }
+        FlowLayoutPanel area;
+        public BarManager() { Bars = new BarCollection(this); }
+        public BarManager(IContainer container, Form form) : this() { container?.Add(this); Form = form; }
         public event BarItemClickedEventHandler ItemClicked;
         internal void RaiseItemClicked(BarItem item) => ItemClicked?.Invoke(this, new BarItemClickedEventArgs(item));
         public BarItems Items { get; } = new BarItems();
-        public List<Bar> Bars { get; } = new List<Bar>();
+        public BarCollection Bars { get; }
         public System.Collections.Specialized.StringCollection Categories { get; } = new System.Collections.Specialized.StringCollection();
         public List<int> CategoriesToIgnoreInCustDialog { get; } = new List<int>();
         public ImageList ImageList { get; set; }
@@ -254,22 +255,50 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public int PartialMenusResetDelay { get; set; }
         public string CurrentBaseFormType { get; set; }
         public System.IO.MemoryStream BarPositionInfo { get; set; }
-        public Bar MainMenuBar => Bars.Find(b => (b.BarStyle & BarStyle.IsMainMenu) != 0);
+        public Bar MainMenuBar { get { foreach (var b in Bars) if ((b.BarStyle & BarStyle.IsMainMenu) != 0) return b; return null; } }
 
         public void BeginInit() { }
         public virtual void EndInit()
         {
             foreach (BarItem i in Items) i.Manager = this;
             if (Form == null) return;
-            for (int i = Bars.Count - 1; i >= 0; i--)
+            if (area == null)
+            {
+                area = new FlowLayoutPanel { Dock = DockStyle.Top, AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, Padding = Padding.Empty };
+                area.Resize += (s, e) => Arrange();
+                Form.Controls.Add(area);
+            }
+            for (int i = 0; i < Bars.Count; i++)
             {
                 var b = Bars[i];
                 if (controls.ContainsKey(b)) { controls[b].Rebuild(); continue; }
-                var c = new CommandBar(b);
+                var c = new CommandBar(b) { RowIndex = (b.BarStyle & BarStyle.IsMainMenu) != 0 ? 0 : 1, RowOffset = i, Margin = Padding.Empty };
                 controls[b] = c;
-                Form.Controls.Add(c);
-                c.Dock = DockStyle.Top;
+                area.Controls.Add(c);
             }
+            Arrange();
+        }
+        /// Orders the bar controls by row and offset; a bar that occupies a full row ends its row.
+        internal void Arrange()
+        {
+            if (area == null) return;
+            var list = new List<CommandBar>(controls.Values);
+            list.Sort((a, b) => a.RowIndex != b.RowIndex ? a.RowIndex.CompareTo(b.RowIndex) : a.RowOffset.CompareTo(b.RowOffset));
+            for (int i = 0; i < list.Count; i++)
+            {
+                var c = list[i];
+                if (c.Parent == null && c.Visible) area.Controls.Add(c);
+                if (c.Parent != area) continue;
+                area.Controls.SetChildIndex(c, i);
+                c.Size = c.OccupyFullRow ? new Size(Math.Max(1, area.ClientSize.Width), c.PreferredHeight) : new Size(c.PreferredWidth, c.PreferredHeight);
+                area.SetFlowBreak(c, c.OccupyFullRow || i + 1 < list.Count && list[i + 1].RowIndex != c.RowIndex);
+            }
+        }
+        internal void Removed(Bar bar)
+        {
+            if (!controls.TryGetValue(bar, out var c)) return;
+            controls.Remove(bar);
+            c.Dispose();
         }
         public CommandBar GetBarControl(Bar bar)
         {
@@ -296,6 +325,13 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
             if (disposing) foreach (var c in controls.Values) c.Dispose();
             base.Dispose(disposing);
         }
+    }
+
+    public class BarCollection : System.Collections.ObjectModel.Collection<Bar>
+    {
+        readonly BarManager manager;
+        internal BarCollection(BarManager manager) { this.manager = manager; }
+        protected override void RemoveItem(int index) { var b = this[index]; base.RemoveItem(index); manager.Removed(b); }
     }
 
     public class MainFrameBarManager : BarManager
@@ -368,22 +404,31 @@ namespace Syncfusion.Windows.Forms.Tools
     {
         readonly ToolStrip strip;
         readonly Bar bar;
+        int row, offset;
         internal CommandBar(Bar bar)
         {
             this.bar = bar;
-            strip = (bar.BarStyle & BarStyle.IsMainMenu) != 0 ? new MenuStrip() : new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
+            bool menu = (bar.BarStyle & BarStyle.IsMainMenu) != 0;
+            strip = menu ? new MenuStrip() : new ToolStrip { GripStyle = ToolStripGripStyle.Hidden };
             strip.Dock = DockStyle.Fill;
             Controls.Add(strip);
-            Height = strip.PreferredSize.Height;
+            OccupyFullRow = menu;
             Rebuild();
         }
-        internal void Rebuild() => Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, !(strip is MenuStrip), bar.Manager, false);
+        internal void Rebuild() { Strips.Fill(strip.Items, bar.Items, bar.SeparatorIndices, !(strip is MenuStrip), bar.Manager, false); bar.Manager?.Arrange(); }
+        internal int PreferredHeight => strip.PreferredSize.Height;
+        internal int PreferredWidth => strip.PreferredSize.Width + 4;
         public bool OccupyFullRow { get; set; }
-        public int RowIndex { get; set; }
-        public int RowOffset { get; set; }
+        public int RowIndex { get => row; set { row = value; bar.Manager?.Arrange(); } }
+        public int RowOffset { get => offset; set { offset = value; bar.Manager?.Arrange(); } }
         public bool DisableFloating { get; set; }
         public bool HideDropDownButton { get; set; }
         public bool HideChevron { get; set; }
-        public void CalcCommandBarMaxLength(int length) { Width = Math.Max(length, strip.PreferredSize.Width); }
+        public void CalcCommandBarMaxLength(int length) { Width = Math.Max(length, PreferredWidth); }
+        protected override void SetVisibleCore(bool value)
+        {
+            base.SetVisibleCore(value);
+            if (value && Parent == null) bar.Manager?.Arrange();
+        }
     }
 }
