@@ -25,7 +25,7 @@ Namespace Excel
         Friend SelectedShape As Shape
         ''' <summary>Runs a macro by name with its arguments (the macro workbook's part, set by the host program).</summary>
         Friend MacroRunner As Func(Of String, Object(), Object)
-        ''' <summary>Works out a worksheet function that the host does not know itself, or returns Nothing.</summary>
+        ''' <summary>Works out a worksheet function of the macro workbook; Nothing when there is no such function.</summary>
         Friend FunctionResolver As Func(Of String, Object(), Object)
         Private pActive As Workbook
         Private pSelection As Range
@@ -241,9 +241,10 @@ Namespace Excel
 
         ' ---- host side ----
 
-        Friend Sub OpenBook(ByVal iBook As Workbook)
+        ''' <summary>A new workbook raises no open event, an opened file does.</summary>
+        Friend Sub OpenBook(ByVal iBook As Workbook, ByVal iFromFile As Boolean)
             BookList.Add(iBook)
-            If EnableEvents Then RaiseEvent WorkbookOpen(iBook)
+            If iFromFile AndAlso EnableEvents Then RaiseEvent WorkbookOpen(iBook)
             ActivateBook(iBook)
         End Sub
 
@@ -330,9 +331,12 @@ Namespace Excel
                 For Each lArg As String In SplitArguments(m.Groups(2).Value)
                     lArgs.Add(Operand(iSheet, lArg))
                 Next
-                Dim lResult As Object = Nothing
-                If FunctionResolver IsNot Nothing Then lResult = FunctionResolver(m.Groups(1).Value, lArgs.ToArray())
-                Return If(lResult, "#NAME?")
+                Try
+                    If FunctionResolver IsNot Nothing Then Return If(FunctionResolver(m.Groups(1).Value, lArgs.ToArray()), "#NAME?")
+                Catch ex As Exception
+                    Return "#VALUE!"
+                End Try
+                Return "#NAME?"
             End If
             Dim v As Object = Operand(iSheet, lBody)
             If TypeOf v Is Range Then Return DirectCast(v, Range).Value

@@ -35,6 +35,7 @@ Namespace Excel
             AddHandler psWindow.Shown, Sub(s, e) StartAddIn()
             psWindow.RefreshView()
             System.Windows.Forms.Application.Run(psWindow)
+            If psConnect IsNot Nothing Then Guard(Sub() psConnect.Close())
         End Sub
 
         Friend Shared Sub Report(ByVal iException As Exception)
@@ -167,6 +168,8 @@ Namespace Excel
                     psConnect.MenuItem(n)
                 Case "rightclicksimulate"
                     psApp.RightClick(psApp.ActiveCell)
+                Case "f4valuehelp"
+                    psConnect.F4ValueHelp(psApp.ActiveWorkbook.Name, psApp.ActiveSheet.Name, psApp.ActiveCell.Address)
                 Case Else
                     Dim m As MethodInfo = If(psConnect Is Nothing, Nothing, psConnect.GetType().GetMethod(lName, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase))
                     If m Is Nothing OrElse Not lName.StartsWith("Menu", StringComparison.OrdinalIgnoreCase) Then
@@ -201,9 +204,9 @@ Namespace Excel
             Return psConnect.Application(iWorkbookName)
         End Function
 
-        ''' <summary>Worksheet functions of the macro workbook: BExConnect's public functions (BexGetData(provider, cells...) and so on).</summary>
+        ''' <summary>Worksheet functions of the macro workbook: BExConnect's public Bex* and SAPBEX* functions (BexGetData(provider, cells...) and so on).</summary>
         Private Shared Function CallFunction(ByVal iName As String, ByVal iArgs As Object()) As Object
-            If psConnect Is Nothing Then Return Nothing
+            If psConnect Is Nothing OrElse Not (iName.StartsWith("BEx", StringComparison.OrdinalIgnoreCase) OrElse iName.StartsWith("SAPBEX", StringComparison.OrdinalIgnoreCase)) Then Return Nothing
             Dim m As MethodInfo = psConnect.GetType().GetMethod(iName, BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
             If m Is Nothing OrElse m.ReturnType Is GetType(Void) Then Return Nothing
             Dim lParams As ParameterInfo() = m.GetParameters()
@@ -220,7 +223,7 @@ Namespace Excel
                     lArgs(i) = lParams(i).DefaultValue
                 End If
             Next
-            Return m.Invoke(psConnect, lArgs)
+            Return If(m.Invoke(psConnect, lArgs), "")
         End Function
 
         ' ---- events ----

@@ -54,6 +54,7 @@ Namespace Excel
             AddHandler pGrid.SelectionChanged, AddressOf GridSelectionChanged
             AddHandler pGrid.CellDoubleClick, AddressOf GridDoubleClick
             AddHandler pGrid.CellMouseClick, AddressOf GridMouseClick
+            AddHandler pGrid.KeyDown, AddressOf GridKeyDown
             AddHandler pObjects.DoubleClick, AddressOf ObjectDoubleClick
             Dim lBars As CommandBars = DirectCast(pApp.CommandBars, CommandBars)
             AddHandler lBars.Changed, AddressOf ModelChanged
@@ -322,6 +323,17 @@ Namespace Excel
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse pApp.ActiveSheet Is Nothing Then Return
             Try
                 If pApp.DoubleClick(New Range(pApp.ActiveSheet, New Rectangle(e.ColumnIndex + 1, e.RowIndex + 1, 1, 1))) Then pGrid.EndEdit()
+            Catch ex As Exception
+                HostProgram.Report(ex)
+            End Try
+        End Sub
+
+        ''' <summary>F4 in a cell asks the macro workbook for the value help (its key binding).</summary>
+        Private Sub GridKeyDown(ByVal sender As Object, ByVal e As KeyEventArgs)
+            If e.KeyCode <> Keys.F4 OrElse pApp.ActiveSheet Is Nothing Then Return
+            e.Handled = True
+            Try
+                pApp.Run("BExAnalyzer.xla!F4ValueHelp")
             Catch ex As Exception
                 HostProgram.Report(ex)
             End Try

@@ -67,7 +67,7 @@ Namespace Excel
                 lSheets.Add(After:=If(i = 1, Nothing, b.SheetList(i - 2)))
             Next
             b.ActiveSheetIndex = 0
-            pApp.OpenBook(b)
+            pApp.OpenBook(b, False)
             Return b
         End Function
 
@@ -75,7 +75,7 @@ Namespace Excel
             Dim lFull As String = IO.Path.GetFullPath(Filename.Replace("\"c, IO.Path.DirectorySeparatorChar))
             If Not File.Exists(lFull) Then Throw New COMException("File not found: " & Filename)
             Dim b As Workbook = WorkbookFile.Load(pApp, lFull)
-            pApp.OpenBook(b)
+            pApp.OpenBook(b, True)
             Return b
         End Function
     End Class
