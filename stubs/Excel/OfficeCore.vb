@@ -87,8 +87,12 @@ Namespace Microsoft.Office.Core
             pControls = New CommandBarControls(Me)
         End Sub
 
+        Private pDeleted As Boolean
+
+        ''' <summary>A deleted bar refuses to be read.</summary>
         Public Property Name() As String
             Get
+                If pDeleted Then Throw New System.Runtime.InteropServices.COMException("The command bar was deleted.")
                 Return pName
             End Get
             Set(ByVal value As String)
@@ -120,6 +124,7 @@ Namespace Microsoft.Office.Core
         Public Property RowIndex() As Integer
 
         Public Sub Delete()
+            pDeleted = True
             Owner.List.Remove(Me)
             Owner.OnChanged()
         End Sub
