@@ -67,6 +67,14 @@ namespace Microsoft.VisualBasic.Compatibility.VB6
             if (lForm != null) lForm.AcceptButton = value ? button : null;
         }
 
+        /// <summary>The text shown for the item at the index of a combo or list box.</summary>
+        public static string GetItemString(ListControl list, int index)
+        {
+            ComboBox lCombo = list as ComboBox;
+            object lItem = lCombo != null ? lCombo.Items[index] : ((ListBox)list).Items[index];
+            return list.GetItemText(lItem);
+        }
+
         /// <summary>Style 1 shows the form modally over the owner, any other style modeless.</summary>
         public static void ShowForm(Form form, int style, object owner)
         {
