@@ -90,6 +90,8 @@ Public Class LogonTests
             Assert.Equal("701", lConnection.ServerRelease)
             Assert.True(lConnection.CheckServerVersion("70016"))
             Assert.True(lConnection.IsNW70ServerOrHigher)
+            Assert.Equal("MM/dd/yyyy", lConnection.DateMask)
+            Assert.Equal(",", lConnection.NumberGroupSeperator)
         Finally
             CommunicationFactory.LogOff()
         End Try
