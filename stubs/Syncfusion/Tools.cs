@@ -124,7 +124,20 @@ namespace Syncfusion.Windows.Forms.Tools
         {
             if (!entries.TryGetValue(c, out var e)) return;
             e.Host.Tabs.TabPages.Remove(e.Page);
+            e.Page.Controls.Remove(c);
             entries.Remove(c);
+            Prune(e.Host);
+        }
+        /// Removes a panel that holds no docked control and no inner panel any more.
+        void Prune(Host host)
+        {
+            foreach (var e in entries.Values) if (e.Host == host) return;
+            foreach (Control child in host.Controls) if (child is Host) return;
+            var parent = host.Parent;
+            parent?.Controls.Remove(host);
+            if (host.Splitter != null) { parent?.Controls.Remove(host.Splitter); host.Splitter.Dispose(); }
+            host.Dispose();
+            if (parent is Host p) Prune(p);
         }
         void ShowMenu(Host host, Point at)
         {
@@ -160,10 +173,9 @@ namespace Syncfusion.Windows.Forms.Tools
         public bool GetAutoHideMode(Control c) => false;
         public void SetEnableDocking(Control c, bool enable)
         {
-            if (enable || !entries.TryGetValue(c, out var e)) return;
+            if (enable || !entries.ContainsKey(c)) return;
             SetDockVisibility(c, false);
-            entries.Remove(c);
-            e.Page.Controls.Remove(c);
+            Unlink(c);
         }
         public void SetDockLabel(Control c, string label) { if (entries.TryGetValue(c, out var e)) e.Page.Text = label; }
         public void SetDockIcon(Control c, int index) { if (entries.TryGetValue(c, out var e)) e.Page.ImageIndex = index; }
@@ -266,7 +278,6 @@ namespace Syncfusion.Windows.Forms.Tools
         public int ImageIndex { get; set; } = -1;
         public object Tag { get; set; }
         public string ToolTipText { get; set; }
-        public bool Visible { get; set; } = true;
         internal event Syncfusion.ComponentModel.SyncfusionPropertyChangedEventHandler PropertyChanged;
         protected virtual void OnPropertyChanged(Syncfusion.ComponentModel.SyncfusionPropertyChangedEventArgs e) => PropertyChanged?.Invoke(this, e);
     }
