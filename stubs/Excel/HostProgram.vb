@@ -126,8 +126,10 @@ Namespace Excel
                         If lShape IsNot Nothing Then Return lShape
                     Next
                     Return Nothing
-                Case "insertshape", "hookstatusbar"
-                    If lName.ToLowerInvariant() = "hookstatusbar" AndAlso psConnect IsNot Nothing Then psConnect.HookStatusBar()
+                Case "insertshape"
+                    ' The shape is already on its sheet; its clicks come through its OnAction.
+                Case "hookstatusbar"
+                    psConnect.HookStatusBar()
                 Case "renderborders"
                     Dim lSheet As Worksheet = Book(a(0)).Sheets(a(1))
                     For Each lAddress As Object In DirectCast(a(2), Array)
