@@ -413,7 +413,7 @@ Public Class NBexTreeNodesCollection
     ''' <summary>
     ''' Counts by walking the live collection; an empty collection gives 0.
     ''' </summary>
-    Public ReadOnly Property Count() As Integer
+    Public ReadOnly Property Count() As Integer Implements IBExTreeNodesCollection.Count
         Get
             Dim i As Integer
             Dim n As TreeNode
@@ -435,7 +435,7 @@ Public Class NBexTreeNodesCollection
     ''' The index is one-based: the first node matches iIndex = 1. Zero, negative values or values
     ''' past the last node return Nothing.
     ''' </summary>
-    Public ReadOnly Property Item(ByVal iIndex As Integer) As IBExTreeNode
+    Default Public ReadOnly Property Item(ByVal iIndex As Integer) As IBExTreeNode Implements IBExTreeNodesCollection.Item
         Get
             Dim i As Integer
             Dim n As IBExTreeNode
@@ -462,7 +462,7 @@ Public Class NBexTreeNodesCollection
     ''' Only direct children are searched, and the first child with a matching key wins. A missing
     ''' key returns Nothing.
     ''' </summary>
-    Public ReadOnly Property Item(ByVal iKey As String) As IBExTreeNode
+    Default Public ReadOnly Property Item(ByVal iKey As String) As IBExTreeNode
         Get
             Dim i As Integer
             Dim n As IBExTreeNode
@@ -484,7 +484,7 @@ Public Class NBexTreeNodesCollection
         End Get
     End Property
 
-    Public Sub RemoveAll() Implements IBExTreeNodesCollection.RemoveAll
+    Public Sub RemoveAll() Implements IBExTreeNodesCollection.RemoveAll, IBExTreeNodesCollection.Clear
         ' Each element is typed as IBExTreeNode, so Remove goes through NBExTreeNode.Remove and
         ' also unregisters the node from its tree. Every child must implement IBExTreeNode, or the
         ' For Each cast throws.

@@ -12,6 +12,7 @@ Public Module BExTreeConst
         TreeFolder = Folder
         tntObject = Leaf
         tntObjectDir = Folder
+        Child_ = Leaf
     End Enum
 
     ''' <summary>
@@ -24,11 +25,13 @@ Public Module BExTreeConst
         FirstChild = 2
         LastChild = 3
         TreeAddLast = LastSibling
+        InsertFirst = FirstSibling
         InHierarchyLevel = LastSibling
         tatSort = LastSibling
         TreeAddChild = LastChild
         Sibling = LastChild
         tatSiblingBehind = LastChild
+        InsertLast = LastChild
     End Enum
 
     Public Enum TreeSortOrder

@@ -1,10 +1,12 @@
 Namespace BExTree
 ''' <summary>
-''' This offers only enumeration and RemoveAll. There is no count or indexer, so counting means
-''' walking the collection.
+''' This offers enumeration, the count, a one-based index and RemoveAll (also named Clear).
 ''' </summary>
 Public Interface IBExTreeNodesCollection
     Inherits IEnumerable
+    ReadOnly Property Count() As Integer
+    Default ReadOnly Property Item(ByVal iIndex As Integer) As IBExTreeNode
     Sub RemoveAll()
+    Sub Clear()
 End Interface
 End Namespace
