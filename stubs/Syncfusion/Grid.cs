@@ -591,6 +591,8 @@ namespace Syncfusion.Windows.Forms.Grid
                 if (c.Cursor != null) Cursor.Current = c.Cursor;
             }
         }
+        protected override void OnScroll(ScrollEventArgs se) { base.OnScroll(se); Invalidate(); }
+        protected override void OnMouseWheel(MouseEventArgs e) { base.OnMouseWheel(e); Invalidate(); }
         protected override bool IsInputKey(Keys keyData) => (keyData & Keys.KeyCode) is Keys.Up or Keys.Down or Keys.Left or Keys.Right || base.IsInputKey(keyData);
         protected override void OnKeyDown(KeyEventArgs e)
         {

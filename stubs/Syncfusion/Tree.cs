@@ -154,10 +154,9 @@ namespace Syncfusion.Windows.Forms.Tools
         }
         public TreeNodeAdvStyleInfo NodeStyle { get; } = new TreeNodeAdvStyleInfo();
         internal int ImageIndex => !HasChildren ? NodeStyle.NoChildrenImgIndex : Expanded ? NodeStyle.OpenImgIndex : NodeStyle.ClosedImgIndex;
-        public bool Checked { get; set; }
         public TreeViewDropPositions AllowedDropPositions { get; set; } = TreeViewDropPositions.AboveNode | TreeViewDropPositions.OnNode | TreeViewDropPositions.BelowNode;
         public int Level => parent == null ? 0 : parent.Level + 1;
-        public int Index => parent == null ? -1 : parent.Nodes.IndexOf(this);
+        int Index => parent == null ? -1 : parent.Nodes.IndexOf(this);
         public virtual bool HasChildren => Nodes.Count > 0;
         public bool IsSelected => TreeView != null && TreeView.SelectedNodes.Contains(this);
         public TreeNodeAdv NextNode => parent != null && Index + 1 < parent.Nodes.Count ? parent.Nodes[Index + 1] : null;
@@ -186,9 +185,8 @@ namespace Syncfusion.Windows.Forms.Tools
             if (t != null && !t.Raise(this, false)) return;
             expanded = false; t?.Changed(); t?.Raised(this, false);
         }
-        public void ExpandAll() { Expand(); foreach (TreeNodeAdv n in Nodes) n.ExpandAll(); }
         public void CollapseAll() { foreach (TreeNodeAdv n in Nodes) n.CollapseAll(); if (parent != null) Collapse(); }
-        public void EnsureVisible() { for (var p = parent; p != null && p.parent != null; p = p.parent) p.Expand(); TreeView?.ScrollTo(this); }
+        internal void EnsureVisible() { for (var p = parent; p != null && p.parent != null; p = p.parent) p.Expand(); TreeView?.ScrollTo(this); }
         public void BringIntoView() => EnsureVisible();
         public void RecalculateAllDimensions() => TreeView?.Changed();
         public override string ToString() => text;
@@ -355,14 +353,6 @@ namespace Syncfusion.Windows.Forms.Tools
         }
         public Point NodeToPoint(TreeNodeAdv n) => NodeBounds(n, true).Location;
         public int NodeToRowIndex(TreeNodeAdv n) { Layout(); return rows.IndexOf(n); }
-        public int GetNodeCount(bool includeSubTrees)
-        {
-            int Count(TreeNodeAdv p) { int c = 0; foreach (TreeNodeAdv n in p.Nodes) c += 1 + (includeSubTrees ? Count(n) : 0); return c; }
-            return Count(root);
-        }
-        public void ExpandAll() => root.ExpandAll();
-        public void CollapseAll() => root.CollapseAll();
-        public void EnsureVisible(TreeNodeAdv n) => n.EnsureVisible();
 
         public void SetSelectionBaseNode(TreeNodeAdv node) => baseNode = node;
         public void SetSelectedNode(ArrayList nodes, ArrayList oldNodes, TreeViewAdvAction action, bool raiseEvents, bool updateView)
