@@ -579,6 +579,7 @@ namespace Syncfusion.Windows.Forms.Tools
             var src = new AutoCompleteStringCollection();
             src.AddRange(history.ToArray());
             if (data != null) foreach (var o in data) src.Add(Convert.ToString(o));
+            if (owner.DropDownStyle == ComboBoxStyle.DropDownList) return;
             owner.AutoCompleteCustomSource = src;
             owner.AutoCompleteSource = AutoCompleteSource.CustomSource;
             owner.AutoCompleteMode = AutoCompleteMode.SuggestAppend;
