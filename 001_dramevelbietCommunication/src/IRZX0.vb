@@ -216,5 +216,37 @@ Public Interface IRZX0
         ''' Bit 15, value 32768, the highest bit in use.
         ''' </summary>
         RszHierInfo = 2 ^ 15
+        ' The same tables under the names the query designer reads and writes them by.
+        Cast_RSZ_X_ELTDIR = RszEltDir
+        Cast_RSZ_X_ELTXREF = RszEltXRef
+        Cast_RSZ_X_ELTPROP = RszEltProp
+        Cast_RSZ_X_ELTPRIO = RszEltPrio
+        Cast_RSZ_X_ELTPRIO_2 = RszEltPrio_2
+        Cast_RSZ_X_ELTATTR = RszEltAttr
+        Cast_RSZ_X_COMPDIR = RszCompDir
+        Cast_RSZ_X_COMPIC = RszCompIc
+        Cast_RSZ_X_SELECT = RszSelect
+        Cast_RSZ_X_RANGE = RszRange
+        Cast_RSZ_X_CALC = RszCalc
+        Cast_RSZ_X_CEL = RszCell
+        Cast_RSZ_X_VAR = RszVar
+        Cast_RSZ_X_UID_SERVER = RszUidServer
+        Cast_RSZ_X_HIER_INFO = RszHierInfo
+        RSZELTTEXT = RszEltTxt
+        RSZXVARV = RszVar
+        RSZ_X_ELTPRIO = RszEltPrio
+        ELTDIR = RszEltDir
+        RszXEltattr = RszEltAttr
+        RszXEltprop = RszEltProp
+        RszXFormdef = RszCalc
+        RszXFormula = RszCalc
+        formula = RszCalc
+        formula_line = RszCalc
+        base_object = RszEltDir
+        StructureMember = RszEltDir
+        ZSTRUCT = RszEltDir
+        SelectElement = RszSelect
+        SelectParameter = RszEltProp
+        RangeElement = RszRange
     End Enum
 End Interface
