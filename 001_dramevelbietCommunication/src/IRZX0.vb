@@ -183,9 +183,9 @@ Public Interface IRZX0
     Sub rszxQueryDesignerInit(ByRef etOperator As RSZ_X_OPERATORTable, ByRef eSubrc As Integer)
 
     ''' <summary>
-    ''' Each member is a distinct power of two, so values combine with Or and are tested with And.
+    ''' Each table has a distinct power of two, so values combine with Or and are tested with And.
     ''' For example, RszEltDir Or RszEltTxt is 1 + 2 = 3, and all sixteen together give 65535. A new
-    ''' member needs the next free bit, 2 ^ 16 = 65536.
+    ''' table needs the next free bit, 2 ^ 16 = 65536.
     ''' </summary>
     <Flags()> _
     Enum QueryTableName
