@@ -254,6 +254,13 @@ Public Class BExURLServices
     End Enum
 
     ''' <summary>
+    ''' The browser a caller asks LaunchWebBrowser for.
+    ''' </summary>
+    Enum BExBrowserType
+        bwtSAP
+    End Enum
+
+    ''' <summary>
     ''' Maps each BExTopic to its documentation URL. It is shared by all callers and never cleared,
     ''' so each topic reaches the backend at most once, unless the request fails.
     ''' </summary>
