@@ -176,4 +176,9 @@ Public Class ControlsTests
         Assert.Contains("Query changed", lHtml)
     End Sub
 
+    <Fact>
+    Public Sub TextPoolKeyIsCleansedToNameCharacters()
+        Assert.Equal("ZQ_SALES2024", BExBCRestriction.CleanseStr("zq_sales-2024 !", IBExBCRestriction.BExBCRestrictionMode.BIS_BW, Nothing))
+    End Sub
+
 End Class
