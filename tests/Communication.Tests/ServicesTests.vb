@@ -22,7 +22,7 @@ Public Class ServicesTests
     End Sub
 
     <Fact>
-    Public Sub ComponentVersionWithinTheServerLimitsIsAccepted()
+    Public Sub ComponentVersionIsAcceptedWhenTheServerSetsNoLimit()
         Dim lClass, lNumber, lText, lComponent, lBuild, lAvailable As String
         Dim lDocu As Boolean
         Assert.True(CommunicationFactory.CheckComponentVersion(dramevel.bi.et.Communication.Application.ANA, lClass, lNumber, lText, lDocu,
