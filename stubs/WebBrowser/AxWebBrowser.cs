@@ -58,8 +58,7 @@ namespace AxSHDocVw
         [Browsable(false)]
         public object Document { get; private set; }
 
-        [Browsable(false)]
-        public string LocationURL { get; private set; } = "";
+        private string mUrl = "";
 
         public void BeginInit() { }
         public void EndInit() { }
@@ -91,12 +90,12 @@ namespace AxSHDocVw
         }
 
         // Called by the document when the page's own script writes it anew (open, write, close).
-        internal void DocumentWritten(mshtml.HTMLDocument doc) => ShowDocument(LocationURL, doc);
+        internal void DocumentWritten(mshtml.HTMLDocument doc) => ShowDocument(mUrl, doc);
 
         private void ShowDocument(string url, mshtml.HTMLDocument doc)
         {
             Document = doc;
-            LocationURL = url;
+            mUrl = url;
             mView.Text = doc.innerText;
             NavigateComplete2?.Invoke(this, new DWebBrowserEvents2_NavigateComplete2Event(null, url));
             TitleChange?.Invoke(this, new DWebBrowserEvents2_TitleChangeEvent(doc.title == "" ? url : doc.title));

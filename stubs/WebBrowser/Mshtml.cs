@@ -24,7 +24,7 @@ namespace mshtml
 
         public IHTMLElement documentElement => new IHTMLElement(mHtml);
 
-        public string title
+        internal string title
         {
             get
             {
@@ -34,7 +34,7 @@ namespace mshtml
         }
 
         // The page text without markup: scripts, styles and tags dropped, line breaks kept.
-        public string innerText
+        internal string innerText
         {
             get
             {
