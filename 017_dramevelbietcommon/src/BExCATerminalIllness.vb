@@ -13,7 +13,7 @@ Public Class BExCATerminalIllness
 
     Public Shared Function processFatalMessages(ByVal l_e_t_messages As RSWAD.BICS_PROV_T_MESSAGE, ByVal l_e_subrc As Integer, ByVal l_e_max_Message As String, Optional ByVal iRFCName As String = "") As Boolean
         Dim l_e_msg As RSWAD.BICS_PROV_MESSAGE
-        Const All_MSG_INFO = False
+        Const All_MSG_INFO As Boolean = False
         If l_e_t_messages.Count = 0 AndAlso l_e_subrc = 0 AndAlso l_e_max_Message = String.Empty Then
             Return False
         End If
@@ -47,7 +47,7 @@ Public Class BExCATerminalIllness
 
     Public Shared Function processFatalMessages(ByVal l_e_t_messages As RZX2.BICS_PROV_T_MESSAGE, ByVal l_e_subrc As Integer, ByVal l_e_max_Message As String, Optional ByVal iRFCName As String = "") As Boolean
         Dim l_e_msg As RZX2.BICS_PROV_MESSAGE
-        Const All_MSG_INFO = False
+        Const All_MSG_INFO As Boolean = False
         If l_e_t_messages.Count = 0 AndAlso l_e_subrc = 0 AndAlso l_e_max_Message = String.Empty Then
             Return False
         End If

@@ -338,6 +338,7 @@ Namespace BExSB
             eInformation = 2
             eWarning = 3
             eErronous = 4
+            eError = eErronous
             eCritical = 5
             eAbend = 10                 'Program abort or similar
             eDark = 6                   'report message / information
