@@ -64,4 +64,7 @@ Public Interface ISelContext
     ''' <remarks></remarks>
     Property AllowExpandCollapse() As Boolean
 
+    ' Set by the query designer.
+    Property AllowContainsPattern() As Boolean
+
 End Interface

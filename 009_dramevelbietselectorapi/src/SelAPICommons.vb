@@ -247,6 +247,22 @@ Public Class SELContextFactory
     End Function
 
     ''' <summary>
+    ''' The query designer's hierarchy context: the hierarchy's key date comes as its external
+    ''' text, and the caller's preset multiplicities stay.
+    ''' </summary>
+    Public Shared Function GetDefaultContextByExtDate(ByVal iCaller As SELTCaller, ByVal iSelectionObjectName As String, ByVal iInfoProviderName As String, _
+                                                      ByVal iHierarchyName As String, ByVal iHierarchyVersion As String, ByVal iHierarchyDateTo As String, _
+                                                      ByVal iHierarchyDateFrom As String, ByVal iHierarchyChangeable As Boolean, _
+                                                      ByVal iTempHierJoinType As String) As SelContext
+
+        Dim iContext As SelContext = GetDefaultContext(iCaller, iSelectionObjectName, iInfoProviderName)
+        iContext.SelectionObject.ActiveHierarchy = New SelHierarchy(iHierarchyName, iHierarchyVersion, iHierarchyDateTo)
+
+        Return iContext
+
+    End Function
+
+    ''' <summary>
     ''' Builds a context from a selection object the caller supplies, and changes that object in
     ''' place rather than copying it. None of the per-caller presets are applied here, so the
     ''' Allow flags and multiplicities stay as the caller set them. SelectorType and
@@ -372,6 +388,8 @@ Public Class SelContext
     Private pSessionHandle As Integer
 
     Private pAllowExpandCollapse As Boolean
+    Public Property AllowContainsPattern As Boolean Implements ISelContext.AllowContainsPattern
+
     Public Property AllowExpandCollapse() As Boolean Implements ISelContext.AllowExpandCollapse
         Get
             Return pAllowExpandCollapse

@@ -321,6 +321,11 @@ Partial Friend Class SelInfoObject : Inherits SelCollectionEntryBase : Implement
     ''' <summary>
     ''' Defines if variables are available for the characteristic
     ''' </summary>
+    Public Property AllowVariableMaintenance As Boolean Implements ISelInfoObject.AllowVariableMaintenance
+    Public Property AllowHierarchyVariables As Boolean Implements ISelInfoObject.AllowHierarchyVariables
+    Public Property AllowOnlyHierarchies As Boolean Implements ISelInfoObject.AllowOnlyHierarchies
+    Public Property QueryDesignTimeReadMode As SELTReadMode Implements ISelInfoObject.QueryDesignTimeReadMode
+
     Public Property AllowVariables() As Boolean Implements ISelInfoObject.AllowVariables
         Get
             Return pAllowVariables

@@ -796,6 +796,12 @@ Public Interface ISelInfoObject
     ''' <remarks></remarks>
     Property AllowVariables() As Boolean
 
+    ' Set by the query designer.
+    Property AllowVariableMaintenance() As Boolean
+    Property AllowHierarchyVariables() As Boolean
+    Property AllowOnlyHierarchies() As Boolean
+    Property QueryDesignTimeReadMode() As SELTReadMode
+
     ''' <summary>
     ''' Get property of allowing trex usage; enabled if user wants to use trex capabilities
     ''' </summary>
