@@ -90,6 +90,13 @@ Public Interface ISelFullSelectedValue
     ''' <remarks></remarks>
     Property HierDateTo() As String
 
+    ' External keys and texts of the hierarchy parts, kept for the query designer.
+    Property HierNameExt() As String
+    Property HierVersionExt() As String
+    Property HierVersionText() As String
+    Property HierDateToExt() As String
+    Property HierDateToText() As String
+
     ''' <summary>
     ''' Low flag of the selected values of a Key Value
     ''' </summary>

@@ -267,6 +267,12 @@ Public Partial Class SelSelectedValue
     ''' HierDateTo, HierName and HierVersion are independent strings. The matching flag
     ''' properties above are separate and are not updated when these change.
     ''' </summary>
+    Public Property HierNameExt As String Implements ISelFullSelectedValue.HierNameExt
+    Public Property HierVersionExt As String Implements ISelFullSelectedValue.HierVersionExt
+    Public Property HierVersionText As String Implements ISelFullSelectedValue.HierVersionText
+    Public Property HierDateToExt As String Implements ISelFullSelectedValue.HierDateToExt
+    Public Property HierDateToText As String Implements ISelFullSelectedValue.HierDateToText
+
     Public Property HierDateTo() As String Implements ISelFullSelectedValue.HierDateTo
         Get
             Return pDateTo
