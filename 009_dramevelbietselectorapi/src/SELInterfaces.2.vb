@@ -5,8 +5,9 @@ Imports dramevel.bi.et.Communication
 
 #Region "ENUMERATIONS"
 ''' <summary>
-''' These enumerations declare no values, so each member takes its position from 0. Inserting or
-''' reordering a member changes the integer of every member after it.
+''' The first members of these enumerations declare no values, so each takes its position from
+''' 0; inserting or reordering one changes the integer of every member after it. The members
+''' after them are the names other callers use, most of them for the same values.
 ''' </summary>
 Public Enum SELTCaller
     None
