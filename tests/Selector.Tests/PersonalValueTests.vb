@@ -54,4 +54,22 @@ Public Class PersonalValueTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UserSettingsSavedAndReadBack()
+        Using New SelectorServer
+            Dim lContext As SelContext = SelectorServer.Context(SELTCaller.ValueHelpTool, "0COUNTRY")
+            lContext.SelectionObject.MaxRows = 50
+            lContext.SelectionObject.UserSetReadMode = SELTReadMode.Dimension
+            lContext.SelectionObject.UserSetPresentationType = SELTPresentation.TextKey
+            lContext.SelectionObject.TextType = SELTTextType.LongText
+            lContext.ValueSource.SaveSettings(lContext.SelectionObject)
+
+            Dim lRead As SelContext = SelectorServer.Context(SELTCaller.ValueHelpTool, "0COUNTRY")
+            lRead.ValueSource.LoadSettings(lRead.SelectionObject)
+            Assert.Equal(50, lRead.SelectionObject.MaxRows)
+            Assert.Equal(SELTReadMode.Dimension, lRead.SelectionObject.UserSetReadMode)
+            Assert.Equal(SELTPresentation.TextKey, lRead.SelectionObject.PresentationType)
+        End Using
+    End Sub
+
 End Class
