@@ -7,7 +7,6 @@ Imports dramevel.bi.et.common
 Imports dramevel.bi.et.analyzer.api
 Imports dramevel.bi.et
 
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass(BExConnect.ClassId, BExConnect.InterfaceId, BExConnect.EventsId)> _
 Public NotInheritable Class BExConnect
 

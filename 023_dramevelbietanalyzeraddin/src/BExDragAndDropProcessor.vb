@@ -80,7 +80,7 @@ Public NotInheritable Class BExDragAndDropProcessor
     ''' Filled by the DetermineDropSource handler. Item Nothing means the cell holds no report item;
     ''' Undefined type means it is no drag or drop target.
     ''' </summary>
-    <CLSComplianceAttribute(False)> Public Class BExDropSource
+    <CLSCompliant(False)> Public Class BExDropSource
         Friend DragDropSourceType As BExDragDropSourceType
         Public Item As BExExcelItem
         Public RangeAddress As String
@@ -434,7 +434,7 @@ Public NotInheritable Class BExDragAndDropProcessor
 
         ' Only a plain left button counts; Shift or Ctrl add bits to wParam and so end any drag.
         ' All drag state is reset here.
-        If Not iWParam = BExWinAPI.MK_LBUTTON Then
+        If Not iWParam = BExWinAPI.cMK_LBUTTON Then
             pDragging = False
             pOldRange = Nothing
             ' An empty address makes the next mouse move treat any cell as new.
@@ -582,7 +582,7 @@ Public NotInheritable Class BExDragAndDropProcessor
                         ' messages can be forwarded with CallWindowProc and the procedure restored
                         ' in Unhook.
                         windowProcedure.OriginalProcedure = BExWinAPI.SetWindowLong _
-                        (excelHandle, BExWinAPI.GWL_WNDPROC, windowProcedure.CurrentProcedure)
+                        (excelHandle, BExWinAPI.cGWL_WNDPROC, windowProcedure.CurrentProcedure)
                         Trace.WriteLine("BExDragAndDropProcessor.Hook: Hooking Handle " & excelHandle.ToString("X") & _
                                         " for Application " & pApplication.WorkbookName & " in Thread: " & Thread.CurrentThread.Name)
                         ' The stored tuple holds a reference to the delegate passed to
@@ -1184,7 +1184,7 @@ Public NotInheritable Class BExDragAndDropProcessor
                 If currentWindowHandle <> 0 Then
                     windowProcedure = CType(pWindowList(currentWindowHandle), BExDragAndDropProcessor.WindowProcedureTuple)
                     'Unhook
-                    result = BExWinAPI.SetWindowLongFromPointer(windowProcedure.Handle, BExWinAPI.GWL_WNDPROC, windowProcedure.OriginalProcedure)
+                    result = BExWinAPI.SetWindowLongFromPointer(windowProcedure.Handle, BExWinAPI.cGWL_WNDPROC, windowProcedure.OriginalProcedure)
                     Trace.WriteLine( _
                         "BExDragAndDropProcessor.UnHook: Unhooking Handle " & _
                         windowProcedure.Handle.ToString("X") & "Application: " & pApplication.WorkbookName & _
@@ -1237,23 +1237,23 @@ Public NotInheritable Class BExDragAndDropProcessor
 
 
         Select Case iMessage
-            Case BExWinAPI.WM_MOUSELEAVE
+            Case BExWinAPI.cWM_MOUSELEAVE
                 'Mouse cursor left the screen
                 Return ProcessWindowsMessageMouseLeave(iWindowHandle, iMessage, iwParam, ilParam)
 
-            Case BExWinAPI.WM_NCHITTEST
+            Case BExWinAPI.cWM_NCHITTEST
                 Return ProcessWindowsMessageNCHitTest(iWindowHandle, iMessage, iwParam, ilParam)
 
-            Case BExWinAPI.WM_MOUSEMOVE
+            Case BExWinAPI.cWM_MOUSEMOVE
                 Return ProcessWindowsMessageMouseMove(iWindowHandle, iMessage, iwParam, ilParam)
 
-            Case BExWinAPI.WM_LBUTTONDOWN
+            Case BExWinAPI.cWM_LBUTTONDOWN
                 Return ProcessWindowsMessageLButtonDown(iWindowHandle, iMessage, iwParam, ilParam)
 
-            Case BExWinAPI.WM_LBUTTONUP
+            Case BExWinAPI.cWM_LBUTTONUP
                 Return ProcessWindowsMessageLButtonUp(iWindowHandle, iMessage, iwParam, ilParam)
 
-            Case BExWinAPI.WM_SETCURSOR
+            Case BExWinAPI.cWM_SETCURSOR
                 Return ProcessWindowsMessageSetCursor(iWindowHandle, iMessage, iwParam, ilParam)
 
             Case Else

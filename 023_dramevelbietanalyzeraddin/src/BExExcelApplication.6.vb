@@ -14,9 +14,9 @@ Partial Public Class BExExcelApplication
 
 
 #Region "Events"
-    Public Event SelectionChanged As SelectionChangedEventHandler
-    Public Event DoubleClick As DoubleClickEventHandler
-    Public Event F4ValueHelp As F4ValueHelpEventHandler
+    Friend Event SelectionChanged As SelectionChangedEventHandler
+    Friend Event DoubleClick As DoubleClickEventHandler
+    Friend Event F4ValueHelp As F4ValueHelpEventHandler
 #End Region
 
     ' name of the type library reference that is removed from the workbook's VBA project

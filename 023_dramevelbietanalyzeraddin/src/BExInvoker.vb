@@ -3,10 +3,8 @@ Imports System.Windows.Forms
 ''' <summary>
 ''' Invokes a Modal form on behalf of a non-Managed Visual Basic COM Object.
 ''' </summary>
-<System.Runtime.InteropServices.GuidAttribute("33B63846-3A00-4C6D-8B69-A21BA78BFC22"), _
- Microsoft.VisualBasic.ComClass("33B63846-3A00-4C6D-8B69-A21BA78BFC22", "B1251A88-C8F6-4236-B608-28FC286E55A1", _
- "539656DE-EC39-4AFE-82EF-3B334B53075C")> _
- <System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> Public Class BExInvoker
+<Microsoft.VisualBasic.ComClass("33B63846-3A00-4C6D-8B69-A21BA78BFC22", "B1251A88-C8F6-4236-B608-28FC286E55A1", _
+ "539656DE-EC39-4AFE-82EF-3B334B53075C")> Public Class BExInvoker
 #Region "COM GUIDs"
 	' These  GUIDs provide the COM identity for this class 
 	' and its COM interfaces. If you change them, existing 

@@ -587,6 +587,20 @@ Partial Friend NotInheritable Class BExMenu
         SetDesignModeButton()
     End Sub
 
+    ''' <summary>
+    ''' Wires the toolbar button with the tag to ClickHandler and gives it its text and picture;
+    ''' psButtonMap holds the button so that its Click stays wired.
+    ''' </summary>
+    Private Shared Sub AttachButton(ByVal iTag As String, ByVal iText As String, ByVal iToolbar As Office.CommandBar, ByVal iImage As BExImage)
+        Dim lButton As Office.CommandBarButton = CType(iToolbar.Controls.Item(iTag), Office.CommandBarButton)
+        lButton.Caption = iText
+        lButton.TooltipText = iText
+        lButton.Picture = SetPicture(iImage)
+        lButton.Mask = SetPictureMask(iImage)
+        AddHandler lButton.Click, AddressOf ClickHandler
+        psButtonMap(iTag) = lButton
+    End Sub
+
     Friend Shared Sub AttachToolbar()
 
         Dim lStart As Long = DateTime.Now.Ticks
