@@ -11,5 +11,6 @@ Friend Interface IQDDisposable
     ''' itself.
     ''' </summary>
     Delegate Sub IsDisposingEventHandler(ByVal iSender As IQDCollectionEntry, ByVal iEventArgs As QDaDisposeEventArgs)
+    Event IsDisposing As IsDisposingEventHandler
 
 End Interface

@@ -217,7 +217,7 @@ Class QDbCommandExpand
 #End Region
 
 #Region " Description "
-    Default Public Overrides ReadOnly Property Description(ByVal iDescriptionType As QDgGlobal.QDeDescriptionType) As String
+    Default Public Overrides ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
         Get
             Dim lValue As String
             Dim lViewNode As QDbViewNode
@@ -507,7 +507,7 @@ Class QDbCommandExpandAll
 #End Region
 
 #Region " Description "
-    Default Public Overrides ReadOnly Property Description(ByVal iDescriptionType As QDgGlobal.QDeDescriptionType) As String
+    Default Public Overrides ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
         Get
             Dim lValue As String
             Dim lViewNode As QDbViewNode

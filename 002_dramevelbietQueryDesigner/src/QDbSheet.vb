@@ -2118,7 +2118,7 @@ End Function
     '----------------------------------------------------------------------------------
     ''' <summary>Adds drilldowns to header.</summary>
     '----------------------------------------------------------------------------------
-    Public Overrides Function ToDisplayHeader(ByVal cView As dramevel.bi.et.common.ui.IQDView, ByVal iDisplayContext As QDbDisplayContext) As QueryDesigner.QDeToDisplayResult
+    Public Overrides Function ToDisplayHeader(ByVal cView As IQDView, ByVal iDisplayContext As QDbDisplayContext) As QueryDesigner.QDeToDisplayResult
         ' Header info only if called from, e.g., save or open dialogs.
         If iDisplayContext.AreaType = QDeAreaType.WhereUsedInfo Then
             ' Where-used listings show no header for the sheet.
@@ -2134,7 +2134,7 @@ End Function
     ''' <param name="iDisplayContext">Written to copy.</param>
     ''' <remarks></remarks>
     '----------------------------------------------------------------------------------
-    Public Overrides Function ToDisplayDetail(ByVal cView As dramevel.bi.et.common.ui.IQDView, _
+    Public Overrides Function ToDisplayDetail(ByVal cView As IQDView, _
     ByVal iDisplayContext As QDbDisplayContext) As QueryDesigner.QDeToDisplayResult
         ' Strip display context.
         If iDisplayContext.AreaType = QDeAreaType.PropertySelector Then

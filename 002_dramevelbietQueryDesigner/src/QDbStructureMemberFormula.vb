@@ -93,16 +93,16 @@ Public Shadows Property ParentStructure() As QDbStructure Implements IQDStructur
     End Set
 End Property
 
-Public Shadows Property ParentMember() As Communication.IQDStructureMember Implements Communication.IQDStructureMember.ParentMember
+Public Shadows Property ParentMember() As IQDStructureMember Implements IQDStructureMember.ParentMember
     Get
         Return mStructureMember.ParentMember
     End Get
-    Set(ByVal Value As Communication.IQDStructureMember)
+    Set(ByVal Value As IQDStructureMember)
         mStructureMember.ParentMember = Value
     End Set
 End Property
 
-Public Shadows ReadOnly Property ChildMembers() As QDcElement Implements Communication.IQDStructureMember.ChildMembers
+Public Shadows ReadOnly Property ChildMembers() As QDcElement Implements IQDStructureMember.ChildMembers
     Get
         Return mStructureMember.ChildMembers
     End Get
@@ -379,7 +379,7 @@ Public Overrides Function ReleaseAccessLevel(ByVal iLevel As QDeAccess) As Boole
     Return mStructureMember.ReleaseAccessLevel(iLevel)
 End Function
 
-Public Overridable Function IsChild(ByVal iParent As Communication.IQDStructureMember) As Boolean
+Public Overridable Function IsChild(ByVal iParent As IQDStructureMember) As Boolean
     Return mStructureMember.IsChild(iParent)
 End Function
 
@@ -559,7 +559,7 @@ End Property
 
 
 
-Private Function CreateInverse() As Communication.IQDFormulaInverse Implements Communication.IQDFormulaInverse.CreateInverse
+Private Function CreateInverse() As IQDFormulaInverse Implements IQDFormulaInverse.CreateInverse
     ' The new inverse only shares the parent structure. It is not yet a child or part of the
     ' structure's Using list; GroupAdd handles the latter.
     Dim Result As New QDbStructureMemberFormula(True)
@@ -567,7 +567,7 @@ Private Function CreateInverse() As Communication.IQDFormulaInverse Implements C
     Return Result
 End Function
 
-Public Function GetInvertableTokens() As QDcElement Implements Communication.IQDFormulaInverse.GetInvertableTokens
+Public Function GetInvertableTokens() As QDcElement Implements IQDFormulaInverse.GetInvertableTokens
     GetInvertableTokens = New QDcElement(QDgGlobal.DisplayClassAndMethod())
 
     For Each lToken As QDbFormulaToken In Tokens
@@ -582,7 +582,7 @@ Public Function GetInvertableTokens() As QDcElement Implements Communication.IQD
     Next
 End Function
 
-Public Function Group() As QDcElement Implements Communication.IQDFormulaInverse.Group
+Public Function Group() As QDcElement Implements IQDFormulaInverse.Group
     Group = New QDcElement("QDbStructureMemberFormula::Group")
     For Each lStructureMember As IQDStructureMember In ChildMembers
         ' The group holds only inverse children that name this formula as their ParentMember.
@@ -615,11 +615,11 @@ Public Property GroupIndexOf(ByVal iFormulaInverse As IQDFormulaInverse) As Inte
     End Set
 End Property
 
-Public Property GroupParent() As Communication.IQDFormulaInverse Implements Communication.IQDFormulaInverse.GroupParent
+Public Property GroupParent() As IQDFormulaInverse Implements IQDFormulaInverse.GroupParent
     Get
         Return ParentMember
     End Get
-    Set(ByVal Value As Communication.IQDFormulaInverse)
+    Set(ByVal Value As IQDFormulaInverse)
         ParentMember = Value
     End Set
 End Property

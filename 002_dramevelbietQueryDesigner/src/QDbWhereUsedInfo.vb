@@ -46,6 +46,12 @@ Partial Friend Class QDbWhereUsedInfo
         End Set
     End Property
 
+    Private gChildren As QDcWhereUsedInfo
+    Private mObjectType As String = ""
+    Private mObjectTypeText As String = ""
+    Private mObjectName As String = ""
+    Private mObjectText As String = ""
+
     Private Function mChildren() As QDcWhereUsedInfo
         ' The child collection is created on first use, so Children, Add and Deps never see
         ' Nothing.

@@ -21,7 +21,7 @@ Friend Class QDcUsingList
     mIsWhereUsed = iIsWhereUsed
   End Sub
 
-  Protected Overrides Sub IsDisposingHandler(ByVal iSender As common.appl.IQDCollectionEntry, ByVal iEventArgs As common.appl.QDaDisposeEventArgs)
+  Protected Overrides Sub IsDisposingHandler(ByVal iSender As IQDCollectionEntry, ByVal iEventArgs As QDaDisposeEventArgs)
     ' Membership is taken before the base handler runs, because that handler may drop the entry;
     ' only a drop it caused is mirrored on the other side.
     Dim containsIsDisposing = Me.Contains(iSender)

@@ -408,7 +408,7 @@ Partial Friend Class QDfMain
         End Get
     End Property
 
-    Public Overrides ReadOnly Property UndoRedoViewer() As QueryDesigner.Tools.QDbUndoRedoViewer
+    Public Overrides ReadOnly Property UndoRedoViewer() As QDbUndoRedoViewer
         Get
             Return Me.mUndoRedoViewer
         End Get

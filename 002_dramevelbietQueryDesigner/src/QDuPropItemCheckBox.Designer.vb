@@ -14,10 +14,10 @@ Partial Friend Class QDuPropItemCheckBox
 
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents oCheckbox As dramevel.bi.et.common.QDiCheckBox
+    Friend WithEvents oCheckbox As QDiCheckBox
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.oCheckbox = New dramevel.bi.et.common.QDiCheckBox
+        Me.oCheckbox = New QDiCheckBox
         CType(Me.oDefault, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.oCheckbox, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()

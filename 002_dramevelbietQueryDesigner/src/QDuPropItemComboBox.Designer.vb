@@ -15,9 +15,9 @@ Partial Friend Class QDuPropItemComboBox
     Private components As System.ComponentModel.IContainer
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Me.oClientPanel = New dramevel.bi.et.common.QDiPanel
+        Me.oClientPanel = New QDiPanel
         Me.oButtonVariable = New dramevel.bi.et.common.QDuButtonVariable
-        Me.oDropDown = New dramevel.bi.et.common.QDiComboBox
+        Me.oDropDown = New QDiComboBox
         CType(Me.oDefault, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.oClientPanel.SuspendLayout()
         CType(Me, System.ComponentModel.ISupportInitialize).BeginInit()
