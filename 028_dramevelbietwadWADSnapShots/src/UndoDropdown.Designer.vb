@@ -20,11 +20,11 @@ Partial Class UndoDropdown
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(UndoDropdown))
-        Me.cmbAll = New dramevel.bi.et.wad.ui.Controls.BExImageListBox()
-        Me.btnAll = New dramevel.bi.et.wad.ui.Forms.Button()
+        Me.cmbAll = New dramevel.bi.et.common.BExControls2.BExImageListBox()
+        Me.btnAll = New System.Windows.Forms.Button()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.btnUndo = New dramevel.bi.et.wad.ui.Forms.Button()
-        Me.btnRedo = New dramevel.bi.et.wad.ui.Forms.Button()
+        Me.btnUndo = New System.Windows.Forms.Button()
+        Me.btnRedo = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'cmbAll

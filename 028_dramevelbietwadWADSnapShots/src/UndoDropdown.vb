@@ -2,7 +2,7 @@ Imports dramevel.bi.et.common
 Imports dramevel.bi.et.wad.ui
 
 Public Class UndoDropdown
-    Inherits dramevel.bi.et.wad.ui.Forms.UserControl
+    Inherits System.Windows.Forms.UserControl
 
     Protected WithEvents oController As UDController
     Public Property Controller() As UDController

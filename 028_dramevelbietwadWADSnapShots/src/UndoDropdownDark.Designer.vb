@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class UndoDropdownDark
-    Inherits dramevel.bi.et.wad.ui.Forms.Form
+    Inherits System.Windows.Forms.Form
 
     'Form überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -11,15 +11,15 @@
         End If
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents btnAll As dramevel.bi.et.wad.ui.Forms.Button
+    Friend WithEvents btnAll As System.Windows.Forms.Button
 
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents cmbAll As dramevel.bi.et.wad.ui.Controls.BExImageListBox
-    Friend WithEvents btnUndo As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents btnRedo As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents Button1 As dramevel.bi.et.wad.ui.Forms.Button
+    Friend WithEvents cmbAll As dramevel.bi.et.common.BExControls2.BExImageListBox
+    Friend WithEvents btnUndo As System.Windows.Forms.Button
+    Friend WithEvents btnRedo As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
 
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich.
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.
@@ -28,12 +28,12 @@
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(UndoDropdownDark))
-        Me.cmbAll = New dramevel.bi.et.wad.ui.Controls.BExImageListBox
-        Me.btnAll = New dramevel.bi.et.wad.ui.Forms.Button
+        Me.cmbAll = New dramevel.bi.et.common.BExControls2.BExImageListBox
+        Me.btnAll = New System.Windows.Forms.Button
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.btnUndo = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.btnRedo = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.Button1 = New dramevel.bi.et.wad.ui.Forms.Button
+        Me.btnUndo = New System.Windows.Forms.Button
+        Me.btnRedo = New System.Windows.Forms.Button
+        Me.Button1 = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'cmbAll

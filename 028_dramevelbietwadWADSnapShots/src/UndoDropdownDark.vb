@@ -5,7 +5,7 @@ Option Explicit On
 ''' Dialog that shows one UDChain and moves it by undo, redo or a chosen position.
 ''' </summary>
 Public Class UndoDropdownDark
-    Inherits dramevel.bi.et.wad.ui.Forms.Form
+    Inherits System.Windows.Forms.Form
 
     Protected WithEvents oController As UDController
 
@@ -78,7 +78,7 @@ Public Class UndoDropdownDark
                 di = Color.Beige
             End If
             myDesc = dramevel.bi.et.common.BExTextServices.ReplaceSAPParameters(oStepInformation.OperationText, oStepInformation.Parameters)
-            cmbAll.Add(0, New dramevel.bi.et.wad.ui.Controls.BExComboItem(oStepInformation.UserPosition.ToString, UndoDropdownPanel.MakeUserString(oStepInformation, myDesc), di), oStepInformation.UserPosition.ToString)
+            cmbAll.Add(0, New dramevel.bi.et.common.BExControls2.BExComboItem(oStepInformation.UserPosition.ToString, UndoDropdownPanel.MakeUserString(oStepInformation, myDesc), di), oStepInformation.UserPosition.ToString)
         Next
 
         mUpdating = True 'changes in combobox led to further changes by event handler (triggers recursion) 
@@ -99,44 +99,44 @@ Public Class UndoDropdownDark
         If Not otbbUNDO Is Nothing Then otbbUNDO.Enabled = btnUndo.Enabled
     End Sub
 
-    Protected omnuREDO As dramevel.bi.et.wad.ui.Forms.MenuItem
-    Protected omnuUNDO As dramevel.bi.et.wad.ui.Forms.MenuItem
+    Protected omnuREDO As System.Windows.Forms.MenuItem
+    Protected omnuUNDO As System.Windows.Forms.MenuItem
 
-    Protected otbbREDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
-    Protected otbbUNDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Protected otbbREDO As System.Windows.Forms.ToolBarButton
+    Protected otbbUNDO As System.Windows.Forms.ToolBarButton
 
-    Public Property mnuRedo() As dramevel.bi.et.wad.ui.Forms.MenuItem
+    Public Property mnuRedo() As System.Windows.Forms.MenuItem
         Get
             Return omnuREDO
         End Get
-        Set(ByVal value As dramevel.bi.et.wad.ui.Forms.MenuItem)
+        Set(ByVal value As System.Windows.Forms.MenuItem)
             omnuREDO = value
         End Set
     End Property
 
-    Public Property mnuUNDO() As dramevel.bi.et.wad.ui.Forms.MenuItem
+    Public Property mnuUNDO() As System.Windows.Forms.MenuItem
         Get
             Return omnuUNDO
         End Get
-        Set(ByVal value As dramevel.bi.et.wad.ui.Forms.MenuItem)
+        Set(ByVal value As System.Windows.Forms.MenuItem)
             omnuUNDO = value
         End Set
     End Property
 
-    Public Property tbbRedo() As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Public Property tbbRedo() As System.Windows.Forms.ToolBarButton
         Get
             Return otbbREDO
         End Get
-        Set(ByVal value As dramevel.bi.et.wad.ui.Forms.ToolBarButton)
+        Set(ByVal value As System.Windows.Forms.ToolBarButton)
             otbbREDO = value
         End Set
     End Property
 
-    Public Property tbbUNDO() As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Public Property tbbUNDO() As System.Windows.Forms.ToolBarButton
         Get
             Return otbbUNDO
         End Get
-        Set(ByVal value As dramevel.bi.et.wad.ui.Forms.ToolBarButton)
+        Set(ByVal value As System.Windows.Forms.ToolBarButton)
             otbbUNDO = value
         End Set
     End Property

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Partial Class UndoDropdownPanel
-    Inherits dramevel.bi.et.wad.ui.Forms.UserControl
+    Inherits System.Windows.Forms.UserControl
 
     'Required by the Windows Form Designer 
     Private components As System.ComponentModel.IContainer
@@ -9,12 +9,12 @@ Partial Class UndoDropdownPanel
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents cmbAll As dramevel.bi.et.wad.ui.Controls.BExImageListBox
-    Friend WithEvents ToolBar1 As dramevel.bi.et.wad.ui.Forms.ToolBar
-    Friend WithEvents tbbALL As dramevel.bi.et.wad.ui.Forms.ToolBarButton
-    Friend WithEvents tbbUNDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
-    Friend WithEvents tbbREDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
-    Friend WithEvents Panel1 As dramevel.bi.et.wad.ui.Forms.Panel
+    Friend WithEvents cmbAll As dramevel.bi.et.common.BExControls2.BExImageListBox
+    Friend WithEvents ToolBar1 As System.Windows.Forms.ToolBar
+    Friend WithEvents tbbALL As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbbUNDO As System.Windows.Forms.ToolBarButton
+    Friend WithEvents tbbREDO As System.Windows.Forms.ToolBarButton
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
 
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -28,13 +28,13 @@ Partial Class UndoDropdownPanel
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Me.cmbAll = New dramevel.bi.et.wad.ui.Controls.BExImageListBox
+        Me.cmbAll = New dramevel.bi.et.common.BExControls2.BExImageListBox
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
-        Me.ToolBar1 = New dramevel.bi.et.wad.ui.Forms.ToolBar
-        Me.tbbUNDO = New dramevel.bi.et.wad.ui.Forms.ToolBarButton
-        Me.tbbREDO = New dramevel.bi.et.wad.ui.Forms.ToolBarButton
-        Me.tbbALL = New dramevel.bi.et.wad.ui.Forms.ToolBarButton
-        Me.Panel1 = New dramevel.bi.et.wad.ui.Forms.Panel
+        Me.ToolBar1 = New System.Windows.Forms.ToolBar
+        Me.tbbUNDO = New System.Windows.Forms.ToolBarButton
+        Me.tbbREDO = New System.Windows.Forms.ToolBarButton
+        Me.tbbALL = New System.Windows.Forms.ToolBarButton
+        Me.Panel1 = New System.Windows.Forms.Panel
         Me.Panel1.SuspendLayout()
         Me.SuspendLayout()
         '

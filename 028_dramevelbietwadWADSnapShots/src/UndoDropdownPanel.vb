@@ -84,7 +84,7 @@ Public Class UndoDropdownPanel
                 iSDropDown = ReplaceSAPParameters(iSI.OperationText, iSI.Parameters)
                 ' Inserting at index 0 reverses the order, so the newest step is first. Step i
                 ' ends at combo index Count - 1 - i.
-                cmbAll.Add(0, New dramevel.bi.et.wad.ui.Controls.BExComboItem(iSI.UserPosition.ToString, MakeUserString(iSI, iSDropDown), c), iSI.UserPosition.ToString)
+                cmbAll.Add(0, New dramevel.bi.et.common.BExControls2.BExComboItem(iSI.UserPosition.ToString, MakeUserString(iSI, iSDropDown), c), iSI.UserPosition.ToString)
                 mStepSplitter.Add(iSI.UserPosition, MakeUserString(iSI, iSDropDown))
             Next
             ' Suppresses cmbAll_SelectedIndexChanged, so setting the selection here does not call
@@ -143,24 +143,24 @@ Public Class UndoDropdownPanel
     Protected omnuREDO As BarItem
     Protected omnuUNDO As BarItem
 
-    Public Property ToolbarButtonREDO() As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Public Property ToolbarButtonREDO() As System.Windows.Forms.ToolBarButton
         Get
             Return otbbREDO
         End Get
-        Set(ByVal Value As dramevel.bi.et.wad.ui.Forms.ToolBarButton)
+        Set(ByVal Value As System.Windows.Forms.ToolBarButton)
             otbbREDO = Value
         End Set
     End Property
-    Public Property ToolbarButtonUNDO() As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Public Property ToolbarButtonUNDO() As System.Windows.Forms.ToolBarButton
         Get
             Return otbbUNDO
         End Get
-        Set(ByVal Value As dramevel.bi.et.wad.ui.Forms.ToolBarButton)
+        Set(ByVal Value As System.Windows.Forms.ToolBarButton)
             otbbUNDO = Value
         End Set
     End Property
-    Protected otbbREDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
-    Protected otbbUNDO As dramevel.bi.et.wad.ui.Forms.ToolBarButton
+    Protected otbbREDO As System.Windows.Forms.ToolBarButton
+    Protected otbbUNDO As System.Windows.Forms.ToolBarButton
 
 
     Protected WithEvents opmnuREDO As ParentBarItem

@@ -1,0 +1,28 @@
+Namespace Global.dramevel.bi.et.common.appl
+
+    ''' <summary>
+    ''' The application log that callers name as common.appl.Log; its Trace and Debug halves are
+    ''' the classes of this part.
+    ''' </summary>
+    Public Class Log
+
+        Public Enum Level
+            Assert
+            WARNING
+            Information
+            Verbose
+        End Enum
+
+        Public Shared TraceLevel As Level
+
+        Public Class Trace
+            Inherits Global.dramevel.bi.et.wad.log.Trace
+        End Class
+
+        Public Class Debug
+            Inherits Global.dramevel.bi.et.wad.log.Debug
+        End Class
+
+    End Class
+
+End Namespace
