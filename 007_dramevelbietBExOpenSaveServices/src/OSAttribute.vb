@@ -58,7 +58,7 @@ Friend Class OSAttribute
     ''' Compares all three fields by value, unlike the reference match used when selecting in
     ''' the combo box.
     ''' </summary>
-    Public ReadOnly Property IsEqual(ByVal piOther As OSAttribute) As Boolean
+    Default Public ReadOnly Property IsEqual(ByVal piOther As OSAttribute) As Boolean
         Get
             If piOther Is Nothing Then Return False
             If Key <> piOther.Key Then Return False

@@ -1994,7 +1994,7 @@ Partial Friend Class OSDialogForm
             Return
         End If
 
-        Dim lPrefix As String = mController(fi.ViewID).Caption
+        Dim lPrefix As String = mController.Views(fi.ViewID).Caption
 
         Dim lAccessibleDescription As String
 

@@ -1,5 +1,9 @@
 Public Enum OSDataProvType
     System70
+    FromSystem = System70
+    FileSystem = System70
+    DATAPROV_BAPI = System70
+    eReal = System70
 End Enum
 
 ''' <summary>
@@ -9,6 +13,7 @@ End Enum
 Public Enum OSFolderView
     Favorites
     Roles
+    Types
 End Enum
 
 Friend Enum OSFolderType
@@ -123,3 +128,8 @@ Public Structure OSPostProcSaveAsNewResult
     Dim HistoryEntryUpdated As Boolean
     Dim FolderEntryUpdated As Boolean
 End Structure
+
+''' <summary>Rows of the extended search: all three attribute rows.</summary>
+Friend Enum OSSearchOptions
+    All = 3
+End Enum

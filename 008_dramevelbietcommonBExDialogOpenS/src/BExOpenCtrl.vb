@@ -846,7 +846,7 @@ Friend Class BExOpenCtrl
 		Dim lProperties As New RSZW_PROPERTIESTable()
 		Dim lEXPORT_Table As New RSZW_EPAR_OOBJGETTable()
 		Dim lTreeNodes As New RSZW_TREENODESTable()
-		Dim lCommunicationRoles As New RZX2rfc()
+		Dim lCommunicationRoles As New RZX2standalone()
 		Dim lINPUT As New RSZW_IPAR_OOBJGET()
 
 		TreeView(2)

@@ -503,7 +503,7 @@ Friend Class BExSaveForm
         ' The tree UID packs the role into characters 1 to 30 and the node into characters 31 to
         ' 40. For a 40-character UID, Role is the first 30 characters and Node the last 10. If the
         ' UID is 30 characters or shorter, Role is the whole UID and Node is empty.
-        pSavedObject.Role = Left(iTreeItem.UID, 30)
+        pSavedObject.Role = Strings.Left(iTreeItem.UID, 30)
         pSavedObject.Node = Mid(iTreeItem.UID, 31, 10)
         ' Folder actions are allowed on any node except an existing object picked while object
         ' selection is on.
@@ -662,7 +662,7 @@ Friend Class BExSaveForm
         ' The favorites root cannot be deleted: its role starts with "SAP_BW__FAVORITES_" and its
         ' node is "0000000001". This test uses Role and Node from the last tree click and runs
         ' before the selection check.
-        If Left(pSavedObject.Role, 18) = "SAP_BW__FAVORITES_" And pSavedObject.Node = "0000000001" Then
+        If Strings.Left(pSavedObject.Role, 18) = "SAP_BW__FAVORITES_" And pSavedObject.Node = "0000000001" Then
             MsgBox(BExTextPool.R3Text("ID_OS30_MSG_ROOT_DELETE", "The root node cannot be deleted"), 0 + 0, BExTextPool.R3Text("ID_OS30_MSG_ROOT_DELETE_HEADING", "Root node cannot be deleted"))
             Exit Sub
         End If

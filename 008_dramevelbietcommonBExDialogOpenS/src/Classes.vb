@@ -18,7 +18,7 @@ Public Class ButtonArray
     Public ReadOnly HostForm As Form
 
     ''' <summary>
-    ''' Each new button goes to index 0, so the most recently added button is GetButton(0) and
+    ''' Each new button goes to index 0, so the most recently added button is Item(0) and
     ''' earlier buttons move up one index.
     ''' </summary>
     Public Sub AddNewButton(ByVal iButton As Button)
@@ -34,7 +34,7 @@ Public Class ButtonArray
     ''' <summary>
     ''' Index 0 is the last button added. An index outside the list throws.
     ''' </summary>
-    Default Public ReadOnly Property GetButton(ByVal Index As Integer) As Button
+    Default Public ReadOnly Property Item(ByVal Index As Integer) As Button
         Get
             Return CType(List.Item(Index), Button)
         End Get

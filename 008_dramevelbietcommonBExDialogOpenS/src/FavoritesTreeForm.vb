@@ -112,7 +112,7 @@ Friend Class FavoritesTreeForm
 			IPAR_NODE_PROPERTIES_Item.MODE = "F"
 			' The node key holds the role in characters 1 to 30 and the node in characters 31 to
 			' 40. For a 40-character key, ROLE gets the first 30 characters and NODE the last 10.
-			IPAR_NODE_PROPERTIES_Item.ROLE = Left(pSelectedNode.Key, 30)
+			IPAR_NODE_PROPERTIES_Item.ROLE = Strings.Left(pSelectedNode.Key, 30)
 			IPAR_NODE_PROPERTIES_Item.NODE = Mid(pSelectedNode.Key, 31, 10)
 			IPAR_NODE_PROPERTIES_Item.TEXT = FolderName
 			IPAR_NODE_PROPERTIES.Add(IPAR_NODE_PROPERTIES_Item)
@@ -346,7 +346,7 @@ Friend Class FavoritesTreeForm
 		Dim IPAR_NODE_PROPERTIES_Item As New RZX2_IPAR_NODE_PROPERTIES
 		' The key is split the same way as in CreateFolder.
 		IPAR_NODE_PROPERTIES_Item.MODE = "D"
-		IPAR_NODE_PROPERTIES_Item.ROLE = Left(pSelectedNode.Key, 30)
+		IPAR_NODE_PROPERTIES_Item.ROLE = Strings.Left(pSelectedNode.Key, 30)
 		IPAR_NODE_PROPERTIES_Item.NODE = Mid(pSelectedNode.Key, 31, 10)
 		IPAR_NODE_PROPERTIES.Add(IPAR_NODE_PROPERTIES_Item)
 		

@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Friend Class FolderNameForm
+Partial Friend Class FolderNameForm
 #Region "Windows Form Designer generated code "
     Public Sub New()
         MyBase.New()

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports dramevel.bi.et.Communication.BExTextPool
 
-Friend Class FolderNameForm
+Partial Friend Class FolderNameForm
 	Inherits System.Windows.Forms.Form
 	
 	

@@ -30,7 +30,7 @@ Partial Class RolesTreeForm
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.cmdOK = New System.Windows.Forms.Button
-        Me.RolesTree = New dramevel.bi.et.common.BExControls.xBExTableTree
+        Me.RolesTree = New xBExTableTree
         Me.SuspendLayout()
         '
         'cmdCancel
@@ -95,5 +95,5 @@ Partial Class RolesTreeForm
     End Sub
     Public WithEvents cmdCancel As System.Windows.Forms.Button
     Public WithEvents cmdOK As System.Windows.Forms.Button
-    Public WithEvents RolesTree As dramevel.bi.et.common.BExControls.xBExTableTree
+    Public WithEvents RolesTree As xBExTableTree
 End Class

@@ -37,6 +37,33 @@ Namespace BExObjects
         Miniapp
         URL
         PortalCatalog
+        BExObjectTypeAtrMD
+        BExObjectTypeQueryCondition
+        BExObjectTypeTemplateWebI
+        BExObjectTypeCompoundQuery
+        BExObjectTypeFilterMD
+        BExObjectTypeDocument
+        BExObjectTypeWorkbookTemplate
+        BExObjectTypeXcelsius
+        BExObjectTypePageTemplate
+        BExBroadcastSetting
+        BExBWProcessChain
+        UndefinedType = Undefined
+        BExObjectTypeQuery = Query
+        BExObjectTypeWorkbook = ExcelWorkbook
+        BExObjectTypeInfoProvider = InfoProvider
+        BExObjectTypeVariable = BExVariable
+        BExObjectTypeFilter = BExFilter
+        BExQueryView = QueryView
+        BExWorkbook = ExcelWorkbook
+        BExWebApplication = BExWebTemplate
+        PFCGRole = PortalRole
+        eQuery = Query
+        eQueryView = QueryView
+        eWorkbook = ExcelWorkbook
+        eWebTemplateBase = BExWebTemplate
+        ePlanningSequence = BExPlanningSequence
+        ePPFBase = BExPlanningFunc
 
     End Enum
 
