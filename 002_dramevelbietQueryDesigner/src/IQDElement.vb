@@ -1,0 +1,5 @@
+Friend Interface IQDElement
+
+    ReadOnly Property IsKeyfigure As Boolean
+
+End Interface ' IQDElement

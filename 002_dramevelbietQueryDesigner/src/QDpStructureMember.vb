@@ -1,0 +1,65 @@
+Option Explicit On
+Option Strict On
+
+''' <summary>
+''' A property holding the UID of a member of a structure; the members of that structure are the
+''' values allowed.
+''' </summary>
+Friend Class QDpStructureMember
+    Inherits QDpEnumeratorBase
+
+    Public Const Nil As String = ""
+
+    Private mStructure As QDbStructure
+
+    Protected Overrides Sub Init()
+        pValuesAllowedRestricted = True
+        pCharacteristic = QDmMetaBase.MetaStructure
+    End Sub
+
+    Public Sub New(ByVal iOwner As IQDCollectionEntry, ByVal iPropertyName As String)
+        MyBase.New(iOwner, iPropertyName)
+    End Sub
+
+    Public Property [Structure]() As QDbStructure
+        Get
+            Return mStructure
+        End Get
+        Set(ByVal Value As QDbStructure)
+            mStructure = Value
+        End Set
+    End Property
+
+    Public Overrides Function ValuesAllowed() As QDcValue
+        QDmMetaBase.MetaStructure.Structure = mStructure
+        Return MyBase.ValuesAllowed()
+    End Function
+
+End Class
+
+''' <summary>
+''' A structure member property that also allows all members of the structure ("ALL").
+''' </summary>
+Friend Class QDpStructureMemberAll
+    Inherits QDpStructureMember
+
+    Public Const All As String = "ALL"
+
+    Protected Overrides Sub Init()
+        pValuesAllowedRestricted = True
+        pCharacteristic = QDmMetaBase.MetaStructureAll
+    End Sub
+
+    Public Sub New(ByVal iOwner As IQDCollectionEntry, ByVal iPropertyName As String)
+        MyBase.New(iOwner, iPropertyName)
+    End Sub
+
+    Public Overrides Function ValuesAllowed() As QDcValue
+        QDmMetaBase.MetaStructureAll.Structure = [Structure]
+        Dim lValues As QDcValue = New QDcValue(pCharacteristic, QDgGlobal.DisplayClassAndMethod)
+        pCharacteristic.GetValues(False)
+        lValues.AddRange(pCharacteristic.Values, True)
+        Return lValues
+    End Function
+
+End Class
