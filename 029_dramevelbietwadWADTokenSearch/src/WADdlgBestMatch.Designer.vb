@@ -1,5 +1,5 @@
 Partial Class WADdlgBestMatch
-    Inherits dramevel.bi.et.wad.ui.Forms.Form
+    Inherits System.Windows.Forms.Form
 
     'Das Formular überschreibt den Löschvorgang, um die Komponentenliste zu bereinigen.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -14,45 +14,45 @@ Partial Class WADdlgBestMatch
     'Wird vom Windows Form-Designer benötigt.
     Private components As System.ComponentModel.IContainer
 
-    Friend WithEvents btnIgnore As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents btnCorrect As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents lsvParameters As dramevel.bi.et.wad.ui.Forms.ListView
-    Friend WithEvents lcoCaption As dramevel.bi.et.wad.ui.Forms.ColumnHeader
-    Friend WithEvents lcoParameter As dramevel.bi.et.wad.ui.Forms.ColumnHeader
-    Friend WithEvents lcoQual As dramevel.bi.et.wad.ui.Forms.ColumnHeader
-    Friend WithEvents btnHelp As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents btnIgnoreAll As dramevel.bi.et.wad.ui.Forms.Button
-    Friend WithEvents pnlBottom As dramevel.bi.et.wad.ui.Forms.Panel
-    Friend WithEvents pnlTop As dramevel.bi.et.wad.ui.Forms.Panel
-    Friend WithEvents pctTopLogo As dramevel.bi.et.wad.ui.Forms.PictureBox
-    Friend WithEvents txtTopName As dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-    Friend WithEvents txtTopDescription As dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-    Friend WithEvents pnlObjectInfo As dramevel.bi.et.wad.ui.Forms.Panel
-    Friend WithEvents txtObjectInfo As dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-    Friend WithEvents txtObjectLongText As dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-    Friend WithEvents pctObjectLogo As dramevel.bi.et.wad.ui.Forms.PictureBox
+    Friend WithEvents btnIgnore As Syncfusion.Windows.Forms.ButtonAdv
+    Friend WithEvents btnCorrect As Syncfusion.Windows.Forms.ButtonAdv
+    Friend WithEvents lsvParameters As System.Windows.Forms.ListView
+    Friend WithEvents lcoCaption As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lcoParameter As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lcoQual As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnHelp As Syncfusion.Windows.Forms.ButtonAdv
+    Friend WithEvents btnIgnoreAll As Syncfusion.Windows.Forms.ButtonAdv
+    Friend WithEvents pnlBottom As System.Windows.Forms.Panel
+    Friend WithEvents pnlTop As System.Windows.Forms.Panel
+    Friend WithEvents pctTopLogo As System.Windows.Forms.PictureBox
+    Friend WithEvents txtTopName As System.Windows.Forms.Label
+    Friend WithEvents txtTopDescription As System.Windows.Forms.Label
+    Friend WithEvents pnlObjectInfo As System.Windows.Forms.Panel
+    Friend WithEvents txtObjectInfo As System.Windows.Forms.Label
+    Friend WithEvents txtObjectLongText As System.Windows.Forms.Label
+    Friend WithEvents pctObjectLogo As System.Windows.Forms.PictureBox
     'Hinweis: Die folgende Prozedur ist für den Windows Form-Designer erforderlich
     'Das Bearbeiten ist mit dem Windows Form-Designer möglich.  
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(WADdlgBestMatch))
-        Me.btnIgnore = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.btnCorrect = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.lsvParameters = New dramevel.bi.et.wad.ui.Forms.ListView
-        Me.lcoParameter = New dramevel.bi.et.wad.ui.Forms.ColumnHeader
-        Me.lcoCaption = New dramevel.bi.et.wad.ui.Forms.ColumnHeader
-        Me.lcoQual = New dramevel.bi.et.wad.ui.Forms.ColumnHeader
-        Me.btnHelp = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.btnIgnoreAll = New dramevel.bi.et.wad.ui.Forms.Button
-        Me.pnlBottom = New dramevel.bi.et.wad.ui.Forms.Panel
-        Me.pnlTop = New dramevel.bi.et.wad.ui.Forms.Panel
-        Me.pctTopLogo = New dramevel.bi.et.wad.ui.Forms.PictureBox
-        Me.txtTopName = New dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-        Me.txtTopDescription = New dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-        Me.pnlObjectInfo = New dramevel.bi.et.wad.ui.Forms.Panel
-        Me.txtObjectInfo = New dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-        Me.txtObjectLongText = New dramevel.bi.et.wad.ui.Forms.AccessibleLabel
-        Me.pctObjectLogo = New dramevel.bi.et.wad.ui.Forms.PictureBox
+        Me.btnIgnore = New Syncfusion.Windows.Forms.ButtonAdv
+        Me.btnCorrect = New Syncfusion.Windows.Forms.ButtonAdv
+        Me.lsvParameters = New System.Windows.Forms.ListView
+        Me.lcoParameter = New System.Windows.Forms.ColumnHeader
+        Me.lcoCaption = New System.Windows.Forms.ColumnHeader
+        Me.lcoQual = New System.Windows.Forms.ColumnHeader
+        Me.btnHelp = New Syncfusion.Windows.Forms.ButtonAdv
+        Me.btnIgnoreAll = New Syncfusion.Windows.Forms.ButtonAdv
+        Me.pnlBottom = New System.Windows.Forms.Panel
+        Me.pnlTop = New System.Windows.Forms.Panel
+        Me.pctTopLogo = New System.Windows.Forms.PictureBox
+        Me.txtTopName = New System.Windows.Forms.Label
+        Me.txtTopDescription = New System.Windows.Forms.Label
+        Me.pnlObjectInfo = New System.Windows.Forms.Panel
+        Me.txtObjectInfo = New System.Windows.Forms.Label
+        Me.txtObjectLongText = New System.Windows.Forms.Label
+        Me.pctObjectLogo = New System.Windows.Forms.PictureBox
         Me.pnlBottom.SuspendLayout()
         Me.pnlTop.SuspendLayout()
         Me.pnlObjectInfo.SuspendLayout()
