@@ -81,6 +81,7 @@ Public Class BExApplication
         ExcelShapeDrawing = 15006
         DeserializingMetaData = 15007
         DeserializingResult = 15008
+        CreateResult = 15009
     End Enum
 
     Public Enum BExStatisticHandleType
@@ -88,6 +89,7 @@ Public Class BExApplication
         Item = 1
         Dialog = 2
         DataProvider = 3
+        AverageTimeValue = 4
     End Enum
 
     Public Property Description() As String
@@ -1064,10 +1066,10 @@ Public Class BExApplication
 
         Dim myVariableContainer As BExDeSer_VariableContainer
         Dim myVariableDefinitions As New ArrayList
-        Dim myDefinition As BExDeSer_VariableDefinition
-        Dim myVarId As BExDeSer_VarId
-        Dim myVariableValues As BExDeSer_VariableValues
-        Dim myVariableValue As BExDeSer_Value
+        Dim myDefinition As variables.BExDeSer_VariableDefinition
+        Dim myVarId As variables.BExDeSer_VarId
+        Dim myVariableValues As variables.BExDeSer_VariableValues
+        Dim myVariableValue As variables.BExDeSer_Value
         Dim myVariableValuesArray As New ArrayList
         Dim myVariableValuesListArray As New ArrayList
         Dim myRow As System.Data.DataRow
@@ -1086,7 +1088,7 @@ Public Class BExApplication
             myDefinition.VPARSEL = "M"
             myDefinition.VTXT = CType(myRow(15), String)
             myVariableDefinitions.Add(myDefinition)
-            myVariableContainer.Definitions = CType(myVariableDefinitions.ToArray(GetType(BExDeSer_VariableDefinition)), BExDeSer_VariableDefinition())
+            myVariableContainer.Definitions = CType(myVariableDefinitions.ToArray(GetType(variables.BExDeSer_VariableDefinition)), variables.BExDeSer_VariableDefinition())
 
         Next
 
@@ -1108,9 +1110,9 @@ Public Class BExApplication
             myVarId.HANDLE = "0000"
             myVariableValues.VAR_ID = myVarId
             myVariableValuesArray.Add(myVariableValue)
-            myVariableValues.Values = CType(myVariableValuesArray.ToArray(GetType(BExDeSer_Value)), BExDeSer_Value())
+            myVariableValues.Values = CType(myVariableValuesArray.ToArray(GetType(variables.BExDeSer_Value)), variables.BExDeSer_Value())
             myVariableValuesListArray.Add(myVariableValues)
-            myVariableContainer.Values = CType(myVariableValuesListArray.ToArray(GetType(BExDeSer_VariableValues)), BExDeSer_VariableValues())
+            myVariableContainer.Values = CType(myVariableValuesListArray.ToArray(GetType(variables.BExDeSer_VariableValues)), variables.BExDeSer_VariableValues())
 
         Next
 

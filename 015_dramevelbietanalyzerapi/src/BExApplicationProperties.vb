@@ -50,6 +50,7 @@ Public NotInheritable Class BExApplicationProperties
         Always
         Add
         Never
+        StyleOff
     End Enum
 
 #End Region

@@ -114,5 +114,6 @@ Public Class BExCells
 #End Region
 
     Private pCel As IDictionary
+    Private pRequest As BExRequest
 
 End Class

@@ -59,7 +59,7 @@ Public Class BExCondition
     ''' pCon is assigned last. ElementUId and Text read through pCon, so they fail until this method
     ''' has completed.
     ''' </summary>
-    Friend Sub CreateFromDeSer(ByVal iDeSerCon As dramevel.bi.et.analyzer.communication.BExDeSer_Con, ByRef iCon() As dramevel.bi.et.analyzer.communication.BExDeSer_Con, ByRef iFac() As dramevel.bi.et.analyzer.communication.BExDeSer_Fac, ByVal iEltuid As String)
+    Friend Sub CreateFromDeSer(ByVal iDeSerCon As BExDeSer_Con, ByRef iCon() As BExDeSer_Con, ByRef iFac() As BExDeSer_Fac, ByVal iEltuid As String)
 
         pELTUID = iEltuid
         pDescription = iDeSerCon.DESCRIPTION
@@ -74,7 +74,7 @@ Public Class BExCondition
         ' get referenced characteristics
         pDimensions = New Hashtable()
 
-        Dim con As dramevel.bi.et.analyzer.communication.BExDeSer_Con
+        Dim con As BExDeSer_Con
 
         ' Every record with this ELTUID adds its IOBJNM, whatever its CONTYPE. If two records name
         ' the same characteristic, Hashtable.Add throws.
@@ -112,7 +112,7 @@ Public Class BExCondition
     ''' Adds the record as it was loaded, not one rebuilt from the fields, so the state sent back is
     ''' the loaded one.
     ''' </summary>
-    Friend Function Serialize(ByVal iCon As ArrayList, ByVal iFac As ArrayList) As dramevel.bi.et.analyzer.communication.BExDeSer_Con
+    Friend Function Serialize(ByVal iCon As ArrayList, ByVal iFac As ArrayList) As BExDeSer_Con
         iCon.Add(pCon)
         iFac.AddRange(pFactors.FacList)
     End Function
@@ -143,7 +143,7 @@ Public Class BExCondition
     ''' Maps the ACTIVE code: "L" to ListGeometry, "X" to Active, "" to Inactive, "C" to Rivalry and
     ''' "V" to Variable. Any other code is raised through BExXMessage.
     ''' </summary>
-    Private Sub SetConditionState(ByVal iDeSerCon As dramevel.bi.et.analyzer.communication.BExDeSer_Con)
+    Private Sub SetConditionState(ByVal iDeSerCon As BExDeSer_Con)
         Select Case iDeSerCon.ACTIVE
             Case "L"
                 pActive = BExConditionState.ListGeometry
@@ -186,7 +186,7 @@ Public Class BExCondition
     Private pRequest As BExRequest
 
     Private pStatic As Boolean
-    Private pCon As dramevel.bi.et.analyzer.communication.BExDeSer_Con
+    Private pCon As BExDeSer_Con
 
 #End Region
 

@@ -32,10 +32,10 @@ Public Class BExConditions
     ''' which then gathers its other records itself. The collection must start empty for these ids,
     ''' because an id already in pDic makes Add throw.
     ''' </summary>
-    Friend Sub CreateFromDeSer(ByRef iCon() As dramevel.bi.et.analyzer.communication.BExDeSer_Con, ByRef iFac() As dramevel.bi.et.analyzer.communication.BExDeSer_Fac, ByVal iRequest As BExRequest)
+    Friend Sub CreateFromDeSer(ByRef iCon() As BExDeSer_Con, ByRef iFac() As BExDeSer_Fac, ByVal iRequest As BExRequest)
         
         Dim Con As BExCondition
-        Dim conDeser As dramevel.bi.et.analyzer.communication.BExDeSer_Con
+        Dim conDeser As BExDeSer_Con
 
         ' A null array leaves the collection empty.
         If Not iCon Is Nothing Then

@@ -33,7 +33,7 @@ Public Class BExDataProviders
 	Private pDic As IDictionary = New Hashtable
 
 #Region "Properties"
-	Public ReadOnly Property Item(ByVal iName As String) As BExDataProvider
+	Default Public ReadOnly Property Item(ByVal iName As String) As BExDataProvider
 		Get
 			' A name that is not in the table returns Nothing instead of raising an error.
 			Return CType(pDic.Item(iName), BExDataProvider)

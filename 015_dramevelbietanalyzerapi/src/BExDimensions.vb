@@ -70,7 +70,7 @@ Public Class BExDimensions
     ''' <summary>Accesses the dimension using its InfoObject name.</summary>
     ''' <param name="iInfoObject">The unique name of the InfoObject.</param>
     ''' <returns>The dimension object with the given InfoObject name.</returns>
-    Public ReadOnly Property Item(ByVal iInfoObject As String) As BExDimension
+    Default Public ReadOnly Property Item(ByVal iInfoObject As String) As BExDimension
         Get
             ' A Nothing name skips the Contains call, which a Hashtable rejects for a null key,
             ' and the property returns Nothing. An unknown name also returns Nothing.

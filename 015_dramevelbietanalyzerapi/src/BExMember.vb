@@ -489,10 +489,10 @@ Public Class BExMember
         Members.Dimension.Request.DataProvider.Application.ThrowServerStateNeeded()
         ' The server identifies the member to remove by its CHAVL, the data provider name and the
         ' workbook name.
-        params.Add(XMLTagsConst.CTS_CMD, "REMOVE_MEMBER")
-        params.Add(XMLTagsConst.CTS_MEMBER, pMem.CHAVL)
-        params.Add(XMLTagsConst.CTS_DATA_PROVIDER, Members.Dimension.Request.DataProvider.Name)
-        params.Add(XMLTagsConst.CTS_WORKBOOK_NAME, Members.Dimension.Request.DataProvider.Application.Name)
+        params.Add(BExConstants.cParameterCmd, "REMOVE_MEMBER")
+        params.Add(BExConstants.cParameterMember, pMem.CHAVL)
+        params.Add(BExConstants.cParameterDataProviderName, Members.Dimension.Request.DataProvider.Name)
+        params.Add(BExConstants.cParameterApplicationName, Members.Dimension.Request.DataProvider.Application.Name)
         Members.Dimension.Request.DataProvider.Application.Process(params)
         ' do not WaitForStateChangeIfNotComplete(if state become complete the member is really '
         ' deleted and the event could no more be catch, but in this case we have already deletet
