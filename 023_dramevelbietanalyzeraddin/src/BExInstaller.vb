@@ -95,7 +95,7 @@ Imports System.Security
     ''' Here, first Entries are made to the registry to call  BExAddins late-bound and no global registration is necessary.
     ''' Secondly, all 3rd-labeled components are made available in the global assembly cache to avoid collisions under .Net by installing more than one BExAnalyzer.
     ''' </remarks>
-    Public Sub Install()
+    Public Overloads Sub Install()
         ' The order matters because failures are handled differently. A COM registration failure
         ' is only logged and the next steps still run. A counter failure propagates and skips the
         ' GAC step.
