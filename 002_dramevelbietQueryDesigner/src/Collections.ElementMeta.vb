@@ -216,7 +216,7 @@ Friend Class QDcElementMeta
     ''' <summary>
     ''' Key always returns the debug id and ignores assignments, so an entry's key never changes.
     ''' </summary>
-    Public Property Key As String
+    Public Property Key As String Implements IQDCollectionEntry.Key
         Get
             Return pDebugId
         End Get

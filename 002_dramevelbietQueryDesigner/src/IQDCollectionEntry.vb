@@ -12,5 +12,7 @@ Friend Interface IQDCollectionEntry
     ''' details.
     ''' </summary>
     Delegate Sub KeyChangedEventHandler(ByVal iSender As IQDCollectionEntry, ByVal iEventArgs As QDaKeyChangedEventArgs)
+    Event KeyChanged As KeyChangedEventHandler
+    Property Key As String
 
 End Interface

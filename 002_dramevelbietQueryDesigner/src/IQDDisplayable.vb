@@ -14,6 +14,8 @@ Friend Interface IQDDisplayable
     ''' the caller's list.
     ''' </summary>
     Delegate Sub ViewsGetEventHandler(ByVal iSource As Object, ByVal cViewList As QDcView)
+    Event RedisplayNecessary As RedisplayNecessaryEventHandler
+    Event ViewsGet As ViewsGetEventHandler
 
     ' only called for root elements
     Sub OnViewsGet(ByRef cViewList As QDcView)

@@ -4,5 +4,7 @@ Friend Interface IQDNamedObject
 
     '' wenn sich der Text geändert hat 
     Event RedisplayNecessary(ByVal iSource As Object, ByVal iEventArgs As QDaChangeDetailEventArgs)
+    Property Name As String
+    ReadOnly Property LowHighFlag As QDeLowHighFlag
 
 End Interface ' IQDNamedObject

@@ -12,6 +12,7 @@ Friend Interface IQDStructureMember
     ''' Takes copy info, so the Uid written out may differ from the Uid property.
     ''' </summary>
     Function UidGet(ByVal iToTableInfo As QDbCopyInfo) As String
+    Property ParentStructure As QDbStructure
     Property ParentMember As IQDStructureMember
     ReadOnly Property ChildMembers As QDcElement
     ReadOnly Property IsKeyfigure As Boolean

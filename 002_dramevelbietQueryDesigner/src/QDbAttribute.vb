@@ -551,7 +551,7 @@ Friend Class QDbCalculatedKeyfigure
       Return QDmMetaBase.MetaKeyfigure
     End Get
   End Property
-  Public Function DisplayCharacteristic(ByVal iView As IQDView) As QDbCharacteristic
+  Public Function DisplayCharacteristic(ByVal iView As IQDView) As QDbCharacteristic Implements IQDValueType.DisplayCharacteristic
     Return QDmMetaBase.MetaKeyfigure
   End Function
   ''' <summary>
@@ -657,7 +657,7 @@ Friend Class QDbCalculatedKeyfigure
   ''' exception aggregation. Other tokens are ignored, and an empty token list gives True. The
   ''' loop stops at the first refusal.
   ''' </summary>
-  Public Function CallLateAllowed() As Boolean Implements IQDCallLate.CallLateAllowed
+  Public Function CallLateAllowed() As Boolean
     Dim retAllowed As Boolean = True
     Dim lCallLate As IQDCallLate = Nothing
     Dim lLineNumber As QDbFormulaLine = Nothing

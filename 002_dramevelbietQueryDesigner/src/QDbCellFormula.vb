@@ -173,7 +173,7 @@ Friend Class QDbCellFormula
 #Region " Section: Table Exchange "
 
     Protected Overrides Sub FromTable(ByVal isCel As RSZ_X_CEL, _
-                                      ByVal iElements As QDcElement)
+                                      ByVal iElements As QDcElement) Implements IQDCell.FromTable
 
         ' The formula part is read before the cell part.
         MyBase.FromTable(isCel, iElements)
@@ -207,7 +207,7 @@ Friend Class QDbCellFormula
 
 
     Protected Overrides Function ToTable(ByVal isEltDir As RSZ_X_ELTDIR, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
 
         ' When the base write fails, the cell part is not written and the function returns the
         ' Boolean default, False.
@@ -232,7 +232,7 @@ Friend Class QDbCellFormula
     End Function
 
     Protected Overrides Function ToTable(ByVal isCel As RSZ_X_CEL, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
 
         ' The base result is discarded; only the cell helper's result is returned.
         MyBase.ToTable(isCel, iToTableInfo)
@@ -410,7 +410,7 @@ Friend Class QDbCellFormula
     ''' Collects the cell operands of this formula whose resolved input mode is "U". Tokens that
     ''' refer to non-cell objects are skipped.
     ''' </summary>
-    Public Function GetInvertableTokens() As QDcElement
+    Public Function GetInvertableTokens() As QDcElement Implements IQDFormulaInverse.GetInvertableTokens
         Dim lResult As QDcElement
         Dim lToken As QDbFormulaToken
         Dim lModelObject As QDbElement
@@ -435,7 +435,7 @@ Friend Class QDbCellFormula
     ''' Returns the inverse formulas whose GroupParent is this formula, in the order of the
     ''' sheet's external-cell Using list. Members that are not inverse are left out.
     ''' </summary>
-    Public Function Group() As QDcElement
+    Public Function Group() As QDcElement Implements IQDFormulaInverse.Group
         Dim lResult As New QDcElement("QDbCellFormula::Group")
         Dim lElement As QDbElement
         Dim lFormulaInverse As IQDFormulaInverse
@@ -516,13 +516,13 @@ Friend Class QDbCellFormula
         End Set
     End Property
 
-    Public Overrides ReadOnly Property IsInverse() As Boolean
+    Public Overrides ReadOnly Property IsInverse() As Boolean Implements IQDFormulaInverse.IsInverse
         Get
             Return MyBase.IsInverse
         End Get
     End Property
 
-    Public Overrides Function IsInvertable() As Boolean
+    Public Overrides Function IsInvertable() As Boolean Implements IQDFormulaInverse.IsInvertable
         Return MyBase.IsInvertable
     End Function
 
@@ -543,7 +543,7 @@ Friend Class QDbCellFormula
     ''' the display filter.
     ''' </summary>
     ''' <returns>List with elements</returns>
-    Public Overrides Function GetSwitchDependencies() As QDcElement
+    Public Overrides Function GetSwitchDependencies() As QDcElement Implements IQDCell.GetSwitchDependencies
 
         GetSwitchDependencies = MyBase.GetSwitchDependencies()
 

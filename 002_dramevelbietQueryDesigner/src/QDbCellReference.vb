@@ -167,7 +167,7 @@ Friend Class QDbCellReference
 #Region " Section: Table Exchange "
 
     Protected Overrides Sub FromTable(ByVal isCel As RSZ_X_CEL, _
-                                      ByVal iElements As QDcElement)
+                                      ByVal iElements As QDcElement) Implements IQDCell.FromTable
 
         MyBase.FromTable(isCel, iElements)
 
@@ -184,7 +184,7 @@ Friend Class QDbCellReference
 
 
     Protected Overrides Function ToTable(ByVal isEltDir As RSZ_X_ELTDIR, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
 
         ' When the base write fails, the cell part is not written and the function returns
         ' False.
@@ -209,7 +209,7 @@ Friend Class QDbCellReference
     End Function
 
     Protected Overrides Function ToTable(ByVal isCel As RSZ_X_CEL, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
         Dim lResult As Boolean
 
         ' The base result is discarded.
@@ -384,7 +384,7 @@ Friend Class QDbCellReference
     ''' the display filter.
     ''' </summary>
     ''' <returns>List with elements</returns>
-    Public Overrides Function GetSwitchDependencies() As QDcElement
+    Public Overrides Function GetSwitchDependencies() As QDcElement Implements IQDCell.GetSwitchDependencies
 
         GetSwitchDependencies = MyBase.GetSwitchDependencies()
 

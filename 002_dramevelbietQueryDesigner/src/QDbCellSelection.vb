@@ -187,7 +187,7 @@ Friend Class QDbCellSelection
 #Region " Section: Table Exchange "
 
     Protected Overrides Sub FromTable(ByVal isCel As RSZ_X_CEL, _
-                                      ByVal iElements As QDcElement)
+                                      ByVal iElements As QDcElement) Implements IQDCell.FromTable
 
         MyBase.FromTable(isCel, iElements)
 
@@ -214,7 +214,7 @@ Friend Class QDbCellSelection
 
 
     Protected Overrides Function ToTable(ByVal isEltDir As RSZ_X_ELTDIR, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
 
         ' When the base write fails, the cell part is not written and the function returns
         ' False.
@@ -239,7 +239,7 @@ Friend Class QDbCellSelection
     End Function
 
     Protected Overrides Function ToTable(ByVal isCel As RSZ_X_CEL, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDCell.ToTable
 
         ' The base result is discarded; only the cell helper's result is returned.
         MyBase.ToTable(isCel, iToTableInfo)
@@ -421,7 +421,7 @@ Friend Class QDbCellSelection
     ''' the display filter.
     ''' </summary>
     ''' <returns>List with elements</returns>
-    Public Overrides Function GetSwitchDependencies() As QDcElement
+    Public Overrides Function GetSwitchDependencies() As QDcElement Implements IQDCell.GetSwitchDependencies
 
         GetSwitchDependencies = MyBase.GetSwitchDependencies()
 

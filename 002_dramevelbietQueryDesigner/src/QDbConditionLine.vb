@@ -274,19 +274,19 @@ Friend Class QDbConditionLine
   ''' <summary>
   ''' Declared only to satisfy the interface; this class never raises it.
   ''' </summary>
-  Private Event RedisplayNecessary1() Implements IQDNamedObject.RedisplayNecessary
+  Private Event RedisplayNecessary1 As IQDNamedObject.RedisplayNecessaryEventHandler Implements IQDNamedObject.RedisplayNecessary
 
   ''' <summary>
   '''   Returns the name.
   ''' </summary>
-  Public ReadOnly Property Text() As QDpText Implements IQDNamedObject.Text
+  Public ReadOnly Property Text() As QDpText
     Get
       Return mText
     End Get
   End Property
 
 
-  Public Sub ElementsGet(ByVal cElements As QDcElement, Optional ByVal iType As Type = Nothing) Implements IQDNamedObject.ElementsGet
+  Public Sub ElementsGet(ByVal cElements As QDcElement, Optional ByVal iType As Type = Nothing)
     Dim aElement As QDbElement
 
     ' High is read through the property, so it is Nothing unless the operator is "BT" or "NB".
@@ -309,7 +309,7 @@ Friend Class QDbConditionLine
 
 
   Public Sub ExchangeElementDetail(ByVal iElementSource As QDbElement, ByVal iElementTarget As QDbElement, _
-                                   ByVal iCopyInfo As QDbCopyInfo) Implements IQDNamedObject.ExchangeElementDetail
+                                   ByVal iCopyInfo As QDbCopyInfo)
     ' Elements are compared by reference, and both members can point to the same source, so both
     ' may be replaced.
     If StrMem1Element Is iElementSource Then

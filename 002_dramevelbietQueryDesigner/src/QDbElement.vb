@@ -2883,7 +2883,7 @@ Imports Syncfusion.Windows.Forms.Grid
         Return uElement
     End Function
 
-    Public Overridable ReadOnly Property LowHighFlag() As QDeLowHighFlag
+    Public Overridable ReadOnly Property LowHighFlag() As QDeLowHighFlag Implements IQDNamedObject.LowHighFlag
         Get
             Return QDeLowHighFlag.UID
         End Get

@@ -23,13 +23,13 @@ Class QDbExceptionValue
         End Get
     End Property
 
-    Public ReadOnly Property LowHighFlag() As QDeLowHighFlag
+    Public ReadOnly Property LowHighFlag() As QDeLowHighFlag Implements IQDNamedObject.LowHighFlag
         Get
             LowHighFlag = QDeLowHighFlag.UID
         End Get
     End Property
 
-    Public Property Name() As String
+    Public Property Name() As String Implements IQDNamedObject.Name
         Get
             Return Key
         End Get

@@ -1067,6 +1067,18 @@ Friend MustInherit Class QDbFormula
         End Set
     End Property
 
+    Private ReadOnly Property IQDPropertiesKeyfigure_ScalingFactor() As QDpScalingFactor Implements IQDPropertiesKeyfigure.ScalingFactor
+        Get
+            Return ScalingFactor
+        End Get
+    End Property
+
+    Private ReadOnly Property IQDPropertiesKeyfigure_DecimalPlaces() As QDpDecimalPlaces Implements IQDPropertiesKeyfigure.DecimalPlaces
+        Get
+            Return DecimalPlaces
+        End Get
+    End Property
+
     Public Shadows ReadOnly Property Text() As QDpText
         Get
             Return MyBase.Text

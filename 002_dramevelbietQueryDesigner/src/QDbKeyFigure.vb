@@ -212,6 +212,12 @@ Friend Class QDbKeyFigure
         End Get
     End Property
 
+    Private ReadOnly Property IQDElement_IsKeyfigure() As Boolean Implements IQDElement.IsKeyfigure
+        Get
+            Return True
+        End Get
+    End Property
+
     Public Function DisplayCharacteristic(ByVal iView As IQDView) As QDbCharacteristic Implements IQDValueType.DisplayCharacteristic
         Return QDmMetaBase.MetaKeyfigure
     End Function

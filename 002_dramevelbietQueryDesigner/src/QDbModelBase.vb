@@ -27,22 +27,22 @@ Friend MustInherit Partial Class QDbModelBase
         ViewsGetEvent = Nothing
     End Sub
 
-    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler
+    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler Implements IQDDisposable.IsDisposing
     Protected Overridable Sub OnIsDisposing(ByVal iEventArgs As QDaDisposeEventArgs)
         RaiseEvent IsDisposing(Me, iEventArgs)
     End Sub
 
-    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler
+    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler Implements IQDCollectionEntry.KeyChanged
     Protected Overridable Sub OnKeyChanged(ByVal iEventArgs As QDaKeyChangedEventArgs)
         RaiseEvent KeyChanged(Me, iEventArgs)
     End Sub
 
-    Public Event RedisplayNecessary As IQDDisplayable.RedisplayNecessaryEventHandler
+    Public Event RedisplayNecessary As IQDDisplayable.RedisplayNecessaryEventHandler Implements IQDDisplayable.RedisplayNecessary
     Public Overridable Sub OnRedisplayNecessary(ByVal iEventArgs As QDaChangeDetailEventArgs)
         RaiseEvent RedisplayNecessary(Me, iEventArgs)
     End Sub
 
-    Public Event ViewsGet As IQDDisplayable.ViewsGetEventHandler
+    Public Event ViewsGet As IQDDisplayable.ViewsGetEventHandler Implements IQDDisplayable.ViewsGet
     Protected Overridable Sub OnViewsGet(ByRef cViewlist As QDcView) Implements IQDDisplayable.OnViewsGet
         ' ByRef lets the first call create the list, so all ViewsGet subscribers add to the
         ' same list.
@@ -185,7 +185,7 @@ Friend MustInherit Partial Class QDbModelBase
 
 #Region "Key, Text, IconId, ToDisplay"
     Protected pKey As String
-    Public Overridable Overloads Property Key() As String Implements IQDDisplayable.Key
+    Public Overridable Overloads Property Key() As String Implements IQDDisplayable.Key, IQDCollectionEntry.Key
         Get
             Return pKey
         End Get

@@ -251,13 +251,13 @@ Friend Class QDbNamedObject
         End Get
     End Property
 
-    Public Overridable ReadOnly Property Name() As QDpName
+    Public Overridable ReadOnly Property Name() As QDpName Implements IQDProperties.Name
         Get
             Return pName
         End Get
     End Property
 
-    Public Overridable Property _Name() As String Implements IQDCollectionEntry.Key
+    Public Overridable Property _Name() As String Implements IQDCollectionEntry.Key, IQDNamedObject.Name, IQDProperties.Name
         Get
             Return pName.Value
         End Get
@@ -296,7 +296,12 @@ Friend Class QDbNamedObject
         End Get
     End Property
 
-    Public Overridable ReadOnly Property LowHighFlag() As QDeLowHighFlag
+    ''' <summary>A named object takes no property values from a parent.</summary>
+    Public Overridable Function PropertyParent(ByVal iProperty As QDpPropertyBase) As Object Implements IQDPropertyProvider.PropertyParent
+        Return Nothing
+    End Function
+
+    Public Overridable ReadOnly Property LowHighFlag() As QDeLowHighFlag Implements IQDNamedObject.LowHighFlag
         Get
             Return QDeLowHighFlag.InfoObject
         End Get

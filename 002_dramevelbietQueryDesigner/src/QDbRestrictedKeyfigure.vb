@@ -225,7 +225,7 @@ Friend Class QDbRestrictedKeyfigure
 #Region "IQDValueType Implementation"
 
     <Browsable(False)> _
-    Public ReadOnly Property Characteristic() As QDbCharacteristic Implements IQDValueType.Characteristic
+    Public ReadOnly Property Characteristic() As QDbCharacteristic
         Get
             Return QDmMetaBase.MetaKeyfigure
         End Get

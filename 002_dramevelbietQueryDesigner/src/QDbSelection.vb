@@ -95,7 +95,7 @@ Friend MustInherit Class QDbSelection
         End Get
     End Property
 
-    Public Overrides ReadOnly Property IsKeyfigure() As Boolean
+    Public Overrides ReadOnly Property IsKeyfigure() As Boolean Implements IQDElement.IsKeyfigure
         Get
             ' Recomputed on every read. The field only caches the latest result.
             Me.pIsKeyfigure = False
@@ -1358,6 +1358,19 @@ Friend MustInherit Class QDbSelection
             MyBase.Name.Value = Value
         End Set
     End Property
+
+    Private ReadOnly Property IQDPropertiesKeyfigure_ScalingFactor() As QDpScalingFactor Implements IQDPropertiesKeyfigure.ScalingFactor
+        Get
+            Return ScalingFactor
+        End Get
+    End Property
+
+    Private ReadOnly Property IQDPropertiesKeyfigure_DecimalPlaces() As QDpDecimalPlaces Implements IQDPropertiesKeyfigure.DecimalPlaces
+        Get
+            Return DecimalPlaces
+        End Get
+    End Property
+
     '********************************************************
     '* Text
     '********************************************************
@@ -1370,7 +1383,7 @@ Friend MustInherit Class QDbSelection
 
 #Region "QDPropertyBase Parent property"
     'Get the Parent
-    Public Overridable Function PropertyParent(ByVal iProperty As QDpPropertyBase) As Object
+    Public Overridable Function PropertyParent(ByVal iProperty As QDpPropertyBase) As Object Implements IQDPropertyProvider.PropertyParent
         ' Properties resolve against the key figure. This is Nothing when no space line is a
         ' key figure.
         Return Me.Keyfigure

@@ -598,7 +598,7 @@ Implements IQDPropertyProvider
 #End Region
 
 #Region "ToDisplayHeader, ToDisplayDetail, ToDisplayViewGet, ContextMenu, IsMultiSelectAllowed"
-   Private ReadOnly Property Item(ByVal iDisplayContext As QDbDisplayContext) As String Implements IQDDisplayable.Item
+   Private ReadOnly Property Item(ByVal iDisplayContext As QDbDisplayContext) As String
       Get
          Return ""
       End Get
@@ -610,7 +610,7 @@ Implements IQDPropertyProvider
       End Get
    End Property
 
-   Private Property ExpandOnNextRefresh() As Boolean Implements IQDDisplayable.ExpandOnNextRefresh
+   Private Property ExpandOnNextRefresh() As Boolean
       Get
          Return False
       End Get
@@ -618,27 +618,27 @@ Implements IQDPropertyProvider
       End Set
    End Property
 
-   Private ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String Implements IQDDisplayable.Description
+   Private ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
       Get
          Return ""
       End Get
    End Property
 
-   Private ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
+   Private ReadOnly Property IconId() As Integer
       Get
          Return -1
       End Get
    End Property
 
    'Actual area type
-   Private Property EditOnNextRefresh() As QDeAreaType Implements IQDDisplayable.EditOnNextRefresh
+   Private Property EditOnNextRefresh() As QDeAreaType
       Get
          EditOnNextRefresh = QDeAreaType.Nil
       End Get
       Set(ByVal Value As QDeAreaType)
       End Set
    End Property
-   Private Property FocusOnNextRefresh() As QDeAreaType Implements IQDDisplayable.FocusOnNextRefresh
+   Private Property FocusOnNextRefresh() As QDeAreaType
       Get
          FocusOnNextRefresh = QDeAreaType.Nil
       End Get
@@ -647,7 +647,7 @@ Implements IQDPropertyProvider
    End Property
 
 
-   Private ReadOnly Property ActionSource() As IQDDisplayable Implements IQDDisplayable.ActionSource
+   Private ReadOnly Property ActionSource() As IQDDisplayable
       Get
          Return Nothing
       End Get
@@ -814,7 +814,7 @@ Implements IQDPropertyProvider
 #End Region
 
 #Region "IsReloaded"
-   Private Property IsReloaded() As Boolean Implements IQDDisplayable.IsReloaded
+   Private Property IsReloaded() As Boolean
       Get
          Return False
       End Get

@@ -64,7 +64,7 @@ Protected Overrides Property psElementNumber() As Integer
     End Set
 End Property
 
-Public Shadows Property Uid() As String
+Public Shadows Property Uid() As String Implements IQDStructureMember.Uid
     Get
         Return MyBase.Uid
     End Get
@@ -192,7 +192,7 @@ Friend Overrides Sub FromTable(ByVal isEltDir As RSZ_X_ELTDIR, ByVal iElements A
     End If
 End Sub
 
-Protected Overrides Sub FromTable(ByVal isEltProp As RSZ_X_ELTPROP, ByVal iElements As QDcElement)
+Protected Overrides Sub FromTable(ByVal isEltProp As RSZ_X_ELTPROP, ByVal iElements As QDcElement) Implements IQDStructureMember.FromTable
     MyBase.FromTable(isEltProp, iElements)
     mStructureMember.FromTable(isEltProp, iElements)
 End Sub
@@ -214,7 +214,7 @@ Public Overrides Sub RepairFinish()
     mStructureMember.RepairFinish()
 End Sub
 
-Public Overrides Function UidGet(ByVal iToTableInfo As QDbCopyInfo) As String
+Public Overrides Function UidGet(ByVal iToTableInfo As QDbCopyInfo) As String Implements IQDStructureMember.UidGet
 
     Return MyBase.UidGet(iToTableInfo)
 End Function
@@ -228,7 +228,7 @@ Protected Overrides Function ToTable(ByVal isEltDir As Communication.RZX0.RSZ_X_
     End If
 End Function
 
-Protected Overrides Function ToTable(ByVal isEltProp As Communication.RZX0.RSZ_X_ELTPROP, ByVal iToTableInfo As QDbCopyInfo) As Boolean
+Protected Overrides Function ToTable(ByVal isEltProp As Communication.RZX0.RSZ_X_ELTPROP, ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDStructureMember.ToTable
     ToTable = MyBase.ToTable(isEltProp, iToTableInfo)
     If ToTable Then
         ToTable = mStructureMember.ToTable(isEltProp, iToTableInfo)
@@ -309,7 +309,7 @@ Protected Overrides Sub DeleteListGet(ByVal iDeleteInfo As QDbDeleteInfo, ByVal 
     MyBase.DeleteListGet(iDeleteInfo, cDeleteList)
 End Sub
 
-Protected Overrides Sub DeleteIgnoreListGet(ByVal iDeleteInfo As QDbDeleteInfo, ByVal cIgnoreList As QDcElement)
+Protected Overrides Sub DeleteIgnoreListGet(ByVal iDeleteInfo As QDbDeleteInfo, ByVal cIgnoreList As QDcElement) Implements IQDStructureMember.DeleteIgnoreListGet
     MyBase.DeleteIgnoreListGet(iDeleteInfo, cIgnoreList)
     mStructureMember.DeleteIgnoreListGet(iDeleteInfo, cIgnoreList)
 End Sub
@@ -337,7 +337,7 @@ Protected Overrides Sub ChangedClear(ByVal iResetRepair As Boolean)
     mStructureMember.ChangedClear(iResetRepair)
 End Sub
 
-Public Overrides Sub Clear()
+Public Overrides Sub Clear() Implements IQDStructureMember.Clear
     MyBase.Clear()
     mStructureMember.Clear()
 End Sub
@@ -345,7 +345,7 @@ End Sub
 #End Region
 
 
-Public Overrides ReadOnly Property IsKeyfigure() As Boolean
+Public Overrides ReadOnly Property IsKeyfigure() As Boolean Implements IQDStructureMember.IsKeyfigure
     Get
         ' Guards against re-entry. The base class or the parent structure may ask this member
         ' again, and the nested call then returns False instead of recursing.
@@ -363,32 +363,32 @@ Public Overrides ReadOnly Property IsKeyfigure() As Boolean
     End Get
 End Property
 
-Public Overrides Function AccessAchieved() As QDeAccess
+Public Overrides Function AccessAchieved() As QDeAccess Implements IQDStructureMember.AccessAchieved
     Return mStructureMember.AccessAchieved()
 End Function
 
-Public Overrides Function AccessAllowed() As QDeAccess
+Public Overrides Function AccessAllowed() As QDeAccess Implements IQDStructureMember.AccessAllowed
     Return mStructureMember.AccessAllowed
 End Function
 
-Public Overrides Function RequestAccessLevel(ByVal iLevel As QDeAccess) As Boolean
+Public Overrides Function RequestAccessLevel(ByVal iLevel As QDeAccess) As Boolean Implements IQDStructureMember.RequestAccessLevel
     Return mStructureMember.RequestAccessLevel(iLevel)
 End Function
 
-Public Overrides Function ReleaseAccessLevel(ByVal iLevel As QDeAccess) As Boolean
+Public Overrides Function ReleaseAccessLevel(ByVal iLevel As QDeAccess) As Boolean Implements IQDStructureMember.ReleaseAccessLevel
     Return mStructureMember.ReleaseAccessLevel(iLevel)
 End Function
 
-Public Overridable Function IsChild(ByVal iParent As IQDStructureMember) As Boolean
+Public Overridable Function IsChild(ByVal iParent As IQDStructureMember) As Boolean Implements IQDStructureMember.IsChild
     Return mStructureMember.IsChild(iParent)
 End Function
 
-Public Sub ChildMembersDeep(ByVal cMembers As QDcElement)
+Public Sub ChildMembersDeep(ByVal cMembers As QDcElement) Implements IQDStructureMember.ChildMembersDeep
     If Not cMembers.Contains(Me) Then cMembers.Add(Me, False)
     mStructureMember.ChildMembersDeep(cMembers)
 End Sub
 
-Public Overrides Function GetSwitchDependencies() As QDcElement
+Public Overrides Function GetSwitchDependencies() As QDcElement Implements IQDStructureMember.GetSwitchDependencies
     Return MyBase.GetSwitchDependencies
 End Function
 
@@ -638,13 +638,13 @@ Public Overrides Property InversionReference() As QDbElement
     End Set
 End Property
 
-Public Overrides ReadOnly Property IsInverse() As Boolean
+Public Overrides ReadOnly Property IsInverse() As Boolean Implements IQDFormulaInverse.IsInverse
     Get
         Return MyBase.IsInverse
     End Get
 End Property
 
-Public Overrides Function IsInvertable() As Boolean
+Public Overrides Function IsInvertable() As Boolean Implements IQDFormulaInverse.IsInvertable
     ' Only formulas in a key-figure structure can be inverted, whatever the base class would
     ' allow.
     If Not ParentStructure.IsKeyfigure() Then

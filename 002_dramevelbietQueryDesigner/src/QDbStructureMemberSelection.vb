@@ -47,7 +47,7 @@ Partial Friend Class QDbStructureMemberSelection
             sElementNumber = Value
         End Set
     End Property
-    Public Shadows Property Uid() As String
+    Public Shadows Property Uid() As String Implements IQDStructureMember.Uid
         Get
             Return MyBase.Uid
         End Get
@@ -95,7 +95,7 @@ Partial Friend Class QDbStructureMemberSelection
     End Property
 #End Region
 
-    Public Overrides ReadOnly Property IsKeyfigure() As Boolean
+    Public Overrides ReadOnly Property IsKeyfigure() As Boolean Implements IQDStructureMember.IsKeyfigure
         Get
             Return MyBase.IsKeyfigure()
         End Get
@@ -163,7 +163,7 @@ Partial Friend Class QDbStructureMemberSelection
 
 
     Protected Overrides Sub FromTable(ByVal isEltProp As Communication.RZX0.RSZ_X_ELTPROP, _
-                                      ByVal iElements As QDcElement)
+                                      ByVal iElements As QDcElement) Implements IQDStructureMember.FromTable
 
         MyBase.FromTable(isEltProp, iElements)
 
@@ -212,7 +212,7 @@ Partial Friend Class QDbStructureMemberSelection
 #Region "ToTable things"
 
 
-    Public Overrides Function UidGet(ByVal iToTableInfo As QDbCopyInfo) As String
+    Public Overrides Function UidGet(ByVal iToTableInfo As QDbCopyInfo) As String Implements IQDStructureMember.UidGet
         UidGet = MyBase.UidGet(iToTableInfo)
 
     End Function
@@ -253,7 +253,7 @@ Partial Friend Class QDbStructureMemberSelection
 
 
     Protected Overrides Function ToTable(ByVal isEltProp As Communication.RZX0.RSZ_X_ELTPROP, _
-                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean
+                                         ByVal iToTableInfo As QDbCopyInfo) As Boolean Implements IQDStructureMember.ToTable
 
         Dim lOK As Boolean
 
@@ -441,7 +441,7 @@ Partial Friend Class QDbStructureMemberSelection
     End Sub
 
 
-    Protected Overrides Sub DeleteIgnoreListGet(ByVal iDeleteInfo As QDbDeleteInfo, ByVal cIgnoreList As QDcElement)
+    Protected Overrides Sub DeleteIgnoreListGet(ByVal iDeleteInfo As QDbDeleteInfo, ByVal cIgnoreList As QDcElement) Implements IQDStructureMember.DeleteIgnoreListGet
         MyBase.DeleteIgnoreListGet(iDeleteInfo, cIgnoreList)
         mStructureMember.DeleteIgnoreListGet(iDeleteInfo, cIgnoreList)
 
@@ -721,7 +721,7 @@ Partial Friend Class QDbStructureMemberSelection
     End Function
 
 
-    Public Overrides Sub Clear()
+    Public Overrides Sub Clear() Implements IQDStructureMember.Clear
 
         MyBase.Clear()
         mStructureMember.Clear()
@@ -732,40 +732,40 @@ Partial Friend Class QDbStructureMemberSelection
     ''' <summary>
     ''' Access levels come only from the structure member part. The base is not consulted.
     ''' </summary>
-    Public Overrides Function AccessAchieved() As QDeAccess
+    Public Overrides Function AccessAchieved() As QDeAccess Implements IQDStructureMember.AccessAchieved
 
         Return mStructureMember.AccessAchieved
 
     End Function
-    Public Overrides Function AccessAllowed() As QDeAccess
+    Public Overrides Function AccessAllowed() As QDeAccess Implements IQDStructureMember.AccessAllowed
 
         Return mStructureMember.AccessAllowed
 
     End Function
 
 
-    Public Overrides Function RequestAccessLevel(ByVal iLevel As QDeAccess) As Boolean
+    Public Overrides Function RequestAccessLevel(ByVal iLevel As QDeAccess) As Boolean Implements IQDStructureMember.RequestAccessLevel
 
         Return mStructureMember.RequestAccessLevel(iLevel)
 
     End Function
 
 
-    Public Overrides Function ReleaseAccessLevel(ByVal iLevel As QDeAccess) As Boolean
+    Public Overrides Function ReleaseAccessLevel(ByVal iLevel As QDeAccess) As Boolean Implements IQDStructureMember.ReleaseAccessLevel
 
         Return mStructureMember.ReleaseAccessLevel(iLevel)
 
     End Function
 
 
-    Public Overridable Function IsChild(ByVal iParent As IQDStructureMember) As Boolean
+    Public Overridable Function IsChild(ByVal iParent As IQDStructureMember) As Boolean Implements IQDStructureMember.IsChild
 
         Return mStructureMember.IsChild(iParent)
 
     End Function
 
 
-    Public Sub ChildMembersDeep(ByVal cMembers As QDcElement)
+    Public Sub ChildMembersDeep(ByVal cMembers As QDcElement) Implements IQDStructureMember.ChildMembersDeep
 
         ' Adds this element once, then its descendants, so repeated calls do not duplicate it.
         If Not cMembers.Contains(Me) Then cMembers.Add(Me)
@@ -774,7 +774,7 @@ Partial Friend Class QDbStructureMemberSelection
     End Sub
 
 
-    Public Overrides Function GetSwitchDependencies() As QDcElement
+    Public Overrides Function GetSwitchDependencies() As QDcElement Implements IQDStructureMember.GetSwitchDependencies
 
         Return MyBase.GetSwitchDependencies()
 

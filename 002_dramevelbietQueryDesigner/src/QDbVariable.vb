@@ -414,7 +414,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
     End Property
 
 
-    Private ReadOnly Property Characteristic() As QDbCharacteristic Implements IQDValueType.Characteristic
+    Private ReadOnly Property Characteristic() As QDbCharacteristic
         Get
             Return MyBase.Characteristic
         End Get
@@ -425,7 +425,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
     ''' Returns the model object two view levels above iView, or Nothing when either ancestor is
     ''' missing.
     ''' </summary>
-    Public Function DisplayCharacteristic(ByVal iView As IQDView) As QDbCharacteristic
+    Public Function DisplayCharacteristic(ByVal iView As IQDView) As QDbCharacteristic Implements IQDValueType.DisplayCharacteristic
 
         Dim vResult As QDbCharacteristic = Nothing
 

@@ -9,10 +9,10 @@ Imports dramevel.bi.et.gencom
 Partial Friend MustInherit Class QDcCollectionBase
     Implements IList, IQDDebugSupport, IQDDisplayable, IDisposable, ComponentModel.ISupportInitialize
 
-    Public Event RedisplayNecessary As IQDDisplayable.RedisplayNecessaryEventHandler
-    Public Event ViewsGet As IQDDisplayable.ViewsGetEventHandler
+    Public Event RedisplayNecessary As IQDDisplayable.RedisplayNecessaryEventHandler Implements IQDDisplayable.RedisplayNecessary
+    Public Event ViewsGet As IQDDisplayable.ViewsGetEventHandler Implements IQDDisplayable.ViewsGet
 
-    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler
+    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler Implements IQDDisposable.IsDisposing
 
     Protected _Instance As String
     Private mReferencedCollection As QDcCollectionBase
