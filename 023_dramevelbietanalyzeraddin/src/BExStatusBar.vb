@@ -74,14 +74,24 @@ Friend NotInheritable Class BExStatusBar
     ''' Relies on Initialize having stored the status bar handle and the delegate.
     ''' </summary>
     Friend Shared Sub Hook()
-        Dim loldWindowProc As Integer = BExWinAPI.SetWindowLong(psStatsBarHandle, cGWL_WNDPROC, psDelegate)
+        Try
+            Dim loldWindowProc As Integer = BExWinAPI.SetWindowLong(psStatsBarHandle, cGWL_WNDPROC, psDelegate)
+        Catch ex As TypeLoadException
+            Trace.WriteLine("BExStatusBar.Hook: " + ex.Message)
+        End Try
     End Sub
 
     Friend Shared Sub UnHook()
-        Dim lretValue As Integer = BExWinAPI.SetWindowLongFromPointer(psStatsBarHandle, cGWL_WNDPROC, psOldWindowProc)
+        Try
+            Dim lretValue As Integer = BExWinAPI.SetWindowLongFromPointer(psStatsBarHandle, cGWL_WNDPROC, psOldWindowProc)
+        Catch ex As TypeLoadException
+            Trace.WriteLine("BExStatusBar.UnHook: " + ex.Message)
+        End Try
     End Sub
 
     Friend Shared Sub Initialize()
+        ' Without the window library (user32) the status bar keeps Excel's own behaviour; the failure is traced.
+        Try
         If BExConnect.ExcelVersion < 8 Then
             psStatsBarHandle = GetWindowsHandleOfChildFromClass(BExConnect.ExcelWindow.Handle, "EXCEL8").ToInt32
         Else
@@ -95,10 +105,13 @@ Friend NotInheritable Class BExStatusBar
         ' The previous procedure is kept so messages can be forwarded and UnHook and Dispose can
         ' restore it.
         psOldWindowProc = BExWinAPI.SetWindowLong(psStatsBarHandle, cGWL_WNDPROC, psDelegate)
+        Catch ex As TypeLoadException
+            Trace.WriteLine("BExStatusBar.Initialize: " + ex.Message)
+        End Try
     End Sub
 
     Friend Shared Sub Dispose()
-        Dim lretValue As Integer = BExWinAPI.SetWindowLongFromPointer(psStatsBarHandle, cGWL_WNDPROC, psOldWindowProc)
+        UnHook()
         psDelegate = Nothing
     End Sub
 
