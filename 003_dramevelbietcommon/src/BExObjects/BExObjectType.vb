@@ -48,6 +48,7 @@ Namespace BExObjects
         BExObjectTypePageTemplate
         BExBroadcastSetting
         BExBWProcessChain
+        View
         UndefinedType = Undefined
         BExObjectTypeQuery = Query
         BExObjectTypeWorkbook = ExcelWorkbook
@@ -64,6 +65,12 @@ Namespace BExObjects
         eWebTemplateBase = BExWebTemplate
         ePlanningSequence = BExPlanningSequence
         ePPFBase = BExPlanningFunc
+        InfoSet = InfoProvider
+        BICube = Query
+        BIWorkBench = View
+        WorkbookBroadcasting = ExcelWorkbook
+        Bookmark = QueryView
+        Report = BExReport
 
     End Enum
 
