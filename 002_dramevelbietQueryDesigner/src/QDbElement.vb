@@ -16,6 +16,11 @@ Imports Syncfusion.Windows.Forms.Grid
     Implements System.ComponentModel.ISupportInitialize
 
 #Region "$.QDbElement.Local Modelonly Variables"
+    ''' <summary>The shared template of the element's type that holds its default values; types without one return Nothing.</summary>
+    Public Overridable Function EmptyInstance() As QDbElement
+        Return Nothing
+    End Function
+
     ''' <summary>
     ''' Using-events are raised only while this is zero. Every RaiseUsingEventsForbid needs a
     ''' matching Allow, and Allow never goes below zero.

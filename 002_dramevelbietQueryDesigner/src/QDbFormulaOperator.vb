@@ -34,6 +34,7 @@ Friend Class QDbFormulaOperator
 
 #Region "Properties"
 
+    Private mName As String
     Private mText As New QDpText("Text")
     Private mParamCount As Integer
     Private mIsFunction As Boolean

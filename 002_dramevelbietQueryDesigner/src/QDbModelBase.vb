@@ -217,7 +217,20 @@ Friend MustInherit Partial Class QDbModelBase
 
     Private ReadOnly Property Text() As String Implements IQDDisplayable.Text
         Get
+            Return _Text
+        End Get
+    End Property
+
+    Protected Overridable ReadOnly Property _Text() As String
+        Get
             Return Key
+        End Get
+    End Property
+
+    ''' <summary>The objects below this one, shown and traced with it; none by default.</summary>
+    Protected Overridable ReadOnly Property Deps() As QDcCollectionBase
+        Get
+            Return Nothing
         End Get
     End Property
 

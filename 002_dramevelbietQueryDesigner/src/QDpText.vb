@@ -12,6 +12,10 @@ Friend Class QDpText
         MyBase.New(iOwner, iPropertyName)
     End Sub
 
+    Public Sub New(ByVal iPropertyName As String)
+        MyBase.New(Nothing, iPropertyName)
+    End Sub
+
     Public Function GetDefaultObject() As IQDNamedObject
         Dim lParent As Object = GetParent()
         If TypeOf lParent Is IQDNamedObject Then Return CType(lParent, IQDNamedObject)
