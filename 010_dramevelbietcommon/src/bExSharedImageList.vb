@@ -539,6 +539,124 @@ Public NotInheritable Class BExSharedImageList
         WAD_ENUM_8
         WAD_ENUM_9
         WAD_ENUM_10
+        ' Names the add-in uses (version skew); blank placeholders.
+        AddEstimatedPlaning
+        AnalysisItemButton
+        AnalysisItemCheckboxGroup
+        AnalysisItemDropdowbox
+        AnalysisItemFilter
+        AnalysisItemGrid
+        AnalysisItemListofConditions
+        AnalysisItemListofExceptions
+        AnalysisItemNavigationPane
+        AnalysisItemRadioButtonGroup
+        AnalysisItemTextElement
+        BEX_ABOUT
+        BEX_ABOUT_BIG
+        BEX_ADD_COLUMN
+        BEX_ADD_FREE_CHARACTERISTIC
+        BEX_ADD_OBJECT
+        BEX_ADD_OBJECT_BUTTON
+        BEX_ADD_ONE_CELL
+        BEX_ADD_ROW
+        BEX_ADD_TO_FAVORITES
+        BEX_ADD_TO_FAVORITES_BIG
+        BEX_ADD_TO_FAVORITES_BUTTON
+        BEX_ALERT
+        BEX_ANALYSIS_AXIS
+        BEX_ASSIGN_MACRO
+        BEX_BOOKMARK
+        BEX_BOOKMARK_BIG
+        BEX_CALCULATED_KEY_FIGURE
+        BEX_CAMERA
+        BEX_CHARTS
+        BEX_DECREASE_DECIMAL_PLACES
+        BEX_DECREASING
+        BEX_DELETE_COLUMN
+        BEX_DELETE_FREE_CHARACTERISTIC
+        BEX_DELETE_ONE_CELL
+        BEX_DELETE_ROW
+        BEX_DESTINATION
+        BEX_DESTINATION_DELETE
+        BEX_DESTINATION_EDIT
+        BEX_DESTINATION_SAVE
+        BEX_DESTINATION_SWITCH_ON
+        BEX_DIR_OPEN
+        BEX_EDIT_CONDITION
+        BEX_EDIT_EXCEPTION
+        BEX_EDIT_FAVORITES
+        BEX_EDIT_FAVORITES_BIG
+        BEX_ENVIRONMENT
+        BEX_ENVIRONMENT_DATA_PROVIDER
+        BEX_ENVIRONMENT_DATETIME
+        BEX_ENVIRONMENT_LANGUAGE
+        BEX_ENVIRONMENT_USER
+        BEX_EQUAL
+        BEX_EXCEPTION_DESIGNER
+        BEX_FAVORITES
+        BEX_FILTER
+        BEX_FILTER_BIG
+        BEX_FILTER_LOCALFORMULA
+        BEX_FORMULA_VARIABLE
+        BEX_GENERAL_INFORMATION
+        BEX_HOTSPOT
+        BEX_INCREASE_DECIMAL_PLACES
+        BEX_INCREASING
+        BEX_INTERFACES
+        BEX_KEY_FIGURE
+        BEX_LEGEND
+        BEX_MACRO_MANAGER
+        BEX_MAPS
+        BEX_MODIFIED
+        BEX_MOVE_DOWN
+        BEX_MOVE_UP
+        BEX_NAVIGATION_PANEL
+        BEX_NO_ALERT
+        BEX_NOTE
+        BEX_NOTE_ADD
+        BEX_NOTE_EDIT
+        BEX_OPEN_WORKBOOK
+        BEX_OPEN_WORKBOOK_BIG
+        BEX_OPTIONS
+        BEX_OPTIONS_BIG
+        BEX_OPTIONS_OPTION
+        BEX_PUBLISH
+        BEX_REFRESH
+        BEX_SETMUSTSELECTIONS_BUTTON
+        BEX_SETTINGS
+        BEX_SETTINGS_BIG
+        BEX_SHOWCONDITIONS
+        BEX_SHOWDESIGNMODE
+        BEX_SHOWEXCEPTION
+        BEX_SHOWLAYOUT_HIERARCHY
+        BEX_SHOWLAYOUT_HIERARCHY_NESTED
+        BEX_SHOWLAYOUT_NESTED
+        BEX_SHOWLAYOUT_TREE
+        BEX_SORT_ASCENDING
+        BEX_SORT_DESCENDING
+        BEX_TEXTELEMENT_DESIGNER
+        BEX_USER_SETTINGS
+        BEX_VARIABLE_DESIGNER
+        Communication
+        ConfigurationWindow
+        Data
+        Docu
+        Document
+        dsicon
+        dsicondesc
+        FileOpen
+        FileSave
+        FileSaveAs
+        ImportRefresh
+        MessageBar
+        Open
+        OpenQuery
+        OpenQueryNewQuery
+        SelectionMode
+        TreeItem
+        TreeItemText
+        View
+        WWWRemote
     End Enum
 
     ''' <summary>
@@ -1135,6 +1253,123 @@ Public NotInheritable Class BExSharedImageList
         AddImageToImageList(BExImage.WAD_ENUM_8, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.WAD_ENUM_9, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.WAD_ENUM_10, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AddEstimatedPlaning, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemButton, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemCheckboxGroup, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemDropdowbox, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemFilter, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemGrid, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemListofConditions, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemListofExceptions, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemNavigationPane, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemRadioButtonGroup, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.AnalysisItemTextElement, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ABOUT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ABOUT_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_COLUMN, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_FREE_CHARACTERISTIC, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_OBJECT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_OBJECT_BUTTON, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_ONE_CELL, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_ROW, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_TO_FAVORITES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_TO_FAVORITES_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ADD_TO_FAVORITES_BUTTON, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ALERT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ANALYSIS_AXIS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ASSIGN_MACRO, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_BOOKMARK, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_BOOKMARK_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_CALCULATED_KEY_FIGURE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_CAMERA, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_CHARTS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DECREASE_DECIMAL_PLACES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DECREASING, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DELETE_COLUMN, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DELETE_FREE_CHARACTERISTIC, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DELETE_ONE_CELL, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DELETE_ROW, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DESTINATION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DESTINATION_DELETE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DESTINATION_EDIT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DESTINATION_SAVE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DESTINATION_SWITCH_ON, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_DIR_OPEN, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EDIT_CONDITION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EDIT_EXCEPTION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EDIT_FAVORITES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EDIT_FAVORITES_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ENVIRONMENT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ENVIRONMENT_DATA_PROVIDER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ENVIRONMENT_DATETIME, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ENVIRONMENT_LANGUAGE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_ENVIRONMENT_USER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EQUAL, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_EXCEPTION_DESIGNER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_FAVORITES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_FILTER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_FILTER_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_FILTER_LOCALFORMULA, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_FORMULA_VARIABLE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_GENERAL_INFORMATION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_HOTSPOT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_INCREASE_DECIMAL_PLACES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_INCREASING, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_INTERFACES, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_KEY_FIGURE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_LEGEND, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_MACRO_MANAGER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_MAPS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_MODIFIED, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_MOVE_DOWN, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_MOVE_UP, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_NAVIGATION_PANEL, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_NO_ALERT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_NOTE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_NOTE_ADD, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_NOTE_EDIT, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_OPEN_WORKBOOK, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_OPEN_WORKBOOK_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_OPTIONS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_OPTIONS_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_OPTIONS_OPTION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_PUBLISH, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_REFRESH, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SETMUSTSELECTIONS_BUTTON, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SETTINGS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SETTINGS_BIG, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWCONDITIONS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWDESIGNMODE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWEXCEPTION, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWLAYOUT_HIERARCHY, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWLAYOUT_HIERARCHY_NESTED, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWLAYOUT_NESTED, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SHOWLAYOUT_TREE, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SORT_ASCENDING, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_SORT_DESCENDING, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_TEXTELEMENT_DESIGNER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_USER_SETTINGS, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.BEX_VARIABLE_DESIGNER, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Communication, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.ConfigurationWindow, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Data, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Docu, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Document, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.dsicon, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.dsicondesc, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.FileOpen, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.FileSave, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.FileSaveAs, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.ImportRefresh, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.MessageBar, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Open, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.OpenQuery, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.OpenQueryNewQuery, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.SelectionMode, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.TreeItem, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.TreeItemText, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.View, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.WWWRemote, "OT_DUMMY.bmp")
 
 
     End Sub
