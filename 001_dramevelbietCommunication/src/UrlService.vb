@@ -13,5 +13,6 @@ Public Enum UrlService
     Https = 4 ' Used for the secure connection (so basically the users and the password are transmitted with this url) (i.e for login)
     HttpsBEx = 5 ' same as the above for few components, same as https for all other components
     HttpPortal = 6 ' used only to trace the portal
+    WebApplication
 
 End Enum
