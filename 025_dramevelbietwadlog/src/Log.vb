@@ -6,15 +6,6 @@ Namespace Global.dramevel.bi.et.common.appl
     ''' </summary>
     Public Class Log
 
-        Public Enum Level
-            Assert
-            WARNING
-            Information
-            Verbose
-        End Enum
-
-        Public Shared TraceLevel As Level
-
         Public Class Trace
             Inherits Global.dramevel.bi.et.wad.log.Trace
         End Class
