@@ -2085,7 +2085,12 @@ Partial Friend NotInheritable Class BExMenu
         Public Shared Function IPictureDisp(ByVal Image As System.Drawing.Image) _
                               As stdole.IPictureDisp
 
-            Return CType(GetIPictureDispFromPicture(Image), stdole.IPictureDisp)
+            ' Without COM (off Windows) there is no OLE picture and the button gets none.
+            Try
+                Return CType(GetIPictureDispFromPicture(Image), stdole.IPictureDisp)
+            Catch e As NotImplementedException
+                Trace.WriteLine("BExMenu.IPictureDisp: " + e.Message)
+            End Try
 
         End Function
 
