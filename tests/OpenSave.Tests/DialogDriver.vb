@@ -1,0 +1,127 @@
+''' <summary>
+''' Acts as the user of a modal dialog: a UI timer runs the steps in turn, each retried until it returns True.
+''' Clicks are posted, so a message box they open is answered by a later step. After 30 seconds the open forms
+''' are closed and the steps left are reported.
+''' </summary>
+Public Class DialogDriver
+    Private ReadOnly mSteps As Func(Of Boolean)()
+    Private mIndex As Integer
+    Private mBusy As Boolean
+    Private ReadOnly mTimer As New Timer With {.Interval = 200}
+    Private ReadOnly mStart As DateTime = DateTime.Now
+    Public Messages As New List(Of String)
+
+    Public Sub New(ByVal ParamArray iSteps() As Func(Of Boolean))
+        mSteps = iSteps
+        AddHandler mTimer.Tick, AddressOf Tick
+        mTimer.Start()
+    End Sub
+
+    Public ReadOnly Property Done() As Boolean
+        Get
+            Return mIndex >= mSteps.Length
+        End Get
+    End Property
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        If mBusy Then Exit Sub
+        mBusy = True
+        Try
+            If mIndex < mSteps.Length AndAlso mSteps(mIndex)() Then mIndex += 1
+            If mIndex >= mSteps.Length Then
+                mTimer.Stop()
+            ElseIf (DateTime.Now - mStart).TotalSeconds > 30 Then
+                mTimer.Stop()
+                For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+                    lForm.Close()
+                Next
+            End If
+        Finally
+            mBusy = False
+        End Try
+    End Sub
+
+    Public Shared Function TopForm() As Form
+        Dim lForms As FormCollection = System.Windows.Forms.Application.OpenForms
+        For i As Integer = lForms.Count - 1 To 0 Step -1
+            If lForms(i).Visible Then Return lForms(i)
+        Next
+        Return Nothing
+    End Function
+
+    Public Shared Function Find(ByVal iName As String) As Control
+        Dim lForm As Form = TopForm()
+        If lForm Is Nothing Then Return Nothing
+        If lForm.Name = iName Then Return lForm
+        Dim lFound() As Control = lForm.Controls.Find(iName, True)
+        Return If(lFound.Length > 0, lFound(0), Nothing)
+    End Function
+
+    ''' <summary>Step: the top form is the named form.</summary>
+    Public Shared Function Shown(ByVal iFormName As String) As Func(Of Boolean)
+        Return Function() TopForm() IsNot Nothing AndAlso TopForm().Name = iFormName
+    End Function
+
+    ''' <summary>Step: posts a click on the named button.</summary>
+    Public Shared Function Click(ByVal iName As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lButton As Button = TryCast(Find(iName), Button)
+                   If lButton Is Nothing OrElse Not lButton.Enabled Then Return False
+                   lButton.BeginInvoke(New MethodInvoker(AddressOf lButton.PerformClick))
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: sets the text of the named box.</summary>
+    Public Shared Function TypeText(ByVal iName As String, ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lBox As Control = Find(iName)
+                   If lBox Is Nothing Then Return False
+                   lBox.Text = iText
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: shows the view of the open/save dialog with this id (HI, FA, RO, FO, SE).</summary>
+    Public Shared Function View(ByVal iViewID As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lSelector As Object = Find("mViewSelector")
+                   If lSelector Is Nothing Then Return False
+                   For i As Integer = 0 To lSelector.GroupViewItems.Count - 1
+                       If CStr(lSelector.GroupViewItems(i).Tag) = iViewID Then
+                           lSelector.SelectedItem = i
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step: selects the list entry with this text once the list shows it.</summary>
+    Public Shared Function SelectEntry(ByVal iText As String, Optional ByVal iListName As String = "mListView") As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find(iListName), ListView)
+                   If lList Is Nothing Then Return False
+                   For Each lItem As ListViewItem In lList.Items
+                       If lItem.Text = iText Then
+                           lList.SelectedItems.Clear()
+                           lItem.Selected = True
+                           lItem.Focused = True
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step: a message box (a form other than the named dialog) is open; its text is kept and it is closed.</summary>
+    Public Function AnswerMessage(ByVal iDialogName As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lForm As Form = TopForm()
+                   If lForm Is Nothing OrElse lForm.Name = iDialogName Then Return False
+                   Messages.Add(lForm.Text & ": " & String.Join(" ", lForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                   lForm.BeginInvoke(New MethodInvoker(AddressOf lForm.Close))
+                   Return True
+               End Function
+    End Function
+End Class
