@@ -1,7 +1,6 @@
 Imports dramevel.bi.et.Communication
 Imports dramevel.bi.et.Communication.Shared.ComDbExchArea
 Imports dramevel.bi.et.Communication.RZX0
-Imports dramevel.bi.et.Communication.IRZX0
 
 ''' <summary>
 ''' Formula cell of the report grid. Formula behaviour comes from QDbFormula. Cell behaviour

@@ -1,7 +1,6 @@
 Imports dramevel.bi.et.Communication
 Imports dramevel.bi.et.Communication.Shared.ComDbExchArea
 Imports dramevel.bi.et.Communication.RZX0
-Imports dramevel.bi.et.Communication.IRZX0
 
 ''' <summary>
 ''' Reference cell: a plain QDbElement with cell behaviour from QDbCell and no formula or

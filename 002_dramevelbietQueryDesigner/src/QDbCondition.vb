@@ -1,4 +1,3 @@
-Imports dramevel.bi.et.Communication.IRZX0
 
 Friend Class QDbCondition
     Inherits QDbSelection

@@ -723,7 +723,7 @@ Friend Class QDbFilter
   ''' </returns>
   ''' <remarks>
   ''' </remarks>
-  Public Overrides Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
+  Public Overrides ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
 
     Get
       Select Case iDescriptionType
@@ -742,10 +742,6 @@ Friend Class QDbFilter
 
       End Select
     End Get
-
-    Set(ByVal iValue As String)
-
-    End Set
 
   End Property
 

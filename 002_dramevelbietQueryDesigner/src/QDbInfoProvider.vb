@@ -197,7 +197,7 @@ Friend Class QDbInfoProvider
             End If
         End Get
     End Property
-    Default Public ReadOnly Property InfoObjects(Optional ByVal iFilter As QDeInfoObjectFilter = QDeInfoObjectFilter.All) As QDcInfoObject
+    Default Public ReadOnly Property InfoObjects(ByVal iFilter As QDeInfoObjectFilter) As QDcInfoObject
         Get
             ' Filter values other than All and InDimensions return Nothing.
             InfoObjects = Nothing

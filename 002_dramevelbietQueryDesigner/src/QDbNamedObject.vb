@@ -251,7 +251,7 @@ Friend Class QDbNamedObject
         End Get
     End Property
 
-    Public Overridable ReadOnly Property Name() As QDpName Implements IQDProperties.Name
+    Public Overridable ReadOnly Property Name() As QDpName
         Get
             Return pName
         End Get

@@ -2,7 +2,6 @@ Option Explicit On
 Option Strict On
 
 Imports dramevel.bi.et.Communication
-Imports dramevel.bi.et.Communication.IRZX0
 
 Imports SAP.Connector
 Imports System.ComponentModel

@@ -641,7 +641,7 @@ Friend Class QDbStructure
     End Function
 
     '##ModelId=3AE026F0039D
-    Public Function Paste(ByVal iPosition As Integer, ByVal iPasteInfo As QDbPasteInfo, ByVal iRelativePosition As QDeRelativePositions, ByRef eUndoBuffer As QDbUndoRedoBuffer) As Boolean
+    Public Overloads Function Paste(ByVal iPosition As Integer, ByVal iPasteInfo As QDbPasteInfo, ByVal iRelativePosition As QDeRelativePositions, ByRef eUndoBuffer As QDbUndoRedoBuffer) As Boolean
 
         ' Structure members are collected and pasted in one step after the loop; other sources go
         ' straight to the target area.

@@ -68,7 +68,7 @@ Implements IQDPropertyProvider
 #End Region
 
 #Region "ParentStructure"
-   Public Property ParentStructure() As QDbStructure
+   Public Property ParentStructure() As QDbStructure Implements IQDStructureMember.ParentStructure
       Get
          Return mParentStructure
       End Get

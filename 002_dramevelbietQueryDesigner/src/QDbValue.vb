@@ -81,7 +81,7 @@ Friend Class QDbValue
     ''' Writes to the base Name only when the value actually differs, so assigning the current
     ''' name is a no-op.
     ''' </summary>
-    Public Shadows Property Name() As String Implements ISelSelectionValue.Name
+    Public Shadows Property Name() As String
         Get
             Return MyBase.Name.value
         End Get
@@ -319,21 +319,21 @@ Friend Class QDbValue
 
     End Property
 
-    Public ReadOnly Property InternalValue() As String
+    Public ReadOnly Property InternalValue() As String Implements ISelSelectionValue.InternalValue
         Get
             Return TechName
         End Get
 
     End Property
 
-    Public ReadOnly Property InternalValueNC() As String
+    Public ReadOnly Property InternalValueNC() As String Implements ISelSelectionValue.InternalValueNC
         Get
             Return TechName
         End Get
 
     End Property
 
-    Public ReadOnly Property ExternalValueNC() As String
+    Public ReadOnly Property ExternalValueNC() As String Implements ISelSelectionValue.ExternalValueNC
         Get
             Return Me.TechName
         End Get
@@ -343,7 +343,7 @@ Friend Class QDbValue
     ''' <summary>
     ''' Fixed name. The setter discards its argument.
     ''' </summary>
-    Public Property NodeIObjName() As String
+    Public Property NodeIObjName() As String Implements ISelSelectionValue.NodeIObjName
         Get
             Return "0HIER_NODE"
         End Get

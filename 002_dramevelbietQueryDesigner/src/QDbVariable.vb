@@ -3,7 +3,6 @@ Imports System.Text.RegularExpressions
 Imports SAP.Connector
 
 Imports dramevel.bi.et.Communication
-Imports dramevel.bi.et.Communication.IRZX0
 Imports dramevel.bi.et.selector.api
 
 

@@ -83,7 +83,7 @@ Partial Friend Class QDbViewCell
     End Sub
 
     ' ### CODE SNIPPET: [KeyChanged event] ###
-    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler
+    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler Implements IQDCollectionEntry.KeyChanged
 
     ' Do not forget to call this function in each entry-point 
     Protected Sub OnKeyChanged(ByVal iEventArgs As QDaKeyChangedEventArgs)
@@ -92,7 +92,7 @@ Partial Friend Class QDbViewCell
     ' ### END CODE SNIPPET: [KeyChanged event] ###
 
     ' ### CODE SNIPPET: [IsDisposing event] ###
-    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler
+    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler Implements IQDDisposable.IsDisposing
 
     ' Do not forget to call this function in each entry-point 
     Protected Sub OnIsDisposing(ByVal iEventArgs As QDaDisposeEventArgs)
@@ -674,7 +674,7 @@ Partial Friend Class QDbViewCell
     ' ### END CODE SNIPPET: [IDisposable] ###
 
     ' ### CODE SNIPPET: [Debugging] ###
-    Public Property Key() As String
+    Public Property Key() As String Implements IQDCollectionEntry.Key
         Get
             Return mKey
         End Get

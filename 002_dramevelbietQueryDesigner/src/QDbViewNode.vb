@@ -57,12 +57,12 @@ Friend Class QDbViewNode
         RedisplayNecessaryEvent = Nothing
     End Sub
 
-    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler
+    Public Event KeyChanged As IQDCollectionEntry.KeyChangedEventHandler Implements IQDCollectionEntry.KeyChanged
     Protected Sub OnKeyChanged(ByVal iEventArgs As QDaKeyChangedEventArgs)
         RaiseEvent KeyChanged(Me, iEventArgs)
     End Sub
 
-    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler
+    Public Event IsDisposing As IQDDisposable.IsDisposingEventHandler Implements IQDDisposable.IsDisposing
     Protected Sub OnIsDisposing(ByVal iEventArgs As QDaDisposeEventArgs)
         RaiseEvent IsDisposing(Me, iEventArgs)
     End Sub
@@ -792,7 +792,7 @@ Friend Class QDbViewNode
         mIsDisposed = True
     End Sub
 
-    Public Overridable Shadows Property Key() As String
+    Public Overridable Shadows Property Key() As String Implements IQDCollectionEntry.Key
         Get
             Return mKey
         End Get

@@ -42,7 +42,7 @@ Class QDcMessage
 
 #Region "Collection methods"
     ' ------------------------------------------------------------------------------------------------------------------------ Add
-    Public Shadows Function Add(ByVal iValue As QDbMessage, Optional ByVal iWithDuplicates As Boolean = False) As Integer
+    Public Function Add(ByVal iValue As QDbMessage, Optional ByVal iWithDuplicates As Boolean = False) As Integer
 
         ' Add always goes through AddSorted, while Insert places a message at the given index
         ' without regard to the sort order.

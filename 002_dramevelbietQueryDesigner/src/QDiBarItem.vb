@@ -178,7 +178,7 @@ Friend Class QDiBarItem
     ''' </summary>
     ''' <value>this class supports setting the value exactly once</value>
     ''' <remarks></remarks>
-    <System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden), _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), _
     System.ComponentModel.Browsable(False)> Public Property Command() As QDbCommandBase Implements IQDBarItem.Command
         Get
             Return mCommand
@@ -237,7 +237,7 @@ Friend Class QDiBarItem
     ''' <remarks></remarks>
     ''' <seealso cref="IsDoubleClick"></seealso>
     <System.ComponentModel.Browsable(False)> _
-    <System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public Shadows Property IsHighlighted() As Boolean Implements IQDBarItem.IsHighlighted
         Get
             Return mIsHighlighted
@@ -254,7 +254,7 @@ Friend Class QDiBarItem
     ''' <value></value>
     ''' <remarks></remarks>
     <System.ComponentModel.Browsable(False)> _
-    <System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden)> _
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden)> _
     Public ReadOnly Property EvaluateClick() As Boolean Implements IQDBarItem.EvaluateClick
         Get
             ' Read-once: the first read during a click returns True and clears the flag, so

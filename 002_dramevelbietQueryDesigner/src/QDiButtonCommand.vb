@@ -102,7 +102,7 @@ Friend Class QDiButtonCommand
 
 #Region "Command"
 
-    <System.ComponentModel.DesignerSerializationVisibility(ComponentModel.DesignerSerializationVisibility.Hidden), System.ComponentModel.Browsable(False)> Public Property Command() As QDbCommandBase Implements IQDBarItem.Command
+    <System.ComponentModel.DesignerSerializationVisibility(System.ComponentModel.DesignerSerializationVisibility.Hidden), System.ComponentModel.Browsable(False)> Public Property Command() As QDbCommandBase Implements IQDBarItem.Command
         Get
             Return mCommand
         End Get

@@ -5,7 +5,7 @@ Imports Syncfusion.Windows.Forms.Tools.XPMenus
 ''' <summary>
 '''     Zeigt eine vom System geholte Exception an</summary>
 Friend Class QDuException
-    Implements IQDControl
+    Implements IQDControl, IQDPresentationAware, IQDCommandContext
 
     ''' <summary>
     ''' Panel for a QDbException passed to Init. It provides no context menu, images or texts of
@@ -36,12 +36,15 @@ Friend Class QDuException
     Public Sub InitTexts() Implements IQDControl.InitTexts
 
     End Sub
+    Public Sub InitCommands() Implements IQDControl.InitCommands
+
+    End Sub
 #End Region
 
 #Region "IQDPresentationAware"
     ''' <summary>
     '''     Für IQDPresentationAware </summary>
-    Public Property TechnicalNamePresentation() As QDeTechnicalNamePresentation Implements IQDPresentationAware.TechnicalNamePresentation
+    Public Property TechnicalNamePresentation() As QDeTechnicalNamePresentation Implements IQDPresentationAware.TechnicalNamePresentation, IQDControl.TechnicalNamePresentation
         Get
             ' This is always Nil, and the setter ignores input, so the technical name
             ' presentation cannot be switched for this panel.

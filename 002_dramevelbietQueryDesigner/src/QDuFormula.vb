@@ -161,7 +161,7 @@ Partial Friend Class QDuFormula
     Private WithEvents mFormula As QDbFormula
 
     Private Sub ReloadFromServerHandler( _
-        ByVal iSender As QDbElement, ByVal ie As QDaEventArgs) Handles mFormula.Reloaded
+        ByVal iSender As Object, ByVal ie As QDaEventArgs) Handles mFormula.Reloaded
         ' Reassigning the reloaded formula rebinds the buttons to its token collection and
         ' rechecks access.
         Formula = DirectCast(iSender, QDbFormula)

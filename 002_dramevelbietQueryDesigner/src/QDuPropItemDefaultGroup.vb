@@ -90,7 +90,7 @@ Friend Class QDuPropItemDefaultGroup
     End Function
 
 #Region "Default"
-    Public Overrides Property DefaultEnabled() As Boolean
+    Public Overrides Property DefaultEnabled() As Boolean Implements IQDPropItemDefault.Enabled
         Get
             Return MyBase.DefaultEnabled
         End Get

@@ -92,7 +92,7 @@ Partial Friend Class QDuPropItemTextBox
 	' Local Functions
 	'-----------------------------------------------
 	' Property Changed Handler
-	Protected Sub TextValidatingHandler(ByVal sender As Object, ByVal e As CancelEventArgs) Handles oEdit.Validating
+	Protected Overridable Sub TextValidatingHandler(ByVal sender As Object, ByVal e As CancelEventArgs) Handles oEdit.Validating
 		e.Cancel = Not Me.TextValidating
 	End Sub
 
