@@ -1,0 +1,101 @@
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The spreadsheet host stand-in started in this process, as BExAnalyzer.exe starts Excel.exe: its window
+''' thread loads BExAddin.dll beside it, creates BExConnect and calls SetExcel. Macros run on that thread.
+''' </summary>
+Friend Module Host
+
+    Private psApp As Object
+    Private psWindow As Form
+
+    ''' <summary>The host's application object once the add-in is started.</summary>
+    Friend ReadOnly Property App() As Object
+        Get
+            If psApp Is Nothing Then Start()
+            Return psApp
+        End Get
+    End Property
+
+    Private Sub Start()
+        Dim lThread As New Thread(Sub() Excel.HostProgram.Main())
+        lThread.SetApartmentState(ApartmentState.STA)
+        lThread.IsBackground = True
+        lThread.Start()
+        Dim lField As Reflection.FieldInfo = GetType(Excel.HostProgram).GetField("psApp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lUntil As Date = Now.AddSeconds(60)
+        Do While Now < lUntil
+            Thread.Sleep(200)
+            For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                If lForm.GetType().Name = "HostWindow" AndAlso lForm.Visible Then psWindow = lForm
+            Next
+            If psWindow IsNot Nothing Then
+                ' The add-in is started when its toolbars are in place.
+                Dim lStarted As Boolean = CBool(psWindow.Invoke(Function() HasBar("BEx Analysis Toolbox")))
+                If lStarted Then
+                    psApp = lField.GetValue(Nothing)
+                    Return
+                End If
+            End If
+        Loop
+        Throw New TimeoutException("The host did not start the add-in.")
+    End Sub
+
+    Private Function HasBar(ByVal iName As String) As Boolean
+        Dim lApp As Object = GetType(Excel.HostProgram).GetField("psApp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        For Each lBar As Object In lApp.CommandBars
+            If lBar.Name = iName Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Runs the macro of the macro workbook on the host's thread, as a command bar or cell formula does.</summary>
+    Friend Function RunMacro(ByVal iMacro As String, ByVal ParamArray iArgs() As Object) As Object
+        Dim lApp As Object = App
+        Return psWindow.Invoke(Function() CallByName(lApp, "Run", CallType.Method, {"BExAnalyzer.xla!" & iMacro}.Concat(iArgs).ToArray()))
+    End Function
+
+    ''' <summary>Runs an action on the host's thread.</summary>
+    Friend Function OnHost(Of T)(ByVal iFunction As Func(Of T)) As T
+        Dim lApp As Object = App
+        Return CType(psWindow.Invoke(iFunction), T)
+    End Function
+
+    ''' <summary>When a form with the name opens, runs iAction on it on its own thread (a modal dialog blocks the macro until it closes).</summary>
+    Friend Sub WhenFormOpens(ByVal iName As String, ByVal iAction As Action(Of Form))
+        Dim lThread As New Thread(
+            Sub()
+                Dim lUntil As Date = Now.AddSeconds(30)
+                Do While Now < lUntil
+                    Thread.Sleep(100)
+                    For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                        If lForm.Name = iName AndAlso lForm.Visible Then
+                            lForm.Invoke(Sub() iAction(lForm))
+                            Return
+                        End If
+                    Next
+                Loop
+            End Sub)
+        lThread.IsBackground = True
+        lThread.Start()
+    End Sub
+
+    Friend Function Find(ByVal iParent As Control, ByVal iName As String) As Control
+        Dim lFound() As Control = iParent.Controls.Find(iName, True)
+        If lFound.Length = 0 Then Return Nothing
+        Return lFound(0)
+    End Function
+
+    ''' <summary>Fills the logon dialog with the server stand-in's test user.</summary>
+    Friend Sub LogOnWhenAsked()
+        WhenFormOpens("LogonDialog",
+            Sub(f)
+                Find(f, "txtUser").Text = "testuser"
+                Find(f, "txtPassword").Text = "test1234"
+                CType(Find(f, "btnOK"), Button).PerformClick()
+            End Sub)
+    End Sub
+
+End Module
