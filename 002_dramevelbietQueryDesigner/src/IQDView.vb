@@ -22,6 +22,7 @@ Friend Interface IQDView
     Property Name As String
 
     Property IconId As Integer
+    Property Message As QDbMessage
     Property DisplayContext As QDbDisplayContext
 
     Property Expanded As Boolean

@@ -143,7 +143,7 @@ Class QDbExceptionValue
         End Select
     End Function
 
-    Private mExceptionLineList As QDcElementProperty = Nothing
+    Private mExceptionLineList As QDcExceptionLine = Nothing
     Private mText As New QDpText(Me, "Text")
 
     ''' <summary>

@@ -40,7 +40,12 @@ Partial Friend Class QDbMessageManager
         End If
     End Sub
 
+    Private Delegate Sub LocalCheckQueryDelegate(ByVal iQuery As QDbQuery, ByVal iForm As QDfMain, ByVal iLocalOutputSuccessMessage As Boolean, _
+                                                 ByVal iServerOutputSuccessMessage As Boolean)
+
     Partial Private Class QDhParameterLocalCheckQuery
+        Private dDelegate As LocalCheckQueryDelegate
+        Private mQuery As QDbQuery
         Private mView As QDfMain
         Private mLocalOutputSuccessMessage As Boolean
         Private mServerOutputSuccessMessage As Boolean

@@ -464,7 +464,7 @@ Partial Friend Class QDbViewCell
         End Set
     End Property
 
-    Public Property Message() As QDbMessage
+    Public Property Message() As QDbMessage Implements IQDView.Message
         Get
             Return mMessage
         End Get

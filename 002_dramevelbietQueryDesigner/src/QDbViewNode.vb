@@ -477,7 +477,7 @@ Friend Class QDbViewNode
     End Property
 
 #Region " Message "
-    Public Overridable Property Message() As QDbMessage
+    Public Overridable Property Message() As QDbMessage Implements IQDView.Message
         Get
             Return pMessage
         End Get
