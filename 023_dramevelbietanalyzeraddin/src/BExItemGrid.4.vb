@@ -153,7 +153,7 @@ Partial Public Class BExItemGrid : Inherits BExExcelItem
                 ' discarded.
                 strTempIndex = strCharacteristic.IndexOf(":")
                 strTempKF = strCharacteristic.Substring(strTempIndex + 1)
-                Dim xQueryCell As BExQueryCell
+                Dim xQueryCell As BExCell
                 xQueryCell = DataProvider.Request.Cells.QueryCell(strTempKF, "0000000000000000000000000")
                 xQueryCell.Sort(BExDimension.BExSortDirection.Ascending)
                 Application.FrontendUpdate(False, False)
@@ -165,7 +165,7 @@ Partial Public Class BExItemGrid : Inherits BExExcelItem
                 Dim strTempKF As String
                 strTempIndex = strCharacteristic.IndexOf(":")
                 strTempKF = strCharacteristic.Substring(strTempIndex + 1)
-                Dim xQueryCell As BExQueryCell
+                Dim xQueryCell As BExCell
                 xQueryCell = DataProvider.Request.Cells.QueryCell(strTempKF, "0000000000000000000000000")
                 xQueryCell.Sort(BExDimension.BExSortDirection.Descending)
                 Application.FrontendUpdate(False, False)
