@@ -648,6 +648,8 @@ Public Class BExMessage
     [Error]
     Abort
     XMessage
+    ERROR_TYPE
+    VALIDATION_ERROR
   End Enum
 
 

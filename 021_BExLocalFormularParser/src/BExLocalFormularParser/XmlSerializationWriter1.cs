@@ -63,7 +63,7 @@ namespace BExLocalFormularParser {
                 base.WriteElementStringRaw("Left", @"", System.Xml.XmlConvert.ToString((int)((int)o.Left)));
                 base.WriteElementStringRaw("Top", @"", System.Xml.XmlConvert.ToString((int)((int)o.Top)));
                 base.WriteElementStringRaw("Rows", @"", System.Xml.XmlConvert.ToString((int)((int)o.Rows)));
-                base.WriteElementStringRaw("Visibility", @"", System.Xml.XmlConvert.ToString((int)((int)o.Visibility)));
+                base.WriteElementStringRaw("Visibility", @"", System.Xml.XmlConvert.ToString((bool)((bool)o.Visibility)));
                 base.WriteElementString("ToolbarName", @"", ((string)o.ToolbarName));
                 base.WriteElementStringRaw("Position", @"", System.Xml.XmlConvert.ToString((int)((int)o.Position)));
             }
