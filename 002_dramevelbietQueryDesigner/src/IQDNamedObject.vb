@@ -6,5 +6,6 @@ Friend Interface IQDNamedObject
     Event RedisplayNecessary(ByVal iSource As Object, ByVal iEventArgs As QDaChangeDetailEventArgs)
     Property Name As String
     ReadOnly Property LowHighFlag As QDeLowHighFlag
+    ReadOnly Property Text As QDpText
 
 End Interface ' IQDNamedObject

@@ -279,7 +279,7 @@ Friend Class QDbConditionLine
   ''' <summary>
   '''   Returns the name.
   ''' </summary>
-  Public ReadOnly Property Text() As QDpText
+  Public ReadOnly Property Text() As QDpText Implements IQDNamedObject.Text
     Get
       Return mText
     End Get

@@ -2905,7 +2905,7 @@ Imports Syncfusion.Windows.Forms.Grid
         End Set
     End Property
 
-    Public Overridable ReadOnly Property Text() As QDpText
+    Public Overridable ReadOnly Property Text() As QDpText Implements IQDNamedObject.Text
         Get
             Return pText
         End Get

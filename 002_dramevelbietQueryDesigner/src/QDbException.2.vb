@@ -39,7 +39,7 @@ Class QDbExceptionValue
 
     Private Event RedisplayNecessary1 As IQDNamedObject.RedisplayNecessaryEventHandler Implements IQDNamedObject.RedisplayNecessary
 
-    Public Shadows ReadOnly Property Text() As QDpText
+    Public Shadows ReadOnly Property Text() As QDpText Implements IQDNamedObject.Text
         Get
             Return mText
         End Get

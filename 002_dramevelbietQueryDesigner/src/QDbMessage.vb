@@ -14,6 +14,20 @@ Partial Friend Class QDbMessage
     ''' </summary>
     Private mClass As String = "R9E"
     Private mNumber As Integer = 0
+    Private mType As QDeMessageType
+    Private mMsgV1 As String
+    Private mMsgV2 As String
+    Private mMsgV3 As String
+    Private mMsgV4 As String
+    Private mModelObject As QDbModelBase
+    Private mProperty As QDpPropertyBase
+    Private mAreaType As QDeAreaType
+    Private mText As String
+    Private mDocuExists As Boolean
+    Private mDocuDisplayImmediately As Boolean
+    Private mViewExists As Boolean
+    Private mCorrections As Collections.ArrayList
+    Private Const cDefaultMissing As String = "<GLOBAL_BODY><p><strong>There is currently no documentation available for this message</strong></p></GLOBAL_BODY>"
 
     ''' <summary>
     ''' Every key is a three-digit zero-padded string because Text and Details pad Number to three

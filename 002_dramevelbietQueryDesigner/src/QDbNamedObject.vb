@@ -279,7 +279,7 @@ Friend Class QDbNamedObject
 
 #Region " Properties "
 
-    Public Overridable ReadOnly Property Text() As QDpText
+    Public Overridable ReadOnly Property Text() As QDpText Implements IQDNamedObject.Text
         Get
             Return pText
         End Get

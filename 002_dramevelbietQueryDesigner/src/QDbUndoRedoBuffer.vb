@@ -16,6 +16,7 @@ Imports dramevel.bi.et.querydesigner.QDbCommand
 
 Partial Friend Class QDbUndoRedoBuffer
     Public CommandContext As QDbCommandContext
+    Public RootElement As QDbElement
     Public SerializedContent As Hashtable
 
     ''' <summary>
