@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Acts as the user of a modal dialog: a UI timer runs the steps in turn, each retried until it returns True.
 ''' Clicks are posted, so a message box they open is answered by a later step. After 30 seconds the open forms
-''' are closed and the steps left are reported.
+''' are closed and Done stays False.
 ''' </summary>
 Public Class DialogDriver
     Private ReadOnly mSteps As Func(Of Boolean)()
@@ -22,6 +22,10 @@ Public Class DialogDriver
             Return mIndex >= mSteps.Length
         End Get
     End Property
+
+    Public Overrides Function ToString() As String
+        Return "stopped at step " & (mIndex + 1) & " of " & mSteps.Length & "; messages: " & String.Join(" | ", Messages)
+    End Function
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         If mBusy Then Exit Sub
@@ -114,14 +118,86 @@ Public Class DialogDriver
                End Function
     End Function
 
-    ''' <summary>Step: a message box (a form other than the named dialog) is open; its text is kept and it is closed.</summary>
-    Public Function AnswerMessage(ByVal iDialogName As String) As Func(Of Boolean)
+    ''' <summary>Step: posts a click on the named toolbar item of the top form.</summary>
+    Public Shared Function ClickItem(ByVal iName As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lForm As Form = TopForm()
+                   If lForm Is Nothing Then Return False
+                   Dim lProperty As Reflection.PropertyInfo = lForm.GetType().GetProperty(iName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public)
+                   If lProperty Is Nothing Then Return False
+                   Dim lItem As Object = lProperty.GetValue(lForm, Nothing)
+                   If Not lItem.Enabled Then Return False
+                   lForm.BeginInvoke(New MethodInvoker(Sub() lItem.PerformClick()))
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: the user renames the list entry (label edit of the list).</summary>
+    Public Shared Function EditLabel(ByVal iText As String, ByVal iNewText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
+                   If lList Is Nothing Then Return False
+                   For Each lItem As ListViewItem In lList.Items
+                       If lItem.Text = iText Then
+                           Dim lArgs As New LabelEditEventArgs(lItem.Index, iNewText)
+                           GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lList, New Object() {lArgs})
+                           If Not lArgs.CancelEdit Then lItem.Text = iNewText
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step: the list no longer shows the entry.</summary>
+    Public Shared Function ListLacks(ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
+                   Return lList IsNot Nothing AndAlso Not lList.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text = iText)
+               End Function
+    End Function
+
+    ''' <summary>Step: selects the tree node with this text once the tree shows it.</summary>
+    Public Shared Function SelectNode(ByVal iText As String, Optional ByVal iTreeName As String = "mTree") As Func(Of Boolean)
+        Return Function()
+                   Dim lTree As TreeView = TryCast(Find(iTreeName), TreeView)
+                   If lTree Is Nothing Then Return False
+                   Dim lNode As TreeNode = FindNode(lTree.Nodes, iText)
+                   If lNode Is Nothing Then Return False
+                   lTree.SelectedNode = lNode
+                   Return True
+               End Function
+    End Function
+
+    Private Shared Function FindNode(ByVal iNodes As TreeNodeCollection, ByVal iText As String) As TreeNode
+        For Each lNode As TreeNode In iNodes
+            If lNode.Text = iText Then Return lNode
+            Dim lFound As TreeNode = FindNode(lNode.Nodes, iText)
+            If lFound IsNot Nothing Then Return lFound
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Step: a message box (a form other than the named dialog) is open; its text is kept and it is answered with
+    ''' the button of this text, or closed.
+    ''' </summary>
+    Public Function AnswerMessage(ByVal iDialogName As String, Optional ByVal iButton As String = "") As Func(Of Boolean)
         Return Function()
                    Dim lForm As Form = TopForm()
                    If lForm Is Nothing OrElse lForm.Name = iDialogName Then Return False
-                   Messages.Add(lForm.Text & ": " & String.Join(" ", lForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                   lForm.BeginInvoke(New MethodInvoker(AddressOf lForm.Close))
+                   Messages.Add(lForm.Text & ": " & String.Join(" ", All(lForm).Select(Function(c) c.Text)))
+                   Dim lButton As Button = All(lForm).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = iButton)
+                   If lButton IsNot Nothing Then
+                       lForm.BeginInvoke(New MethodInvoker(AddressOf lButton.PerformClick))
+                   Else
+                       lForm.BeginInvoke(New MethodInvoker(AddressOf lForm.Close))
+                   End If
                    Return True
                End Function
+    End Function
+
+    Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
+        Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 End Class

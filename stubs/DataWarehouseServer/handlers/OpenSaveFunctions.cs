@@ -268,6 +268,14 @@ namespace DataWarehouseServer
             }
         }
 
+        /// <summary>The types a folder view lists for an object type: its objtype SUBTYPES, else the type itself.</summary>
+        private static string[] Family(string objType)
+        {
+            XElement t = Seed.Elements("objtype").FirstOrDefault(e => (string)e.Attribute("TYPE") == objType);
+            string subTypes = t == null ? null : (string)t.Attribute("SUBTYPES");
+            return subTypes == null ? new[] { objType } : subTypes.Split(' ');
+        }
+
         private static string Root(string view) { return view == "FA" ? cFavoritesRoot : cRolesRoot; }
 
         private static bool HasRole(Session session, Row role)
@@ -299,7 +307,7 @@ namespace DataWarehouseServer
                 foreach (Row f in Children(session, view, folders, id))
                 {
                     if (f.Text("FOLDER") == "X") nodes.Add(FolderNode(f.Text("ID"), id, f.Text("TEXT")));
-                    else if (objType == "" || f.Text("TYPE") == objType)
+                    else if (Family(objType).Contains(f.Text("TYPE")))
                     {
                         Row obj = FindObject(f.Text("TYPE"), f.Text("KEY"));
                         if (obj != null) nodes.Add(ObjectNode(f.Text("ID"), id, id, f.Text("TYPE"), f.Text("KEY"), obj));
@@ -323,8 +331,9 @@ namespace DataWarehouseServer
             else if (expand.StartsWith("P:"))
             {
                 int n = 0;
-                foreach (var o in Objects(objType).Where(o => o.Value.Text("INFOPROV") == expand.Substring(2)).OrderBy(o => o.Value.Text("TECHNAME")))
-                    nodes.Add(ObjectNode("O" + (++n).ToString("D6"), expand, "", objType, o.Key, o.Value));
+                foreach (string type in Family(objType))
+                    foreach (var o in Objects(type).Where(o => o.Value.Text("INFOPROV") == expand.Substring(2)).OrderBy(o => o.Value.Text("TECHNAME")))
+                        nodes.Add(ObjectNode("O" + (++n).ToString("D6"), expand, "", type, o.Key, o.Value));
             }
         }
 
