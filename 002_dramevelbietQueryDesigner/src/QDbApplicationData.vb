@@ -671,7 +671,7 @@ Friend Class QDbApplicationData
     Dim lResultElement As QDbElement
 
     For Each lResultElement In iSearchElements
-      If lResultElement(False) AndAlso lResultElement.Reusable Then
+      If lResultElement.Changed(False) AndAlso lResultElement.Reusable Then
         cResults.Add(lResultElement, False)
       End If
     Next

@@ -10,6 +10,7 @@ Imports dramevel.bi.et.Communication.RZX0
 Friend Class QDbCellFormula
     Inherits QDbFormula
     Implements IQDCell, IQDFormulaInverse
+    Public Shared ReadOnly Empty As QDbCellFormula
 
 #Region " Empty Instance "
 

@@ -9,6 +9,7 @@ Imports dramevel.bi.et.Communication.RZX0
 Friend Class QDbCellReference
     Inherits QDbElement
     Implements IQDCell, IQDPropertyProvider
+    Public Shared ReadOnly Empty As QDbCellReference
 
 #Region " Empty Instance "
 

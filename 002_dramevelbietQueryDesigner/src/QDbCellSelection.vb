@@ -10,6 +10,7 @@ Imports dramevel.bi.et.Communication.RZX0
 Friend Class QDbCellSelection
     Inherits QDbSelection
     Implements IQDCell
+    Public Shared ReadOnly Empty As QDbCellSelection
 
 #Region " Empty Instance "
 

@@ -38,7 +38,7 @@ Friend Class QDbCommandAddConditionLine : Inherits QDbCommandBase
                 ' gets one new line and is marked modified.
                 condition = CType(view.ModelObject, QDbCondition)
                 condition.AddConditionLine()
-                condition.Modified = True
+                condition.Changed = True
             Next view
             Return result
         End If

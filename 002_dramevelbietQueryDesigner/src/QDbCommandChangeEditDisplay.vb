@@ -79,10 +79,10 @@ Friend Class QDbCommandChangeEditDisplay
             For Each view In Views
                 res = CType(view.ModelObject, QDbElement)
                 If res.IsChangeGranted Then
-                    ' Elements already in edit mode are split on the element's default property.
+                    ' Elements already in edit mode are split on whether they were changed.
                     ' True sends the element to the save list, and False sends it straight back to
                     ' display.
-                    If res(False) Then saveElements.Add(res, False) Else changeElementsBack.Add(res, False)
+                    If res.Changed(False) Then saveElements.Add(res, False) Else changeElementsBack.Add(res, False)
                 Else
                     changeElements.Add(res, False)
                 End If

@@ -139,7 +139,7 @@ Friend Class QDbCommandDelete
                 If required Then
                     element.UsingRefresh()
                     If Not elementParent Is Nothing Then
-                        elementParent(False) = True
+                        elementParent.Changed(False) = True
                     End If
                 Else
                     ' One blocked element makes the whole command return False and skips the

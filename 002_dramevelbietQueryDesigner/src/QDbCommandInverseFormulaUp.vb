@@ -81,7 +81,7 @@ Friend Class QDbCommandInverseFormulaUp
             ' are raised on it once, after all moves.
             lFormula = CType(lParentContainer, QDbFormula)
             lFormula.OnRedisplayNecessary(QDaChangeDetailEventArgs.AllChanged)
-            lFormula.Modified = True
+            lFormula.Changed = True
         End If
 
         ' Returns True whenever views exist, even when nothing was moved.

@@ -49,7 +49,7 @@ Friend Class QDbCommandNewCalculated
         End If
         lCalculatedKeyfigure = New QDbCalculatedKeyfigure(True)
         lCalculatedKeyfigure.InfoProvider = lInfoProvider
-        lCalculatedKeyfigure.Modified = True
+        lCalculatedKeyfigure.Changed = True
         ' The name is generated before the key figure is inserted into the group.
         lCalculatedKeyfigure.Name.Generate(mApplicationData)
         lCalculatedKeyfigures.ExpandOnNextRefresh = True

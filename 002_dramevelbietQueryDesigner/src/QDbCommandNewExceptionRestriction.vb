@@ -40,7 +40,7 @@ Friend Class QDbCommandNewExceptionRestriction
         For Each lViewNode In CurrentCommandContext.Views
             lException = CType(lViewNode.ModelObject, QDbException)
             lException.NewCellRestriction()
-            lException.Modified = True
+            lException.Changed = True
         Next lViewNode
 
         Return lOk

@@ -40,7 +40,7 @@ Friend Class QDbCommandNewExceptionValue
         For Each lViewNode In CurrentCommandContext.Views
             lException = CType(lViewNode.ModelObject, QDbException)
             lException.NewExceptionValue()
-            lException.Modified = True
+            lException.Changed = True
         Next lViewNode
 
         Return lOk

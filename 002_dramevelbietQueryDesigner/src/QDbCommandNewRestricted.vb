@@ -58,7 +58,7 @@ Friend Class QDbCommandNewRestricted
         End If
         lRestrictedKeyfigure = New QDbRestrictedKeyfigure
         lRestrictedKeyfigure.InfoProvider = lInfoProvider
-        lRestrictedKeyfigure.Modified = True
+        lRestrictedKeyfigure.Changed = True
         ' The name is generated before the key figure is inserted.
         lRestrictedKeyfigure.Name.Generate(mApplicationData)
         lRestrictedKeyfigures.ExpandOnNextRefresh = True

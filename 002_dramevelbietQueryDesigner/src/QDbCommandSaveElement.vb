@@ -85,7 +85,7 @@ Friend Class QDbCommandSaveElement
         For Each element As QDbElement In iSearchElements
             ' This matches changed reusables the user may change, plus new reusables that are
             ' not queries. New queries are left out here.
-            If (element(False) AndAlso element.Reusable AndAlso element.IsChangeGranted) OrElse
+            If (element.Changed(False) AndAlso element.Reusable AndAlso element.IsChangeGranted) OrElse
                 (element.Reusable AndAlso element.IsNew AndAlso TypeOf element IsNot QDbQuery) Then
                 cResults.Add(element, False)
             End If

@@ -1,6 +1,7 @@
 
 Friend Class QDbCondition
     Inherits QDbSelection
+    Public Shared ReadOnly Empty As QDbCondition
 
 
     Shared Sub New()

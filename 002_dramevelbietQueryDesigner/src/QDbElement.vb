@@ -21,6 +21,7 @@ Imports Syncfusion.Windows.Forms.Grid
         Return Nothing
     End Function
 
+
     ''' <summary>
     ''' Using-events are raised only while this is zero. Every RaiseUsingEventsForbid needs a
     ''' matching Allow, and Allow never goes below zero.
@@ -232,6 +233,7 @@ Imports Syncfusion.Windows.Forms.Grid
         Return mElementNumber.ToString()
     End Function
 
+    Private gChanged As Boolean
     ''' <summary>
     ''' Flag signaling that this Element is changed (not saved!)
     ''' </summary>

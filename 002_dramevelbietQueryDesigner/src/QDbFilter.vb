@@ -12,6 +12,7 @@ Imports dramevel.bi.et.Communication.RZX0
 ''' </remarks>
 Friend Class QDbFilter
   Inherits QDbGroup
+  Public Shared ReadOnly Empty As QDbFilter
 
 #Region " constructor "
 

@@ -355,7 +355,7 @@ Friend MustInherit Partial Class QDbModelBase
 #End Region
 
 #Region "Text"
-    Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
+    Default Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
         Get
             Select Case iDescriptionType
                 Case QDeDescriptionType.TaskBarDescription

@@ -17,7 +17,7 @@ Friend Class QDbQuery
     ''' A shared template built once by the shared constructor. EmptyInstance returns it, and
     ''' Load passes it to LoadCheck.
     ''' </summary>
-    Shared ReadOnly Empty As QDbQuery
+    Public Shared ReadOnly Empty As QDbQuery
 
     Private mGenUniId As String = ""
     Private mKeyDate As New QDpNamedObject(Me, "KeyDate")

@@ -15,6 +15,7 @@ Imports dramevel.bi.et.QueryDesigner.QDgConstants
 Friend Class QDbRestrictedKeyfigure
     Inherits QDbSelection
     Implements IQDValueType, IQDKeyfigure, IQDCallLate
+    Public Shared ReadOnly Empty As QDbRestrictedKeyfigure
 
     ''' <summary>
     ''' Builds the shared Empty prototype once per type. EmptyInstance and PropertyParent hand

@@ -35,8 +35,8 @@ Partial Friend Class QDbSelectorVariableEditor
 
             ' The flag is cleared so that, afterwards, Modified reflects only the changes made
             ' during this edit.
-            varModifiedSave = iVariable.Modified
-            iVariable.Modified = False
+            varModifiedSave = iVariable.Changed
+            iVariable.Changed = False
 
             Dim viewVariable As IQDView = iVariable.ToDisplay(QDeAreaType.Nil)
             lCommandContext = New QDbCommandContext()
@@ -47,7 +47,7 @@ Partial Friend Class QDbSelectorVariableEditor
 
             ' The save is queued only when the edit succeeded, something changed and the
             ' change is granted.
-            If editElement.ExecutionResult AndAlso iVariable.Modified AndAlso iVariable.IsChangeGranted Then
+            If editElement.ExecutionResult AndAlso iVariable.Changed AndAlso iVariable.IsChangeGranted Then
                 saveElement = mCommandManager.CommandGet("SaveElement")
                 Dim commandContext As New QDbCommandContext
                 commandContext.AreaType = QDeAreaType.Variable
@@ -57,7 +57,7 @@ Partial Friend Class QDbSelectorVariableEditor
             Else
                 ' A cancelled or unchanged edit restores the earlier flag, so changes that
                 ' were pending before the edit are not lost.
-                iVariable.Modified = varModifiedSave
+                iVariable.Changed = varModifiedSave
             End If
 
             ' This can be True even when nothing was saved, for example when the edit

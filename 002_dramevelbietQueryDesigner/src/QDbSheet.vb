@@ -52,6 +52,7 @@ Imports dramevel.bi.et.Communication
 ''' <remarks></remarks>
 Class QDbSheet
 Inherits QDbGroup
+    Public Shared ReadOnly Empty As QDbSheet
 
     ''' <summary>
     ''' Empty is built with the parameterless constructor, which does not run Init, so its area

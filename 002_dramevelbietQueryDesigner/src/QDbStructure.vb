@@ -11,6 +11,7 @@ Imports dramevel.bi.et.common
 Friend Class QDbStructure
     Inherits QDbGroup
     Implements IQDPropertyProvider
+    Public Shared ReadOnly Empty As QDbStructure
 
 #Region "Reusable Keyfigure Structure Initialization"
     ''' <summary>

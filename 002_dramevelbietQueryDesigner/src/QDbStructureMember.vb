@@ -542,9 +542,8 @@ Implements IQDPropertyProvider
       Dim lMember As QDbElement = Nothing
 
       For Each lElement In CType(mStructureMember, QDbElement).Using
-         ' Cells are skipped. The result is the first other using element whose default property
-         ' with False is True, or Nothing if there is none.
-         If Not TypeOf (lElement) Is IQDCell AndAlso lElement(False) Then
+         ' Cells are skipped. The result is the first other using element that was changed, or Nothing if there is none.
+         If Not TypeOf (lElement) Is IQDCell AndAlso lElement.Changed(False) Then
             lMember = lElement
             Exit For
          End If
@@ -557,7 +556,7 @@ Implements IQDPropertyProvider
       ' Cells are skipped when clearing the flag.
       For Each lElement In CType(mStructureMember, QDbElement).Using
          If Not TypeOf lElement Is IQDCell Then
-            lElement(iResetRepair) = False
+            lElement.Changed(iResetRepair) = False
          End If
       Next lElement
    End Sub

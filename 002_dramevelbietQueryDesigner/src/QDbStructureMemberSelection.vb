@@ -4,6 +4,7 @@ Imports dramevel.bi.et.common.appl
 Partial Friend Class QDbStructureMemberSelection
     Inherits QDbSelection
     Implements IQDStructureMember 'uses mStructureMember
+    Public Shared ReadOnly Empty As QDbStructureMemberSelection
 
     Private mStructureMember As New QDbStructureMember(Me)
     Private mConstantSelection As New QDpBoolean(Me, "ConstantSelection")

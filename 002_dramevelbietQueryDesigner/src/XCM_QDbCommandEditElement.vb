@@ -251,7 +251,7 @@ Friend Class QDbCommandEditElement
             If _
                 lExec _
             Then
-                lElement(False) = True
+                lElement.Changed(False) = True
                 lResult = True
             End If
 
