@@ -1,0 +1,71 @@
+''' <summary>
+''' A query assigned to a data provider and navigated through the API, as the add-in calls it; the grid is the
+''' server's aggregation of its facts.
+''' </summary>
+<Collection("Server")>
+Public Class NavigationTests
+
+    <Fact>
+    Public Sub AssignQueryAndReadResultGrid()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q001")
+            Assert.Equal(New String() {
+                "Country|Revenue|Quantity",
+                "Germany|200.50|16",
+                "France|135.25|11",
+                "Italy|60.00|5",
+                "United States|350.00|21",
+                "Overall Result|745.75|53"}, AnalysisServer.GridText(lApp))
+            Assert.Equal(New Drawing.Point(1, 1), lApp.DataProviders("DP_1").Result.Grid.FirstDataCell)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DrillAcrossFilterAndSwapAxes()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q001")
+            Dim lRequest As BExRequest = lApp.DataProviders("DP_1").Request
+            lRequest.Dimensions("0CALYEAR").Expand(BExDimension.BExAxis.Columns)
+            lApp.FrontendUpdate()
+            lRequest = lApp.DataProviders("DP_1").Request
+            lRequest.Dimensions("0COUNTRY").Filters.SetFilterValue("DE")
+            lApp.FrontendUpdate()
+            Assert.Equal(New String() {
+                "|Revenue|Revenue|Quantity|Quantity",
+                "Country|2025|2026|2025|2026",
+                "Germany|120.50|80.00|10|6",
+                "Overall Result|120.50|80.00|10|6"}, AnalysisServer.GridText(lApp))
+            lApp.DataProviders("DP_1").Request.Dimensions.SwitchAxes()
+            lApp.FrontendUpdate()
+            Assert.Equal(New String() {
+                "Key Figures|Calendar Year|Germany|Overall Result",
+                "Revenue|2025|120.50|120.50",
+                "Revenue|2026|80.00|80.00",
+                "Quantity|2025|10|10",
+                "Quantity|2026|6|6"}, AnalysisServer.GridText(lApp))
+            Assert.Equal(BExDimension.BExAxis.Columns, lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY").Axis)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SortByKeyFigureAndBack()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q001")
+            lApp.DataProviders("DP_1").Request.Cells.QueryCell("4KF0000000000000000000001").Sort(BExDimension.BExSortDirection.Descending)
+            lApp.FrontendUpdate()
+            Assert.Equal("United States|Germany|France|Italy|Overall Result", RowHeaders(lApp))
+            lApp.DataProviders("DP_1").Request.Back()
+            lApp.FrontendUpdate()
+            Assert.Equal("Germany|France|Italy|United States|Overall Result", RowHeaders(lApp))
+        End Using
+    End Sub
+
+    Private Shared Function RowHeaders(ByVal iApp As BExApplication) As String
+        Dim lRows As New List(Of String)
+        For Each lRow As String In AnalysisServer.GridText(iApp).Skip(1)
+            lRows.Add(lRow.Split("|"c)(0))
+        Next
+        Return String.Join("|", lRows)
+    End Function
+
+End Class
