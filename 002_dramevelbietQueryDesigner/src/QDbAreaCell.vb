@@ -10,6 +10,7 @@ Imports dramevel.bi.et.Communication.RZX0
 ''' </remarks>
 Friend MustInherit Class QDbAreaCell
     Inherits QDbArea
+    Protected pParentSheet As QDbSheet
 
     Private Sub Init(ByVal iParentSheet As QDbSheet)
         ' this is part of task 95973

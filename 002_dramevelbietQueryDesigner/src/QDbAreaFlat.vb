@@ -6,6 +6,7 @@ Imports dramevel.bi.et.common.appl
 
 Friend Class QDbAreaFlat
     Inherits QDbArea
+    Private mParentSheet As QDbSheet
 
     ''' <summary>
     ''' Both constructors route through here, so the settings are the same with or without a

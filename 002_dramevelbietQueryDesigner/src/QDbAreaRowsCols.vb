@@ -6,6 +6,7 @@ Imports dramevel.bi.et.common.appl
 
 Friend Class QDbAreaRowsCols
     Inherits QDbArea
+    Private mParentSheet As QDbSheet
 
     Private mDisplayAsHierarchy As New QDpBoolean(Me, "DisplayAsHierarchy")
     ''' <summary>

@@ -13,6 +13,7 @@ Imports dramevel.bi.et.common.appl
 Friend MustInherit Class QDbCommandBase
     Implements IQDCollectionEntry
     Implements ICloneable
+    Protected pElement As QDbElement
 
 
 #Region "Member variables"

@@ -1,5 +1,6 @@
 Friend Class QDbCommandMessageBase
     Inherits QDbCommandBase
+    Protected pMessage As QDbMessage
 
     ''' <summary>
     ''' Shared base of the message commands. The message found in UpdateVisibleState is kept in

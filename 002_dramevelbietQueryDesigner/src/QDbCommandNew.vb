@@ -331,6 +331,7 @@ End Class
 ''' </summary>
 Partial Friend Class QDbCommandNewVariable
 	Inherits QDbCommandBase
+	Private mVariableCreated As QDbVariable
 	'********************************************************************
 	'**********************INITIALIZATION**************************
 

@@ -11,6 +11,7 @@ Imports dramevel.bi.et.common.appl
 ''' --------------------------------------------------------------------------------
 Friend Class QDbCommandRemoveVariableDefaultValues
     Inherits QDbCommandBase
+    Private mVariable As QDbVariable
 
     ''' <summary>
     ''' ExecuteCommand snapshots each variable into pUndoBuffer before clearing it. Undo and

@@ -7,6 +7,7 @@ Imports dramevel.bi.et.selector.api
 
 Friend Class QDbCommandSelectHierarchy
     Inherits QDbCommandBase
+    Protected pDrilldown As QDbDrilldown
 
     '''<summary>characteristic, the drilldown refers to</summary>
     Protected pCharacteristic As QDbCharacteristic

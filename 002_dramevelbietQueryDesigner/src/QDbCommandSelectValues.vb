@@ -6,6 +6,7 @@ Imports dramevel.bi.et.selector.api
 #Region "Classes"
 Friend Class QDbCommandSelectValues
   Inherits QDbCommandSelectorBase
+    Private mSelectionLine As QDbSelectionLine
 
 #Region "Inherited"
   Protected Overrides Sub Init()

@@ -2,6 +2,7 @@ Imports dramevel.bi.et.common.appl
 
 Partial Friend Class QDbDisplayContext
     Implements IQDDebugSupport
+    Private mColumnStructure As QDbStructure
 
     ''' <summary>
     ''' Shared instance for the no-area case; the AreaType setter asserts when anyone tries to

@@ -14,6 +14,7 @@ Imports Syncfusion.Windows.Forms.Grid
     Inherits QDbModelBase
     Implements IQDNamedObject
     Implements System.ComponentModel.ISupportInitialize
+    Protected pFilterType As QDeFilterType
 
 #Region "$.QDbElement.Local Modelonly Variables"
     ''' <summary>The shared template of the element's type that holds its default values; types without one return Nothing.</summary>
@@ -39,6 +40,24 @@ Imports Syncfusion.Windows.Forms.Grid
     ''' Every bit set here must also be set in pLoadedTables, or IsInconsistent returns True.
     ''' </summary>
     Protected pRequiredTables As IRZX0.QueryTableName = CType(131071, IRZX0.QueryTableName)
+    Protected pLoadedTables As IRZX0.QueryTableName
+    Protected pElementType As QDeElementType
+    Protected pElementSubType As QDeElementType
+    Protected pIsEnqueued As Boolean
+    Protected pIsExtended As Boolean
+    Protected mAccessAllowed, mAccessAchieved As QDeAccess
+    Private mInitializing As Boolean
+    Private mTimeStamp As String = ""
+    Private mAreaType As QDeAreaType
+    Private mCorrectionRequest As String = ""
+    Private mCreated As QDsChangeData
+    Private mLastChanged As QDsChangeData
+    Private mReusable As Boolean
+    Private mVersion As Integer
+    Private mWhereUsed As QDcUsingList
+    Private mElementAddDefered As Boolean
+    Private mElementChangedDeferred As Boolean
+    Private mElementRemoveDeferred As Boolean
 
     Protected WithEvents pName As QDpName = New QDpName(CType(Me, IQDNamedObject))
     ''' <summary>

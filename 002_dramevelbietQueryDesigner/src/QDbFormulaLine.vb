@@ -32,6 +32,10 @@ Imports dramevel.bi.et.common.appl
 ''' -----------------------------------------------------------------------------
 Partial Friend Class QDbFormulaLine
     Inherits QDbModelBase
+    Private mStepNumber As Integer
+    Private mOperand1, mOperand2 As IQDCollectionEntry
+    Private mFormulaLines As QDcFormulaLine
+    Private mOperator As QDbFormulaOperator
 
 #Region "Construction"
     ''' <summary>

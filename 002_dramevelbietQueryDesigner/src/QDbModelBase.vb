@@ -13,6 +13,7 @@ Friend MustInherit Partial Class QDbModelBase
     Implements IQDDebugSupport
     Implements IQDDisplayable
     Implements IQDChangeable
+    Protected pUndoExpanded As Boolean
 
 #Region "Events IQDCollectionEntry, IQDDisplayable, IQDDisposable"
     ''' <summary>

@@ -6,6 +6,7 @@ Friend Partial Class QDbPriority
 Implements IQDDisposable
 Implements IQDCollectionEntry
 Implements IComparable
+Private mQuery As QDbQuery
 
 #Region "*** Properties ***"
 

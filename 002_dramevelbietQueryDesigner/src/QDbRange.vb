@@ -10,6 +10,8 @@ Imports dramevel.diagnostics.lowlevel.tracing
 '''access meta data and convert data to a presentable form (prepare data to be displayed in the UI)</subst>
 Partial Friend Class QDbRange
     Inherits QDbModelBase
+    Private mSelectionObjectType As QDeFilterType
+    Private mHierarchy As QDsHierarchy
 
 #Region "Member"
     Private Sub RedisplayNecessaryHandler(ByVal iSource As Object, ByVal iEventArgs As QDaChangeDetailEventArgs) _

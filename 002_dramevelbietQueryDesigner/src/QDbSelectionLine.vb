@@ -2,6 +2,8 @@ Imports dramevel.bi.et.Communication.RZX0
 
 Partial Friend Class QDbSelectionLine
     Inherits QDbModelBase
+    Private mSelectionLines As QDcSelectionLine
+    Private mCharacteristic As QDbCharacteristic
 
 #Region "Fields"
     Private WithEvents mRanges As New QDcRange(Me, "QDbSelectionLine-Ranges", False)

@@ -8,6 +8,7 @@ Imports dramevel.bi.et.selector.api
 
 Partial Friend Class QDbSelectorVariableEditor
     Implements ISelVariableEditor
+    Private mVariable As QDbVariable
 
     Private mSingleValuesOnly, mIntervalsOnly As Boolean
     Private mCommandManager As QDbCommandManager

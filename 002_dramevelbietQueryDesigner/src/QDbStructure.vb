@@ -11,6 +11,8 @@ Imports dramevel.bi.et.common
 Friend Class QDbStructure
     Inherits QDbGroup
     Implements IQDPropertyProvider
+    Private mHierarchyActive As Boolean
+    Private mIsKeyfigure As Boolean
     Public Shared ReadOnly Empty As QDbStructure
 
 #Region "Reusable Keyfigure Structure Initialization"

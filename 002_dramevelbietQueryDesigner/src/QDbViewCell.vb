@@ -2,6 +2,7 @@ Imports dramevel.bi.et.common.appl
 
 Partial Friend Class QDbViewCell
     Implements IQDView
+    Private mMessage As QDbMessage
     Private mKey As String
     Private mRoot As QDbViewCell = Nothing
     Private mCells As QDcView = Nothing

@@ -6,6 +6,7 @@ Imports dramevel.bi.et.Communication
 Imports dramevel.bi.et.Communication.RZX0
 
 Partial Friend Class QDbWhereUsedManager
+    Private Shared msProtocolRoot, msInternalReferences, msExternalReferences As QDbWhereUsedInfo
 
     Shared Sub New()
         InitWhereUsed(True)

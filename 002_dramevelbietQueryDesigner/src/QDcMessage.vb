@@ -7,6 +7,7 @@ Imports dramevel.bi.et.common.appl
 ''' </summary>
 Class QDcMessage
     Inherits QDcCollectionBase
+    Private mProcessedQuery As QDbQuery
 
 #Region "member"
     Private mMessageRoot As QDbViewNode

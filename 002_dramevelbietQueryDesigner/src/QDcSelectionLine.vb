@@ -1,6 +1,7 @@
 Imports dramevel.bi.et.common.appl
 Partial Friend Class QDcSelectionLine
   Inherits QDcCollectionBase
+  Private mIsStandardCollection As Boolean
 
   Private Sub Init(ByVal iIsStandardCollection As Boolean)
 

@@ -14,6 +14,7 @@ Imports dramevel.bi.et.common.appl
 ''' <remarks></remarks>
 Partial Friend Class QDiButtonOperator
     Inherits Syncfusion.Windows.Forms.ButtonAdv
+    Private mToken As QDbFormulaToken
 
 #Region "Properties"
 

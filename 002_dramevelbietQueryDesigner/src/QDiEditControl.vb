@@ -18,6 +18,7 @@ Imports Syncfusion.Windows.Forms.Edit.Utils
 Partial Friend Class QDiEditControl
     Inherits Syncfusion.Windows.Forms.Edit.EditControl
     Implements QueryDesigner.IQDViewControl
+    Private mFormula As QDbFormula
 
 #Region "Members"
 

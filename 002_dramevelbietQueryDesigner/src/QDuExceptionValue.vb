@@ -1,6 +1,8 @@
 Partial Friend Class QDuExceptionValue
     Inherits System.Windows.Forms.UserControl
     Implements IQDControl
+    Private mSelectedLine As QDbExceptionValue
+    Private mException As QDbException
 
 
 #Region " Property definitions "

@@ -200,6 +200,7 @@ Friend Class QDbAttributeMeta
 End Class
 Partial Friend Class QDbCell
     Implements IQDCell
+    Private mCell As QDbElement
     Private mCoordinate1 As IQDStructureMember
     Private mCoordinate2 As IQDStructureMember
     Private mText As QDpText
