@@ -10,6 +10,13 @@ Imports dramevel.diagnostics.lowlevel.tracing
 '''access meta data and convert data to a presentable form (prepare data to be displayed in the UI)</subst>
 Partial Friend Class QDbRange
     Inherits QDbModelBase
+    Public ValuePresentation As QDpValuePresentation
+    Public FacInfoObject As QDbInfoObject
+    Public CurrKey, UnitKey As String
+    Public ShiftLow, ShiftHigh, Term, Factor, FactorType, AlertLevel As Integer
+    Public [Operator] As QDeOpt
+    Public Sign As QDeSign
+    Public Ranges As QDcRange
     Private mSelectionObjectType As QDeFilterType
     Private mHierarchy As QDsHierarchy
 

@@ -2,6 +2,8 @@ Imports dramevel.bi.et.Communication.RZX0
 
 Partial Friend Class QDbSelectionLine
     Inherits QDbModelBase
+    Public LocalConstantSelection As Boolean
+    Public SortSpace, SortState As Integer
     Private mSelectionLines As QDcSelectionLine
     Private mCharacteristic As QDbCharacteristic
 

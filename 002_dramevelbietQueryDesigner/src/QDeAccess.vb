@@ -12,4 +12,8 @@
     Edit = &H8
     Delete = &H10
 
+    Read = Display
+    ForDisplay = Display
+    Write = Edit
+
 End Enum
