@@ -299,7 +299,7 @@ Friend Class UDStepSplitter
         Dim I As Integer = 0
         ' set every entry which is lower than the current one
         If iParentMenu Is Nothing OrElse iParentMenu.Items Is Nothing Then
-            dramevel.bi.et.common.appl.Log.Debug.Assert(False, "Snap Shot : ParentMenu empty", "")
+            dramevel.bi.et.wad.log.Debug.Assert(False, "Snap Shot : ParentMenu empty", "")
         End If
         For Each objS As Object() In mList
             ' Existing menu items are reused by index, and new ones are created only past the
@@ -326,7 +326,7 @@ Friend Class UDStepSplitter
         Next
         ' remove old entries
         If iParentMenu Is Nothing OrElse iParentMenu.Items Is Nothing Then
-            dramevel.bi.et.common.appl.Log.Debug.Assert(False, "Snap Shot : ParentMenu empty", "")
+            dramevel.bi.et.wad.log.Debug.Assert(False, "Snap Shot : ParentMenu empty", "")
         End If
 
         ' Each pass removes one surplus item, so Items.Count drops until it equals I.
