@@ -17,7 +17,7 @@ Friend MustInherit Class QDbCommandBase
 
 
 #Region "Member variables"
-    Private mApplicationData As QDbApplicationData
+    Protected mApplicationData As QDbApplicationData
 
     Protected pExecutionResult As Boolean                       ' Result of last Execute call
     ''' <summary>

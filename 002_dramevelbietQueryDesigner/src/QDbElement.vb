@@ -30,11 +30,11 @@ Imports Syncfusion.Windows.Forms.Grid
     Private Shared msRaiseUsingEvents As Integer = 0
 
     ' Elements 
-    Private Shared sElementNumber As Integer
+    Protected Shared sElementNumber As Integer
     ''' <summary>
     ''' Zero means no number has been assigned yet.
     ''' </summary>
-    Private mElementNumber As Integer
+    Protected mElementNumber As Integer
 
     ''' <summary>
     ''' Every bit set here must also be set in pLoadedTables, or IsInconsistent returns True.

@@ -56,7 +56,7 @@ Friend Class QDbException ' aka calculated key figure
         Dim lElement As QDbElement
         Dim lException As QDxElementException
 
-        lElement = QDgGlobal.Elements.Entry(iUid)
+        lElement = QDgGlobal.Elements.Item(iUid)
         If lElement Is Nothing Then
             lElement = New QDbException(iUid)
         ElseIf Not TypeOf lElement Is QDbException Then
@@ -130,7 +130,7 @@ Friend Class QDbException ' aka calculated key figure
             Dim lStructureMemberElement As IQDStructureMember
             lStructureMemberElement = Nothing
             If mStructureMember1.Value <> "" Then     '$$ muss oder kann sein (nicht ab NW-BW 70)
-                lStructureMemberElement = QDgGlobal.Elements.Entry(mStructureMember1.Value)
+                lStructureMemberElement = QDgGlobal.Elements.Item(mStructureMember1.Value)
             End If
             Return lStructureMemberElement
         End Get
@@ -140,7 +140,7 @@ Friend Class QDbException ' aka calculated key figure
             Dim lStructureMemberElement As IQDStructureMember
             lStructureMemberElement = Nothing
             If mStructureMember2.Value <> "" Then     '$$ muss oder kann sein
-                lStructureMemberElement = QDgGlobal.Elements.Entry(mStructureMember2.Value)
+                lStructureMemberElement = QDgGlobal.Elements.Item(mStructureMember2.Value)
             End If
             Return lStructureMemberElement
         End Get
@@ -648,17 +648,17 @@ Friend Class QDbException ' aka calculated key figure
         ' throws an InvalidCastException if the uid names an element that is not a structure
         ' member.
         If mStructureMember1.Value IsNot Nothing AndAlso mStructureMember1.Value <> "" AndAlso mStructureMember1.Value <> "ALL" Then
-            lStructureMember1 = DirectCast(QDgGlobal.Elements.Entry(mStructureMember1.Value), IQDStructureMember) 'Note that this may be nothing also for version < 90
+            lStructureMember1 = DirectCast(QDgGlobal.Elements.Item(mStructureMember1.Value), IQDStructureMember) 'Note that this may be nothing also for version < 90
         End If
         If mStructureMember2.Value IsNot Nothing AndAlso mStructureMember2.Value <> "" AndAlso mStructureMember2.Value <> "ALL" Then
-            lStructureMember2 = DirectCast(QDgGlobal.Elements.Entry(mStructureMember2.Value), IQDStructureMember)
+            lStructureMember2 = DirectCast(QDgGlobal.Elements.Item(mStructureMember2.Value), IQDStructureMember)
         End If
 
         If mDisplayOnDataCellsStructureMember1.Value IsNot Nothing AndAlso mDisplayOnDataCellsStructureMember1.Value <> "" Then
-            lDisplayStructureMember1 = DirectCast(QDgGlobal.Elements.Entry(mDisplayOnDataCellsStructureMember1.Value), IQDStructureMember)
+            lDisplayStructureMember1 = DirectCast(QDgGlobal.Elements.Item(mDisplayOnDataCellsStructureMember1.Value), IQDStructureMember)
         End If
         If mDisplayOnDataCellsStructureMember2.Value IsNot Nothing AndAlso mDisplayOnDataCellsStructureMember2.Value <> "" Then
-            lDisplayStructureMember2 = DirectCast(QDgGlobal.Elements.Entry(mDisplayOnDataCellsStructureMember2.Value), IQDStructureMember)
+            lDisplayStructureMember2 = DirectCast(QDgGlobal.Elements.Item(mDisplayOnDataCellsStructureMember2.Value), IQDStructureMember)
         End If
 
         If lFirstStructure IsNot Nothing Then
@@ -937,16 +937,16 @@ Friend Class QDbException ' aka calculated key figure
         End If
         QDbException.sReferencedElements.Clear()
         MyBase.UsingRefreshGet(eElementsOld, eElementsNew)
-        lElement = QDgGlobal.Elements.Entry(mStructureMember1.Value)
+        lElement = QDgGlobal.Elements.Item(mStructureMember1.Value)
         If Not lElement Is Nothing Then QDbException.sReferencedElements.Add(lElement, True)
-        lElement = QDgGlobal.Elements.Entry(mStructureMember2.Value)
+        lElement = QDgGlobal.Elements.Item(mStructureMember2.Value)
         If Not lElement Is Nothing Then QDbException.sReferencedElements.Add(lElement, True)
         If mDisplayOnDataCellsStructure1.Value = "SELECTED" Then
-            lElement = QDgGlobal.Elements.Entry(mDisplayOnDataCellsStructureMember1.Value)
+            lElement = QDgGlobal.Elements.Item(mDisplayOnDataCellsStructureMember1.Value)
             If Not lElement Is Nothing Then QDbException.sReferencedElements.Add(lElement, True)
         End If
         If mDisplayOnDataCellsStructure2.Value = "SELECTED" Then
-            lElement = QDgGlobal.Elements.Entry(mDisplayOnDataCellsStructureMember2.Value)
+            lElement = QDgGlobal.Elements.Item(mDisplayOnDataCellsStructureMember2.Value)
             If Not lElement Is Nothing Then QDbException.sReferencedElements.Add(lElement, True)
         End If
         ExceptionCellRestrictions.ElementsGet(QDbException.sReferencedElements, Nothing)
@@ -1074,10 +1074,10 @@ Friend Class QDbException ' aka calculated key figure
         Dim lStructureKey2 As Boolean = False
 
         If mStructureMember1.Value IsNot Nothing AndAlso mStructureMember1.Value <> "" Then     '$$ muss oder kann sein (nicht ab NW-BW 70)
-            lStructureMember1Element = DirectCast(QDgGlobal.Elements.Entry(mStructureMember1.Value), IQDStructureMember)
+            lStructureMember1Element = DirectCast(QDgGlobal.Elements.Item(mStructureMember1.Value), IQDStructureMember)
         End If
         If mStructureMember2.Value IsNot Nothing AndAlso mStructureMember2.Value <> "" Then
-            lStructureMember2Element = DirectCast(QDgGlobal.Elements.Entry(mStructureMember2.Value), IQDStructureMember)
+            lStructureMember2Element = DirectCast(QDgGlobal.Elements.Item(mStructureMember2.Value), IQDStructureMember)
         End If
 
         If Not lFirstStructure Is Nothing Then

@@ -882,7 +882,7 @@ Friend Class QDbFormulaTokenError
     Inherits QDbFormulaToken
 
     Friend mValue As String = ""
-    Private mValueFlag As QDeOperandFlag = QDeOperandFlag.Nil
+    Public mValueFlag As QDeOperandFlag = QDeOperandFlag.Nil
 
     Public Sub New()
         MyBase.New("ERROR")

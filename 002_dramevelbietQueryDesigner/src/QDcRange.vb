@@ -6,6 +6,7 @@ Imports dramevel.bi.et.common.appl
 ''' </summary>
 Class QDcRange
     Inherits QDcCollectionBase
+    Public SelectionLine As QDbSelectionLine
 
 #Region "member"
     Private mIsStandardCollection As Boolean  'IsStandardCollection (no extension; NO Selection/Selectionline)

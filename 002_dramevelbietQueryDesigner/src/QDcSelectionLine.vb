@@ -1,6 +1,8 @@
 Imports dramevel.bi.et.common.appl
 Partial Friend Class QDcSelectionLine
   Inherits QDcCollectionBase
+  Public SelectionObjectType As QDeFilterType
+  Public Selection As QDbSelection
   Private mIsStandardCollection As Boolean
 
   Private Sub Init(ByVal iIsStandardCollection As Boolean)
@@ -55,7 +57,7 @@ Partial Friend Class QDcSelectionLine
     MyBase.Insert(iIndex, iValue)
   End Sub
 
-  Public Overridable Shadows Property Item(ByVal iIndex As Integer) As QDbSelectionLine
+  Default Public Overridable Shadows Property Item(ByVal iIndex As Integer) As QDbSelectionLine
     Get
       Return DirectCast(MyBase.Item(iIndex), QDbSelectionLine)
     End Get
@@ -67,7 +69,7 @@ Partial Friend Class QDcSelectionLine
     End Set
   End Property
 
-  Public Overridable Shadows Property Item(ByVal iKey As String) As QDbSelectionLine
+  Default Public Overridable Shadows Property Item(ByVal iKey As String) As QDbSelectionLine
     Get
       Return DirectCast(MyBase.Item(iKey), QDbSelectionLine)
     End Get
@@ -105,7 +107,7 @@ Partial Friend Class QDcSelectionLine
     Return Contains(iCharacteristic.Name.Value)
   End Function
 
-  Public Overridable Shadows Property Item(ByVal iCharacteristic As QDbCharacteristic) As QDbSelectionLine
+  Default Public Overridable Shadows Property Item(ByVal iCharacteristic As QDbCharacteristic) As QDbSelectionLine
     Get
       Return Item(iCharacteristic.Name.Value)
     End Get
