@@ -736,7 +736,7 @@ Friend Class QDbApplicationData
 
         ' This runs on Yes and No alike; only Cancel skips the release and removal. A failed
         ' Remove is only asserted, and mQuery is still set to Empty below.
-        mQuery(True) = False
+        mQuery.Changed(True) = False
         mQuery.ReleaseAccessLevelDeep(QDeAccess.Nil)
         lSuccess = mQuery.Remove(New QDbDeleteInfo(QDeMode.FlatWithRoot, QDeAreaType.Report), lDeleteInfo)
 

@@ -51,6 +51,6 @@ Friend Class QDbAreaQueryVariable
 
     Protected Overrides Sub OnElementChanged(ByVal iEventArgs As QDaChangeDetailEventArgs)
         MyBase.OnElementChanged(iEventArgs)
-        mQuery(False) = True
+        mQuery.Changed(False) = True
     End Sub
 End Class

@@ -581,7 +581,7 @@ Friend Class QDbCommandSelectHierarchyForVar
             If (iValues Is Nothing OrElse iValues.Count = 0) Then
                 mLine.Ranges.Selection.OnRedisplayNecessary(QDaChangeDetailEventArgs.UsingOnly)
             End If
-            mLine.Selection(False) = True
+            mLine.Selection.Changed(False) = True
         End If
     End Sub
 

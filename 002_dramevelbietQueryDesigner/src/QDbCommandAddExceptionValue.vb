@@ -45,7 +45,7 @@ Friend Class QDbCommandAddExceptionValue
             For Each view As QDbViewNode In Me.CurrentCommandContext.Views
                 currentException = CType(view.ModelObject, QDbException)
                 currentException.AddExceptionValue()
-                currentException(False) = True
+                currentException.Changed(False) = True
             Next
             Return result
         Else
@@ -99,7 +99,7 @@ Friend Class QDbCommandAddExceptionRestriction
             For Each view As QDbViewNode In Me.CurrentCommandContext.Views
                 currentException = CType(view.ModelObject, QDbException)
                 currentException.AddCellRestriction()
-                currentException(False) = True
+                currentException.Changed(False) = True
             Next
             Return result
         Else

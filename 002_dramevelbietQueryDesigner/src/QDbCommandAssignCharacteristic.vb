@@ -76,7 +76,7 @@ Friend Class QDbCommandAssignCharacteristic
             For Each view As QDbViewNode In Me.CurrentCommandContext.Views
                 cond = CType(view.ModelObject, QDbCondition)
                 cond.AssignCharacteristic(Me.mCharacteristic, Me.mChecked)
-                cond(False) = True
+                cond.Changed(False) = True
             Next
             Return result
         Else

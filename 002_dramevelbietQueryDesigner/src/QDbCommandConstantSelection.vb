@@ -56,7 +56,7 @@ Friend Class QDbCommandConstantSelection
                 If selection IsNot Nothing Then
                     ' Flags the owning selection as changed; a line without a selection only
                     ' has its own flag changed.
-                    selection(False) = True
+                    selection.Changed(False) = True
                 End If
             End If
         Next currentView

@@ -112,7 +112,7 @@ Friend Class QDbCommandDeleteToken
                     End If
                 End If
                 ' Flags the formula as changed only when a deletable token was handled.
-                formula(False) = True
+                formula.Changed(False) = True
             End If
         Next tokenView
 

@@ -78,7 +78,7 @@ Friend Class QDbCommandDereference
                                 QDbStructure)
                             ' Flags the copy as changed so it is saved as a new local
                             ' structure.
-                            copyStructure(False) = True
+                            copyStructure.Changed(False) = True
                             ' Map names are cleared on the copy and on every element it uses,
                             ' so none of them carries the name of the reusable original.
                             copyStructure.MapName.Value = ""
@@ -115,7 +115,7 @@ Friend Class QDbCommandDereference
                                     parentFilter.MergeFilter(copyOfFilter)
                                     ' Flags the query as changed, keeps focus in the current
                                     ' area and redisplays only its Using.
-                                    query(False) = True
+                                    query.Changed(False) = True
                                     query.FocusOnNextRefresh = CurrentCommandContext.AreaType
                                     query.OnRedisplayNecessary(QDaChangeDetailEventArgs.UsingOnly)
                                 End If

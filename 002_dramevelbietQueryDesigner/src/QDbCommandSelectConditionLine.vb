@@ -57,7 +57,7 @@ Friend Class QDbCommandSelectConditionLine
             iCondition.SelectConditionLine(Key)
             ' Key is consumed by the first view. Any later views are passed Nothing.
             Key = Nothing
-            iCondition(False) = True
+            iCondition.Changed(False) = True
         Next
         Return ok
     End Function

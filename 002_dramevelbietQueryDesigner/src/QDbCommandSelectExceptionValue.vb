@@ -57,7 +57,7 @@ Friend Class QDbCommandSelectExceptionValue
             iException.SelectExceptionValue(Key)
             ' Key is consumed by the first view. Any later views are passed Nothing.
             Key = Nothing
-            iException(False) = True
+            iException.Changed(False) = True
         Next
         Return ok
     End Function

@@ -243,7 +243,7 @@ Friend Class QDbCommandSelectHierarchy
             pDrilldown.PresentationHierarchy.GetHierachyMeta(pDrilldown.Characteristic, True) 'bei DebugQuery kommt qd mit dieser methode nicht zurecht (hier geht man zu schnell)
             ' This overrides the flag set in GetValues with the drilldown's own WithHierarchy.
             pDrilldown.HierarchyActive.Value = pDrilldown.WithHierarchy
-            pDrilldown(False) = True
+            pDrilldown.Changed(False) = True
             pDrilldown.OnRedisplayNecessary(QDaChangeDetailEventArgs.TextOnly)
         End If
         ' This always returns False, and ExecuteCommand ignores the result.

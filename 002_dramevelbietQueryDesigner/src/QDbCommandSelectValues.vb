@@ -586,7 +586,7 @@ Friend Class QDbCommandSelectValues
 
     ' An empty result triggers a redisplay event on its own.
     If (iValues Is Nothing) OrElse (iValues.Count = 0) Then mSelectionLine.Ranges.Selection.OnRedisplayNecessary(QDaChangeDetailEventArgs.UsingOnly)
-    mSelectionLine.Selection(False) = True
+    mSelectionLine.Selection.Changed(False) = True
   End Sub
 
 End Class

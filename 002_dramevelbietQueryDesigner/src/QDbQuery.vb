@@ -183,7 +183,7 @@ Friend Class QDbQuery
 
         Me.ShowStyles.Value = True
         Me.ShowMultipleTexts.Value = True
-        Me(True) = False
+        Me.Changed(True) = False
         Me.Reusable = True
 
         Me.Created = QDsChangeData.Create()

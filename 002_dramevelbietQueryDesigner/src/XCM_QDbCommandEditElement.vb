@@ -798,7 +798,7 @@ Friend Class QDbCommandEditElement
             If _
                 lExec _
             Then
-                lFormula(False) = True
+                lFormula.Changed(False) = True
             End If
 
             ' Input mode "U" removes an empty inverse formula and creates the inverse for the area
