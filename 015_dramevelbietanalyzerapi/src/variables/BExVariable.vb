@@ -62,6 +62,16 @@ Namespace variables
             Text = 2
             Formula = 3
             Hiearchy = 4
+            SINGLE_VARIABLE = CharacteristicValue
+            CHAR_NAME = CharacteristicValue
+            HIER_VARIABLE = HierarchyNode
+            HIERARCHY_NAME = HierarchyNode
+            TEXT_VARIABLE = Text
+            VTY_STRING = Text
+            INT = Formula
+            HIER_FIXED_VARIABLE = Hiearchy
+            ITEM_VARIABLE = 5
+            DPL_VARIABLE = 6
         End Enum
         Public Enum VariablePersonalization
             'The variable is not personalized
@@ -72,11 +82,14 @@ Namespace variables
             Variable = 2
             'The variable is not in the variable screen of a precreated template
             Template = 3
+            PERSONALIZE_NO_REQUEST = NotPersonalized
         End Enum
         Public Enum VariableEntryType
             MandatoryEntry = 0
             OptionalEntry = 1
             MandatoryInitialNotAllowed = 2
+            EMPTY_IS_SPECIAL_DEFAULT = MandatoryEntry
+            NOT_EMPTY_OR_DEFAULT = MandatoryInitialNotAllowed
         End Enum
         Public Enum VariableProcessingType
             UserEntry = 0
@@ -92,6 +105,12 @@ Namespace variables
             MultipleValue = 3
             ValueSet = 4
             PreQuery = 5
+            SINGLE_VALUE = SingleValue
+            FOR_DEFAULT = SingleValue
+            FOR_SELECTION_OF_RANGES = SelectOption
+            FOR_MULTIPLE_VALUES_AND_INTERVALS = MultipleValue
+            FOR_HIERARCHY_SINGLE_VALUES = MultipleValue
+            MULTIPLE_HIER_NODE = MultipleValue
         End Enum
         ''' <summary>
         ''' Handle and Name together identify a variable, and BExValues accepts incoming records

@@ -100,7 +100,7 @@ namespace DataWarehouseServer
                 case "SET_PROVIDE_RESULT_OFFLINE":
                     return null;
             }
-            if (dp == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " does not exist");
+            if (dp == null || dp.Cube == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " has no query");
             if (cmd == "BACK")
             {
                 if (dp.History.Count > 0) dp.State = dp.History.Pop();
@@ -245,6 +245,11 @@ namespace DataWarehouseServer
         {
             string name = r["DATA_PROVIDER"];
             var dp = new AnalysisDataProvider { Name = name };
+            if (r["DATA_PROVIDER_ID"] == "" && r["QUERY"] == "" && r["INFOCUBE"] == "")
+            {
+                page.DataProviders[name] = dp; // assigned a query or view later
+                return;
+            }
             if (r["DATA_PROVIDER_ID"] != "")
             {
                 Row view = FindView(r["DATA_PROVIDER_ID"]);
@@ -320,7 +325,7 @@ namespace DataWarehouseServer
 
         private static XElement SaveView(Session session, AnalysisPage page, AnalysisDataProvider dp, SelectorRequest r)
         {
-            if (dp == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " does not exist");
+            if (dp == null || dp.Cube == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " does not exist");
             string name = r["TECH_NAME"];
             if (FindView(name) != null && r["OVERWRITE"] != "X")
                 return new XElement("PAGE", Messages(new[] { Message("E", "Query view " + name + " already exists") }));
@@ -340,7 +345,7 @@ namespace DataWarehouseServer
         {
             return new XElement("PAGE",
                 new XElement("PAGENO", 1),
-                new XElement("T_DATAPROVIDER", page.DataProviders.Values.Select(DataProviderXml)),
+                new XElement("T_DATAPROVIDER", page.DataProviders.Values.Where(dp => dp.Cube != null).Select(DataProviderXml)),
                 VariableContainer("S_VARIABLECONTAINER", page, new XElement[0]));
         }
 
@@ -406,7 +411,7 @@ namespace DataWarehouseServer
 
         private static bool Mandatory(AnalysisPage page, string vnam)
         {
-            return page.DataProviders.Values.Any(dp => NavState.Split((string)dp.QueryDef.Attribute("MANDATORY")).Contains(vnam));
+            return page.DataProviders.Values.Any(dp => dp.QueryDef != null && NavState.Split((string)dp.QueryDef.Attribute("MANDATORY")).Contains(vnam));
         }
 
         private static XElement VariableContainer(string element, AnalysisPage page, IEnumerable<XElement> messages)
@@ -544,10 +549,10 @@ namespace DataWarehouseServer
             AnalysisDataProvider dp;
             if (!page.DataProviders.TryGetValue(call.Text("I_DATAPROVIDERNM"), out dp))
                 throw new AbapError("X_MESSAGE", "Data provider " + call.Text("I_DATAPROVIDERNM") + " does not exist");
-            var result = new ResultSet(dp.Cube, dp.State, VariableFilters(page), page.DecimalSeparator);
+            ResultSet result = dp.Cube == null ? null : new ResultSet(dp.Cube, dp.State, VariableFilters(page), page.DecimalSeparator);
             List<Row> grid = call.Table("E_T_GRID");
             grid.Clear();
-            foreach (GridCell c in result.Cells)
+            foreach (GridCell c in result == null ? new List<GridCell>() : result.Cells)
                 grid.Add(new Row
                 {
                     ["X"] = c.X, ["Y"] = c.Y, ["DATA"] = c.Data_, ["CONTENT"] = c.Type.ToString(CultureInfo.InvariantCulture), ["TLEVEL"] = c.TLevel,
@@ -558,8 +563,8 @@ namespace DataWarehouseServer
             call.Table("E_T_SYMBOLS").Clear();
             call.Table("E_T_TEXT").Clear();
             call.Table("E_T_TXT_ELEMENTS").Clear();
-            call.Set("E_MAX_X", result.MaxX);
-            call.Set("E_MAX_Y", result.MaxY);
+            call.Set("E_MAX_X", result == null ? 0 : result.MaxX);
+            call.Set("E_MAX_Y", result == null ? 0 : result.MaxY);
             call.Set("E_EDITABLE", 0);
             call.Set("E_SUBRC", 0);
         }
