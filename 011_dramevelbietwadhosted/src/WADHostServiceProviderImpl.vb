@@ -40,7 +40,7 @@ Implements IWADHostServicesProvider
         Dim l_cmd As New BExAnalyzer.BExParameter
         l_cmd.Add("CMD", BExAnalyzer.BExParameter.e_Types.lng, "SET_DATA_PROVIDER")
         l_cmd.Add("DATA_PROVIDER", BExAnalyzer.BExParameter.e_Types.lng, "DATA")
-        l_cmd.Add("DATAPROVIDER_ID", BExAnalyzer.BExParameter.e_Types.lng, iQueryView)
+        l_cmd.Add("DATA_PROVIDER_ID", BExAnalyzer.BExParameter.e_Types.lng, iQueryView)
         l_BEx.Process(l_cmd)
 
         Return l_BEx.DataProviders.Item("DATA")
