@@ -589,11 +589,6 @@ Public Class BExApplication
                 ' PAGE element came back, it is built from an empty page.
                 If Not Precalculation Then
                     pVariableContainer = New BExVariables(myPageDeSer.VariableContainer, Me)
-                    ' Variants belong to the query of the page's data provider.
-                    For Each lDataProvider As BExDataProvider In pDataProviders
-                        pVariableContainer.ParentType = BExVariables.BExParentType.Query
-                        pVariableContainer.ParentName = lDataProvider.Query
-                    Next
                 End If
 
                 If Not myPageDeSer.Properties Is Nothing Then

@@ -31,7 +31,7 @@ namespace DataWarehouseServer
     {
         private static readonly Dictionary<string, AnalysisPage> msPages = new Dictionary<string, AnalysisPage>();
 
-        /// <summary>The commands without APPLICATION served here ("" closes a statistics step).</summary>
+        /// <summary>The commands without APPLICATION served here ("" closes a statistics step; SERVICES/STATISTIC_EVENT, a dialog's statistics, is taken too).</summary>
         private static readonly HashSet<string> msCommands = new HashSet<string>
         {
             "", "INIT", "GET_TEMPLATE", "SET_DATA_PROVIDER", "RESET_DATA_PROVIDER", "PAGE_FREE", "SET_NAV_STATE", "SWITCH_AXES", "EXCHANGE",
@@ -48,8 +48,9 @@ namespace DataWarehouseServer
             {
                 var request = new SelectorRequest(call.Text("I_INPUT"));
                 string application = request["APPLICATION"];
-                if (application == "" ? !msCommands.Contains(request["CMD"]) : application != "VARIANTS") { other(session, call); return; }
-                XElement answer = application == "VARIANTS" ? Variant(session, request) : Command(session, request);
+                bool statistic = application == "SERVICES" && request["CMD"] == "STATISTIC_EVENT";
+                if (!statistic && (application == "" ? !msCommands.Contains(request["CMD"]) : application != "VARIANTS")) { other(session, call); return; }
+                XElement answer = statistic ? null : application == "VARIANTS" ? Variant(session, request) : Command(session, request);
                 call.Set("E_OUTPUT", answer == null ? "" : new XElement("RESULT", answer).ToString(SaveOptions.DisableFormatting));
                 call.Set("E_SUBRC", 0);
             });
