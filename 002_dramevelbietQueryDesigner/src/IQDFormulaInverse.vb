@@ -12,6 +12,7 @@ Friend Interface IQDFormulaInverse
     ''' </summary>
     Default Property GroupIndexOf(ByVal iFormulaInverse As IQDFormulaInverse) As Integer
     Property GroupParent() As IQDFormulaInverse
+    Property InversionReference As QDbElement
 
     ''' <summary>
     ''' Returns the interface type; the new inverse can itself be grouped.

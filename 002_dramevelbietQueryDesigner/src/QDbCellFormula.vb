@@ -500,7 +500,7 @@ Friend Class QDbCellFormula
         End Set
     End Property
 
-    Public Overrides Property InversionReference() As QDbElement
+    Public Overrides Property InversionReference() As QDbElement Implements IQDFormulaInverse.InversionReference
         Get
             Return MyBase.InversionReference
         End Get

@@ -68,8 +68,8 @@ Class QDbCommandInverseFormulaDown
             If lIndex < lInverseFormula.Group.Count Then
 
                 ' move formula to new NewIndex in collection
-                lListIndex = lInverseFormula.Item(CType(lElement.Item(lIndex + 1), IQDFormulaInverse))
-                lInverseFormula.Item(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
+                lListIndex = lInverseFormula.GroupIndexOf(CType(lElement.Item(lIndex + 1), IQDFormulaInverse))
+                lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
                 lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
                 lDoIt = True
 
@@ -78,7 +78,7 @@ Class QDbCommandInverseFormulaDown
                     ' Other selected formulas get the same target index as the first one.
                     If lViewNode IsNot CurrentCommandContext.FirstView Then
                         lFormula = CType(lViewNode.ModelObject, QDbFormula)
-                        lInverseFormula.Item(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
+                        lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
                         lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
 
                     End If

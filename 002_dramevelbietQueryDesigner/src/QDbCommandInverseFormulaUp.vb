@@ -52,10 +52,10 @@ Friend Class QDbCommandInverseFormulaUp
             ' Index 0 is already the top of the group. Then nothing moves, and the other
             ' selected views are left untouched too.
             If lIndex > 0 Then
-                ' Item(formula) is the position value inside the parent. The value of the
+                ' GroupIndexOf(formula) is the position value inside the parent. The value of the
                 ' element just above is read before it is written to the selection.
-                lIndexMovedUp = lParentContainer.Item(lParentContainer.Group.Item(lIndex - 1))
-                lParentContainer.Item(lFormula) = lIndexMovedUp              ' switch with preceeding element
+                lIndexMovedUp = lParentContainer.GroupIndexOf(lParentContainer.Group.Item(lIndex - 1))
+                lParentContainer.GroupIndexOf(lFormula) = lIndexMovedUp              ' switch with preceeding element
                 lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
                 lDone = True
             End If
@@ -71,7 +71,7 @@ Friend Class QDbCommandInverseFormulaUp
                 End If
 
                 lFormula = CType(lView.ModelObject, QDbFormula)
-                lParentContainer.Item(lFormula) = lIndexMovedUp              ' switch with preceeding element
+                lParentContainer.GroupIndexOf(lFormula) = lIndexMovedUp              ' switch with preceeding element
                 lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
             Next lView
         End If

@@ -624,7 +624,7 @@ Public Property GroupParent() As IQDFormulaInverse Implements IQDFormulaInverse.
     End Set
 End Property
 
-Public Overrides Property InversionReference() As QDbElement
+Public Overrides Property InversionReference() As QDbElement Implements IQDFormulaInverse.InversionReference
     Get
         Return MyBase.InversionReference
     End Get

@@ -17,6 +17,14 @@ Imports dramevel.bi.et.Communication
 
 Friend Class QDgGlobal
 
+	''' <summary>Prefix of the function names that debug builds trace (TraceUserFunctionEntry).</summary>
+	Public Const cFunctionName As String = ""
+
+	''' <summary>Writes the entry into a user function to the trace (while gDebugTraceUserFunction is set).</summary>
+	Public Shared Sub TraceUserFunctionEntry(ByVal iFunctionName As String, ByVal iFunctionVersion As Short)
+		QDgTrace.WriteLine(String.Format("{0} (version {1})", iFunctionName, iFunctionVersion))
+	End Sub
+
 
 	' Meta Information Repository
 	' ---------------------------
