@@ -4,6 +4,8 @@
 ''' </remarks>
 Friend Interface IQDDebugSupport
 
+    ReadOnly Property _Debug As String
+
     'Protokoll eines QDs erzeugen
     Sub DebugProtocol(ByVal cProtocol As IQDProtocolOutput)
 

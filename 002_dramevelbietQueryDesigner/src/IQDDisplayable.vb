@@ -25,6 +25,11 @@ Friend Interface IQDDisplayable
     ''' appears in.
     ''' </summary>
     Property Expanded(ByVal iAreaType As QDeAreaType) As Boolean
+    Property ExpandOnNextRefresh As Boolean
+    Property FocusOnNextRefresh As QDeAreaType
+    Property EditOnNextRefresh As QDeAreaType
+    ReadOnly Property IconId As Integer
+    ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
 
     'aktuell nur in Tests
     ReadOnly Property Key As String

@@ -1027,7 +1027,7 @@ Friend Class QDbCommandManager
 
 #Region "Implementation of IQDDebugSupport"
 
-    Public ReadOnly Property _Debug() As String
+    Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Return String.Format("CM: {0}, Executing: {1}, Sync: {2}, Async: {3}", _
                             Window.GetType().Name, mExecutingCommand, mSyncCounter, mAsyncCounter)

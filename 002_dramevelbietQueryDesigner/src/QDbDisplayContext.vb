@@ -142,7 +142,7 @@ Partial Friend Class QDbDisplayContext
 
 #Region "Interface Members"
 
-    Public ReadOnly Property _Debug() As String
+    Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Return mAreaType.ToString
         End Get

@@ -80,7 +80,7 @@ Friend MustInherit Partial Class QDbModelBase
     End Property
 
     Private mExpandOnNextRefresh As Boolean
-    Public Overridable Property ExpandOnNextRefresh() As Boolean
+    Public Overridable Property ExpandOnNextRefresh() As Boolean Implements IQDDisplayable.ExpandOnNextRefresh
         Get
             Return mExpandOnNextRefresh
         End Get
@@ -93,7 +93,7 @@ Friend MustInherit Partial Class QDbModelBase
     ''' <summary>
     ''' Sets focus for an area on the next refresh of the control 
     ''' </summary>
-    Public Property FocusOnNextRefresh() As QDeAreaType
+    Public Property FocusOnNextRefresh() As QDeAreaType Implements IQDDisplayable.FocusOnNextRefresh
         Get
             Return mFocusOnNextRefresh
         End Get
@@ -103,7 +103,7 @@ Friend MustInherit Partial Class QDbModelBase
     End Property
 
     Private mEditOnNextRefresh As QDeAreaType
-    Public Property EditOnNextRefresh() As QDeAreaType
+    Public Property EditOnNextRefresh() As QDeAreaType Implements IQDDisplayable.EditOnNextRefresh
         Get
             Return mEditOnNextRefresh
         End Get
@@ -210,7 +210,7 @@ Friend MustInherit Partial Class QDbModelBase
     End Property
 
     Protected pIconId As Integer = -1
-    Public Overridable Overloads ReadOnly Property IconId() As Integer
+    Public Overridable Overloads ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
         Get
             Return pIconId
         End Get
@@ -356,7 +356,7 @@ Friend MustInherit Partial Class QDbModelBase
 #End Region
 
 #Region "Text"
-    Default Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
+    Default Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String Implements IQDDisplayable.Description
         Get
             Select Case iDescriptionType
                 Case QDeDescriptionType.TaskBarDescription
@@ -413,7 +413,7 @@ Friend MustInherit Partial Class QDbModelBase
         cViewList.DebugOutput()
     End Sub
 
-    Public Overridable ReadOnly Property _Debug() As String
+    Public Overridable ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Return (String.Format("{0:10}", QDgDebug.DebugClassName(Me.GetType())))
         End Get

@@ -94,7 +94,7 @@ Friend Class QDbNamedObject
     Private mFocusOnNextRefresh As QDeAreaType
     Private mEditOnNextRefresh As QDeAreaType
 
-    Public Overridable Property ExpandOnNextRefresh() As Boolean
+    Public Overridable Property ExpandOnNextRefresh() As Boolean Implements IQDDisplayable.ExpandOnNextRefresh
         Get
             Return mExpandOnNextRefresh
         End Get
@@ -103,7 +103,7 @@ Friend Class QDbNamedObject
         End Set
     End Property
 
-    Public Property FocusOnNextRefresh() As QDeAreaType
+    Public Property FocusOnNextRefresh() As QDeAreaType Implements IQDDisplayable.FocusOnNextRefresh
         Get
             Return mFocusOnNextRefresh
         End Get
@@ -112,7 +112,7 @@ Friend Class QDbNamedObject
         End Set
     End Property
 
-    Public Property EditOnNextRefresh() As QDeAreaType
+    Public Property EditOnNextRefresh() As QDeAreaType Implements IQDDisplayable.EditOnNextRefresh
         Get
             Return mEditOnNextRefresh
         End Get
@@ -307,7 +307,7 @@ Friend Class QDbNamedObject
         End Get
     End Property
 
-    Public ReadOnly Property IconId() As Integer
+    Public ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
         Get
             Return pIconId
         End Get
@@ -346,7 +346,7 @@ Friend Class QDbNamedObject
 
 #Region " new (Selection) "
 
-    Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
+    Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String Implements IQDDisplayable.Description
         Get
             ' TaskBarDetails combines the Selected entry with the name and text entries. Unknown
             ' types fall back to the class name. Subclasses supply ObjectName.
@@ -389,7 +389,7 @@ Friend Class QDbNamedObject
         iParent.Nodes.Add(New QDbProtocolNode(_Debug))
     End Sub
 
-    Public Overridable ReadOnly Property _Debug() As String
+    Public Overridable ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             ' This shows the unresolved text value, unlike the display, which uses ValueResolved.
             Return String.Format("NO: {0} ({1})", Me.Text.Value, Me.Name.Value)

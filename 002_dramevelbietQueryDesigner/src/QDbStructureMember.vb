@@ -609,7 +609,7 @@ Implements IQDPropertyProvider
       End Get
    End Property
 
-   Private Property ExpandOnNextRefresh() As Boolean
+   Private Property ExpandOnNextRefresh() As Boolean Implements IQDDisplayable.ExpandOnNextRefresh
       Get
          Return False
       End Get
@@ -617,27 +617,27 @@ Implements IQDPropertyProvider
       End Set
    End Property
 
-   Private ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String
+   Private ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As String Implements IQDDisplayable.Description
       Get
          Return ""
       End Get
    End Property
 
-   Private ReadOnly Property IconId() As Integer
+   Private ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
       Get
          Return -1
       End Get
    End Property
 
    'Actual area type
-   Private Property EditOnNextRefresh() As QDeAreaType
+   Private Property EditOnNextRefresh() As QDeAreaType Implements IQDDisplayable.EditOnNextRefresh
       Get
          EditOnNextRefresh = QDeAreaType.Nil
       End Get
       Set(ByVal Value As QDeAreaType)
       End Set
    End Property
-   Private Property FocusOnNextRefresh() As QDeAreaType
+   Private Property FocusOnNextRefresh() As QDeAreaType Implements IQDDisplayable.FocusOnNextRefresh
       Get
          FocusOnNextRefresh = QDeAreaType.Nil
       End Get
@@ -952,7 +952,7 @@ Implements IQDPropertyProvider
 #End Region
 
 #Region "_Debug, DebugOutput, DebugProtocol, DebugTree, DebugTreenode"
-   Public ReadOnly Property _Debug() As String
+   Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
       Get
          ' Requires a parent structure, because the cast keeps Nothing and ._Debug is then called
          ' on it.

@@ -683,7 +683,7 @@ Partial Friend Class QDbViewCell
         End Set
     End Property
 
-    Public ReadOnly Property _Debug() As String
+    Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Dim lText As String
             Dim lContext As String

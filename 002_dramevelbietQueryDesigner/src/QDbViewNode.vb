@@ -801,7 +801,7 @@ Friend Class QDbViewNode
     End Property
 
 #Region " Debug "
-    Public ReadOnly Property _Debug() As String
+    Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Dim lDispContext As String
             Dim lText As String

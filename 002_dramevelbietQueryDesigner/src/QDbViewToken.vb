@@ -403,7 +403,7 @@ Friend Class QDbViewToken
         mIsDisposed = True
     End Sub
 
-    Public ReadOnly Property _Debug() As String
+    Public ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Return String.Format("TOKEN: {0}[{1}]", Text, Key)
         End Get

@@ -516,7 +516,7 @@ Partial Friend MustInherit Class QDcCollectionBase
         End Set
     End Property
 
-    Public Overridable Property ExpandOnNextRefresh() As Boolean
+    Public Overridable Property ExpandOnNextRefresh() As Boolean Implements IQDDisplayable.ExpandOnNextRefresh
         Get
             Return mExpandOnNextRefresh
         End Get
@@ -525,7 +525,7 @@ Partial Friend MustInherit Class QDcCollectionBase
         End Set
     End Property
 
-    Public Property FocusOnNextRefresh() As QDeAreaType
+    Public Property FocusOnNextRefresh() As QDeAreaType Implements IQDDisplayable.FocusOnNextRefresh
         Get
             Return mFocusOnNextRefresh
         End Get
@@ -534,7 +534,7 @@ Partial Friend MustInherit Class QDcCollectionBase
         End Set
     End Property
 
-    Public Property EditOnNextRefresh() As QDeAreaType
+    Public Property EditOnNextRefresh() As QDeAreaType Implements IQDDisplayable.EditOnNextRefresh
         Get
             Return mEditOnNextRefresh
         End Get
@@ -603,7 +603,7 @@ Partial Friend MustInherit Class QDcCollectionBase
         End Get
     End Property
 
-    Public Overridable ReadOnly Property IconId() As Integer
+    Public Overridable ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
         Get
             Return -1
         End Get
@@ -692,7 +692,7 @@ Partial Friend MustInherit Class QDcCollectionBase
     Public Overridable Sub ContextMenu(ByVal iCommandContext As QDbCommandContext, ByRef cPopupMenu As QDePopupMenu) Implements IQDDisplayableBase.ContextMenu
     End Sub
 
-    Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As System.String
+    Public Overridable ReadOnly Property Description(ByVal iDescriptionType As QDeDescriptionType) As System.String Implements IQDDisplayable.Description
         Get
             Select Case iDescriptionType
                 Case QDeDescriptionType.TaskBarDescription
@@ -1178,7 +1178,7 @@ Partial Friend MustInherit Class QDcCollectionBase
         Next
     End Sub
 
-    Public Overridable ReadOnly Property _Debug() As String
+    Public Overridable ReadOnly Property _Debug() As String Implements IQDDebugSupport._Debug
         Get
             Return String.Format("{1}/{2}#{3}: Count = {0}", Count, QDgDebug.DebugClassName(Me.GetType), pDebugId, _Instance)
         End Get
