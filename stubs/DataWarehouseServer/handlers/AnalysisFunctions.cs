@@ -524,22 +524,29 @@ namespace DataWarehouseServer
                     }
                 case "CHANGE_VARIANT":
                     {
-                        var row = Store.Get("VARIANT", prefix + r["OBJNM"]) as Row;
+                        var row = Store.Get("VARIANT", VariantKey(session, r)) as Row;
                         if (row != null) row["TEXT"] = r["TEXT"];
                         return null;
                     }
                 case "DELETE_VARIANT":
-                    Store.Remove("VARIANT", prefix + r["OBJNM"]);
+                    Store.Remove("VARIANT", VariantKey(session, r));
                     return null;
                 default: // SET_VARIANT_VALUES
                     {
-                        var row = Store.Get("VARIANT", prefix + r["OBJNM"]) as Row;
+                        var row = Store.Get("VARIANT", VariantKey(session, r)) as Row;
                         if (row == null) throw new AbapError("X_MESSAGE", "Variant " + r["OBJNM"] + " does not exist");
                         foreach (var v in (Dictionary<string, List<Selection>>)row["VALUES"])
                             if (page.Variables.ContainsKey(v.Key)) page.Variables[v.Key] = new List<Selection>(v.Value);
                         return VariableContainer("CONTAINER", page, new XElement[0]);
                     }
             }
+        }
+
+        /// <summary>The Store key of a variant: user, query and name; a command that names no query (SET_VARIANT_VALUES, DELETE_VARIANT) finds the user's variant by name.</summary>
+        private static string VariantKey(Session session, SelectorRequest r)
+        {
+            if (r["APPNAME"] != "") return session.User + "|" + r["APPNAME"] + "|" + r["OBJNM"];
+            return Store.Keys("VARIANT").FirstOrDefault(k => k.StartsWith(session.User + "|") && k.EndsWith("|" + r["OBJNM"])) ?? "";
         }
 
         // ---- RSR_NET_RESULTSET_GET ----

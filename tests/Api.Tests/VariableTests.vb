@@ -1,0 +1,79 @@
+Imports dramevel.bi.et.analyzer.api.variables
+
+''' <summary>
+''' Variables of a query (ZSALES_Q002 has the mandatory ZCOUNTRY) submitted through the variable container and
+''' kept in variants, as the variable screen calls them.
+''' </summary>
+<Collection("Server")>
+Public Class VariableTests
+
+    ''' <summary>The display the add-in hands in, entering one value for the variables as the screen would.</summary>
+    Private Class SubmittingDisplay
+        Implements IBExDisplay
+
+        Public Value As String
+
+        Public Function ShowVariableScreen(ByVal iVariableContainer As BExVariables) As Boolean Implements IBExDisplay.ShowVariableScreen
+            iVariableContainer.ParentType = BExVariables.BExParentType.Query
+            iVariableContainer.ParentName = "ZSALES_Q002"
+            Enter(iVariableContainer, Value)
+            Return iVariableContainer.SubmitVariables().Messages.Count = 0
+        End Function
+    End Class
+
+    Private Shared Sub Enter(ByVal iVariables As BExVariables, ByVal iValue As String)
+        Dim lVariable As BExVariable = CType(iVariables.SingleVariables("ZCOUNTRY"), BExVariable)
+        Dim lValue As New BExValues.VariableValue
+        lValue.VarID = lVariable.Name
+        lValue.VarHandle = lVariable.Handle
+        lValue.LowInt = iValue
+        lVariable.VariableValues.SetValue(lValue)
+    End Sub
+
+    Private Shared Function Value(ByVal iVariables As BExVariables) As String
+        Return CType(iVariables.SingleVariables("ZCOUNTRY"), BExVariable).VariableValues.Item(0).GetValue.LowInt
+    End Function
+
+    <Fact>
+    Public Sub SubmittedVariableFiltersTheResult()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "FR"})
+            lApp.FrontendUpdate()
+            Assert.Equal(New String() {
+                "Calendar Year|Revenue|Quantity",
+                "2025|95.25|8",
+                "2026|40.00|3",
+                "Overall Result|135.25|11"}, AnalysisServer.GridText(lApp))
+            Assert.False(lApp.VariableContainer.Neccessary)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnknownValueIsRefusedAndNothingSubmitted()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "XX"})
+            Dim lVariables As BExVariables = lApp.VariableContainer.CheckVariables()
+            Assert.Equal(1, lVariables.Messages.Count)
+            lApp.FrontendUpdate()
+            Assert.Equal("Overall Result|745.75|53", AnalysisServer.GridText(lApp).Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SaveAndLoadVariant()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "FR"})
+            Dim lVariables As BExVariables = lApp.VariableContainer
+            lVariables.SaveVariant("France only")
+            Enter(lVariables, "IT")
+            lVariables.SubmitVariables()
+            Assert.Equal("IT", Value(lVariables))
+
+            lVariables.LoadVariants()
+            Assert.Equal("France only", lVariables.Variants("FRANCE_ONLY"))
+            lVariables.SetVariant("FRANCE_ONLY")
+            Assert.Equal("FR", Value(lVariables))
+        End Using
+    End Sub
+
+End Class
