@@ -15,5 +15,7 @@
     Read = Display
     ForDisplay = Display
     Write = Edit
+    Change = Edit
+    Modify = Edit
 
 End Enum

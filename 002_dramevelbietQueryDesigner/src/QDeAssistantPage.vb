@@ -16,6 +16,7 @@ Friend Enum QDeAssistantPage
 
     Start = 0
     Filter = 1
+    Selector = Filter
     QueryView = 2
     MessageHelp = 3
 

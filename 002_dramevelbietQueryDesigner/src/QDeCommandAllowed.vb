@@ -16,4 +16,6 @@ Friend Enum QDeCommandAllowed
     Yes = 2
     No = 3
 
+    DontCare = Nil
+
 End Enum

@@ -13,4 +13,6 @@ Friend Enum QDeMode
     '' this and all subnodes with subnodes
     Deep
 
+    WithRoot = FlatWithRoot - Flat
+
 End Enum

@@ -22,6 +22,7 @@
     CellNew = &H200     ' different commands for defining cells
     CalculatedNew = &H400
     RestrictedNew = &H800
+    View = &H2000
     InsertToken = &H1000   ' insert token in formula
     ''' <summary>
     ''' &amp;H2000 is skipped, so NewCondition follows InsertToken (&amp;H1000) at &amp;H4000.

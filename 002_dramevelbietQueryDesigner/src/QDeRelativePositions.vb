@@ -21,4 +21,11 @@ Friend Enum QDeRelativePositions
 
     Delete = 9
 
+    AboveOrOnItem = OnAndAbove
+    BelowOrOnItem = OnAndBelow
+    AboveOrBelow = AboveAndBelow
+    AboveOrOnItemOrBelow = All
+    PositionAfter = Below
+    PositionLastChild = OnItem
+
 End Enum
