@@ -606,6 +606,17 @@ Public Enum QDeParameterSelection
     Query = 4
     Table = 5
     MultipleSingle = 6
+    eComplete = [Nil]
+    eSingleValue = SingleValue
+    HierarchyList = SingleValue
+    eIntervals = Interval
+    IntervalList = Interval
+    eSelectionOption = SelectOption
+    SelectionOption = SelectOption
+    eMultipleSelectionOfSingleValues = MultipleSingle
+    RelatedHierarchyList = MultipleSingle
+    SingleInputFieldOnly = 7
+    IOPEN = 8
 End Enum
 
 Public Enum QDeTechnicalNamePresentation
@@ -723,6 +734,14 @@ Public Enum QDeVariableType
     Text = 3
     Formula = 4
     Hierarchy = 5
+    eCharacteristicValue = Characteristic
+    Value = Characteristic
+    FixedValue = Characteristic
+    VariableText = 6
+    VariableText_ExitSAPOS = 7
+    VariableText_InfoObjKey = 8
+    VariableSelection = 9
+    VariableSelection_ExitSAPOS = 10
 End Enum
 
 Public Enum QDeProcessingType
