@@ -3,10 +3,10 @@ Option Explicit On
 Partial Friend Class QDaMessageChangedEventArgs
     Inherits QDaEventArgs
 
+    Public ReadOnly Message As QDbMessage
+
     Public Sub New(ByVal iMessage As QDbMessage)
         MyBase.New()
-        ' Sets the Message field, which the constructor expects from another part of this partial
-        ' class.
         Message = iMessage
     End Sub 'New
 End Class

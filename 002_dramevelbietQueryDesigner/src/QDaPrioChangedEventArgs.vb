@@ -3,6 +3,7 @@ Option Explicit On
 Partial Friend Class QDaPrioChangedEventArgs
     Inherits QDaEventArgs
 
+    Public Element As QDbElement
     Public PrioProperty As QDePrioProperties
 
     ''' <summary>

@@ -397,7 +397,7 @@ Friend Class QDmActualData
 
     Public Overrides Function GetValues(Optional ByVal iReload As Boolean = False) As Boolean
         'success is assured by CreateValue; assume there is data
-        pValuesExist = QDbInfoProvider.CurrentInfoProvider.Item(QDeInfoObjectFilter.All).Contains(cInfoObjectName)
+        pValuesExist = QDbInfoProvider.CurrentInfoProvider.InfoObjects(QDeInfoObjectFilter.All).Contains(cInfoObjectName)
         Return MyBase.GetValues(iReload)
     End Function 'GetValues
 
@@ -454,7 +454,7 @@ Friend Class QDmAddNLS
 
     Public Overrides Function GetValues(Optional ByVal iReload As Boolean = False) As Boolean
         'success is assured by CreateValue; assume there is data
-        pValuesExist = QDbInfoProvider.CurrentInfoProvider.Item(QDeInfoObjectFilter.All).Contains(cInfoObjectName)
+        pValuesExist = QDbInfoProvider.CurrentInfoProvider.InfoObjects(QDeInfoObjectFilter.All).Contains(cInfoObjectName)
         Return MyBase.GetValues(iReload)
     End Function 'GetValues
 

@@ -58,7 +58,7 @@ Friend Class QDuPropPageFilter
 						' With several filters selected, the technical-name lock, last-change
 						' text and group visibility all follow the last filter in the list.
 						oTextBoxTechnicalName.ReadOnly = Not .IsNew
-						oLastChanged.Text = .Item(QDeDescriptionType.LastChanged)
+						oLastChanged.Text = .Description(QDeDescriptionType.LastChanged)
 						oGroupLastChanged.Visible = .Reusable
 					End With ' Filter
 				End If

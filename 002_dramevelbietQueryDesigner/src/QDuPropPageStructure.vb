@@ -70,7 +70,7 @@ Friend Class QDuPropPageStructure
                     Me.oTextBoxTechnicalName.mEmptyTechnicalNameAllowed = True
                 End If
                 ' hack in label
-                Me.oLastChanged.Text = oModelObject.Item(QDeDescriptionType.LastChanged)
+                Me.oLastChanged.Text = oModelObject.Description(QDeDescriptionType.LastChanged)
                 Me.oGroupLastChanged.Visible = oModelObject.Reusable
 
 

@@ -119,7 +119,7 @@ Friend Class QDuTaskBarBox
             Me.Items.Clear()
             For Each correctCmdStr As String In cmd.CorrectionCommands
                 Dim correctCmd As QDbCommandBase = QDbApplicationData.Commands.Item(correctCmdStr)
-                Dim itm As New QDuTaskBarItem(correctCmd.Item(QDeDescriptionType.TaskBarDescription), Color.Blue, correctCmd.IconId, correctCmdStr, False)
+                Dim itm As New QDuTaskBarItem(correctCmd.Description(QDeDescriptionType.TaskBarDescription), Color.Blue, correctCmd.IconId, correctCmdStr, False)
                 ' CommandDynamic skips UpdateVisibleState, so visibility is set explicitly on the
                 ' next line.
                 itm.CommandDynamic = correctCmd
@@ -185,7 +185,7 @@ End Class
     Private Sub CommandChangedHandler(ByVal iSender As QDbCommandBase, ByVal iE As QDaEventArgs) Handles mCommand.CommandChanged
         ImageIndex = mCommand.IconId
         Visible = mCommand.Visible And mCommand.Enabled
-        Text = mCommand.Item(QDeDescriptionType.TaskBarDescription)
+        Text = mCommand.Description(QDeDescriptionType.TaskBarDescription)
     End Sub
 
     ''' <summary>
