@@ -32,8 +32,8 @@ Public Class VarScreenTests
                                          End Sub
                 lCloser.Start()
                 For Each lValue As String In Values
-                    Dim lBox As SelUICtrlDDBox = Find(Of SelUICtrlDDBox)(lScreen)
-                    Dim lSelections As New SelSelectedValues
+                    Dim lBox As SelUICtrlDDBox = Find(Of SelUICtrlDDBox)(lScreen, Nothing)
+                    Dim lSelections As ISelFullSelectedValues = New SelSelectedValues
                     If lValue <> "" Then
                         Dim lSelected As ISelFullSelectedValue = lSelections.CreateSelectedValue
                         lSelected.ValueLowExtNC = lValue
@@ -43,7 +43,7 @@ Public Class VarScreenTests
                         lSelections.Add(lSelected)
                     End If
                     lBox.Selections = lSelections
-                    lScreen.cmdOk.PerformClick()
+                    Find(Of Button)(lScreen, "cmdOk").PerformClick()
                     Application.DoEvents()
                 Next
                 lCloser.Stop()
@@ -53,10 +53,11 @@ Public Class VarScreenTests
         End Function
     End Class
 
-    Private Shared Function Find(Of T As Control)(ByVal iParent As Control) As T
+    ''' <summary>The first control of the type (and name, unless Nothing) among the parent's controls, at any depth.</summary>
+    Private Shared Function Find(Of T As Control)(ByVal iParent As Control, ByVal iName As String) As T
         For Each lControl As Control In iParent.Controls
-            If TypeOf lControl Is T Then Return CType(lControl, T)
-            Dim lFound As T = Find(Of T)(lControl)
+            If TypeOf lControl Is T AndAlso (iName Is Nothing OrElse lControl.Name = iName) Then Return CType(lControl, T)
+            Dim lFound As T = Find(Of T)(lControl, iName)
             If lFound IsNot Nothing Then Return lFound
         Next
         Return Nothing
