@@ -60,6 +60,33 @@ Public Class NavigationTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub HierarchyNodesExpandToTheirCountries()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q001")
+            lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY").SetHierarchyState(True)
+            lApp.FrontendUpdate()
+            Assert.Equal(New String() {"Country|Revenue|Quantity", "Europe|395.75|32", "America|350.00|21"}, AnalysisServer.GridText(lApp))
+            lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY").SetDrillState("EUROPE", "")
+            lApp.FrontendUpdate()
+            Assert.Equal("Europe|Germany|France|Italy|America", RowHeaders(lApp))
+            Assert.Equal("2", lApp.DataProviders("DP_1").Result.Grid.TLevel(0, 2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub KeyPresentationAndResultSuppression()
+        Using New AnalysisServer
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q001")
+            Dim lCountry As BExDimension = lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY")
+            lCountry.SetPresentation(BExDimension.BExDimensionPresentation.Key)
+            lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY").SetResultSuppression(BExDimension.BExSuppressResult.Always)
+            lApp.FrontendUpdate()
+            Assert.Equal("DE|FR|IT|US", RowHeaders(lApp))
+            Assert.Equal(BExDimension.BExDimensionPresentation.Key, lApp.DataProviders("DP_1").Request.Dimensions("0COUNTRY").Presentation)
+        End Using
+    End Sub
+
     Private Shared Function RowHeaders(ByVal iApp As BExApplication) As String
         Dim lRows As New List(Of String)
         For Each lRow As String In AnalysisServer.GridText(iApp).Skip(1)

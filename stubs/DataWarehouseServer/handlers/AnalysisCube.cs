@@ -285,7 +285,7 @@ namespace DataWarehouseServer
                 string presentation;
                 state.Presentation.TryGetValue(m.Iobjnm, out presentation);
                 string text = Cube.ValueText(m.Iobjnm, m.Key);
-                cell.Data_ = presentation == "2" ? m.Key : presentation == "0" ? m.Key + " " + text : text;
+                cell.Data_ = presentation == "2" ? m.Key : presentation == "0" ? m.Key + " " + text : presentation == "3" ? text + " " + m.Key : presentation == "6" ? "" : text;
             }
             return cell;
         }

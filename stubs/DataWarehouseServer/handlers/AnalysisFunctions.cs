@@ -157,10 +157,10 @@ namespace DataWarehouseServer
                     s.SortDir = r["SORT_DIRECTION"] == "D" ? "D" : "A";
                     break;
                 case "SET_PRESENTATION":
-                    s.Presentation[iobj] = r["PRESENTATION"];
+                    s.Presentation[iobj] = PresentationCode(r["PRESENTATION"]);
                     break;
                 case "SET_SUPPRESSION":
-                    if (r["RESULT_SUPPRESSION"] == "" || r["RESULT_SUPPRESSION"] == "N") s.NoResults.Remove(iobj); else s.NoResults.Add(iobj);
+                    if (r["RESULT_SUPPRESSION"] == "ALWAYS") s.NoResults.Add(iobj); else s.NoResults.Remove(iobj);
                     break;
                 case "SET_HIERARCHY":
                 case "SET_HIERARCHY_STATE":
@@ -191,6 +191,16 @@ namespace DataWarehouseServer
                 default:
                     throw new AbapError("X_MESSAGE", "Command " + cmd + " is not supported");
             }
+        }
+
+        /// <summary>The dimension's presentation code (IOBJPRSNT) for the word the client sends: 2 key, 0 key and text, 3 text and key, 6 none, 1 text.</summary>
+        private static string PresentationCode(string word)
+        {
+            if (word == "KEY") return "2";
+            if (word == "NONE") return "6";
+            if (word.StartsWith("KEY_TEXT")) return "0";
+            if (word.StartsWith("TEXT_KEY")) return "3";
+            return "1";
         }
 
         private static int Depth(XElement h, XElement n)
