@@ -124,7 +124,7 @@ Friend Class QDcElementMeta
         Loaded = False
     End Sub
 
-    Public Property Loaded As Boolean
+    Public Property Loaded As Boolean Implements IQDLoadOnDemand.Loaded
         Get
             Return mLoaded
         End Get
@@ -153,7 +153,7 @@ Friend Class QDcElementMeta
         Return mLoaded
     End Function
 
-    Public ReadOnly Property IsAllowed() As Boolean
+    Public ReadOnly Property IsAllowed() As Boolean Implements IQDLoadOnDemand.IsAllowed
         Get
             Return True
         End Get

@@ -9,5 +9,7 @@ Friend Interface IQDLoadOnDemand
     ''' Pass True to load again even if already loaded; defaults to False.
     ''' </summary>
     Function GetValues(Optional ByVal iReload As Boolean = False) As Boolean
+    Property Loaded As Boolean
+    ReadOnly Property IsAllowed As Boolean
 
 End Interface ' IQDLoadOnDemand

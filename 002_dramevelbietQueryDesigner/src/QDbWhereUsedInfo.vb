@@ -366,7 +366,7 @@ Partial Friend Class QDbWhereUsedInfo
         Return mLoaded
     End Function
 
-    Public ReadOnly Property IsAllowed() As Boolean
+    Public ReadOnly Property IsAllowed() As Boolean Implements IQDLoadOnDemand.IsAllowed
         Get
             If mType = QDeWhereUsedType.UsedNodeExternal AndAlso Not (mElement Is Nothing) Then
                 Return True
@@ -377,7 +377,7 @@ Partial Friend Class QDbWhereUsedInfo
     End Property
 
     Dim mLoaded As Boolean
-    Public Property Loaded() As Boolean
+    Public Property Loaded() As Boolean Implements IQDLoadOnDemand.Loaded
         Get
             Return mLoaded
         End Get

@@ -193,7 +193,7 @@ Friend Class QDcValue
     ''' All values read and available in memory = true, else = false
     ''' </summary>
     ''' <remarks></remarks>
-    Public Overridable Property Loaded() As [Boolean]
+    Public Overridable Property Loaded() As [Boolean] Implements IQDLoadOnDemand.Loaded
         Get
             ' A referenced collection keeps no load state of its own. Both read and write go to
             ' the referenced collection.
@@ -237,7 +237,7 @@ Friend Class QDcValue
     ''' This depends on the state of the value collection
     ''' </summary>
     ''' <remarks>The deliberate exception is the variable property collection for dialog presentationResponse / variable value range</remarks>
-    Public Overridable ReadOnly Property IsAllowed() As [Boolean]
+    Public Overridable ReadOnly Property IsAllowed() As [Boolean] Implements IQDLoadOnDemand.IsAllowed
         Get
             Return True
         End Get

@@ -198,7 +198,7 @@ Friend MustInherit Class QDmMetaBase
     ''' <summary>
     ''' False unless a derived constructor sets pLoadOnDemand.
     ''' </summary>
-    Public ReadOnly Overridable Property IsAllowed() As Boolean
+    Public ReadOnly Overridable Property IsAllowed() As Boolean Implements IQDLoadOnDemand.IsAllowed
         Get
             Return pLoadOnDemand
         End Get
@@ -208,7 +208,7 @@ Friend MustInherit Class QDmMetaBase
     ''' Mirrors Values.Loaded. The setter ignores writes, so only loading code changes this
     ''' state.
     ''' </summary>
-    Public Overridable Property Loaded() As Boolean
+    Public Overridable Property Loaded() As Boolean Implements IQDLoadOnDemand.Loaded
         Get
             Return Values.Loaded
         End Get
