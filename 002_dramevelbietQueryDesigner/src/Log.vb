@@ -67,7 +67,7 @@ Namespace Global.dramevel.bi.et.common.appl
             Dim lText As String = message
             If Not String.IsNullOrEmpty(detailMessage) Then lText &= vbNewLine & detailMessage
             If DisplayToolInfo Then lText &= vbNewLine & vbNewLine & mToolInfo & vbNewLine & mTraceFile
-            MessageBox.Show(mOwner, lText, mTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            System.Windows.Forms.MessageBox.Show(mOwner, lText, mTitle, MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End Sub
 
         Public Overrides Sub Write(ByVal message As String)

@@ -8,6 +8,7 @@ Partial Friend Class QDbCopyInfo
   ''' </summary>
   Public CopyHash As Hashtable
   Public IsToUndo As Boolean
+  Public Query As QDbQuery
   Public CopyWithCells As Boolean = True
   Public CopyWithAttributes As Boolean = True
 

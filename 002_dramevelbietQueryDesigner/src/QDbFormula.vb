@@ -1316,7 +1316,7 @@ Friend MustInherit Class QDbFormula
                     lSymbol = New FormulaParser.OPERAND(MyParser)
                 Case Else
                     ' Tokens of unknown type are logged and left out of the result.
-                    Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() + "unknown TokenType for Token: " + lToken.Name, "")
+                    common.appl.Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() + "unknown TokenType for Token: " + lToken.Name, "")
 
             End Select
 

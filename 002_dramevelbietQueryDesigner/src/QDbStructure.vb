@@ -305,7 +305,7 @@ Friend Class QDbStructure
 
         ' MAPNAME is set only for reusable structures not mapped by this copy info, and is written
         ' whatever the base result.
-        If Not iToTableInfo.Mapping(Me) AndAlso Me.Reusable Then
+        If Not iToTableInfo.IsCopying(Me) AndAlso Me.Reusable Then
             isEltDir.MAPNAME = Me.Name.Value
         End If
 
