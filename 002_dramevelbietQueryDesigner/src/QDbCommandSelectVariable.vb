@@ -2,6 +2,7 @@ Imports dramevel.bi.et.selector.api
 
 Partial Friend Class QDbCommandSelectVariable
   Inherits QDbCommandSelectorBase
+  Private mSelectedVariable As QDbVariable
 
   ''' <summary>
   ''' The variable type offered by the dialog. It is handed to the selector in SetContext.

@@ -632,7 +632,7 @@ Partial Friend Class QDbMessageManager
         ' Reported only for a reusable element that already existed, was changed, and is not the
         ' query itself.
         If Not iElement.Reusable Then Return
-        If Not iElement.IsChanged Then Return
+        If Not iElement.Changed Then Return
         If iElement.IsNew Then Return
         If iElement Is iQuery Then Return
 
@@ -752,7 +752,7 @@ Partial Friend Class QDbMessageManager
         End If
         If doMessage Then
             If Not iElement.Reusable Then Return
-            If Not iElement.IsChanged Then Return
+            If Not iElement.Changed Then Return
             If iElement.IsNew Then Return
             ' Changed reusable elements that already exist get 984 when the loaded version is
             ' older than the save version; for example, loaded 90 and saving 100.

@@ -15,6 +15,7 @@ Friend MustInherit Class QDbSelection
     Inherits QDbElement
     Implements IQDPropertiesKeyfigure
     Implements IQDPropertyProvider
+    Protected pIsKeyfigure As Boolean
 
     'Class variables
     '###############
@@ -1311,7 +1312,7 @@ Friend MustInherit Class QDbSelection
                 ' myAccessOK is never reset inside the loop. Once one characteristic is
                 ' accepted, every later pass also marks the selection changed.
                 If myAccessOK Then
-                    Me.IsChanged = True
+                    Me.Changed = True
                 End If
             Next
 
