@@ -562,14 +562,14 @@ Friend Class QDbCommandSelectHierarchyForVar
                         mRange.Sign = QDeSign.Include
                         mRange.Operator = QDeOpt.Equal
                         mSelectorLine.HierNameFlag = api.SELTLowHighFlag.Hierarchy
-                        mRange.Low = QDgGlobal.CreateValue(mSelectorLine.HierNameFlag, mSelectorLine.HierName, mSelectorLine.HierText, Nothing)
-                        mHierarchy.Name = QDgGlobal.CreateValue(mSelectorLine.HierNameFlag, mSelectorLine.HierName, mSelectorLine.HierText, Nothing)
-                        mHierarchy.Version = QDgGlobal.CreateValue(mSelectorLine.HierVersionFlag, mSelectorLine.HierVersion, QDmMetaBase.MetaHierarchyVersion)
+                        mRange.Low = QDgGlobal.CreateValue(CType(mSelectorLine.HierNameFlag, QDeLowHighFlag), mSelectorLine.HierName, mSelectorLine.HierText, Nothing)
+                        mHierarchy.Name = QDgGlobal.CreateValue(CType(mSelectorLine.HierNameFlag, QDeLowHighFlag), mSelectorLine.HierName, mSelectorLine.HierText, Nothing)
+                        mHierarchy.Version = QDgGlobal.CreateValue(CType(mSelectorLine.HierVersionFlag, QDeLowHighFlag), mSelectorLine.HierVersion, QDmMetaBase.MetaHierarchyVersion)
 
                         If mSelectorLine.HierDateToFlag = api.SELTLowHighFlag.Variable Then
-                            mHierarchy.DateTo = QDgGlobal.CreateValue(mSelectorLine.HierDateToFlag, mSelectorLine.HierDateTo, QDmMetaBase.MetaDate)
+                            mHierarchy.DateTo = QDgGlobal.CreateValue(CType(mSelectorLine.HierDateToFlag, QDeLowHighFlag), mSelectorLine.HierDateTo, QDmMetaBase.MetaDate)
                         Else
-                            mHierarchy.DateTo = QDgGlobal.CreateValue(mSelectorLine.HierDateToFlag, mSelectorLine.HierDateToExt, QDmMetaBase.MetaDate)
+                            mHierarchy.DateTo = QDgGlobal.CreateValue(CType(mSelectorLine.HierDateToFlag, QDeLowHighFlag), mSelectorLine.HierDateToExt, QDmMetaBase.MetaDate)
                         End If
                         mHierarchy.TempHierJoinType = mSelectorLine.TempHierValue
                         mRange.Hierarchy = mHierarchy

@@ -221,12 +221,12 @@ Friend Class QDbCommandSelectHierarchy
         ' untouched.
         If (iValues.Count > 0) Then
             sValue = iValues.Item(index)
-            pHierarchy.Name = QDgGlobal.CreateValue(sValue.HierNameFlag, sValue.HierName, sValue.HierText, Nothing)
-            pHierarchy.Version = QDgGlobal.CreateValue(sValue.HierVersionFlag, sValue.HierVersion, QDmMetaBase.MetaHierarchyVersion)
+            pHierarchy.Name = QDgGlobal.CreateValue(CType(sValue.HierNameFlag, QDeLowHighFlag), sValue.HierName, sValue.HierText, Nothing)
+            pHierarchy.Version = QDgGlobal.CreateValue(CType(sValue.HierVersionFlag, QDeLowHighFlag), sValue.HierVersion, QDmMetaBase.MetaHierarchyVersion)
             If sValue.HierDateToFlag = SELTLowHighFlag.BT Then
-                pHierarchy.DateTo = QDgGlobal.CreateValue(sValue.HierDateToFlag, sValue.HierDateTo, QDmMetaBase.MetaDate)
+                pHierarchy.DateTo = QDgGlobal.CreateValue(CType(sValue.HierDateToFlag, QDeLowHighFlag), sValue.HierDateTo, QDmMetaBase.MetaDate)
             Else
-                pHierarchy.DateTo = QDgGlobal.CreateValue(sValue.HierDateToFlag, sValue.HierDateToExt, QDmMetaBase.MetaDate)
+                pHierarchy.DateTo = QDgGlobal.CreateValue(CType(sValue.HierDateToFlag, QDeLowHighFlag), sValue.HierDateToExt, QDmMetaBase.MetaDate)
             End If
             pHierarchy.TempHierJoinType = sValue.TempHierValue
 

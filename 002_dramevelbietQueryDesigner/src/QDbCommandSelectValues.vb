@@ -437,7 +437,7 @@ Friend Class QDbCommandSelectValues
         xValue.ValueLowExtNC = QDgGlobal.GetValue(xRange.Low)
         xValue.ValueLowText = xRange.Low.Text.ValueResolvedPlain
       End If
-      xValue.LowFlag = QDgGlobal.GetValueFlag(xRange.Low)
+      xValue.LowFlag = CType(QDgGlobal.GetValueFlag(xRange.Low), SELTLowHighFlag)
 
       xValue.ShiftLow = QDgEnum.ToAbap(xRange.ShiftLow)
 
@@ -457,7 +457,7 @@ Friend Class QDbCommandSelectValues
         End If
       End If
       ' This is set even when the range has no high value.
-      xValue.HighFlag = QDgGlobal.GetValueFlag(xRange.High)
+      xValue.HighFlag = CType(QDgGlobal.GetValueFlag(xRange.High), SELTLowHighFlag)
 
       xValue.ShiftHigh = QDgEnum.ToAbap(xRange.ShiftHigh)
 
@@ -470,7 +470,7 @@ Friend Class QDbCommandSelectValues
       End If
 
       xValue.HierText = QDgGlobal.GetText(xHierarchy.Name)
-      xValue.HierNameFlag = QDgGlobal.GetValueFlag(xRange.Hierarchy.Name)
+      xValue.HierNameFlag = CType(QDgGlobal.GetValueFlag(xRange.Hierarchy.Name), SELTLowHighFlag)
 
       If (xHierarchy.VersionIsVariable) Then
         xValue.HierVersion = QDgGlobal.GetValue(xRange.Hierarchy.Version)
@@ -480,7 +480,7 @@ Friend Class QDbCommandSelectValues
       End If
 
       xValue.HierVersionText = QDgGlobal.GetText(xHierarchy.Version)
-      xValue.HierVersionFlag = QDgGlobal.GetValueFlag(xHierarchy.Version)
+      xValue.HierVersionFlag = CType(QDgGlobal.GetValueFlag(xHierarchy.Version), SELTLowHighFlag)
 
       If (xHierarchy.DateToIsVariable) Then
         xValue.HierDateTo = QDgGlobal.GetValue(xHierarchy.DateTo)
@@ -489,7 +489,7 @@ Friend Class QDbCommandSelectValues
         xValue.HierDateToExt = QDgGlobal.GetValue(xHierarchy.DateTo)
       End If
 
-      xValue.HierDateToFlag = QDgGlobal.GetValueFlag(xHierarchy.DateTo)
+      xValue.HierDateToFlag = CType(QDgGlobal.GetValueFlag(xHierarchy.DateTo), SELTLowHighFlag)
       If (xHierarchy.TempHierJoinType = "") Then
         xValue.HierDateToText = xValue.HierDateToExt
       Else
@@ -525,27 +525,27 @@ Friend Class QDbCommandSelectValues
           ' This mirrors SetValues: variables are read from the Int field and fixed values from
           ' ExtNC.
           If lValue.LowFlag = SELTLowHighFlag.VariableValue Then
-            xRange.Low = QDgGlobal.CreateValue(lValue.LowFlag, lValue.ValueLowInt, lValue.ValueLowText, pCharacteristic)
+            xRange.Low = QDgGlobal.CreateValue(CType(lValue.LowFlag, QDeLowHighFlag), lValue.ValueLowInt, lValue.ValueLowText, pCharacteristic)
           Else
-            xRange.Low = QDgGlobal.CreateValue(lValue.LowFlag, lValue.ValueLowExtNC, lValue.ValueLowText, pCharacteristic)
+            xRange.Low = QDgGlobal.CreateValue(CType(lValue.LowFlag, QDeLowHighFlag), lValue.ValueLowExtNC, lValue.ValueLowText, pCharacteristic)
           End If
 
           If lValue.HighFlag = SELTLowHighFlag.VariableValue Then
-            xRange.High = QDgGlobal.CreateValue(lValue.HighFlag, lValue.ValueHighInt, lValue.ValueHighText, pCharacteristic)
+            xRange.High = QDgGlobal.CreateValue(CType(lValue.HighFlag, QDeLowHighFlag), lValue.ValueHighInt, lValue.ValueHighText, pCharacteristic)
           Else
-            xRange.High = QDgGlobal.CreateValue(lValue.HighFlag, lValue.ValueHighExtNC, lValue.ValueHighText, pCharacteristic)
+            xRange.High = QDgGlobal.CreateValue(CType(lValue.HighFlag, QDeLowHighFlag), lValue.ValueHighExtNC, lValue.ValueHighText, pCharacteristic)
           End If
 
-          xHierarchy.Name = QDgGlobal.CreateValue(lValue.HierNameFlag, lValue.HierName, lValue.HierText, Nothing)
-          xHierarchy.Version = QDgGlobal.CreateValue(lValue.HierVersionFlag, lValue.HierVersion, lValue.HierVersion, QDmMetaBase.MetaHierarchyVersion)
+          xHierarchy.Name = QDgGlobal.CreateValue(CType(lValue.HierNameFlag, QDeLowHighFlag), lValue.HierName, lValue.HierText, Nothing)
+          xHierarchy.Version = QDgGlobal.CreateValue(CType(lValue.HierVersionFlag, QDeLowHighFlag), lValue.HierVersion, lValue.HierVersion, QDmMetaBase.MetaHierarchyVersion)
 
           ' if hierarchy is time dependent add date  information
           If ((mSelectionLine.Characteristic.HierarchiesTimeDependent) _
             OrElse (mSelectionLine.Characteristic.HierarchiesStructureTimeDependent)) Then
             If (lValue.HierDateToFlag = SELTLowHighFlag.VariableValue) Then
-              xHierarchy.DateTo = QDgGlobal.CreateValue(lValue.HierDateToFlag, lValue.HierDateTo, QDmMetaBase.MetaDate)
+              xHierarchy.DateTo = QDgGlobal.CreateValue(CType(lValue.HierDateToFlag, QDeLowHighFlag), lValue.HierDateTo, QDmMetaBase.MetaDate)
             Else
-              xHierarchy.DateTo = QDgGlobal.CreateValue(lValue.HierDateToFlag, lValue.HierDateToExt, QDmMetaBase.MetaDate)
+              xHierarchy.DateTo = QDgGlobal.CreateValue(CType(lValue.HierDateToFlag, QDeLowHighFlag), lValue.HierDateToExt, QDmMetaBase.MetaDate)
             End If
           End If
           xHierarchy.TempHierJoinType = lValue.TempHierValue

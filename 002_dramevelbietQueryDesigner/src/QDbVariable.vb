@@ -119,7 +119,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
     End Function 'EmptyInstance
 
 
-    Public Overrides ReadOnly Property LowHighFlag() As dramevel.bi.et.QueryDesigner.QDeLowHighFlag
+    Public Overrides ReadOnly Property LowHighFlag() As QDeLowHighFlag
         Get
             Return QDeLowHighFlag.Variable
         End Get
