@@ -751,13 +751,13 @@ endw2:
         ' and leaves StepNo at 5. With three steps, ReplayTo(9999) runs 0 to 2 and leaves StepNo
         ' at 3, so the next call resumes where this one stopped.
         For lStep = ReplayController.StepNo To iToStepNo
-            RaiseEvent ReplayingStepNo(lStep)
             ' Sets the start of the GetByPassResult window, so bypassed calls made while this step
             ' runs search from this step onward.
             msCurrentStep = lStep
             If lStep >= sReplaySteps.ReplaySteps.Count Then
                 Exit For
             End If
+            RaiseEvent ReplayingStepNo(lStep)
 
             lRP = CType(sReplaySteps.ReplaySteps(lStep), ReplayStep)
             ' all ByPassCalls wil be handled in GetByPassCurrent

@@ -1,4 +1,4 @@
-Friend Class ReplayStepList
+Public Class ReplayStepList
     Public DateTimeSave As Date
     Public FileName As String
     Public RecordingAssemblyInfo As String
@@ -24,7 +24,7 @@ Friend Class ReplayStepList
     End Sub
 End Class
 
-Friend Class ReplayStep
+Public Class ReplayStep
     Public CreateTime As DateTime
 
     Public DisplayString As String = ""

@@ -12,14 +12,13 @@ Public Class MessageTests
         lMessages.Append(New BExMessage(BExMessageType.Error, "first problem"))
         lMessages.Append(New BExMessage(BExMessageType.Warning, "second problem"))
         Dim lRows As New Collections.Generic.List(Of String)
-        CloseOpenFormsSoon(Sub(f)
-                               Dim lList As ListView = CType(Find(f, "ListView1"), ListView)
-                               For Each lItem As ListViewItem In lList.Items
-                                   lRows.Add(lItem.SubItems(3).Text)
-                               Next
-                           End Sub)
-
-        BExMessageGlobal.BExMsgBox(lMessages, "Summary", "Title")
+        Using lCloser As New DialogCloser(Sub(f)
+                                               For Each lItem As ListViewItem In CType(Find(f, "ListView1"), ListView).Items
+                                                   lRows.Add(lItem.SubItems(3).Text)
+                                               Next
+                                           End Sub)
+            BExMessageGlobal.BExMsgBox(lMessages, "Summary", "Title")
+        End Using
 
         Assert.Equal(New String() {"first problem", "second problem"}, lRows.ToArray)
     End Sub
@@ -43,8 +42,8 @@ Public Class MessageTests
             lForm.MsgInfo = "Server said"
             lForm.MsgArray = New String() {"one", "two"}
             lForm.Show()
-            Application.DoEvents()
-            Assert.Equal(2, CType(Find(lForm, "lstRFCMsg"), ListBox).Items.Count)
+            System.Windows.Forms.Application.DoEvents()
+            Assert.Equal(2, CType(Find(lForm, "lstRFCMsg"), ListView).Items.Count)
         End Using
     End Sub
 
@@ -54,24 +53,26 @@ Public Class StatusBarTests
 
     <Fact>
     Public Sub StatusBarShowsTheMessageOnOneLine()
-        Using lForm As New Form
+        Using lForm As New Form, lCloser As New DialogCloser
+            lCloser.Keep(lForm)
             Dim lBar As New BExStatusBar
             lBar.Dock = DockStyle.Bottom
             lForm.Controls.Add(lBar)
             lForm.Show()
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
 
             BExSBMgr.SetSBMessage(New BExSBMsg(BExSBMsg.EnumBEXSBState.eWarning, "first" & vbCrLf & "second"))
 
-            Assert.Equal("first; second", Find(lBar, "pnlText").Text)
+            Assert.Equal("first; second", Find(lBar, "pnlMessage").Text)
             lBar.Terminate()
         End Using
     End Sub
 
     <Fact>
     Public Sub PromptBoxAnswersWithTheDefaultButton()
-        CloseOpenFormsSoon(Sub(f) CType(f.AcceptButton, Button).PerformClick())
-        Assert.Equal(DialogResult.No, FrmBExPrompt.PromptBox("Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Question"))
+        Using lCloser As New DialogCloser(Sub(f) CType(f.AcceptButton, Button).PerformClick())
+            Assert.Equal(DialogResult.No, FrmBExPrompt.PromptBox("Continue?", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "Question"))
+        End Using
     End Sub
 
 End Class
@@ -86,7 +87,7 @@ Public Class OpenHistoryTests
         Threading.Thread.Sleep(20)
         BExOpenHistory.RecordDocumentOpen("QUERY_ONE", "Query one", BExObjects.BExObjectType.BExReport)
 
-        Dim lList = BExOpenHistory.GetCurrentList()
+        Dim lList As BExOHdtsOpenHistory.dtaBExOHDataTable = BExOpenHistory.GetCurrentList()
         Assert.Equal("QUERY_ONE", lList.Rows(0)("TECHNAME"))
         Dim lMenu As New MenuItem
         BExOpenHistory.SetMenuOH(lMenu)
@@ -98,7 +99,7 @@ Public Class OpenHistoryTests
             lForm.Controls.Add(lView)
             lView.Init(BExObjects.BExObjectType.BExReport)
             lForm.Show()
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
         End Using
     End Sub
 
@@ -110,13 +111,14 @@ Public Class SplashTests
     Public Sub SplashScreenShowsAndHidesAndAboutBoxOpens()
         Dim lVersion As FileVersionInfo = FileVersionInfo.GetVersionInfo(GetType(BExSplashScreen).Assembly.Location)
         BExSplashScreen.ShowSplashScreen(BExApps.Analyzer, lVersion, "")
-        Assert.Contains(Application.OpenForms.Cast(Of Form), Function(f) f.Visible AndAlso f.GetType.Name = "BExFormSplashScreen")
+        Assert.Contains(System.Windows.Forms.Application.OpenForms.Cast(Of Form), Function(f) f.Visible AndAlso f.GetType.Name = "BExFormSplashScreen")
         BExSplashScreen.HideSplashScreen()
-        Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(f) f.GetType.Name = "BExFormSplashScreen")
+        Assert.DoesNotContain(System.Windows.Forms.Application.OpenForms.Cast(Of Form), Function(f) f.GetType.Name = "BExFormSplashScreen")
 
-        Dim lSeen = CloseOpenFormsSoon()
-        BExSplashScreen.ShowAboutBox(BExApps.QueryDesigner, lVersion, "", Nothing, Nothing)
-        Assert.Contains("BExFormSplashScreen", lSeen)
+        Using lCloser As New DialogCloser
+            BExSplashScreen.ShowAboutBox(BExApps.QueryDesigner, lVersion, "", Nothing, Nothing)
+            Assert.Contains("BExFormSplashScreen", lCloser.Seen)
+        End Using
     End Sub
 
 End Class
@@ -128,8 +130,9 @@ Public Class ServerDialogTests
         CommunicationFactory.LogOn(TestDestination())
         Try
             Dim lUser As String = Nothing
-            CloseOpenFormsSoon(Sub(f) lUser = Find(f, "txtUserName").Text)
-            BExSystemProperties.ShowSystemInformation()
+            Using lCloser As New DialogCloser(Sub(f) If TypeOf f Is BExSystemProperties Then lUser = Find(f, "txtUserName").Text)
+                BExSystemProperties.ShowSystemInformation()
+            End Using
             Assert.Equal("TESTUSER", lUser.ToUpper)
         Finally
             CommunicationFactory.LogOff()

@@ -1,30 +1,42 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Helpers of the dialog tests: close the forms a call opens after looking at them, and give
-''' each test its own folder.
+''' While it lives, hands every visible form the test did not open itself to iInspect and closes
+''' it, looking every few hundred milliseconds; Seen lists the type names of the closed forms.
 ''' </summary>
-Friend Module Dialogs
+Friend Class DialogCloser
+    Implements IDisposable
 
-    ''' <summary>
-    ''' Shortly after the next modal dialog starts, hands every open form to iInspect and closes it.
-    ''' </summary>
-    Friend Function CloseOpenFormsSoon(Optional ByVal iInspect As Action(Of Form) = Nothing, Optional ByVal iDelay As Integer = 300) As Collections.Generic.List(Of String)
-        Dim lSeen As New Collections.Generic.List(Of String)
-        Dim lTimer As New Timer
-        lTimer.Interval = iDelay
-        AddHandler lTimer.Tick, Sub()
-                                    lTimer.Stop()
-                                    lTimer.Dispose()
-                                    For Each lForm As Form In New ArrayList(Application.OpenForms)
-                                        lSeen.Add(lForm.GetType.Name)
-                                        If Not iInspect Is Nothing Then iInspect(lForm)
-                                        lForm.Close()
-                                    Next
-                                End Sub
-        lTimer.Start()
-        Return lSeen
-    End Function
+    Public ReadOnly Seen As New Collections.Generic.List(Of String)
+    Private ReadOnly mOwn As New ArrayList(System.Windows.Forms.Application.OpenForms)
+    Private ReadOnly mInspect As Action(Of Form)
+    Private WithEvents mTimer As New Timer
+
+    Public Sub New(Optional ByVal iInspect As Action(Of Form) = Nothing)
+        mInspect = iInspect
+        mTimer.Interval = 300
+        mTimer.Start()
+    End Sub
+
+    Private Sub mTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles mTimer.Tick
+        For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+            If mOwn.Contains(lForm) OrElse Not lForm.Visible Then Continue For
+            Seen.Add(lForm.GetType.Name)
+            If Not mInspect Is Nothing Then mInspect(lForm)
+            lForm.Close()
+        Next
+    End Sub
+
+    Public Sub Keep(ByVal iForm As Form)
+        mOwn.Add(iForm)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        mTimer.Dispose()
+    End Sub
+End Class
+
+Friend Module Dialogs
 
     Friend Function Find(ByVal iParent As Control, ByVal iName As String) As Control
         Dim lFound() As Control = iParent.Controls.Find(iName, True)

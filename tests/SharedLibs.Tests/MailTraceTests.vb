@@ -40,7 +40,7 @@ Public Class MailTraceTests
         SZFMailer.MailFeedbackWAD("test feedback", Nothing, lSetting)
 
         Assert.True(IO.File.Exists(lSetting.LastEmailFN))
-        Dim lFiles = ReadDump(lSetting.LastEmailFN, NewTempDir())
+        Dim lFiles As Collections.Generic.Dictionary(Of String, String) = ReadDump(lSetting.LastEmailFN, NewTempDir())
         Assert.Equal("alpha trace", lFiles("first.trc"))
         Assert.Equal("beta trace", lFiles("second.trc"))
     End Sub

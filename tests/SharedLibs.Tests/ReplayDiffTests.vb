@@ -25,7 +25,7 @@ Public Class ReplayDiffTests
 
         Assert.True(ReplayController.LoadFromFile(lFile, ""))
         ReplayController.ShowReplayForm()
-        Application.DoEvents()
+        System.Windows.Forms.Application.DoEvents()
         ReplayController.ReplayTo(9999)
         ReplayController.HideReplayForm()
 
@@ -43,7 +43,7 @@ Public Class ReplayDiffTests
             Assert.Contains("TWO", lHtml)
             Assert.Contains("mismatch1", lHtml)
             lForm.Show()
-            Application.DoEvents()
+            System.Windows.Forms.Application.DoEvents()
         End Using
     End Sub
 
