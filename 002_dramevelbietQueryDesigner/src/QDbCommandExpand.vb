@@ -82,7 +82,7 @@ Class QDbCommandExpand
                         ' does not touch the same object's state in other areas.
                         lViewNode.ModelObject.Expanded(CurrentCommandContext.AreaType) = True
                     Else
-                        Log.Debug.Fail(DisplayClassAndMethod() & "Me.CurrentCommandContext Is Nothing")
+                        Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & "Me.CurrentCommandContext Is Nothing")
                     End If
                 End If
                 If lViewNode.Tree IsNot Nothing Then
@@ -90,7 +90,7 @@ Class QDbCommandExpand
                     ' expanded even if loading takes a while.
                     lViewNode.Tree.InvokeRefresh()
                 Else
-                    Log.Debug.Fail(DisplayClassAndMethod() & "lViewNode.Tree Is Nothing")
+                    Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & "lViewNode.Tree Is Nothing")
                 End If
 
                 ' expand
@@ -110,7 +110,7 @@ Class QDbCommandExpand
             ' are now open.
             CurrentCommandManager.UpdateAllCommandStates(CurrentCommandManager.CurrentCommandContext)
         Else
-            Log.Debug.Fail(DisplayClassAndMethod() & "Me.CurrentCommandManager  Is Nothing")
+            Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & "Me.CurrentCommandManager  Is Nothing")
         End If
 
         Return True

@@ -76,7 +76,7 @@ Class QDbCommandInsertToken
         Dim lViewToken As QDbViewToken = Nothing
 
         ' Collects the selected non-empty tokens, which DeleteToken removes before the insert.
-        lDeleteViews = New QDcView(DisplayClassAndMethod() & "- DeleteViews")
+        lDeleteViews = New QDcView(QDgGlobal.DisplayClassAndMethod() & "- DeleteViews")
 
 
         ' The command manager's window must be a QDfEditElement with a QDuFormula detail
@@ -108,7 +108,7 @@ Class QDbCommandInsertToken
                 lFormula.CurrentToken = lFormula.Tokens.Item(lFormula.Tokens.Count - 1)
                 lNewToken = lFormula.CurrentToken
             Else
-                Log.Debug.Fail(DisplayClassAndMethod() & "current token in formula is nothing")
+                Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & "current token in formula is nothing")
                 lFormula.Tokens.EndInit()
                 Exit Function
             End If

@@ -47,7 +47,7 @@ Class QDbCommandInverseFormulaDown
 
         ' Exits without a Return, so the function returns False.
         If CurrentCommandContext.Views Is Nothing Then
-            Log.Debug.Fail(DisplayClassAndMethod() & " no views in commandcontext")
+            Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & " no views in commandcontext")
             Exit Function
         End If
 

@@ -36,7 +36,7 @@ Friend Class QDbDimensionMeta
     Public Overrides Sub CommandAllowed(ByVal iCommand As QDbCommandBase, ByVal iCommandContext As QDbCommandContext, ByRef cResult As QDeCommandAllowed)
         Select Case iCommand.Name
             Case "Collapse"
-                ToCommandAllowed(True, cResult)
+                QDgGlobal.ToCommandAllowed(True, cResult)
         End Select
         MyBase.CommandAllowed(iCommand, iCommandContext, cResult)
     End Sub

@@ -155,7 +155,7 @@ Friend MustInherit Class QDbInfoObject
         Select Case iCommand.Name
             ' Copy is marked allowed before the base class sees the command.
             Case "Copy"
-                ToCommandAllowed(True, cResult)
+                QDgGlobal.ToCommandAllowed(True, cResult)
         End Select
         MyBase.CommandAllowed(iCommand, iCommandContext, cResult)
     End Sub

@@ -16,17 +16,17 @@ Friend Class QDuPropPageStructure
         MyBase.InitTexts()
 
 
-        Me.oPageGeneral.Text = TextPool("300", "General")
-        Me.oPageSpecial.Text = TextPool("329", "Special")
-        Me.oTextBoxDescription.Text = TextPool("270", "Description")
-        Me.oTextBoxDescription.TextDefault = TextPool("271", "Use precalculated default text")
-        Me.oTextBoxTechnicalName.Text = TextPool("269", "Technical name")
-        Me.oPageDisplay.Text = TextPool("275", "Display")
-        Me.oZeroSuppression.Text = TextPool("ZUE", "Structure As Group: Apply Suppression Only If All Elements Are 0")
-        Me.oDefaultZeroSuppression.Text = TextPool("288", "Zero suppression")
+        Me.oPageGeneral.Text = QDgGlobal.TextPool("300", "General")
+        Me.oPageSpecial.Text = QDgGlobal.TextPool("329", "Special")
+        Me.oTextBoxDescription.Text = QDgGlobal.TextPool("270", "Description")
+        Me.oTextBoxDescription.TextDefault = QDgGlobal.TextPool("271", "Use precalculated default text")
+        Me.oTextBoxTechnicalName.Text = QDgGlobal.TextPool("269", "Technical name")
+        Me.oPageDisplay.Text = QDgGlobal.TextPool("275", "Display")
+        Me.oZeroSuppression.Text = QDgGlobal.TextPool("ZUE", "Structure As Group: Apply Suppression Only If All Elements Are 0")
+        Me.oDefaultZeroSuppression.Text = QDgGlobal.TextPool("288", "Zero suppression")
 
-        Me.oUID.Text = TextPool("439", "UID")
-        Me.oGroupLastChanged.Text = TextPool("440", "Last Changed On/By")
+        Me.oUID.Text = QDgGlobal.TextPool("439", "UID")
+        Me.oGroupLastChanged.Text = QDgGlobal.TextPool("440", "Last Changed On/By")
 
     End Sub
 
