@@ -7,6 +7,7 @@ Imports dramevel.bi.et.Communication.RZX0
 ''' behaviour comes from the base class.
 ''' </summary>
 Friend Class QDbStructureMemberFormula : Inherits QDbFormula : Implements IQDStructureMember, IQDFormulaInverse
+    Private el As Boolean
 
 #Region " Member Variables & others"
 ''' <summary>

@@ -11,6 +11,8 @@ Imports dramevel.bi.et.selector.api
 ''' and exposes itself to the selector through ISelVariable.
 ''' </summary>
 Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDCallLate, ISelVariable
+    Public DynamicChange As Boolean
+    Public CurrencyFactor, UnitFactor As Integer
 
 #Region "Static members"
 

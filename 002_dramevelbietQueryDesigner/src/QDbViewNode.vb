@@ -14,6 +14,7 @@ Friend Class QDbViewNode
     Inherits TreeNodeAdv
 #Region " IQDView implementation "
     Implements IQDView
+    Private ExpandedOnce As Boolean
 
     Private mIsDisposed As Boolean
     Private mIsDisposing As Boolean

@@ -4,6 +4,7 @@
 ''' </summary>
 Friend Class QDcAttributeMeta
     Inherits QDcValue
+    Private isSortNecessary As Boolean
     Public Sub New(ByVal iCharactersitic As QDbCharacteristic, ByVal iDebugId As String)
         MyBase.new(iCharactersitic, iDebugId)
     End Sub

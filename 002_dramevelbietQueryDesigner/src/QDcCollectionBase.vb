@@ -145,7 +145,7 @@ Partial Friend MustInherit Class QDcCollectionBase
 
     'to be implemented in descendants! This seems to be the only way to exchange exposing the insertcounter and the
     'duplicate checking of argument
-    Protected Function Add(ByVal iEntry As IQDCollectionEntry, ByVal iWithDuplicates As Boolean) As Integer
+    Protected Function Add(ByVal iEntry As IQDCollectionEntry, Optional ByVal iWithDuplicates As Boolean = False) As Integer
         ' With iWithDuplicates, an entry whose key is already present is not stored, and the index
         ' of the existing entry is returned instead. Without it, a present key makes
         ' CheckDuplicateKey throw ArgumentException.

@@ -1,6 +1,7 @@
 Imports dramevel.bi.et.common.appl
 Partial Friend Class QDcFormulaLine
   Inherits QDcCollectionBase
+  Public Formula As QDbFormula
 
   Private Sub Init()
     Me.IsContainingQueryElements = True
