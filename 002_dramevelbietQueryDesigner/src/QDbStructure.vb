@@ -163,7 +163,7 @@ Friend Class QDbStructure
     End Function
  
     Friend Shared Function Load(ByVal iInfoProvider As QDbInfoProvider, ByVal iStructureType As QDeInfoObjectType) As QDcElement
-        Dim ee As RfcException = Nothing, lErrorCode As Integer
+        Dim ee As SAP.Connector.RfcException = Nothing, lErrorCode As Integer
         Dim Result As New QDcElement("QDbStructure::Load")
 
         Dim isCnfgm As System.Collections.Hashtable = Nothing

@@ -151,7 +151,7 @@ Partial Friend Class QDuButtonVariable
         'New Variable
         barNewVariable.ID = "New"
         barNewVariable.ImageList = cImageList
-        barNewVariable.ImageIndex = QDgConstants.IconId.New
+        barNewVariable.ImageIndex = QDgConstants.IconId.[New]
         barNewVariable.Text = QDgGlobal.TextPool("106", "New variable...")
 
         'Edit Variable

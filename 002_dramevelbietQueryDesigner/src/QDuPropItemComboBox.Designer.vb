@@ -16,7 +16,7 @@ Partial Friend Class QDuPropItemComboBox
 
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.oClientPanel = New QDiPanel
-        Me.oButtonVariable = New dramevel.bi.et.common.QDuButtonVariable
+        Me.oButtonVariable = New QDuButtonVariable
         Me.oDropDown = New QDiComboBox
         CType(Me.oDefault, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.oClientPanel.SuspendLayout()
