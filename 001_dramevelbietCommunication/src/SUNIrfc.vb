@@ -11,6 +11,7 @@ Public Enum Application
     WAD = 3
     OS = 4
     SEL = 5
+    BW_Front_End
 End Enum
 
 Public Class SUNIrfc

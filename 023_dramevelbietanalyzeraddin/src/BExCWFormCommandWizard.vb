@@ -15,6 +15,9 @@ Imports dramevel.bi.et.analyzer.addin.BExCWMetaDataHelper
 Partial Public Class BExCWFormCommandWizard
 
     Private pEditMode As CWTEditMode
+    Private pCommand As BExCWCommand
+    Private pMetaItem As BExCWMetaItem
+    Private pCurrentStep As BExCWStep
 
 #Region "Constructors"
 

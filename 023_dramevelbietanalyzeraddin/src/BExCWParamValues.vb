@@ -47,11 +47,11 @@ Public Class BExCWParamValues
         End Set
     End Property
     ''' <summary>
-    ''' This uses the base Item indexed by the value itself, not a separate base IndexOf.
+    ''' The position of the value in the list.
     ''' </summary>
     Public ReadOnly Property IndexOf(ByVal iValue As BExCWParamValue) As Integer
         Get
-            Return MyBase.Item(iValue)
+            Return MyBase.List.IndexOf(iValue)
         End Get
     End Property
 

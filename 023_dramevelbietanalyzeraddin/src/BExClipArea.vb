@@ -494,7 +494,7 @@ Imports dramevel.bi.et.common
        End Sub
 
 
-       Friend Sub SetAttributes(ByVal iParameter As BExParameter)
+       Friend Sub SetAttributes(ByVal iParameter As api.BExParameter)
            Dim myShape As BExShape
            Dim myShapePic As Object = Nothing
            Dim myURL As String = Nothing

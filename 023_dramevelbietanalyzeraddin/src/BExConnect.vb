@@ -732,7 +732,7 @@ Public NotInheritable Class BExConnect
     End Sub
 
     Public Sub MenuRefresh()
-        BExThreads.Process(AddressOf BExMenu.Refresh)
+        BExThreads.Process(New BExThreads.Sub(AddressOf BExMenu.Refresh))
         ' Blocks the calling macro until the background refresh thread finishes.
         BExThreads.BackEndThread.Join()
     End Sub
@@ -759,7 +759,7 @@ Public NotInheritable Class BExConnect
                 .SetVariables(CType(iVariables, System.Data.DataTable))
             End With
         End If
-        BExThreads.Process(AddressOf BExMenu.Refresh)
+        BExThreads.Process(New BExThreads.Sub(AddressOf BExMenu.Refresh))
         BExThreads.BackEndThread.Join()
     End Sub
 

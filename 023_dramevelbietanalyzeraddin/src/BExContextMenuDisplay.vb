@@ -93,7 +93,7 @@ Public Class BExContextMenuDisplay
             End If
             ' The Entry column holds the entry's numeric value, as FillMenus writes it with CInt.
             lEntry = CType(lRow("Entry"), BExItemContextMenu.BExEntries)
-            pItem.ContextMenuVisibility(lEntry) = lValue
+            pItem.ContextMenuEntryVisibility(lEntry) = lValue
         Next
     End Sub
 
@@ -221,7 +221,7 @@ Public Class BExContextMenuDisplay
             pData.Columns.Add("Visibility")
             For Each lEntry In pItem.PossibleContextMenuEntries
                 ' Values must follow the column order added above: Text, Entry, Visibility.
-                pData.Rows.Add(New Object() {BExItemContextMenu.Text(lEntry), CInt(lEntry), pItem.ContextMenuVisibility(lEntry)})
+                pData.Rows.Add(New Object() {BExItemContextMenu.Text(lEntry), CInt(lEntry), pItem.ContextMenuEntryVisibility(lEntry)})
             Next
 
             listContextMenu.DataSource = pData

@@ -408,7 +408,7 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
                 lDeser = x.Deserialize(lR)
             End If
 
-            For Each lVariableDefinitions As BExDeSer_VariableDefinition In lDeser.VariableContainer.Definitions
+            For Each lVariableDefinitions As api.variables.BExDeSer_VariableDefinition In lDeser.VariableContainer.Definitions
                 For Each lRows As DataRow In CType(pCombo.DataSource, DataTable).Rows
                     If CType(lRows.Item("Name"), String) = lVariableDefinitions.VNAM Then
                         Exit Sub

@@ -71,7 +71,7 @@ Partial Public Class BExDataProviderDisplay
     ''' Writes the selection back into the item's parameters. Requires SetSettings to have run,
     ''' since pQueryDescription is created there.
     ''' </summary>
-    Friend Sub ApplySettings(ByVal iParameter As BExParameter)
+    Friend Sub ApplySettings(ByVal iParameter As api.BExParameter)
 
         iParameter.Add("DATA_PROVIDER", 0, Me.DataProviderName)
         ' With no data provider chosen, the query and cube fields are blanked so the item does not
@@ -208,7 +208,7 @@ Partial Public Class BExDataProviderDisplay
     ''' Fills the panel from a report item. Must run before ApplySettings or the change and create
     ''' actions, because it sets pApplication and creates pQueryDescription.
     ''' </summary>
-    Friend Sub SetSettings(ByVal iItem As BExExcelItem, ByVal iParameter As BExParameter)
+    Friend Sub SetSettings(ByVal iItem As BExExcelItem, ByVal iParameter As api.BExParameter)
         Dim lDataProvider As BExDataProvider
         Dim lEDP As BExDataProvider
 

@@ -51,7 +51,7 @@ Partial Public Class BExExcelApplication
         ' run file paths or other schemes. Anything else is only traced.
         If System.Uri.TryCreate(iUrl, System.UriKind.Absolute, lUri) AndAlso _
             (lUri.Scheme = System.Uri.UriSchemeHttp OrElse lUri.Scheme = System.Uri.UriSchemeHttps) Then
-            Process.Start(iUrl)
+            Diagnostics.Process.Start(iUrl)
         Else
             Trace.WriteLine("BExExcelApplication.Jump: jump target is not a web address")
         End If
@@ -66,7 +66,7 @@ Partial Public Class BExExcelApplication
 
         Dim objDesc As BExOpenSaveServices.OSObjectInformation
 
-        Dim param As BExParameter = New BExParameter()
+        Dim param As api.BExParameter = New api.BExParameter()
 
         If iObjectDescription.ObjTechName = "" Then
             ' Excel cursor 2 is the wait cursor and -4143 the default. The cursor is restored
@@ -236,7 +236,7 @@ Partial Public Class BExExcelApplication
 
             Dim lFileContent As Byte() = GetBytesFromFile(cFileName)
 
-            Dim param As BExParameter = New BExParameter
+            Dim param As api.BExParameter = New api.BExParameter
 
 
             Dim i As Integer = 0

@@ -14,7 +14,7 @@ Partial Public Class BExExcelApplication
 
 #Region "implements"
 
-       Private Shared Sub OpenQueryThreaded(ByVal iParameter As BExParameter)
+       Private Shared Sub OpenQueryThreaded(ByVal iParameter As api.BExParameter)
 		Dim lQueryID As String
            Dim lQuery As String
            Dim lProviderTechName As String = ""
@@ -159,7 +159,7 @@ Partial Public Class BExExcelApplication
 	''' </summary>
 	''' <remarks></remarks>
 	Friend Shared Sub OpenWorkbook()
-		Dim lParameter As New BExParameter
+		Dim lParameter As New api.BExParameter
            Dim lWorkbookID As String
            Dim lWorkbookTitle As String
            Trace.WriteLine("openworkbook")
@@ -221,7 +221,7 @@ Partial Public Class BExExcelApplication
            Return BExApplication(lSavedWorkbook)
        End Function
 
-       Private Shared Sub OpenWorkbookParam(ByVal iParameter As BExParameter)
+       Private Shared Sub OpenWorkbookParam(ByVal iParameter As api.BExParameter)
            Dim lFilename As String
            Dim loldscreenupdating As Boolean
            Trace.WriteLine("openworkbookparam")
@@ -275,7 +275,7 @@ Partial Public Class BExExcelApplication
 
            'if not local file but workbook got from server
            If iWbid <> "" Then
-               Dim lPar As New BExParameter
+               Dim lPar As New api.BExParameter
                lPar.Add("APPLICATION", "OPEN")
                lPar.Add("WORKBOOK_ID", iWbid)
                CommunicationFactory.RSR_XLS_RFC.RSR_NET_INTERFACE(lPar.ToString(), lMessage, lMime, lMessages)
@@ -485,7 +485,7 @@ Partial Public Class BExExcelApplication
            Return lString
        End Function
 
-       Public Overrides Sub Process(ByVal iParameter As BExParameter)
+       Public Overrides Sub Process(ByVal iParameter As api.BExParameter)
 
            ' KMS 1327696
            Try

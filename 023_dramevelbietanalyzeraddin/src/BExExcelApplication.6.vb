@@ -88,7 +88,7 @@ Partial Public Class BExExcelApplication
 #End Region
     Friend Shared Sub QueryDefChanged(ByVal iNewQueryName As String, ByVal iOldQueryName As String, _
                                       ByVal iInfocube As String)
-        Dim parameter As New BExParameter
+        Dim parameter As New api.BExParameter
         ' An empty name means no active workbook, and nothing is closed.
         If BExConnect.ActiveWorkbookName <> "" Then
             ' The workbook is closed without saving, so unsaved changes in it are lost before the
@@ -117,7 +117,7 @@ Partial Public Class BExExcelApplication
 #End Region
     Friend Shared Sub QueryDeleted(ByVal iNewQueryName As String, ByVal iOldQueryName As String, _
                                    ByVal iInfocube As String)
-        Dim parameter As New BExParameter
+        Dim parameter As New api.BExParameter
         If BExConnect.ActiveWorkbookName <> "" Then
             ' The workbook is closed without saving and nothing is reopened.
             BExApplication(BExConnect.ActiveWorkbookName).Workbook.Close(SaveChanges:=False)

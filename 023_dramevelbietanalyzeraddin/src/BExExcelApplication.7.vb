@@ -130,15 +130,15 @@ Partial Public Class BExExcelApplication
                 Next
 
                 ' Call RFC SAVE_EXISTING_WORKBOOK with given WorkbookID
-                If Me.DesignMode Then
+                If BExMenu.DesignMode Then
                     Me.Properties.ApplicationMode = BExApplicationProperties.BExApplicationMode.DesignMode
                 Else
                     Me.Properties.ApplicationMode = BExApplicationProperties.BExApplicationMode.AnalysisMode
                 End If
 
-                parx.Add("APPLICATION", Commands.SAVE_EXISTING_WORKBOOK)
-                parx.Add(Keys.WORKBOOK_ID, pWorkbookID)
-                parx.Add(Keys.SYSTEM_ID, CommunicationFactory.SAPConnection.BWSystem)
+                parx.Add("APPLICATION", BExConstants.cCMDSaveExistingWorkbook)
+                parx.Add(BExConstants.cCMDWorkbookID, pWorkbookID)
+                parx.Add(BExConstants.cParameterSystemId, CommunicationFactory.SAPConnection.BWSystem)
 
                 CommunicationFactory.RSR_XLS_RFC.RSR_NET_INTERFACE(parx.ToString(), UserInfo, iWorkbookContent, it_message)
 

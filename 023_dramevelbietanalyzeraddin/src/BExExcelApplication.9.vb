@@ -31,7 +31,7 @@ Partial Public Class BExExcelApplication : Inherits dramevel.bi.et.analyzer.api.
         Dim xColor As Object
 
         Try
-            xStyle = iTheme.Styles(get_Style(iStyle.name))
+            xStyle = iTheme.Styles(Style(iStyle.name))
             ' Seeds xColor with the interior colour, so if the left-border colour cannot be read,
             ' the left border gets this colour.
             xColor = iStyle.Interior.Color

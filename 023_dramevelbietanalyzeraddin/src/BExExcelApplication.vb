@@ -43,6 +43,8 @@ Private pWorkbook As Object 'As Excel.Workbook
 Private pWorkbookID As String
 Private pWorkbookName As String
 Private pThemeApplied As Boolean
+' Message text of the last server save (SaveWorkbook).
+Private UserInfo As String
 
 Private pParentName As String
 

@@ -168,7 +168,7 @@ Public Class BExHWindCharacteristicProperties
         ' The form is hidden before SubmitDialogue is handed to BExThreads.Process. SubmitDialogue
         ' reads this form's controls and tables, so they must stay intact until it has run.
         Me.Hide()
-        BExThreads.Process(AddressOf SubmitDialogue)
+        BExThreads.Process(New BExThreads.SubmitDialogue(AddressOf SubmitDialogue))
     End Sub
 
     Private Sub comboPresentation_SelectedIndexChanged(ByVal sender As System.Object, _

@@ -198,7 +198,7 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
             Cursor = System.Windows.Forms.Cursors.Default
             ' The dialog is hidden before SubmitDialog runs through BExThreads.Process.
             Me.Hide()
-            BExThreads.Process(AddressOf SubmitDialog)
+            BExThreads.Process(New BExThreads.SubmitDialogue(AddressOf SubmitDialog))
         Catch lEx As Exception
             BExXMessage.RaiseXMessage(lEx)
         End Try

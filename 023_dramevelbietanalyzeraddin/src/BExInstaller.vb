@@ -130,7 +130,7 @@ Imports System.Security
             ' The exception is swallowed with a fixed message (event ID 1, category 0), so
             ' installation continues without COM registration.
             psLog.WriteEntry( _
-              "Registration of com components did not succeed", EventLogEntryType.Error, 1, 0)
+              "Registration of com components did not succeed", EventLogEntryType.Error, 1, 0S)
         End Try
     End Sub
 

@@ -153,7 +153,7 @@ Public Class BExItemButton
 #End Region
 
 #Region "Protected functions"
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
         ' The macro is written as soon as the item is created. RenderData checks access again
         ' before drawing.
@@ -310,7 +310,7 @@ Public Class BExItemButton
 
         End Try
     End Sub
-    Protected Overloads Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overloads Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         MyBase.SetAttributes(iParameter)
 
         Dim lIndex As Integer

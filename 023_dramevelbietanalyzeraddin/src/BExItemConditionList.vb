@@ -46,7 +46,7 @@ Public Class BExItemConditionList
         pToggleIconList = New Hashtable()
     End Sub
 
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
     End Sub
 
@@ -265,7 +265,7 @@ Public Class BExItemConditionList
     End Sub
 
 
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         MyBase.SetAttributes(iParameter)
         ' Only "X" turns autofit on, and any other value turns it off. GetAttributes writes
         ' the same "X" or empty value.

@@ -227,7 +227,7 @@ Partial Public Class BExItemContextMenu
         If (Item.DataProvider IsNot Nothing) Then
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessBackExecuter(Item.DataProvider)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.Back), BExMenuItem.BExVisibility), BExAddInTexts.Back, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.Back), BExMenuItem.BExVisibility), BExAddInTexts.Back, 0, True), False)
         End If
     End Sub
 
@@ -235,7 +235,7 @@ Partial Public Class BExItemContextMenu
         If (Item.DataProvider IsNot Nothing) Then
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessResetExecuter(Item.DataProvider.Request)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.BackToStart), BExMenuItem.BExVisibility), BExAddInTexts.BackToStart, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.BackToStart), BExMenuItem.BExVisibility), BExAddInTexts.BackToStart, 0, True), False)
         End If
     End Sub
 
@@ -256,10 +256,10 @@ Partial Public Class BExItemContextMenu
         If iEntry = BExItemContextMenu.BExEntries.Separator Then
             lVisibility = BExItemContextMenu.BExVisibility.Always
         Else
-            lVisibility = Item.Item(iEntry) 'in case of a seperator the visibility depends on the neighbour entries
+            lVisibility = Item.ContextMenuEntryVisibility(iEntry) 'in case of a seperator the visibility depends on the neighbour entries
         End If
 
-        AddMenuItemCaption = AddMenuItem(New BExMenuItem(Nothing, CType(Item.Item(iEntry), BExMenuItem.BExVisibility), iText, pSubMenuHandle, True), False)
+        AddMenuItemCaption = AddMenuItem(New BExMenuItem(Nothing, CType(Item.ContextMenuEntryVisibility(iEntry), BExMenuItem.BExVisibility), iText, pSubMenuHandle, True), False)
     End Function
 
     Protected Sub AddMenuItemCellPropertiesDialouge(ByVal iCell As BExCell)
@@ -288,7 +288,7 @@ Partial Public Class BExItemContextMenu
     Protected Sub AddMenuItemCheckValues(ByVal iDataProvider As BExDataProvider)
         Dim lExecuter As BExThreads.BExExecuter
         lExecuter = New BExThreads.ProcessCheckValuesExecuter(iDataProvider)
-        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.CheckValue), BExMenuItem.BExVisibility), BExAddInTexts.TransferValues, 0, True), False)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.CheckValue), BExMenuItem.BExVisibility), BExAddInTexts.TransferValues, 0, True), False)
     End Sub
 
     Protected Sub AddMenuItemDeleteItem()
@@ -313,9 +313,9 @@ Partial Public Class BExItemContextMenu
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessExpandExecuter(iDimension, BExDimension.BExAxis.YAXIS, "")
             If iLevel = 0 Then
-                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.DrillAcross), BExMenuItem.BExVisibility), BExAddInTexts.DrillAcross(iDimension.Text), iLevel, True), True)
+                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.DrillAcross), BExMenuItem.BExVisibility), BExAddInTexts.DrillAcross(iDimension.Text), iLevel, True), True)
             Else
-                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.DrillAcross), BExMenuItem.BExVisibility), iDimension.Text, iLevel, True), True)
+                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.DrillAcross), BExMenuItem.BExVisibility), iDimension.Text, iLevel, True), True)
             End If
         End If
     End Sub
@@ -327,9 +327,9 @@ Partial Public Class BExItemContextMenu
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessExpandExecuter(iDimension, BExDimension.BExAxis.XAXIS, "")
             If iIsSubMenu Then
-                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.DrillDown), BExMenuItem.BExVisibility), iDimension.Text, 0, True), iIsSubMenu)
+                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.DrillDown), BExMenuItem.BExVisibility), iDimension.Text, 0, True), iIsSubMenu)
             Else
-                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.DrillDown), BExMenuItem.BExVisibility), BExAddInTexts.DrillDown(iDimension.Text), 0, True), iIsSubMenu)
+                AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.DrillDown), BExMenuItem.BExVisibility), BExAddInTexts.DrillDown(iDimension.Text), 0, True), iIsSubMenu)
             End If
 
         End If
@@ -345,7 +345,7 @@ Partial Public Class BExItemContextMenu
                 Dim lExecuter As BExThreads.BExExecuter
                 If ldim.InfoObject <> iDimension.InfoObject Then
                     lExecuter = New BExThreads.ProcessExchangeExecuter(Item.DataProvider.Request.Dimensions, iDimension.InfoObject, ldim.InfoObject)
-                    AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.Exchange), BExMenuItem.BExVisibility), ldim.Text, 0, True), True)
+                    AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.Exchange), BExMenuItem.BExVisibility), ldim.Text, 0, True), True)
                 End If
             Next ldim
         End If
@@ -378,14 +378,14 @@ Partial Public Class BExItemContextMenu
     Protected Sub AddMenuItemFilterAndDrillDown(ByVal iFilterDimension As BExDimension, ByVal iValues As ICollection, ByVal iDrillDownDimension As BExDimension)
         Dim lExecuter As BExThreads.BExExecuter
         lExecuter = New BExThreads.ProcessFilterAndDrillDownExecuter(iFilterDimension.Filters, iValues, iDrillDownDimension)
-        Dim lItem As New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.FilterAndDrillDown), BExMenuItem.BExVisibility), iDrillDownDimension.Text, 4, True)
+        Dim lItem As New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.FilterAndDrillDown), BExMenuItem.BExVisibility), iDrillDownDimension.Text, 4, True)
         AddMenuItem(lItem, True)
     End Sub
 
     Protected Sub AddMenuItemJump(ByVal iReciever As BExReciever, ByVal iDataRow As Integer, ByVal iDataColumn As Integer, ByVal iInfoObject As String)
         Dim lExecuter As BExThreads.BExExecuter
         lExecuter = New BExThreads.ProcessJumpExecuter(iReciever, iDataRow, iDataColumn, iInfoObject)
-        Dim lItem As New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.FilterAndDrillDown), BExMenuItem.BExVisibility), iReciever.Text, 4, True)
+        Dim lItem As New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.FilterAndDrillDown), BExMenuItem.BExVisibility), iReciever.Text, 4, True)
         AddMenuItem(lItem, True)
     End Sub
 
@@ -394,13 +394,13 @@ Partial Public Class BExItemContextMenu
         ' Both keep-filter entries build the same executer and differ only in text and visibility
         ' setting.
         lExecuter = New BExThreads.ProcessSetFilterValuesExecuter(iFilters, iValues, "", False)
-        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.KeepFilter), BExMenuItem.BExVisibility), "&" & BExAddInTexts.KeepFilterValue, 0, True), False)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.KeepFilter), BExMenuItem.BExVisibility), "&" & BExAddInTexts.KeepFilterValue, 0, True), False)
     End Sub
 
     Protected Sub AddMenuItemKeepFilterValuesOnAxis(ByVal iFilters As BExFilters, ByVal iValues As ICollection)
         Dim lExecuter As BExThreads.BExExecuter
         lExecuter = New BExThreads.ProcessSetFilterValuesExecuter(iFilters, iValues, "", False)
-        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.KeepFilterOnAxis), BExMenuItem.BExVisibility), "&" & BExAddInTexts.KeepFilterValueOnAxis, 0, True), False)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.KeepFilterOnAxis), BExMenuItem.BExVisibility), "&" & BExAddInTexts.KeepFilterValueOnAxis, 0, True), False)
     End Sub
 
     Protected Sub AddMenuItemProperties()
@@ -413,7 +413,7 @@ Partial Public Class BExItemContextMenu
         If (Item.DataProvider IsNot Nothing) Then
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessQueryPropertiesDialogueExecuter(Item.DataProvider)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.QueryProperties), BExMenuItem.BExVisibility), BExAddInTexts.QueryProperties, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.QueryProperties), BExMenuItem.BExVisibility), BExAddInTexts.QueryProperties, 0, True), False)
         End If
     End Sub
 
@@ -429,7 +429,7 @@ Partial Public Class BExItemContextMenu
         If iDimension.Axis <> BExDimension.BExAxis.FREECHARACTERISTICS And iDimension.AggregationAllowed Then
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessExpandExecuter(iDimension, BExDimension.BExAxis.FREECHARACTERISTICS, "")
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.RemoveDrillDown), BExMenuItem.BExVisibility), BExAddInTexts.RemoveDrillDown, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.RemoveDrillDown), BExMenuItem.BExVisibility), BExAddInTexts.RemoveDrillDown, 0, True), False)
         End If
     End Sub
 
@@ -438,8 +438,14 @@ Partial Public Class BExItemContextMenu
         If iFilters.Dimension.ActiveSelection <> 0 Then
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New BExThreads.ProcessRemoveFilterExecuter(iFilters, False)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.RemoveFilter), BExMenuItem.BExVisibility), BExAddInTexts.RemoveFilter, 0, False), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.RemoveFilter), BExMenuItem.BExVisibility), BExAddInTexts.RemoveFilter, 0, False), False)
         End If
+    End Sub
+
+    Protected Sub AddMenuItemSelectFilterValue(ByVal iDimension As BExDimension)
+        Dim lExecuter As BExThreads.BExExecuter
+        lExecuter = New BExThreads.ProcessInvokeSelectorExecuter(AddressOf iDimension.Filters.InvokeSelector, Item.Application)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.SelectFilterValue), BExMenuItem.BExVisibility), BExAddInTexts.SelectFilterValue, 0, True), False)
     End Sub
 
     Protected Sub AddMenuItemSort(ByVal iDimension As BExDimension, ByVal iSortType As BExDimension.BExSortType, ByVal iSortDirection As BExDimension.BExSortDirection, ByVal iSortObject As String, ByVal iText As String)
@@ -452,7 +458,15 @@ Partial Public Class BExItemContextMenu
     Protected Sub AddMenuItemSubmitValues(ByVal iApplication As BExApplication)
         Dim lExecuter As BExThreads.BExExecuter
         lExecuter = New BExThreads.ProcessSubmitValuesExecuter(iApplication)
-        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.SubmitValues), BExMenuItem.BExVisibility), BExAddInTexts.SaveValues, 0, True), False)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.SubmitValues), BExMenuItem.BExVisibility), BExAddInTexts.SaveValues, 0, True), False)
+    End Sub
+
+    Protected Sub AddMenuItemSwapAxes()
+        If (Item.DataProvider IsNot Nothing) Then
+            Dim lExecuter As BExThreads.BExExecuter
+            lExecuter = New BExThreads.ProcessSwitchAxesExecuter(AddressOf Item.DataProvider.Request.Dimensions.SwitchAxes, Item.Application)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.SwapAxes), BExMenuItem.BExVisibility), BExAddInTexts.SwapAxes, 0, True), False)
+        End If
     End Sub
 
     Protected Sub AddMenuItemToggleConditionState(ByVal iCondition As BExCondition)
@@ -461,10 +475,10 @@ Partial Public Class BExItemContextMenu
         ' Activate otherwise. The executer is the same in both cases.
         If iCondition.Active = BExCondition.BExConditionState.Condition_ON Then
             lExecuter = New BExThreads.ProcessToggleConditionStateExecuter(iCondition)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Deactivate, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Deactivate, 0, True), False)
         Else
             lExecuter = New BExThreads.ProcessToggleConditionStateExecuter(iCondition)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Activate, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Activate, 0, True), False)
         End If
     End Sub
 
@@ -472,10 +486,10 @@ Partial Public Class BExItemContextMenu
         Dim lExecuter As BExThreads.BExExecuter
         If iException.Active Then
             lExecuter = New BExThreads.ProcessToggleExceptionStateExecuter(iException)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Deactivate, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Deactivate, 0, True), False)
         Else
             lExecuter = New BExThreads.ProcessToggleExceptionStateExecuter(iException)
-            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.Item(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Activate, 0, True), False)
+            AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(BExItemContextMenu.BExEntries.ChangeException), BExMenuItem.BExVisibility), BExAddInTexts.Activate, 0, True), False)
         End If
     End Sub
 

@@ -104,7 +104,7 @@ Imports dramevel.bi.et.Communication
     Protected Overrides Sub CreateStandardContextMenu()
     End Sub
 
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
         CallbackCode()
     End Sub
@@ -437,7 +437,7 @@ Imports dramevel.bi.et.Communication
 
     End Sub
 
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         MyBase.SetAttributes(iParameter)
 
         Dim lTemp As String
@@ -517,8 +517,8 @@ Imports dramevel.bi.et.Communication
 
 
         If BExExcelItem.IsSubSet(Range, _
-            get_Range(iSheetName, iRangeAddress)) Then
-            lTestRange = get_Range(iSheetName, iRangeAddress)
+            Range(iSheetName, iRangeAddress)) Then
+            lTestRange = Range(iSheetName, iRangeAddress)
 
             lLeft = CInt(lTestRange.Column - Range.Column) + 1
             lTop = CInt(lTestRange.Row - Range.Row + 1)

@@ -92,7 +92,7 @@ Public Class BExItemDropDownBoxProperties
   ''' left out when no radio button in their group is checked.
   ''' </summary>
   Protected Sub ClickOkay(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOkay.Click
-    Dim Parameter As New BExParameter
+    Dim Parameter As New api.BExParameter
     Parameter.Add("ITEM_NAME", 0, tbxItemName.Text)
 
     Dim Dimension As BExDimension
@@ -182,7 +182,7 @@ Public Class BExItemDropDownBoxProperties
 
     ' Works on a copy of the item's serialized settings; the dialog changes the item only
     ' through Process when Ok is pressed.
-    Dim Settings As BExParameter = BExExcelItem.CopyTo(iItem.Serialize)
+    Dim Settings As api.BExParameter = BExExcelItem.CopyTo(iItem.Serialize)
 
     pItem = iItem
 

@@ -52,7 +52,7 @@ Public Class BExItemExceptionList
         pToggleIconList = New Hashtable
     End Sub
 
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
     End Sub
 
@@ -255,7 +255,7 @@ Public Class BExItemExceptionList
     End Sub
 
 
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         Dim lShape As BExShape
         MyBase.SetAttributes(iParameter)
 

@@ -47,7 +47,7 @@ Public Class BExItemFilter : Inherits BExExcelItem
       MyBase.New()
    End Sub
 
-   Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+   Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
       MyBase.Create(iParameter)
       If BExMenu.DesignMode = False Then
          'Render is only for Runtime mode
@@ -293,7 +293,7 @@ Public Class BExItemFilter : Inherits BExExcelItem
    End Sub
 
 
-   Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+   Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
       MyBase.SetAttributes(iParameter)
       ' An empty PRESENTATION keeps the current style instead of clearing it.
       If iParameter.Item("PRESENTATION", 0) <> "" Then

@@ -145,7 +145,7 @@ Partial Public Class BExItemFilterProperties
 
         Dim counter As Integer
 
-        Dim lParam As New BExParameter
+        Dim lParam As New api.BExParameter
 
         lParam.Add("ITEM_NAME", 0, txbItemName.Text)
         lParam.Add("EXCEL_NAME", 0, pItem.ExcelName)
@@ -342,7 +342,7 @@ Partial Public Class BExItemFilterProperties
         Dim counter As Integer
         Dim lServerOList As IDictionary = New Hashtable
 
-        Dim lParam As BExParameter
+        Dim lParam As api.BExParameter
 
         lParam = BExExcelItem.CopyTo(iItem.Serialize)
 

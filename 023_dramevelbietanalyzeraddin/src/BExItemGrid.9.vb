@@ -181,11 +181,11 @@ Partial Public Class BExItemGrid
 
                                 If lBreakAtMemberText = "" Then
                                     If lCellRange Is Nothing AndAlso lCellRange.value Is Nothing = False Then
-                                        lBreakAtMemberText = lAxisIndexDimension.Dimension.Text + "=" + CChar(34) + lCellRange.value.ToString + CChar(34) + CChar(34)
+                                        lBreakAtMemberText = lAxisIndexDimension.Dimension.Text + "=" + ChrW(34) + lCellRange.value.ToString + ChrW(34) + ChrW(34)
                                     End If
                                 Else
                                     If lCellRange Is Nothing AndAlso lCellRange.value Is Nothing = False Then
-                                        lBreakAtMemberText = lBreakAtMemberText + lListSeparator + lAxisIndexDimension.Dimension.Text + "=" + CChar(34) + lCellRange.value.ToString + CChar(34) + CChar(34)
+                                        lBreakAtMemberText = lBreakAtMemberText + lListSeparator + lAxisIndexDimension.Dimension.Text + "=" + ChrW(34) + lCellRange.value.ToString + ChrW(34) + ChrW(34)
                                     End If
                                 End If
 
@@ -213,11 +213,11 @@ Partial Public Class BExItemGrid
 
                                 If lBreakAtMemberText = "" Then
                                     If lCellRange.value Is Nothing = False Then
-                                        lBreakAtMemberText = lAxisIndexDimension.Dimension.Text + "=" + CChar(34) + lCellRange.value.ToString + CChar(34) + CChar(34)
+                                        lBreakAtMemberText = lAxisIndexDimension.Dimension.Text + "=" + ChrW(34) + lCellRange.value.ToString + ChrW(34) + ChrW(34)
                                     End If
                                 Else
                                     If lCellRange.value Is Nothing = False Then
-                                        lBreakAtMemberText = lBreakAtMemberText + lListSeparator + lAxisIndexDimension.Dimension.Text + "=" + CChar(34) + lCellRange.value.ToString + CChar(34) + CChar(34)
+                                        lBreakAtMemberText = lBreakAtMemberText + lListSeparator + lAxisIndexDimension.Dimension.Text + "=" + ChrW(34) + lCellRange.value.ToString + ChrW(34) + ChrW(34)
                                     End If
                                 End If
 

@@ -429,7 +429,7 @@ Imports dramevel.bi.et.common
     ''' The base Create must run first, because it supplies the data provider that the change
     ''' log is read from. Assigning these WithEvents fields hooks their events.
     ''' </summary>
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
         pDragAndDropProcessor = Application.DragAndDropProcessor
         If Not DataProvider Is Nothing Then

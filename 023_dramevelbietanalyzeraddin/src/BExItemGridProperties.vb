@@ -169,7 +169,7 @@ Public Class BExItemGridProperties
             ' Finally also runs after the Return below, so the dialog still reports OK, hides
             ' and toggles runtime mode when the connection is lost. The caller can tell that
             ' case apart by the exception left in Tag.
-            lReturnProperties = Me.pItem.Application.Process(lParameter)
+            Me.pItem.Application.Process(lParameter)
         Catch lException As BExApplication.BExConnectionLostException
             Me.Tag = lException
             Return

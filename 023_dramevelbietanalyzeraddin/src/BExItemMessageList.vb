@@ -117,7 +117,7 @@ Imports Microsoft.Office.Core
         pMessageDetail = New Hashtable
     End Sub
 
-    Protected Overrides Sub [Create](ByVal iParameter As BExParameter)
+    Protected Overrides Sub [Create](ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
         ' Paired with the RemoveHandler in Delete; without it a deleted item would still react to
         ' right clicks.
@@ -504,7 +504,7 @@ Imports Microsoft.Office.Core
         pMessageDetail.Add(iMessageDetail, lMessage)
     End Sub
 
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         MyBase.SetAttributes(iParameter)
         If iParameter.Item("AUTOFIT", 0) = "X" Then
             pAutoFit = True

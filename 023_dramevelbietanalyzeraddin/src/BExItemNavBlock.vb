@@ -195,7 +195,7 @@ Public Class BExItemNavBlock
     ''' Writes each selection under a 1-based index, with five fields per index. No selections leave
     ''' iParameter unchanged.
     ''' </summary>
-    Private Sub CopySelectionToParameter(ByVal lSelector As BExSelectorDialog.SelUIDialog, ByRef iParameter As BExParameter)
+    Private Sub CopySelectionToParameter(ByVal lSelector As BExSelectorDialog.SelUIDialog, ByRef iParameter As api.BExParameter)
         Dim lCounter As Integer = 0
         Dim lFullSelectedValue As ISelFullSelectedValue
         For Each lFullSelectedValue In lSelector.Selections
@@ -208,7 +208,7 @@ Public Class BExItemNavBlock
         Next
     End Sub
 
-    Protected Overloads Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overloads Overrides Sub Create(ByVal iParameter As api.BExParameter)
         Call MyBase.Create(iParameter)
         ' Outside design mode the block is drawn as soon as it is created.
         If BExMenu.DesignMode = False Then Call RenderData(False)
@@ -489,7 +489,7 @@ Public Class BExItemNavBlock
                 ' shown once and the result is pushed to all of them. Otherwise the provider's own
                 ' selector handles the filter.
                 If (TargetDataProviders.Count > 1 And Me.TargetDataProvider(Me.DataProvider.Name) IsNot Nothing) Then
-                    Dim lParameter As BExParameter = New BExParameter()
+                    Dim lParameter As api.BExParameter = New api.BExParameter()
 
                     Dim lSelector As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.SELC_CALLED_FROM_ANALYZER, lCommand)
 
@@ -1195,7 +1195,7 @@ Public Class BExItemNavBlock
         End If
     End Sub
 
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         MyBase.SetAttributes(iParameter)
         ' Autofit
         If iParameter.Item("AUTOFIT", 0) = "X" Then

@@ -97,7 +97,7 @@ Imports dramevel.bi.et.Communication
     Protected Sub ClickOkay(ByVal iSender As System.Object, ByVal iEventArgs As EventArgs) Handles cmdOkay.Click
         Dim i As Integer
         Dim lValue As String
-        Dim lParam As New BExParameter
+        Dim lParam As New api.BExParameter
 
         ' A blank range stops the whole transfer, and nothing is sent to the item.
         If Trim(pRangeDisplay.Range) = "" Then
@@ -443,7 +443,7 @@ Imports dramevel.bi.et.Communication
 
 	Protected Sub InitializeSettings(ByVal iItem As BExExcelItem)
 		Dim lHashList As System.Collections.IDictionary = New Hashtable
-        Dim lParam As BExParameter
+        Dim lParam As api.BExParameter
         Dim lDimension As BExDimension
 
 

@@ -219,7 +219,7 @@ Public Class BExItemRadio
         ''''Only if connected
         If dramevel.bi.et.Communication.CommunicationFactory.Connected Then
 
-            Dim lFilterValue As BExParameter = New BExParameter
+            Dim lFilterValue As api.BExParameter = New api.BExParameter
 
             ''''Strip from the ifgno 
             iRadioButtonName = iRadioButtonName.Substring(iRadioButtonName.LastIndexOf("_") + 1)
@@ -345,7 +345,7 @@ Public Class BExItemRadio
     ''''</summary>
     ''''<param name="iParameter">BExParameter to store the parameters</param>
     ''''<remarks></remarks>
-    Protected Overrides Sub Create(ByVal iParameter As BExParameter)
+    Protected Overrides Sub Create(ByVal iParameter As api.BExParameter)
         MyBase.Create(iParameter)
         ' Names from an earlier life of this item are discarded, so clearing only touches buttons
         ' created from now on.
@@ -657,7 +657,7 @@ Public Class BExItemRadio
     '''</summary> 
     ''' <param name="iParameter"> Serialized property values for the radio button in the BExParameter object</param>
     '''<remarks></remarks>
-    Protected Overrides Sub SetAttributes(ByVal iParameter As BExParameter)
+    Protected Overrides Sub SetAttributes(ByVal iParameter As api.BExParameter)
         Dim lTempDimension As String
 
         ' Every setting that alters which buttons exist or where they sit sets pDimensionChanged.

@@ -46,11 +46,11 @@ Imports dramevel.bi.et.analyzer.api
     ''' form is hidden on success and on every error path.
     ''' </summary>
     Private Sub ClickOkay(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOkay.Click
-        Dim lPara As BExParameter
+        Dim lPara As api.BExParameter
         Dim lDimension As BExDimension
         Dim lAutoFit, lDisplayStyle As String
 
-        lPara = New BExParameter
+        lPara = New api.BExParameter
 
         utlTargetDataProviderDisplay.ApplySettings(lPara)
 
@@ -159,7 +159,7 @@ Imports dramevel.bi.et.analyzer.api
     ''' GetDimensions so the stored dimension can be preselected.
     ''' </summary>
     Protected Sub InitializeSettings(ByVal iItem As BExExcelItem)
-        Dim lPara As BExParameter
+        Dim lPara As api.BExParameter
         ' Works on a copy of the serialized item, so the item itself is not changed until OK is
         ' pressed.
         lPara = BExExcelItem.CopyTo(iItem.Serialize)

@@ -749,11 +749,11 @@ Partial Friend NotInheritable Class BExMenu
     End Sub
 
     Private Shared Sub InsertItemButton()
-        Dim lName As String, lPara As BExParameter
+        Dim lName As String, lPara As api.BExParameter
         Dim lRange As String
         If BExThreads.IsBusy(False) Then Exit Sub
         If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-        If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+        If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
             MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
             Exit Sub
         End If
@@ -781,7 +781,7 @@ Partial Friend NotInheritable Class BExMenu
             If BExCommunication.CommunicationFactory.Connected Then
                 ' The sheet is unprotected so the item can be written into its cells.
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
                 ' RENDER_ASSEMBLY and RENDER_CLASS name the class that renders the new item.
                 ' SET_ITEM with RANGE and ITEM_NAME places it at the current selection.
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
@@ -802,11 +802,11 @@ Partial Friend NotInheritable Class BExMenu
 
     Private Shared Sub InsertItemCheckBox()
         Try
-            Dim lName As String, lPara As BExParameter
+            Dim lName As String, lPara As api.BExParameter
             Dim lRange As String
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -827,7 +827,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
                 Trace.WriteLine("Inserting itemCheckbox :" & lName)
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemCheckbox")
@@ -848,12 +848,12 @@ Partial Friend NotInheritable Class BExMenu
 #Region "Insert Item Elements"
 
     Private Shared Sub InsertItemConditionList()
-        Dim lRangeString As String, lName As String, lPara As BExParameter
+        Dim lRangeString As String, lName As String, lPara As api.BExParameter
         Dim lRange As String
         Try
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -874,7 +874,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemConditionList")
@@ -896,7 +896,7 @@ Partial Friend NotInheritable Class BExMenu
         If BExThreads.IsBusy(False) Then Exit Sub
         If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
         Try
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -918,7 +918,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                Dim lPara As New BExParameter
+                Dim lPara As New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemDropDownBox")
@@ -937,11 +937,11 @@ Partial Friend NotInheritable Class BExMenu
     End Sub
 
     Private Shared Sub InsertItemExceptionList()
-        Dim lRangeString As String, lName As String, lPara As BExParameter
+        Dim lRangeString As String, lName As String, lPara As api.BExParameter
         Dim lRange As String
         Try
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -962,7 +962,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemExceptionList")
@@ -981,13 +981,13 @@ Partial Friend NotInheritable Class BExMenu
     End Sub
 
     Private Shared Sub InsertItemGrid()
-        Dim lRangeString As Object, lName As String, lPara As BExParameter
+        Dim lRangeString As Object, lName As String, lPara As api.BExParameter
 
         Try
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
             ToggleDesignMode()
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -1016,7 +1016,7 @@ Partial Friend NotInheritable Class BExMenu
                 lName = "GRID_" & CType(psCounter, String)
                 If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Items.Item(lName) Is Nothing Then Exit Do
             Loop
-            lPara = New BExParameter
+            lPara = New api.BExParameter
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
@@ -1041,11 +1041,11 @@ Partial Friend NotInheritable Class BExMenu
 
     Private Shared Sub InsertItemFilter()
         Try
-            Dim lRangeString As String, lName As String, lPara As BExParameter
+            Dim lRangeString As String, lName As String, lPara As api.BExParameter
             Dim lRange As String
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -1066,7 +1066,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemFilter")
@@ -1085,11 +1085,11 @@ Partial Friend NotInheritable Class BExMenu
     End Sub
 
     Private Shared Sub InsertItemMessageList()
-        Dim lRangeString As String, lName As String, lPara As BExParameter
+        Dim lRangeString As String, lName As String, lPara As api.BExParameter
         Dim lRange As String
         If BExThreads.IsBusy(False) Then Exit Sub
         If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-        If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+        If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
             MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
             Exit Sub
         End If
@@ -1111,7 +1111,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemMessageList")
@@ -1130,12 +1130,12 @@ Partial Friend NotInheritable Class BExMenu
     End Sub
 
     Private Shared Sub InsertItemNavBlock()
-        Dim lRangeString As String, lName As String, lPara As BExParameter
+        Dim lRangeString As String, lName As String, lPara As api.BExParameter
         Dim lRange As String
         Try
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -1155,7 +1155,7 @@ Partial Friend NotInheritable Class BExMenu
             lName = "NAVPANEL_" & CType(BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Items.Count + 1, String)
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemNavBlock")
@@ -1175,11 +1175,11 @@ Partial Friend NotInheritable Class BExMenu
 
     Private Shared Sub InsertItemRadio()
         Try
-            Dim lName As String, lPara As BExParameter
+            Dim lName As String, lPara As api.BExParameter
             Dim lRange As String
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -1197,7 +1197,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If Not BExCommunication.CommunicationFactory.Connected Then Exit Sub
             BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-            lPara = New BExParameter
+            lPara = New api.BExParameter
 
             lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
             lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemRadio")
@@ -1217,10 +1217,10 @@ Partial Friend NotInheritable Class BExMenu
 
     Private Shared Sub InsertTextElement()
         Try
-            Dim lRangeString As String, lName As String, lPara As BExParameter
+            Dim lRangeString As String, lName As String, lPara As api.BExParameter
             If BExThreads.IsBusy(False) Then Exit Sub
             If BExConnect.ExcelApplication.ActiveWorkbook Is Nothing Then Exit Sub
-            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).Item(BExConnect.ExcelApplication.ActiveCell) Then
+            If BExExcelApplication.BExApplication(BExConnect.ExcelApplication.ActiveWorkbook.Name).IsOccupied(BExConnect.ExcelApplication.ActiveCell) Then
                 MsgBox(BExAddInTexts.TheCellIsAlreadyOccupiedByAnItemChooseADifferentCell, MsgBoxStyle.Information, BExAddInTexts.BusinessExplorer)
                 Exit Sub
             End If
@@ -1241,7 +1241,7 @@ Partial Friend NotInheritable Class BExMenu
             BExConnect.Logon()
             If BExCommunication.CommunicationFactory.Connected Then
                 BExConnect.ExcelApplication.ActiveSheet.Unprotect()
-                lPara = New BExParameter
+                lPara = New api.BExParameter
 
                 lPara.Add("RENDER_ASSEMBLY", 0, "BExAddin")
                 lPara.Add("RENDER_CLASS", 0, "dramevel.bi.et.analyzer.addin.BExItemTextElement")
@@ -1320,7 +1320,7 @@ Partial Friend NotInheritable Class BExMenu
 
     Private Shared Sub RefreshVariables_Click()
         ' An implicit logon is tried first. The busy check comes only after a connection exists.
-        If Not BExCommunication.CommunicationFactory.Connected Then BExCommunication.CommunicationFactory.LogOn(Nothing, False)
+        If Not BExCommunication.CommunicationFactory.Connected Then BExCommunication.CommunicationFactory.LogOn(CType(Nothing, Form), False)
         If Not BExCommunication.CommunicationFactory.Connected Then Exit Sub
         If BExConnect.ActiveWorkbookName Is Nothing Then Exit Sub
         If BExConnect.ActiveWorkbookName = "" Then Exit Sub
@@ -1667,7 +1667,7 @@ Partial Friend NotInheritable Class BExMenu
         If BExConnect.ActiveWorkbookName = "" Then Exit Sub
         If BExConnect.ActiveWorkbookName Is Nothing Then Exit Sub
         Try
-            If Not BExCommunication.CommunicationFactory.Connected Then BExCommunication.CommunicationFactory.LogOn(Nothing, False)
+            If Not BExCommunication.CommunicationFactory.Connected Then BExCommunication.CommunicationFactory.LogOn(CType(Nothing, Form), False)
             If BExCommunication.CommunicationFactory.Connected Then
                 wb = BExExcelApplication.BExApplication(BExConnect.ActiveWorkbookName)
                 ' A protected workbook needs its password validated in this session. If the dialog

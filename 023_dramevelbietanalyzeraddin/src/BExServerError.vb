@@ -144,7 +144,7 @@ Imports dramevel.bi.et.messagehandler
     Dim lStreamWriter As StreamWriter = New StreamWriter(lFile)
     lStreamWriter.Write(System.Net.WebUtility.HtmlEncode(iMessage.Text))
     lStreamWriter.Close()
-    Process.Start(lFile)
+    Diagnostics.Process.Start(lFile)
   End Sub
   Private Function StringToBytes(ByVal iString As String) As Byte()
       Dim lByte() As Byte = Nothing

@@ -212,7 +212,7 @@ Public Class BExWBProperties
     End Sub
 
     Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-        Dim myParameter As New BExParameter
+        Dim myParameter As New api.BExParameter
         Dim myValue As String = ""
         Dim myExitMacro As String = ""
         Dim myStyleUpdateMode As String
