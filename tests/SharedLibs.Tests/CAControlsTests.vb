@@ -140,3 +140,66 @@ Public Class ServerDialogTests
     End Sub
 
 End Class
+
+Public Class CAServiceDialogTests
+
+    <Fact>
+    Public Sub WhereUsedListGroupsTheUsersByType()
+        Dim lUseList As New RZX2.RSZW_USELISTTable
+        For Each lRef As String() In New String()() {New String() {"QU", "Q1", "Query one"}, New String() {"QU", "Q2", "Query two"}, New String() {"WB", "W1", "Workbook one"}}
+            Dim lRow As RZX2.RSZW_USELIST = CType(lUseList.AddNew(), RZX2.RSZW_USELIST)
+            lRow.REFOBJTYPE = lRef(0)
+            lRow.REFOBJID = lRef(1)
+            lRow.REFOBJTEXT = lRef(2)
+        Next
+        Dim lDialog As New CACommonGuiServices.UseListDialog
+        lDialog.SetObjectInfo("IO", "Customer", "0CUSTOMER")
+        lDialog.UseList = lUseList
+        Dim lFolders As Integer = -1
+        Dim lHeading As String = Nothing
+        Using lCloser As New DialogCloser(Sub(f)
+                                              If f.GetType.Name <> "frmUseList" Then Return
+                                              lHeading = Find(f, "lblHeading").Text
+                                              Dim lTree As Object = Find(f, "ocxTree")
+                                              lFolders = lTree.Nodes.Count
+                                          End Sub)
+            lDialog.Run()
+        End Using
+        Assert.Contains("Customer", lHeading)
+        Assert.Equal(2, lFolders)
+    End Sub
+
+    <Fact>
+    Public Sub DidYouKnowShowsAMessageOfTheClass()
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Dim lTitle As String = Nothing
+            Using lCloser As New DialogCloser(Sub(f)
+                                                  If f.GetType.Name = "FrmBExDidYouKnow" Then lTitle = Find(f, "lblTitle").Text
+                                              End Sub)
+                BExDidYouKnow.BExDidYouKnowProcessor.RunForm(BExDidYouKnow.BExDidYouKnowProcessor.EnumDidYouKnowStyle.DEFAULTSTYLE, "RS_FRONTEND_INIT")
+            End Using
+            Assert.StartsWith("Did you know:", lTitle)
+            Assert.Contains("frontend", lTitle, StringComparison.OrdinalIgnoreCase)
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TextPoolMaintenanceListsTheServerTexts()
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Dim lRows As Integer = -1
+            Using lCloser As New DialogCloser(Sub(f)
+                                                  If f.GetType.Name = "BExdlgTextpoolMaintenance" Then lRows = CType(CType(Find(f, "dtgTextpool"), DataGrid).DataSource, DataView).Count
+                                              End Sub)
+                BExTextsServices.BExdlgTextpoolMaintenance.MaintainBExTextpool(Nothing)
+            End Using
+            Assert.True(lRows > 0)
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+End Class

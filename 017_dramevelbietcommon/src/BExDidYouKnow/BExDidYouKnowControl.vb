@@ -16,6 +16,8 @@ Namespace BExDidYouKnow
         Public Sub New()
             MyBase.New()
             Dim lButtons As New FlowLayoutPanel
+            lblTitle.Name = "lblTitle"
+            txtMessage.Name = "txtMessage"
             lblTitle.Dock = DockStyle.Top
             lblTitle.Font = New Font(Font, FontStyle.Bold)
             txtMessage.Dock = DockStyle.Fill

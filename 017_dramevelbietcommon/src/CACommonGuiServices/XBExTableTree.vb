@@ -1,6 +1,7 @@
 Namespace CACommonGuiServices
 	Friend Class XBExTableTree
 		Inherits BExTree.NBExTableTree
+		Implements System.ComponentModel.ISupportInitialize
         ''' <summary>
         ''' Converts the SAP image index numbers into images, then adds the node with them through
         ''' NodesAddEx.
@@ -12,5 +13,12 @@ Namespace CACommonGuiServices
             lSelectedImage = BExImageServices.SAPImageBySAPIndex(iSelectedImgNr, -1)
             NodesAddEx2 = NodesAddEx(iRoot, iAddType, iItemOpenKey, iObj, lImage, lSelectedImage, iNodeType)
         End Function
+        ''' <summary>
+        ''' The form designer brackets the tree's set-up with these; the tree needs no batching.
+        ''' </summary>
+        Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
+        End Sub
+        Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
+        End Sub
 	End Class
 End Namespace

@@ -116,7 +116,7 @@ Namespace CACommonGuiServices
         Private Function GetRoot(ByVal iObjType As String, ByVal iIconID As Integer) As Object
             Dim lRoot As BExTree.IBExTreeNode
             If ocxTree.IsKey(iObjType) Then
-                lRoot = ocxTree.Nodes(CInt(iObjType))
+                lRoot = ocxTree.GetNodeByKey(iObjType)
             End If
             If (lRoot Is Nothing) Then
                 lRoot = ocxTree.NodesAddEx2(Nothing, BExTree.BExTreeConst.TreeAddType.TreeAddLast, iObjType, ObjTypeToText(iObjType, False), iIconID, iIconID, BExTree.BExTreeConst.TreeNodeType.TreeFolder)
