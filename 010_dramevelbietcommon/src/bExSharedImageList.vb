@@ -657,6 +657,45 @@ Public NotInheritable Class BExSharedImageList
         TreeItemText
         View
         WWWRemote
+        B_ImgTx_P01_RadioButtons
+        ButtonTemplate
+        CBDrillDownDefault
+        DesignFilter
+        DesignShapeConditionFg
+        DesignShapeFilters
+        DesignShapeGrid
+        Exceptions_32_16
+        Hierarchy_Name_Template
+        IMAGE_335
+        MessageBad
+        MessageBusy
+        MessageGood
+        MessageInfo
+        NavigationBlockDrill
+        NavigationBlockDrillColumns
+        NavigationBlockDrillRows
+        UndoFilter
+        exception_16_16
+        ScrollDown = XLA_PageDown
+        ScrollDownDisabled = XLA_PageDownDisabled
+        ScrollLeft = XLA_PageLeft
+        ScrollLeftDisabled = XLA_PageLeftDisabled
+        ScrollRight = XLA_PageRight
+        ScrollRightDisabled = XLA_PageRightDisabled
+        ScrollToBottom = XLA_PageBottom
+        ScrollToBottomDisabled = XLA_PageBottomDisabled
+        ScrollToLeftMost = XLA_PageLeftMost
+        ScrollToLeftMostDisabled = XLA_PageLeftMostDisabled
+        ScrollToRightMost = XLA_PageRightMost
+        ScrollToRightMostDisabled = XLA_PageRightMostDisabled
+        ScrollToTop = XLA_PageTop
+        ScrollToTopDisabled = XLA_PageTopDisabled
+        ScrollUpDisabled = XLA_PageUpDisabled
+        Collapse = XLA_Collapsed
+        Expand = XLA_Expanded
+        FilterIcon = XLA_FilterIcon
+        DropDownBoxIcon = XLA_DropDownBoxIcon
+        MessagesList = XLA_MessageList
     End Enum
 
     ''' <summary>
@@ -673,6 +712,15 @@ Public NotInheritable Class BExSharedImageList
         XLA_DropPlace
         XLA_DropRemoveDrillDown
         XLA_NoDrop
+        ' The names the add-in uses (version skew).
+        BExNoDropCursor = XLA_NoDrop
+        DropDrillRow = XLA_DropDrillRow
+        DropDrillColumn = XLA_DropDrillCol
+        DropFilterExclude = XLA_DropFilterExclude
+        DropFilter = XLA_DropFilter
+        DropRemoveDrill = XLA_DropRemoveDrillDown
+        DropExchange = XLA_DropExchange
+        DropPlaceSorting = XLA_DropPlace
 
     End Enum
 
@@ -1253,6 +1301,25 @@ Public NotInheritable Class BExSharedImageList
         AddImageToImageList(BExImage.WAD_ENUM_8, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.WAD_ENUM_9, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.WAD_ENUM_10, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.B_ImgTx_P01_RadioButtons, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.ButtonTemplate, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.CBDrillDownDefault, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.DesignFilter, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.DesignShapeConditionFg, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.DesignShapeFilters, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.DesignShapeGrid, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Exceptions_32_16, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.Hierarchy_Name_Template, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.IMAGE_335, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.MessageBad, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.MessageBusy, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.MessageGood, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.MessageInfo, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.NavigationBlockDrill, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.NavigationBlockDrillColumns, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.NavigationBlockDrillRows, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.UndoFilter, "OT_DUMMY.bmp")
+        AddImageToImageList(BExImage.exception_16_16, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.AddEstimatedPlaning, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.AnalysisItemButton, "OT_DUMMY.bmp")
         AddImageToImageList(BExImage.AnalysisItemCheckboxGroup, "OT_DUMMY.bmp")

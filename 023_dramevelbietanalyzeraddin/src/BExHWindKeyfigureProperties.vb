@@ -158,7 +158,7 @@ Partial Friend NotInheritable Class BExHWindKeyfigureProperties
 
       ' The image from the shared image list replaces the one set in the designer.
       btnTechnicalNames.ImageList = BExSharedImageList.SmallImageList
-      btnTechnicalNames.ImageIndex = CInt(BExSharedImageList.ImageIndexes.btnTechnicalNames)
+      btnTechnicalNames.ImageIndex = CInt(BExSharedImageList.BExImage.XLA_Toggle_Tech)
 
       'Labels
       lblCalculateSingleValuesAs.Text = BExAddInTexts.CalculateSingleValuesAs

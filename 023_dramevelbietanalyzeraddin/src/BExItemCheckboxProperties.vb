@@ -396,7 +396,7 @@ Imports System.Windows.Forms
 
         SetToolTips()
         cmdTechnicalNames.ImageList = common.BExSharedImageList.SmallImageList
-        cmdTechnicalNames.ImageIndex = common.BExSharedImageList.ImageIndex.TechInternalName
+        cmdTechnicalNames.ImageIndex = common.BExSharedImageList.BExImage.XLA_Toggle_Tech
 
         pRangeDisplay.WorksheetName = pItem.Worksheet.Name
         pRangeDisplay.WorkBookName = pItem.Application.Workbook.Name

@@ -322,7 +322,7 @@ Imports dramevel.bi.et.analyzer.api
         Me.Icon = CType(resources.GetObject("$this.Icon"), Icon)
 
         cmdTechnicalNames.ImageList = BExSharedImageList.SmallImageList
-        cmdTechnicalNames.ImageIndex = BExSharedImageList.ImageIndex.EditTechnicalNames
+        cmdTechnicalNames.ImageIndex = BExSharedImageList.BExImage.XLA_Toggle_Tech
         Me.lblItemName.Text = BExAddInTexts.RadioButtonGroupName
         Me.cmdCancel.Text = BExAddInTexts.Cancel
         Me.cmdOkay.Text = BExAddInTexts.Ok
