@@ -215,7 +215,7 @@ Friend Class QDbQuery
             aElement = New QDbQuery(iUid)
         ElseIf Not TypeOf aElement Is QDbQuery Then
             Dim aException As New QDxElementException(String.Format("Element {0} ({1}) is of type {2}, requested type is {3}.", aElement.Text.Value, aElement.Uid, aElement.GetType.Name, "QDbQuery"))
-            aException.Uid() = aElement.Uid()
+            aException.Uid = aElement.Uid()
             Throw aException
         End If
         If iInit Then

@@ -449,4 +449,30 @@ Class QDcMessage
 #End Region
 
 
+#Region "Operators"
+    ''' <summary>The messages of both lists, each once.</summary>
+    Public Shared Operator Or(ByVal iLeft As QDcMessage, ByVal iRight As QDcMessage) As QDcMessage
+        Dim lResult As New QDcMessage(QDgGlobal.DisplayClassAndMethod)
+        If iLeft IsNot Nothing Then lResult.AddRange(iLeft, False)
+        If iRight IsNot Nothing Then lResult.AddRange(iRight, False)
+        Return lResult
+    End Operator
+
+    ''' <summary>The messages that stand in only one of the two lists.</summary>
+    Public Shared Operator Xor(ByVal iLeft As QDcMessage, ByVal iRight As QDcMessage) As QDcMessage
+        Dim lResult As New QDcMessage(QDgGlobal.DisplayClassAndMethod)
+        If iLeft IsNot Nothing Then
+            For Each lMessage As QDbMessage In iLeft
+                If iRight Is Nothing OrElse Not iRight.Contains(lMessage) Then lResult.Add(lMessage, False)
+            Next
+        End If
+        If iRight IsNot Nothing Then
+            For Each lMessage As QDbMessage In iRight
+                If iLeft Is Nothing OrElse Not iLeft.Contains(lMessage) Then lResult.Add(lMessage, False)
+            Next
+        End If
+        Return lResult
+    End Operator
+#End Region
+
 End Class
