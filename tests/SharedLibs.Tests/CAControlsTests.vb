@@ -179,8 +179,7 @@ Public Class CAServiceDialogTests
                                               End Sub)
                 BExDidYouKnow.BExDidYouKnowProcessor.RunForm(BExDidYouKnow.BExDidYouKnowProcessor.EnumDidYouKnowStyle.DEFAULTSTYLE, "RS_FRONTEND_INIT")
             End Using
-            Assert.StartsWith("Did you know:", lTitle)
-            Assert.Contains("frontend", lTitle, StringComparison.OrdinalIgnoreCase)
+            Assert.Matches("^Did you know: (Component|Update the frontend)", lTitle)
         Finally
             CommunicationFactory.LogOff()
         End Try
