@@ -334,10 +334,10 @@ Friend Class QDgGlobal
 
 
 	Public Shared Sub DoEvents()
-	 Application.DoEvents()
+	 System.Windows.Forms.Application.DoEvents()
 	 ' The 100 ms sleep blocks the UI thread between the two message pumps.
 	 Thread.Sleep(100)
-	   Application.DoEvents()
+	   System.Windows.Forms.Application.DoEvents()
 	End Sub
 
 
