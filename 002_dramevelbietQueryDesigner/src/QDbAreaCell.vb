@@ -50,7 +50,7 @@ Friend MustInherit Class QDbAreaCell
         Init(iParentSheet)
     End Sub
 
-    Private Sub ElementAddRemoveHandler(ByVal iSender As QDbElement, ByVal iEventArgs As QDaElementEventArgs)
+    Private Sub ElementAddRemoveHandler(ByVal iSender As Object, ByVal iEventArgs As QDaElementEventArgs)
         ' if the row or column is added or removed from the controller, we need to update the using object
         If TypeOf iEventArgs.Element Is QDbStructure Then
             OnRedisplayNecessary(QDaChangeDetailEventArgs.UsingOnly)

@@ -173,7 +173,7 @@ Friend Class QDbAttribute
     ' same field. ToTable combines them back into one value.
     mValuePresentation.AbapValue = isEltAttr.IOBJPRSNT
     mValuePresentationText.AbapValue = isEltAttr.IOBJPRSNT
-    mHidden = QDgEnum.ToHidden(isEltAttr.HIDDEN)
+    mHidden.AbapValue = isEltAttr.HIDDEN
 
     ' Where used elements
     Dim retElement As QDbElement = Nothing
@@ -203,7 +203,7 @@ Friend Class QDbAttribute
       lEltAttr.ATTRUID = UidGet(iToTableInfo)
       lEltAttr.ATTRINM = mAttributeMeta.Name
       lEltAttr.IOBJPRSNT = mValuePresentation.ToAbap(mValuePresentationText)
-      lEltAttr.HIDDEN = QDgEnum.ToAbap(mHidden)
+      lEltAttr.HIDDEN = mHidden.AbapValue
 
       ' WhereUsed
       For Each lElement In WhereUsed

@@ -18,7 +18,7 @@ Friend Class QDbCellReference
     ''' helper supplies no parent.
     ''' </summary>
     Shared Sub New()
-        Empty = New QDbCellSelection()
+        Empty = New QDbCellReference()
         Empty.Name.Value = ""
         Empty.Text.Value = QDgGlobal.TextPool("241", "New cell reference")
         Empty.SignInversion.Value = False
