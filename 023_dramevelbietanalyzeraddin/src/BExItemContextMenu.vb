@@ -469,6 +469,37 @@ Partial Public Class BExItemContextMenu
         End If
     End Sub
 
+    ''' <summary>Shows or hides one message type of the message list, then renders the workbook.</summary>
+    Private Sub AddMenuItemDisplayMessages(ByVal iMessageType As BExMessage.MessageType, ByVal iDisplay As Boolean, ByVal iEntry As BExItemContextMenu.BExEntries, ByVal iLevel As Integer)
+        Dim lExecuter As BExThreads.BExExecuter
+        lExecuter = New BExThreads.ProcessRenderMessageList(AddressOf Item.Application.Render, iMessageType, CType(Item, BExItemMessageList), iDisplay)
+        AddMenuItem(New BExMenuItem(lExecuter, CType(Item.ContextMenuEntryVisibility(iEntry), BExMenuItem.BExVisibility), Text(iEntry), iLevel, True), False)
+    End Sub
+
+    Protected Sub AddMenuItemDisplaySuccess(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Good, True, BExItemContextMenu.BExEntries.DisplaySuccess, iLevel)
+    End Sub
+
+    Protected Sub AddMenuItemDisplayInformation(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Info, True, BExItemContextMenu.BExEntries.DisplayInformation, iLevel)
+    End Sub
+
+    Protected Sub AddMenuItemDisplayWarnings(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Warning, True, BExItemContextMenu.BExEntries.DisplayWarnings, iLevel)
+    End Sub
+
+    Protected Sub AddMenuItemDoNotDisplaySuccess(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Good, False, BExItemContextMenu.BExEntries.DoNotDisplaySuccess, iLevel)
+    End Sub
+
+    Protected Sub AddMenuItemDoNotDisplayInformation(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Info, False, BExItemContextMenu.BExEntries.DoNotDisplayInformation, iLevel)
+    End Sub
+
+    Protected Sub AddMenuItemDoNotDisplayWarnings(ByVal iLevel As Integer)
+        AddMenuItemDisplayMessages(BExMessage.MessageType.Warning, False, BExItemContextMenu.BExEntries.DoNotDisplayWarnings, iLevel)
+    End Sub
+
     Protected Sub AddMenuItemToggleConditionState(ByVal iCondition As BExCondition)
         Dim lExecuter As BExThreads.BExExecuter
         ' The label names the action a click performs: Deactivate while the condition is on,
