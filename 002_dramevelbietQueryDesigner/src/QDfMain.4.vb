@@ -708,13 +708,13 @@ Partial Friend Class QDfMain
         Static mDir As String = ""
         Dim lResult As String
 
-        lResult = Application.UserAppDataPath
+        lResult = System.Windows.Forms.Application.UserAppDataPath
 
         ' The path is looked up, and the directory created, only on the first call; later calls
         ' return the cached value.
         If mDir = "" Then
 
-            mDir = Application.UserAppDataPath
+            mDir = System.Windows.Forms.Application.UserAppDataPath
             If Not Directory.Exists(mDir) Then Directory.CreateDirectory(mDir)
 
         End If
