@@ -137,7 +137,7 @@ Friend Class QDpValuePresentation
 			lAttribute = CType(pOwner, QDbAttribute)
 			lMeta = lAttribute.AttributeMeta
 			lDisplayChar = lAttribute.DisplayCharacteristic
-			If lDisplayChar IsNot Nothing Then lDisplayChar.GetAttributes()
+			If lDisplayChar IsNot Nothing Then lDisplayChar.GetAttributes(False)
 			If lMeta.ShortTextExist OrElse lMeta.MediumTextExist OrElse lMeta.LongTextExist Then lTexts = True
 		End If
 

@@ -413,9 +413,9 @@ Friend Class QDbApplicationData
     ' than these two runs nothing.
     If Not Me.MainCommandManager Is Nothing Then
       Select Case QDgUserSettings.Layout
-        Case QDgUserSettings.QDeLayout.Default
+        Case QDeLayout.Default
           lCommandBase = Me.MainCommandManager.CommandGet("PredefinedDefault")
-        Case QDgUserSettings.QDeLayout.Old
+        Case QDeLayout.Old
           lCommandBase = Me.MainCommandManager.CommandGet("PredefinedOldQueryDesigner")
       End Select
       If Not lCommandBase Is Nothing Then lCommandBase.Execute()

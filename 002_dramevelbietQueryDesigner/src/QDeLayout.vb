@@ -6,4 +6,5 @@ Friend Enum QDeLayout
     ''' QD3xStyle is 1 implicitly; Default (0) applies when the layout is unset.
     ''' </summary>
     QD3xStyle
+    Old = QD3xStyle
 End Enum
