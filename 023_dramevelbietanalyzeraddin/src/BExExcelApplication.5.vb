@@ -85,7 +85,7 @@ Partial Public Class BExExcelApplication
                                lWorkbook = lExcelApplication.Workbook
 
                                'KMS 1333096 remove empty object panel
-                               If lExcelApplication.Messages.WorstMessageType >= BExMessages.enumBExMessageType.WARNING Then
+                               If lExcelApplication.Messages.WorstMessageType >= BExMessage.MessageType.Warning Then
 
                                    ' At WARNING or worse, the messages are shown and the workbook
                                    ' is closed. The early return skips the later toolbar

@@ -381,7 +381,7 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
 
     Private Sub cmbZeroDisplay_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cmbZeroDisplay.SelectedIndexChanged
         ' The zero text box is editable only when zeros are shown as a custom presentation.
-        tbxZeroPresentation.Enabled = (CInt(cmbZeroDisplay.SelectedValue) = api.BExProperties.BExNullValuePresentation.Presentation)
+        tbxZeroPresentation.Enabled = (CInt(cmbZeroDisplay.SelectedValue) = api.BExProperties.BExZeroPresentation.TextFromUser)
     End Sub
 
 #End Region
