@@ -613,7 +613,7 @@ Friend Class QDbQuery
     ''' FromTableFlatPosn.
     ''' </summary>
     Friend Overrides Sub FromTable(ByVal isEltXRef As Communication.RZX0.RSZ_X_ELTXREF, ByVal iElements As QDcElement)
-        Dim aElement As QDbElement = iElements.ToValue(isEltXRef.TELTUID)
+        Dim aElement As QDbElement = iElements.Item(isEltXRef.TELTUID)
         Dim aLayerType As QDeAreaType = QDgEnum.ToAreaType(isEltXRef.LAYTP)
         Select Case aLayerType
             Case QDeAreaType.Row, QDeAreaType.Column, QDeAreaType.Aggregated

@@ -807,7 +807,7 @@ Friend MustInherit Class QDbSelection
 
         ' SkipElements is honored only outside the selection detail. Exit Function returns the
         ' enumeration's default value.
-        If (iDisplayContext.AreaType <> QDeAreaType.SelectionDetail) AndAlso (iDisplayContext.SkipElements.Contains(Me)) Then
+        If (iDisplayContext.AreaType <> QDeAreaType.SelectionDetail) AndAlso (iDisplayContext.SkipElements(True).Contains(Me) OrElse iDisplayContext.SkipElements(False).Contains(Me)) Then
             Exit Function
         Else
             Return MyBase.ToDisplayHeader(cView, iDisplayContext)

@@ -37,7 +37,7 @@ Partial Friend Class QDcFormulaLine
     MyBase.Insert(iIndex, iValue)
   End Sub
 
-  Public Overridable Shadows Property Item(ByVal iIndex As Integer) As QDbFormulaLine
+  Default Public Overridable Shadows Property Item(ByVal iIndex As Integer) As QDbFormulaLine
     Get
       Return DirectCast(MyBase.Item(iIndex), QDbFormulaLine)
     End Get
@@ -46,7 +46,7 @@ Partial Friend Class QDcFormulaLine
     End Set
   End Property
 
-  Public Overridable Shadows Property Item(ByVal iKey As String) As QDbFormulaLine
+  Default Public Overridable Shadows Property Item(ByVal iKey As String) As QDbFormulaLine
     Get
       Return DirectCast(MyBase.Item(iKey), QDbFormulaLine)
     End Get
