@@ -1145,9 +1145,9 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
         isVar.ENTRYTP = EntryType.AbapValue
         isVar.FLAGLH = ReplaceInterval.AbapValue
         isVar.FLAGR = ReplaceWith.Value
-        isVar.FOFFSET = OffsetStart(4)
-        isVar.FLENGTH = OffsetLength(4)
-        isVar.TLENGTH = TextLength(4)
+        isVar.FOFFSET = OffsetStart.AbapValue(4)
+        isVar.FLENGTH = OffsetLength.AbapValue(4)
+        isVar.TLENGTH = TextLength.AbapValue(4)
         isVar.MWKZ = DimensionSign.AbapValue
         isVar.CONTEXT_FREE = IsContextFree.AbapValue
         isVar.WAERS = QDgGlobal.GetValue(CurrencyKey.Value, iToTableInfo)
