@@ -21,14 +21,14 @@ Class QDcPriority
     End Function
 
     ' --------------------------------------------------------------------------------------------------------------------- Remove
-    Public Shadows Sub Remove(ByVal iValue As QDbPriority)
+    Public Overloads Sub Remove(ByVal iValue As QDbPriority)
 
         MyBase.Remove(iValue)
 
     End Sub
 
     '-------------------------------------------------------------------------------------------------------------------- Contains
-    Public Shadows Function Contains(ByVal iValue As QDbPriority) As Boolean
+    Public Overloads Function Contains(ByVal iValue As QDbPriority) As Boolean
 
         Contains = MyBase.Contains(iValue)
 

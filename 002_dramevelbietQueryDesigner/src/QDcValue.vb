@@ -44,7 +44,7 @@ Friend Class QDcValue
     Public Shadows Function Add(ByVal iValue As QDbValue, Optional ByVal iWithDuplicates As Boolean = False) As Integer
         Return MyBase.Add(iValue, iWithDuplicates)
     End Function
-    Public Shadows Sub Remove(ByVal iValue As QDbValue)
+    Public Overloads Sub Remove(ByVal iValue As QDbValue)
         MyBase.Remove(iValue)
     End Sub
     Public Overloads Function Contains(ByVal iValue As QDbValue) As Boolean
