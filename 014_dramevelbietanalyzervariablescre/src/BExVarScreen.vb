@@ -548,7 +548,7 @@ Public NotInheritable Class BExVarScreen
         ' Both events are process-wide, so unhandled exceptions from anywhere in the
         ' application reach HandleUnhandledException while these handlers are attached.
         AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf AppDomainUnhandledException
-        AddHandler Application.ThreadException, AddressOf OnGuiUnhandledException
+        AddHandler System.Windows.Forms.Application.ThreadException, AddressOf OnGuiUnhandledException
 
     End Sub
 

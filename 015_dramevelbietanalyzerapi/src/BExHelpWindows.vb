@@ -135,7 +135,7 @@ Public Class BExHelpWindows
     Public Delegate Function DoPhysicalWorkbookSaving(ByVal iWorkbookID As String, ByVal iText As String) As Boolean
 
     Public Shared Function SaveWorkbook(ByVal iText As String, _
-                                        ByVal iDoSaving As DoPhysicalWorkbookSaving) As BExMessages
+                                        ByVal iDoSaving As DoPhysicalWorkbookSaving) As BExMsg.BExMessages
 
         If CommunicationFactory.Connected Then
             BExApplication.SendProcessDialogStartEvent("SAVE_DIALOG")
@@ -159,7 +159,7 @@ Public Class BExHelpWindows
                 Dim lWorkbookID As String = BExGUID.GetGuid25()
                 Try
                     Dim lSaveAsNewSuccess As Boolean = iDoSaving.Invoke(lWorkbookID, lOSSaveAsNewResult.ObjectInfo.ObjText)
-                    Dim lMessages As BExMessages
+                    Dim lMessages As BExMsg.BExMessages
                     ' The server save is post-processed only after the delegate reports that
                     ' the local save succeeded. A False result leaves it unprocessed and
                     ' returns Nothing.
@@ -186,13 +186,13 @@ Public Class BExHelpWindows
         Dim lDimension As BExDimension
         Dim lInfoObject As String
         ' Only the first CMD entry decides the action. Unknown commands are ignored.
-        lCommand = iParameter.ItemByTechName("CMD", 0)
+        lCommand = iParameter.Item("CMD", 0)
         Select Case lCommand
             Case "OPEN_QUERY"
                 System.Diagnostics.Trace.WriteLine("BExHelpWindows.ProcessCmd:01")
             Case "INVOKE_SELECTOR"
-                lInfoObject = iParameter.ItemByTechName("IOBJNM", 0)
-                lDataProvider = iParameter.ItemByTechName("DATA_PROVIDER", 0)
+                lInfoObject = iParameter.Item("IOBJNM", 0)
+                lDataProvider = iParameter.Item("DATA_PROVIDER", 0)
                 ' Throws if the data provider or the characteristic named in the parameter is
                 ' not found. The exception is not caught here.
                 lDimension = pApp.DataProviders(lDataProvider).Request.Dimensions(lInfoObject)
@@ -212,8 +212,8 @@ Public Class BExHelpWindows
         If Not iDimension.IsStructure Then
             Try
                 'neu - erstmal 23.01.2005
-                lInfoProvider = iParameter.ItemByTechName("INFOCUBE", 0)
-                Dim lDataProvider As String = iParameter.ItemByTechName("DATA_PROVIDER", 0)
+                lInfoProvider = iParameter.Item("INFOCUBE", 0)
+                Dim lDataProvider As String = iParameter.Item("DATA_PROVIDER", 0)
                 Dim lSelector As New SelUIDialog
                 Dim lSelContext As ISelContext
 

@@ -650,6 +650,9 @@ Public Class BExMessage
     XMessage
     ERROR_TYPE
     VALIDATION_ERROR
+    NODATAOPTION
+    WARNINGNATOPTION
+    SERVERERROR
   End Enum
 
 

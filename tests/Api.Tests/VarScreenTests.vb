@@ -23,30 +23,23 @@ Public Class VarScreenTests
             iVariableContainer.ParentName = "ZSALES_Q002"
             Using lScreen As New BExVarScreen(iVariableContainer)
                 lScreen.Show()
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
+                Dim lShown As New HashSet(Of Form)
                 Dim lCloser As New Timer With {.Interval = 50}
                 AddHandler lCloser.Tick, Sub()
-                                             For Each lForm As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                                 If TypeOf lForm Is BExServerError Then ErrorWindows += 1 : lForm.Close()
+                                             For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                                 If TypeOf lForm Is BExServerError AndAlso lShown.Add(lForm) Then lForm.Close()
                                              Next
                                          End Sub
                 lCloser.Start()
                 For Each lValue As String In Values
                     Dim lBox As SelUICtrlDDBox = Find(Of SelUICtrlDDBox)(lScreen, Nothing)
-                    Dim lSelections As ISelFullSelectedValues = New SelSelectedValues
-                    If lValue <> "" Then
-                        Dim lSelected As ISelFullSelectedValue = lSelections.CreateSelectedValue
-                        lSelected.ValueLowExtNC = lValue
-                        lSelected.ValueLowIntNC = lValue
-                        lSelected.ValueSign = "I"
-                        lSelected.ValueOperator = "EQ"
-                        lSelections.Add(lSelected)
-                    End If
-                    lBox.Selections = lSelections
+                    Find(Of ComboBox)(lBox, "cbxValueHelp").Text = lValue
                     Find(Of Button)(lScreen, "cmdOk").PerformClick()
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 Next
                 lCloser.Stop()
+                ErrorWindows = lShown.Count
                 Result = lScreen.DialogResult
                 Return Result = DialogResult.OK
             End Using

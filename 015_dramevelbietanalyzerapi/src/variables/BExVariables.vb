@@ -113,7 +113,7 @@ Namespace variables
         ''' Key: VariableName
         ''' Value: BExCharacteristicValueVariable
         ''' </remarks>
-        Public ReadOnly Property SingleVariables() As IDictionary
+        Public ReadOnly Property SingleVariables() As SortedList
             Get
                 ' Returns the live list, not a copy, and the list is replaced on every reload from
                 ' the backend.
