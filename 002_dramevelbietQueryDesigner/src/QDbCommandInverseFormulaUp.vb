@@ -136,7 +136,7 @@ Friend Class QDbCommandInverseFormulaUp
             ' index 0 disables the command for the whole selection.
             For Each lFormulaView As QDbViewNode In iCommandContext.Views
                 lFormula = CType(lFormulaView.ModelObject, IQDFormulaInverse)
-                lPosition = lParentContainer.IndexOf(lFormula)
+                lPosition = lParentContainer.IndexOf(CType(lFormula, QDbElement))
                 If lPosition = 0 Then
                     lEnable = False
                 End If

@@ -116,7 +116,7 @@ Implements IQDPropertyProvider
       End Get
       Set(ByVal iParentMember As IQDStructureMember)
          If Not mParentMember Is Nothing Then
-            mParentMember.ChildMembers.Remove(mStructureMember)
+            mParentMember.ChildMembers.Remove(CType(mStructureMember, QDbElement))
          End If
          ' A member can't be its own parent, and a direct child can't become its parent. In both
          ' cases the member ends up with no parent at all, not with its old one, because the old
@@ -791,7 +791,7 @@ Implements IQDPropertyProvider
          Dim lStruc As QDbStructure = ParentStructure
          'Column Structure Member: 
          'Row Structure member: add 1 since 0 is keyfigure 
-         Dim lColumnModel As Integer = lStruc.UsingIndexOf(mStructureMember)
+         Dim lColumnModel As Integer = lStruc.UsingIndexOf(CType(mStructureMember, QDbElement))
          If lStruc Is iDisplayContext.ColumnStructure Then
             lVar.RowModel = 0
             lVar.ColumnModel = lColumnModel + 1
@@ -909,7 +909,7 @@ Implements IQDPropertyProvider
       If iPasteInfo.TargetAreaIsSheet Then
          ' The new element goes in before this member when the Above bit is set, otherwise after
          ' it. Example: member at index 4 gives 4 with Above and 5 with Below.
-         lIndex = mStructureMember.ParentStructure.UsingIndexOf(mStructureMember)
+         lIndex = mStructureMember.ParentStructure.UsingIndexOf(CType(mStructureMember, QDbElement))
          If (iRelativePosition And QDeRelativePositions.Above) <> QDeRelativePositions.Above Then
             lIndex = lIndex + 1
          End If

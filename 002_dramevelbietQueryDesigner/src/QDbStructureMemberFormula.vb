@@ -601,18 +601,18 @@ End Sub
 
 Public Property GroupIndexOf(ByVal iFormulaInverse As IQDFormulaInverse) As Integer Implements IQDFormulaInverse.GroupIndexOf
     Get
-        Return ChildMembers.IndexOf(iFormulaInverse)
+        Return ChildMembers.IndexOf(CType(iFormulaInverse, QDbElement))
     End Get
     Set(ByVal value As Integer)
         ' Both indexes are read before anything moves. The structure's Using list is then
         ' shifted by the same distance as the child list, so both keep the same relative
         ' order. For example, moving from child index 1 to 3 with structure index 10 puts it
         ' at structure index 12.
-        Dim lCurrentGroupIndex As Integer = ChildMembers.IndexOf(iFormulaInverse)
-        Dim lCurrentStructureIndex As Integer = ParentStructure.Using.IndexOf(iFormulaInverse)
+        Dim lCurrentGroupIndex As Integer = ChildMembers.IndexOf(CType(iFormulaInverse, QDbElement))
+        Dim lCurrentStructureIndex As Integer = ParentStructure.Using.IndexOf(CType(iFormulaInverse, QDbElement))
         Dim lDiffShift As Integer = value - lCurrentGroupIndex
-        ChildMembers.IndexOf(iFormulaInverse) = value
-        ParentStructure.Using.IndexOf(iFormulaInverse) = lCurrentStructureIndex + lDiffShift
+        ChildMembers.IndexOf(CType(iFormulaInverse, QDbElement)) = value
+        ParentStructure.Using.IndexOf(CType(iFormulaInverse, QDbElement)) = lCurrentStructureIndex + lDiffShift
     End Set
 End Property
 

@@ -541,7 +541,7 @@ Partial Friend Class QDbCell
                     ' A coordinate without a parent structure keeps index 0 and, for the first
                     ' coordinate, leaves the view cell untouched.
                     If Not lCoordinate1 Is Nothing Then
-                        lCalculateIndexCoordinate1 = lCoordinate1.UsingIndexOf(Coordinate1)
+                        lCalculateIndexCoordinate1 = lCoordinate1.UsingIndexOf(CType(Coordinate1, QDbElement))
                     End If
                 End If
 
@@ -552,7 +552,7 @@ Partial Friend Class QDbCell
                 Else
                     lCoordinate2 = Coordinate2.ParentStructure
                     If Not lCoordinate2 Is Nothing Then
-                        lCalculateIndexCoordinate2 = lCoordinate2.UsingIndexOf(Coordinate2)
+                        lCalculateIndexCoordinate2 = lCoordinate2.UsingIndexOf(CType(Coordinate2, QDbElement))
                     End If
                 End If
 
