@@ -21,6 +21,34 @@ Friend Class QDpTranslationTypeCurrency
         End Get
     End Property
 
+    ''' <summary>The conversion type chosen (resolved), with its target currency looked up.</summary>
+    Private Function ConversionType() As QDbValueTranslationTypeCurrency
+        Dim lType As QDbValueTranslationTypeCurrency = TryCast(MyBase.ValueResolved(), QDbValueTranslationTypeCurrency)
+        If lType IsNot Nothing Then lType.Init()
+        Return lType
+    End Function
+
+    Public ReadOnly Property ProvidesTargetCurrency() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeCurrency = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.ProvidesTargetCurrency
+        End Get
+    End Property
+
+    Public ReadOnly Property TargetCurrencyFromInfoObject() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeCurrency = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.TargetCurrencyFromInfoObject
+        End Get
+    End Property
+
+    Public ReadOnly Property TargetCurrencyFromVariable() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeCurrency = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.TargetCurrencyFromVariable
+        End Get
+    End Property
+
     Public ReadOnly Property PrioIndex() As Integer Implements IQDPropertyPrio.PrioIndex
         Get
             Return QDePrioProperties.CurConvType

@@ -21,6 +21,34 @@ Friend Class QDpTranslationTypeUnit
         End Get
     End Property
 
+    ''' <summary>The conversion type chosen (resolved), with its target unit looked up.</summary>
+    Private Function ConversionType() As QDbValueTranslationTypeUnit
+        Dim lType As QDbValueTranslationTypeUnit = TryCast(MyBase.ValueResolved(), QDbValueTranslationTypeUnit)
+        If lType IsNot Nothing Then lType.Init()
+        Return lType
+    End Function
+
+    Public ReadOnly Property ProvidesTargetUnit() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeUnit = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.ProvidesTargetUnit
+        End Get
+    End Property
+
+    Public ReadOnly Property TargetUnitFromInfoObject() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeUnit = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.TargetUnitFromInfoObject
+        End Get
+    End Property
+
+    Public ReadOnly Property TargetUnitFromVariable() As Boolean
+        Get
+            Dim lType As QDbValueTranslationTypeUnit = ConversionType()
+            Return lType IsNot Nothing AndAlso lType.TargetUnitFromVariable
+        End Get
+    End Property
+
     Public ReadOnly Property PrioIndex() As Integer Implements IQDPropertyPrio.PrioIndex
         Get
             Return QDePrioProperties2.UnitConvType
