@@ -19,12 +19,12 @@ Public Class AnalysisServer
     End Sub
 
     ''' <summary>A page with data provider DP_1 on the query, its server state loaded.</summary>
-    Public Shared Function OpenQuery(ByVal iQuery As String, Optional ByVal iDisplay As IBExDisplay = Nothing) As BExApplication
+    Public Shared Function OpenQuery(ByVal iQuery As String, Optional ByVal iInfoCube As String = "ZSALES_C1", Optional ByVal iDisplay As IBExDisplay = Nothing) As BExApplication
         Dim lApplication As New BExApplication
         lApplication.DisplayObject = iDisplay
         Dim lParameter As New BExParameter
         lParameter.Add("QUERY", 0, iQuery)
-        lParameter.Add("INFOCUBE", 0, "ZSALES_C1")
+        lParameter.Add("INFOCUBE", 0, iInfoCube)
         lParameter.Add("DATA_PROVIDER", 0, "DP_1")
         lParameter.Add("CMD", 0, "SET_DATA_PROVIDER")
         lParameter.Add("WORKBOOK_NAME", lApplication.Name)

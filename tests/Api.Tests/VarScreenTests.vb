@@ -60,7 +60,7 @@ Public Class VarScreenTests
     Public Sub MandatoryVariableLeftEmptyIsRefused()
         Using New AnalysisServer
             Dim lDisplay As New ScreenDisplay With {.Values = New String() {"", "FR"}}
-            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", lDisplay)
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", "ZSALES_C1", lDisplay)
             Assert.Equal(1, lDisplay.ErrorWindows)
             Assert.Equal(DialogResult.OK, lDisplay.Result)
             lApp.FrontendUpdate()

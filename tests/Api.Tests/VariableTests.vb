@@ -37,7 +37,7 @@ Public Class VariableTests
     <Fact>
     Public Sub SubmittedVariableFiltersTheResult()
         Using New AnalysisServer
-            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "FR"})
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", "ZSALES_C1", New SubmittingDisplay With {.Value = "FR"})
             lApp.FrontendUpdate()
             Assert.Equal(New String() {
                 "Calendar Year|Revenue|Quantity",
@@ -51,7 +51,7 @@ Public Class VariableTests
     <Fact>
     Public Sub UnknownValueIsRefusedAndNothingSubmitted()
         Using New AnalysisServer
-            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "XX"})
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", "ZSALES_C1", New SubmittingDisplay With {.Value = "XX"})
             Dim lVariables As BExVariables = lApp.VariableContainer.CheckVariables()
             Assert.Equal(1, lVariables.Messages.Count)
             lApp.FrontendUpdate()
@@ -62,7 +62,7 @@ Public Class VariableTests
     <Fact>
     Public Sub SaveAndLoadVariant()
         Using New AnalysisServer
-            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", New SubmittingDisplay With {.Value = "FR"})
+            Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", "ZSALES_C1", New SubmittingDisplay With {.Value = "FR"})
             Dim lVariables As BExVariables = lApp.VariableContainer
             lVariables.SaveVariant("France only")
             Enter(lVariables, "IT")

@@ -48,6 +48,13 @@ namespace DataWarehouseServer
             {
                 var request = new SelectorRequest(call.Text("I_INPUT"));
                 string application = request["APPLICATION"];
+                if (application == "SERVICES" && request["CMD"] == "DOCU_URL")
+                {
+                    // The help address of a topic (the variable screen's and the selector's help), as plain text.
+                    call.Set("E_OUTPUT", Data.Resolve("http://{HOST}:8000/bw/docu?TOPIC=") + Uri.EscapeDataString(request["TOPIC"]));
+                    call.Set("E_SUBRC", 0);
+                    return;
+                }
                 bool statistic = application == "SERVICES" && request["CMD"] == "STATISTIC_EVENT";
                 if (!statistic && (application == "" ? !msCommands.Contains(request["CMD"]) : application != "VARIANTS")) { other(session, call); return; }
                 XElement answer = statistic ? null : application == "VARIANTS" ? Variant(session, request) : Command(session, request);
