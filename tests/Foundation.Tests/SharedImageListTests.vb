@@ -4,7 +4,8 @@ Public Class SharedImageListTests
 
     <Fact>
     Public Sub EveryImageSitsAtItsEnumIndex()
-        Dim lCount As Integer = [Enum].GetValues(GetType(BExImage)).Length
+        Dim lValues As Array = [Enum].GetValues(GetType(BExImage))
+        Dim lCount As Integer = CInt(lValues.GetValue(lValues.Length - 1)) + 1
         Assert.Equal(lCount, SmallImageList.Images.Count)
         Assert.Equal(lCount, LargeImageList.Images.Count)
         Assert.Equal(New Size(32, 32), LargeImageList.Images(BExImage.CMD_MODIFY).Size)
