@@ -26,6 +26,9 @@ Public Class BExTextPool
     Public Enum EnumMessageType
         ASCII = EnumTextTLOGO.DOCU
         HTML = EnumTextTLOGO.HTML
+        Message = EnumTextTLOGO.HTML
+        longtext = EnumTextTLOGO.HTML
+        Assistant = EnumTextTLOGO.DOCU
     End Enum
 
     ''' <summary>
@@ -48,6 +51,7 @@ Public Class BExTextPool
         SAPLRRSV
         RSZTEXTS
         RSR_BEXANALYZER_TEXT
+        R9Q
     End Enum
 
 

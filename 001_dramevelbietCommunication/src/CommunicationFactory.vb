@@ -1325,6 +1325,7 @@ Public Class CommunicationFactory
         GUI
         SOAP
         Standalone
+        RZX0 = File
     End Enum
     Public Enum CRfcError
         RfcErrorCall = 20000 'MsgClass BEX_RFC Number 000
