@@ -31,7 +31,11 @@ Public Class DialogDriver
         If mBusy Then Exit Sub
         mBusy = True
         Try
-            If mIndex < mSteps.Length AndAlso mSteps(mIndex)() Then mIndex += 1
+            Try
+                If mIndex < mSteps.Length AndAlso mSteps(mIndex)() Then mIndex += 1
+            Catch ex As Exception
+                Messages.Add(ex.Message)
+            End Try
             If mIndex >= mSteps.Length Then
                 mTimer.Stop()
             ElseIf (DateTime.Now - mStart).TotalSeconds > 30 Then
@@ -74,6 +78,11 @@ Public Class DialogDriver
                    lButton.BeginInvoke(New MethodInvoker(AddressOf lButton.PerformClick))
                    Return True
                End Function
+    End Function
+
+    ''' <summary>Step: the named control is there and disabled.</summary>
+    Public Shared Function Disabled(ByVal iName As String) As Func(Of Boolean)
+        Return Function() Find(iName) IsNot Nothing AndAlso Not Find(iName).Enabled
     End Function
 
     ''' <summary>Step: sets the text of the named box.</summary>
@@ -132,20 +141,17 @@ Public Class DialogDriver
                End Function
     End Function
 
-    ''' <summary>Step: the user renames the list entry (label edit of the list).</summary>
-    Public Shared Function EditLabel(ByVal iText As String, ByVal iNewText As String) As Func(Of Boolean)
+    ''' <summary>Step: the user renames the tree node (label edit of the tree).</summary>
+    Public Shared Function EditNode(ByVal iText As String, ByVal iNewText As String, Optional ByVal iTreeName As String = "mTree") As Func(Of Boolean)
         Return Function()
-                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
-                   If lList Is Nothing Then Return False
-                   For Each lItem As ListViewItem In lList.Items
-                       If lItem.Text = iText Then
-                           Dim lArgs As New LabelEditEventArgs(lItem.Index, iNewText)
-                           GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lList, New Object() {lArgs})
-                           If Not lArgs.CancelEdit Then lItem.Text = iNewText
-                           Return True
-                       End If
-                   Next
-                   Return False
+                   Dim lTree As TreeView = TryCast(Find(iTreeName), TreeView)
+                   If lTree Is Nothing Then Return False
+                   Dim lNode As TreeNode = FindNode(lTree.Nodes, iText)
+                   If lNode Is Nothing Then Return False
+                   Dim lArgs As New NodeLabelEditEventArgs(lNode, iNewText)
+                   GetType(TreeView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lTree, New Object() {lArgs})
+                   If Not lArgs.CancelEdit Then lNode.Text = iNewText
+                   Return True
                End Function
     End Function
 
