@@ -158,6 +158,8 @@ Friend NotInheritable Class BExPerformanceCounter
     ''' The two updates are separate, so a reader can briefly see the count raised before the ticks.
     ''' </summary>
     Private Shared Sub IncreaseCounterPair(ByVal iCount As PerformanceCounter, ByVal iTick As PerformanceCounter, ByVal iTicks As Long)
+        ' Until the installer has created the category the counters stay Nothing and nothing is counted.
+        If iCount Is Nothing OrElse iTick Is Nothing Then Return
         iCount.Increment()
         iTick.IncrementBy(iTicks)
 
@@ -176,7 +178,7 @@ Friend NotInheritable Class BExPerformanceCounter
     ''' IncreaseFormatRanges.
     ''' </summary>
     Friend Shared Sub IncreaseFormatRangesRow()
-        psFormatRangesRows.Increment()
+        If psFormatRangesRows IsNot Nothing Then psFormatRangesRows.Increment()
     End Sub
 
     Friend Shared Sub IncreaseHierarchyShapes(ByVal iTicks As Long)

@@ -54,7 +54,9 @@ Friend Module Host
     ''' <summary>Runs the macro of the macro workbook on the host's thread, as a command bar or cell formula does.</summary>
     Friend Function RunMacro(ByVal iMacro As String, ByVal ParamArray iArgs() As Object) As Object
         Dim lApp As Object = App
-        Return psWindow.Invoke(Function() CallByName(lApp, "Run", CallType.Method, {"BExAnalyzer.xla!" & iMacro}.Concat(iArgs).ToArray()))
+        Dim lArgs As New List(Of Object) From {"BExAnalyzer.xla!" & iMacro}
+        lArgs.AddRange(iArgs)
+        Return psWindow.Invoke(Function() CallByName(lApp, "Run", CallType.Method, lArgs.ToArray()))
     End Function
 
     ''' <summary>Runs an action on the host's thread.</summary>
