@@ -10,14 +10,14 @@ namespace dramevel.bi.et.Communication.RZX0
     ///Wrapper class for remote structure structure RSZ_X_ELTPROP
     /// </summary>
     [Serializable()]
-    [RfcStructureAttribute(AbapName = "RSZ_X_ELTPROP", Length = 666, Length2 = 1332)]
+    [RfcStructureAttribute(AbapName = "RSZ_X_ELTPROP", Length = 844, Length2 = 1688)]
     public class RSZ_X_ELTPROP : SAPStructure
     {
         
         /// <summary>
         /// Fields sit in the order of the remote record, each starting where the one before it
         /// ends. ELTUID takes offsets 0 to 24, so PARENT starts at 25. Adding, removing or resizing
-        /// a field means recomputing every Offset after it, and the class Length of 666 too.
+        /// a field means recomputing every Offset after it, and the class Length of 844 too.
         /// </summary>
         private string _ELTUID;
         
@@ -233,10 +233,33 @@ namespace dramevel.bi.et.Communication.RZX0
         private string _TUOM;
         
         /// <summary>
-        /// IS_EMPTY is the last field, at offset 665 with length 1. 665 + 1 = 666 is the class
-        /// Length, and 1330 + 2 = 1332 is Length2.
+        /// IS_EMPTY is at offset 665 with length 1; the fields after it start at 666.
         /// </summary>
         private string _IS_EMPTY;
+        
+        private string _STRMEM_DIS;
+        
+        private string _STRMEM_DISREF;
+        
+        private string _DRILLSTATE_EXEC;
+        
+        private string _SWITCHID;
+        
+        private string _PROPVERS;
+        
+        private string _ACTUALDATAFLAG;
+        
+        private string _ACTUALDATA;
+        
+        private string _ADDNLSFLAG;
+        
+        private string _ADDNLS;
+        
+        private string _MA_READ_MODE;
+        
+        private string _HIER_DIS;
+        
+        private string _INIVIEW_PRIO;
         
         /// <summary>
         ///Attribute wrapper for structure field ELTUID
@@ -1536,6 +1559,210 @@ namespace dramevel.bi.et.Communication.RZX0
             set
             {
                 this._IS_EMPTY = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field STRMEM_DIS
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("STRMEM_--5fDIS")]
+        [RfcFieldAttribute(AbapName = "STRMEM_DIS", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 666, Offset2 = 1332)]
+        public string STRMEM_DIS
+        {
+            get
+            {
+                return this._STRMEM_DIS;
+            }
+            set
+            {
+                this._STRMEM_DIS = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field STRMEM_DISREF
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("STRMEM_--5fDISREF")]
+        [RfcFieldAttribute(AbapName = "STRMEM_DISREF", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 25, Length2 = 50, Offset = 667, Offset2 = 1334)]
+        public string STRMEM_DISREF
+        {
+            get
+            {
+                return this._STRMEM_DISREF;
+            }
+            set
+            {
+                this._STRMEM_DISREF = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field DRILLSTATE_EXEC
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("DRILLSTATE_--5fEXEC")]
+        [RfcFieldAttribute(AbapName = "DRILLSTATE_EXEC", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 692, Offset2 = 1384)]
+        public string DRILLSTATE_EXEC
+        {
+            get
+            {
+                return this._DRILLSTATE_EXEC;
+            }
+            set
+            {
+                this._DRILLSTATE_EXEC = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field SWITCHID
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("SWITCHID")]
+        [RfcFieldAttribute(AbapName = "SWITCHID", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 25, Length2 = 50, Offset = 693, Offset2 = 1386)]
+        public string SWITCHID
+        {
+            get
+            {
+                return this._SWITCHID;
+            }
+            set
+            {
+                this._SWITCHID = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field PROPVERS
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("PROPVERS")]
+        [RfcFieldAttribute(AbapName = "PROPVERS", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 718, Offset2 = 1436)]
+        public string PROPVERS
+        {
+            get
+            {
+                return this._PROPVERS;
+            }
+            set
+            {
+                this._PROPVERS = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field ACTUALDATAFLAG
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("ACTUALDATAFLAG")]
+        [RfcFieldAttribute(AbapName = "ACTUALDATAFLAG", RfcType = RFCTYPE.RFCTYPE_NUM, Length = 1, Length2 = 2, Offset = 719, Offset2 = 1438)]
+        public string ACTUALDATAFLAG
+        {
+            get
+            {
+                return this._ACTUALDATAFLAG;
+            }
+            set
+            {
+                this._ACTUALDATAFLAG = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field ACTUALDATA
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("ACTUALDATA")]
+        [RfcFieldAttribute(AbapName = "ACTUALDATA", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 60, Length2 = 120, Offset = 720, Offset2 = 1440)]
+        public string ACTUALDATA
+        {
+            get
+            {
+                return this._ACTUALDATA;
+            }
+            set
+            {
+                this._ACTUALDATA = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field ADDNLSFLAG
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("ADDNLSFLAG")]
+        [RfcFieldAttribute(AbapName = "ADDNLSFLAG", RfcType = RFCTYPE.RFCTYPE_NUM, Length = 1, Length2 = 2, Offset = 780, Offset2 = 1560)]
+        public string ADDNLSFLAG
+        {
+            get
+            {
+                return this._ADDNLSFLAG;
+            }
+            set
+            {
+                this._ADDNLSFLAG = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field ADDNLS
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("ADDNLS")]
+        [RfcFieldAttribute(AbapName = "ADDNLS", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 60, Length2 = 120, Offset = 781, Offset2 = 1562)]
+        public string ADDNLS
+        {
+            get
+            {
+                return this._ADDNLS;
+            }
+            set
+            {
+                this._ADDNLS = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field MA_READ_MODE
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("MA_--5fREAD_--5fMODE")]
+        [RfcFieldAttribute(AbapName = "MA_READ_MODE", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 841, Offset2 = 1682)]
+        public string MA_READ_MODE
+        {
+            get
+            {
+                return this._MA_READ_MODE;
+            }
+            set
+            {
+                this._MA_READ_MODE = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field HIER_DIS
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("HIER_--5fDIS")]
+        [RfcFieldAttribute(AbapName = "HIER_DIS", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 842, Offset2 = 1684)]
+        public string HIER_DIS
+        {
+            get
+            {
+                return this._HIER_DIS;
+            }
+            set
+            {
+                this._HIER_DIS = value;
+            }
+        }
+        
+        /// <summary>
+        ///Attribute wrapper for structure field INIVIEW_PRIO
+        /// </summary>
+        [System.Xml.Serialization.XmlElementAttribute("INIVIEW_--5fPRIO")]
+        [RfcFieldAttribute(AbapName = "INIVIEW_PRIO", RfcType = RFCTYPE.RFCTYPE_CHAR, Length = 1, Length2 = 2, Offset = 843, Offset2 = 1686)]
+        public string INIVIEW_PRIO
+        {
+            get
+            {
+                return this._INIVIEW_PRIO;
+            }
+            set
+            {
+                this._INIVIEW_PRIO = value;
             }
         }
     }
