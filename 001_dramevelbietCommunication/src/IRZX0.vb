@@ -248,5 +248,13 @@ Public Interface IRZX0
         SelectElement = RszSelect
         SelectParameter = RszEltProp
         RangeElement = RszRange
+        d_RSZ_X_CEL = RszCell
+        d_RSZ_X_CALC = RszCalc
+        Variable = RszVar
+        InfoObjectCatalogue = RszEltDir
+        RSZQ_WHERE = RszSelect
+        RSZQ_SELECT = RszSelect
+        RSZQ_RANGEDESC = RszRange
+        RKF = RszEltDir Or RszSelect
     End Enum
 End Interface

@@ -71,6 +71,7 @@ Namespace BExObjects
         WorkbookBroadcasting = ExcelWorkbook
         Bookmark = QueryView
         Report = BExReport
+        RsrQuery = Query
 
     End Enum
 
