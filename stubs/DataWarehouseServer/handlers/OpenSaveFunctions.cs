@@ -19,7 +19,7 @@ namespace DataWarehouseServer
         private const string cHistory = "OS_HISTORY";
         private const string cFavoritesRoot = "FA_ROOT";
         private const string cRolesRoot = "RO_ROOT";
-        private static readonly object msLock = new object();
+        internal static readonly object msLock = new object();
         private static bool msSeeded;
         private static int msNextId;
 
@@ -48,13 +48,13 @@ namespace DataWarehouseServer
             }
         }
 
-        private static XElement Seed
+        internal static XElement Seed
         {
             get { return Data.Document("opensave") ?? new XElement("opensave"); }
         }
 
         /// <summary>Puts the objects of data/opensave.xml into the Store once (an object saved since keeps its values).</summary>
-        private static void EnsureSeeded()
+        internal static void EnsureSeeded()
         {
             lock (msLock)
             {
@@ -82,13 +82,13 @@ namespace DataWarehouseServer
             return row;
         }
 
-        private static Row FindObject(string objType, string key)
+        internal static Row FindObject(string objType, string key)
         {
             EnsureSeeded();
             return string.IsNullOrEmpty(key) ? null : Store.Get(StoreKind(objType), key) as Row;
         }
 
-        private static IEnumerable<KeyValuePair<string, Row>> Objects(string objType)
+        internal static IEnumerable<KeyValuePair<string, Row>> Objects(string objType)
         {
             EnsureSeeded();
             string kind = StoreKind(objType);
@@ -99,15 +99,15 @@ namespace DataWarehouseServer
             }
         }
 
-        private static string Now() { return DateTime.UtcNow.ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture); }
+        internal static string Now() { return DateTime.UtcNow.ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture); }
 
-        private static string NewId(string prefix)
+        internal static string NewId(string prefix)
         {
             lock (msLock) return prefix + (++msNextId).ToString("D6", CultureInfo.InvariantCulture);
         }
 
         /// <summary>A node of an object: its stored values, its InfoProvider as the attribute.</summary>
-        private static Row ObjectNode(string nodeId, string parentId, string roleKey, string objType, string key, Row obj)
+        internal static Row ObjectNode(string nodeId, string parentId, string roleKey, string objType, string key, Row obj)
         {
             string changed = obj.Text("LAST_CHANGED");
             string provider = obj.Text("INFOPROV");
@@ -204,7 +204,7 @@ namespace DataWarehouseServer
             call.Set("E_SUBRC", 0);
         }
 
-        private static List<Row> History(Session session)
+        internal static List<Row> History(Session session)
         {
             lock (msLock)
             {
@@ -256,7 +256,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The folder tree of a view: the user's favourites, or the roles (shared).</summary>
-        private static List<Row> Folders(Session session, string view)
+        internal static List<Row> Folders(Session session, string view)
         {
             EnsureSeeded();
             lock (msLock)
@@ -276,9 +276,9 @@ namespace DataWarehouseServer
             return subTypes == null ? new[] { objType } : subTypes.Split(' ');
         }
 
-        private static string Root(string view) { return view == "FA" ? cFavoritesRoot : cRolesRoot; }
+        internal static string Root(string view) { return view == "FA" ? cFavoritesRoot : cRolesRoot; }
 
-        private static bool HasRole(Session session, Row role)
+        internal static bool HasRole(Session session, Row role)
         {
             string users = role.Text("USERS");
             return users == "" || users.Split(' ').Contains(session.User, StringComparer.OrdinalIgnoreCase);
@@ -339,7 +339,7 @@ namespace DataWarehouseServer
 
         // ---- RSOBJS_CHECK ----
 
-        private static bool TechNameOk(string name)
+        internal static bool TechNameOk(string name)
         {
             return Regex.IsMatch(name ?? "", "^[A-Za-z][A-Za-z0-9_]{0,29}$");
         }
@@ -367,7 +367,7 @@ namespace DataWarehouseServer
         // ---- RSOBJS_DELETE ----
 
         /// <summary>The views that use a query, as where-used rows.</summary>
-        private static List<Row> WhereUsed(string objType, string key)
+        internal static List<Row> WhereUsed(string objType, string key)
         {
             var used = new List<Row>();
             if (objType != "QU") return used;
@@ -394,17 +394,20 @@ namespace DataWarehouseServer
             result["OVERALL_OK"] = ok ? "X" : "";
             if (obj == null) { Fail(call, "Object &1 does not exist", key); return; }
             if (!ok) { Fail(call, "&1 is used by other objects", obj.Text("TECHNAME")); return; }
-            if (options.Text("CHECK_ONLY") != "X")
-            {
-                Store.Remove(StoreKind(objType), key);
-                lock (msLock)
-                    foreach (string k in Store.Keys(cHistory).Select(k => cHistory + "|" + k).Concat(Store.Keys(cFolders).Select(k => cFolders + "|" + k)))
-                    {
-                        var list = Store.Get(k.Split('|')[0], k.Split('|')[1]) as List<Row>;
-                        if (list != null) list.RemoveAll(r => r.Text("TYPE") == objType && r.Text("KEY") == key);
-                    }
-            }
+            if (options.Text("CHECK_ONLY") != "X") RemoveObject(objType, key);
             call.Set("E_SUBRC", 0);
+        }
+
+        /// <summary>Removes an object with its history and folder entries.</summary>
+        internal static void RemoveObject(string objType, string key)
+        {
+            Store.Remove(StoreKind(objType), key);
+            lock (msLock)
+                foreach (string k in Store.Keys(cHistory).Select(k => cHistory + "|" + k).Concat(Store.Keys(cFolders).Select(k => cFolders + "|" + k)))
+                {
+                    var list = Store.Get(k.Split('|')[0], k.Split('|')[1]) as List<Row>;
+                    if (list != null) list.RemoveAll(r => r.Text("TYPE") == objType && r.Text("KEY") == key);
+                }
         }
 
         // ---- RSOBJS_ALTER_NODE_REFS ----
@@ -493,7 +496,7 @@ namespace DataWarehouseServer
             call.Set("E_SUBRC", 0);
         }
 
-        private static void RemoveTree(List<Row> folders, string id)
+        internal static void RemoveTree(List<Row> folders, string id)
         {
             foreach (Row child in folders.Where(f => f.Text("PARENT") == id).ToList()) RemoveTree(folders, child.Text("ID"));
             folders.RemoveAll(f => f.Text("ID") == id);
