@@ -48,9 +48,11 @@ namespace Syncfusion.Windows.Forms.Tools
 
     /// Places each docked control on a tab page of a panel docked to a side of the host form (or of the
     /// panel of the control it is docked against); controls docked "Tabbed" or "Fill" share that panel.
+    public class DockHost : Panel { }
+
     public class DockingManager : Component, ISupportInitialize
     {
-        class Host : Panel
+        class Host : DockHost
         {
             public readonly TabControl Tabs = new TabControl { Dock = DockStyle.Fill };
             public Splitter Splitter;
@@ -243,6 +245,7 @@ namespace Syncfusion.Windows.Forms.Tools
         HorizontalAlignment alignment;
         public StatusBarAdvPanel() { TextAlign = ContentAlignment.MiddleLeft; AutoSize = false; }
         public HorzFlowAlign HAlign { get; set; }
+        public new Size PreferredSize { get; set; }
         public HorizontalAlignment Alignment
         {
             get => alignment;

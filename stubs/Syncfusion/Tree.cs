@@ -196,7 +196,7 @@ namespace Syncfusion.Windows.Forms.Tools
     /// selection, label editing, drag start and the paint events.
     public class TreeViewAdv : ScrollableControl, ISupportInitialize
     {
-        readonly TreeNodeAdv root = new TreeNodeAdv();
+        TreeNodeAdv root = new TreeNodeAdv();
         readonly SelectedNodesCollection selected = new SelectedNodesCollection();
         readonly List<TreeNodeAdv> rows = new List<TreeNodeAdv>();
         readonly List<int> tops = new List<int>();
@@ -214,7 +214,7 @@ namespace Syncfusion.Windows.Forms.Tools
             BackColor = SystemColors.Window;
         }
 
-        public TreeNodeAdv Root => root;
+        public TreeNodeAdv Root { get => root; set { root = value; root.tree = this; Changed(); } }
         public TreeNodeAdvCollection Nodes => root.Nodes;
         public SelectedNodesCollection SelectedNodes => selected;
         public virtual TreeSelectionMode SelectionMode { get; set; }
@@ -344,6 +344,7 @@ namespace Syncfusion.Windows.Forms.Tools
         }
 
         public TreeNodeAdv GetNodeAtPoint(int x, int y) => GetNodeAtPoint(new Point(x, y));
+        public TreeNodeAdv PointToNode(Point p) => GetNodeAtPoint(p);
         public TreeNodeAdv GetNodeAtPoint(Point p)
         {
             Layout();
@@ -470,6 +471,7 @@ namespace Syncfusion.Windows.Forms.Tools
             editor.SelectAll();
         }
         public bool IsEditing => editor != null;
+        public void EndEdit() => EndEdit(false);
         public virtual void EndEdit(bool cancel)
         {
             if (editor == null) return;

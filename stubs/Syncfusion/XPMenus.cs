@@ -47,6 +47,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public int CategoryIndex { get; set; }
         public Font CustomTextFont { get; set; }
         public string Tooltip { get; set; }
+        public string ShortcutText => shortcut == Shortcut.None ? "" : TypeDescriptor.GetConverter(typeof(Keys)).ConvertToString((Keys)shortcut);
         public int MergeOrder { get; set; }
         public ImageList ImageList { get; set; }
         public virtual Shortcut Shortcut { get => shortcut; set { shortcut = value; Change(); } }
@@ -351,7 +352,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
         public event CancelMouseEventHandler BeforePopup;
         public bool IsShowing => strip != null && strip.Visible;
         public void Hide() => strip?.Close();
-        internal void Show(Control control, Point location)
+        public void Show(Control control, Point location)
         {
             var e = new CancelMouseEventArgs(new MouseEventArgs(MouseButtons.Right, 1, location.X, location.Y, 0));
             BeforePopup?.Invoke(this, e);
