@@ -139,7 +139,7 @@ Class QDbCommandInsertToken
         ' The cursor ends up after the last token returned by InsertToken.
         lFormula.EditPosition = QDeEditPosition.after
         lFormula.ProcessEmptyTokens()
-        lFormula.IsChangeable = True
+        lFormula.Changed = True
 
         lFormula.Tokens.EndInit()
         Return True
@@ -220,7 +220,7 @@ Class QDbCommandInsertToken
         If Not lCurrentFormula Is Nothing AndAlso Not lCurrentFormula.Tokens Is Nothing Then
             lCurrentFormula.Tokens.EndInit()
         End If
-        lCurrentFormula.IsChangeable = True
+        lCurrentFormula.Changed = True
         Return lNewToken
     End Function
 

@@ -89,7 +89,7 @@ Class QDbCommandInverseFormulaDown
                     ' members changed.
                     lFormula = CType(lInverseFormula, QDbFormula)
                     lFormula.OnRedisplayNecessary(QDaChangeDetailEventArgs.AllChanged)
-                    lFormula.IsChangeable = True
+                    lFormula.Changed = True
                 End If
 
             End If

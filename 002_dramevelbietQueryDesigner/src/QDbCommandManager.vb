@@ -351,7 +351,7 @@ Friend Class QDbCommandManager
         For Each lCommand In QDbApplicationData.Commands()
             If TypeOf lCommand Is QDbCommandViewBase Then
                 lCommandView = CType(CommandGet(lCommand.Name, lCommandContext), QDbCommandViewBase)
-                If lCommandView.ForDisplayContext(iAreaType) Then
+                If lCommandView.IsAreaType(iAreaType) Then
                     lCommandView.OpenMode = iOpenMode
                     lCommandView.Execute()
                     Return

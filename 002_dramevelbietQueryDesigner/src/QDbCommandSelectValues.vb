@@ -308,7 +308,7 @@ Friend Class QDbCommandSelectValues
 
           ' In the filter state, a compound with no usable state selection falls back to its space
           ' selection. A cancelled compound gets no fallback.
-          If (xItemAdded = False) AndAlso (xSCTemp.Count1 = 0) Then
+          If (xItemAdded = False) AndAlso (xSCTemp.Count = 0) Then
             ' ... at last take the null set for this compound and add it to the list
             xSearchFilter = CurrentQuery.Filter
             xDrilldown = xSearchFilter.FindDrilldownInArea(xCompound, QDeAreaType.FilterSpace)
@@ -335,7 +335,7 @@ Friend Class QDbCommandSelectValues
 
     ' The dialog's conditions are only replaced when something was gathered. Otherwise the
     ' conditions set by the base class stay as they are.
-    If xSC.Count1 > 0 Then
+    If xSC.Count > 0 Then
       ' Create a new selection object and add the complete selection conditions
       iContext.SelectionObject.SelectionConditions = New SelSelectionConditions("dummy")
       For Each xSelCon In xSC

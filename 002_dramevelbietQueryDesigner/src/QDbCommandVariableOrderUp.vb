@@ -45,7 +45,7 @@ Friend Class QDbCommandVariableOrderUp
         ' Redisplay and change notification happen only when something actually moved.
         If lDone Then
             lQuery.VariableOrder.OnRedisplayNecessary(QDaChangeDetailEventArgs.AllChanged)
-            lQuery.NotifyDataChanged(False)
+            lQuery.Changed(False) = True
         End If
 
     End Function

@@ -91,7 +91,7 @@ Friend Class QDbDrilldown
     Public ReadOnly Property HierarchyText() As QDpString
         Get
             ' The text is rebuilt from the presentation hierarchy on every read.
-            mHierarchyText.Value = mPresentationHierarchy.ShortTextSet(True)
+            mHierarchyText.Value = mPresentationHierarchy.Text(True)
             Return mHierarchyText
         End Get
     End Property
@@ -178,7 +178,7 @@ Friend Class QDbDrilldown
                 Else
                     ' When neither list holds exactly one line, a meta placeholder
                     ' characteristic is returned instead of Nothing.
-                    lCharacteristic = QDbCharacteristic.Create("1ERROR_IOBJ", QDeInfoObjectType.Meta)
+                    lCharacteristic = QDbInfoObject.Create("1ERROR_IOBJ", QDeInfoObjectType.Meta)
                     Return lCharacteristic
                 End If
             End If

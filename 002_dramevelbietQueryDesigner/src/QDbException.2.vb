@@ -9,6 +9,9 @@ Class QDbExceptionValue
     Inherits QDbModelBase
     Implements IQDNamedObject
 
+    Friend Const cTERM As String = "0000"
+    Friend Const cFACTOR As String = "0000"
+
     Public Sub New(ByVal iKey As String, ByVal iException As QDbException)
         MyBase.New()
         MyBase.Key = iKey

@@ -4,6 +4,8 @@ Imports dramevel.bi.et.common.appl
 Friend Class QDbException ' aka calculated key figure
     Inherits QDbSelection
 
+    Friend Const cTERM As String = QDbExceptionValue.cTERM
+
     ''' <summary>
     ''' EmptyInstance hands this one shared object to every caller, so a change to it is seen by
     ''' all of them.

@@ -380,7 +380,7 @@ Friend Class QDbArea
 
                             Dim lDrilldown As QDbDrilldown = CreateDrilldown(lCharacteristic, AreaType)
                             ' set the property to true again
-                            lDrilldown(iPasteInfo.TargetAreaType) = True
+                            lDrilldown.Expanded(iPasteInfo.TargetAreaType) = True
                             lPasteTargetAreaType = QDeAreaType.Nil
                             pCluster.Add(lDrilldown, True)
                             ' Undo is recorded before the drilldown's Paste so that its
@@ -549,7 +549,7 @@ Friend Class QDbArea
                         If lSourceDrilldown IsNot lDrilldown Then
                             lDrilldown.PropertyProvider = lSourceDrilldown
                         End If
-                        lDrilldown(iPasteInfo.TargetAreaType) = True
+                        lDrilldown.Expanded(iPasteInfo.TargetAreaType) = True
                         lPasteTargetAreaType = QDeAreaType.Nil
                         pCluster.Add(lDrilldown, True)
                         ToUndo(eUndoBuffer, iPasteInfo.TargetContext)

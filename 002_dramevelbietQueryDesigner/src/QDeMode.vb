@@ -15,4 +15,7 @@ Friend Enum QDeMode
 
     WithRoot = FlatWithRoot - Flat
 
+    Save = Flat
+    Reusable = FlatWithRoot
+
 End Enum

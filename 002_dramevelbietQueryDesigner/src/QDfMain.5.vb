@@ -133,7 +133,7 @@ Partial Friend Class QDfMain
             ' QDbCommandViewBase, otherwise the casts throw.
             Dim lCommand As QDbCommandViewBase = CType(CType(lControl.Tag, QDiBarItem).Command, QDbCommandViewBase)
             If lCommand.Checked Then
-                If lCommand.Item(iAreaType) Then Return True
+                If lCommand.IsAreaType(iAreaType) Then Return True
             End If
         Next
         Return False

@@ -276,6 +276,10 @@ Friend Class QDuHeaderTree
         Next
     End Sub
 
+    Public Sub InvokeRefresh()
+        trvTree.Refresh()
+    End Sub
+
     Public Sub Clear()
         BeginInit()
         Root = Nothing

@@ -263,6 +263,9 @@ Partial Friend Class QDbCell
             End If
         End Get
     End Property
+    Public Function VersionGet(ByVal iCell As QDbElement) As Integer
+        Return 0
+    End Function
     Public ReadOnly Property IsInitial() As Boolean
         Get
             Return False
