@@ -442,15 +442,16 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The variables of masterdata.xml for an InfoObject as VAR and ELTDIR rows (uid = VARUNIID).</summary>
-        private static void PutMasterVariables(RfcCall call, string iobj)
+        private static void PutMasterVariables(RfcCall call, string iobj, Func<string, bool> typeOk)
         {
             foreach (XElement v in Cube.MasterData.Elements("VARIABLE").Where(v => A(v, "IOBJNM") == iobj))
             {
                 if (Element(A(v, "VARUNIID")) != null) continue;
-                string kind = A(v, "KIND");
+                string kind = A(v, "KIND"), type = kind == "HNODE" ? "2" : kind == "HIER" ? "5" : "1";
+                if (!typeOk(type)) continue;
                 call.Table("C_T_VAR").Add(new Row
                 {
-                    ["VARUNIID"] = A(v, "VARUNIID"), ["VNAM"] = A(v, "VNAM"), ["VARTYP"] = kind == "HNODE" ? "2" : kind == "HIER" ? "4" : "1", ["VPROCTP"] = "1",
+                    ["VARUNIID"] = A(v, "VARUNIID"), ["VNAM"] = A(v, "VNAM"), ["VARTYP"] = type, ["VPROCTP"] = "1",
                     ["IOBJNM"] = iobj, ["VPARSEL"] = A(v, "VPARSEL"), ["VARINPUT"] = "X", ["ENTRYTP"] = "1", ["LOW"] = A(v, "VALUE"), ["CONTEXT_FREE"] = "X",
                 });
                 call.Table("C_T_ELTDIR").Add(new Row { ["ELTUID"] = A(v, "VARUNIID"), ["DEFTP"] = "VAR", ["REUSABLE"] = "X", ["TXTLG"] = A(v, "TEXT") });
@@ -466,11 +467,12 @@ namespace DataWarehouseServer
             Begin(session);
             call.Set("E_BACKUP_EXISTS", "");
             call.Table("E_T_HIER_INFO");
-            if (call.Text("I_VARIABLE_INFOOBJECT") != "")
+            if (call.Text("I_VARIABLE_INFOOBJECT") != "" || call.Text("I_TEMPLATE_TYPE") == "VAR")
             {
-                string iobj = call.Text("I_VARIABLE_INFOOBJECT");
-                PutTables(call, Components().Where(c => Info(c).Text("DEFTP") == "VAR" && Rows(Element(c), "VAR").Any(v => v.Text("IOBJNM") == iobj)));
-                PutMasterVariables(call, iobj);
+                string iobj = call.Text("I_VARIABLE_INFOOBJECT"), types = call.Text("I_VARIABLE_TYPES").Trim();
+                Func<string, bool> typeOk = t => types == "" || types == "T" || types.Contains(t);
+                PutTables(call, Components().Where(c => Info(c).Text("DEFTP") == "VAR" && Rows(Element(c), "VAR").Any(v => v.Text("IOBJNM") == iobj && typeOk(v.Text("VARTYP")))));
+                if (iobj != "") PutMasterVariables(call, iobj, typeOk);
                 call.Set("E_SUBRC", 0);
                 return;
             }
