@@ -416,16 +416,16 @@ namespace DataWarehouseServer
             return gen == "" ? null : Components().FirstOrDefault(c => Info(c).Text("GENUNIID") == gen);
         }
 
-        /// <summary>The element and every stored element it uses, directly or through others (any field naming a stored element).</summary>
+        /// <summary>The element and every stored element it uses, directly or through others (any field but COMPUID and PARENT naming a stored element).</summary>
         private static List<string> Closure(string uid)
         {
             var found = new List<string> { uid };
             for (int i = 0; i < found.Count; i++)
                 foreach (List<Row> rows in (Element(found[i]) ?? new Dictionary<string, List<Row>>()).Values)
                     foreach (Row r in rows)
-                        foreach (object v in r.Values)
+                        foreach (var kv in r.Where(f => f.Key != "COMPUID" && f.Key != "PARENT"))
                         {
-                            string s = v as string;
+                            string s = kv.Value as string;
                             if (!string.IsNullOrEmpty(s) && !found.Contains(s) && Element(s) != null) found.Add(s);
                         }
             return found;
