@@ -9,6 +9,11 @@ Imports System.IO
 ''' </summary>
 Public Class BExParameter
 
+    ''' <summary>Kind of a parameter value; callers pass it as the index of a single value (0).</summary>
+    Public Enum e_Types
+        lng
+    End Enum
+
 #Region " private constants "
     Private Const cCmdStructure As String = "RRX_S_W3QUERY"
     Private Const cFieldname As String = "ID"
