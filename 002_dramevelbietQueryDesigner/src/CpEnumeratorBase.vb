@@ -314,6 +314,9 @@ Friend Class QDpVariableType
        Public Const TextVariable As String = "3"
        Public Const FormulaVariable As String = "4"
        Public Const HierarchyVariable As String = "5"
+       ' Planning kinds named by the dimension sign and entry type; codes apart from the ones above.
+       Public Const InputControl As String = "6"
+       Public Const PlanningFunctionParam As String = "7"
 
 	Protected Overrides Sub Init()
            pValuesAllowedRestricted = True

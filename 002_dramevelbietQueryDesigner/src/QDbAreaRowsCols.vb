@@ -284,7 +284,7 @@ Friend Class QDbAreaRowsCols
     ''' One ELTPROP line holds both areas. Columns read the HIERCOLS fields and rows the
     ''' HIERROWS fields. Any other area type leaves both properties unchanged.
     ''' </summary>
-    Friend Sub FromTable(ByVal isEltProp As RSZ_X_ELTPROP)
+    Friend Overloads Sub FromTable(ByVal isEltProp As RSZ_X_ELTPROP)
         If AreaType = QDeAreaType.Column Then
             mDisplayAsHierarchy.AbapValue = isEltProp.HIERCOLS
             mUniversalPresentationHierarchyExpandLevel.AbapValue = isEltProp.HIERCOLSLEVEL

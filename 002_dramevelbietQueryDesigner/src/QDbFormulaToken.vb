@@ -366,7 +366,7 @@ Friend Class QDbFormulaToken
         Next
 
         Dim aValue As IQDNamedObject = QDgGlobal.CreateValue(QDeLowHighFlag.Constant, NewValue, QDmMetaBase.MetaFormula)
-        Dim aFToken As New QDbFormulaToken(aValue)
+        Dim aFToken As New QDbFormulaToken(CType(aValue, IQDDisplayable))
 
         aFToken.StartPos = iTokens(0).StartPos
         aFToken.Tokens = iTokens

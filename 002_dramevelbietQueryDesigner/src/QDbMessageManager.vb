@@ -644,31 +644,31 @@ Partial Friend Class QDbMessageManager
         Dim Variable As QDbVariable = CType(iElement, QDbVariable)
         Dim M As QDbMessage
         If Not Variable.CheckParameterSelection Then
-            M = New QDbMessage(Variable, Variable.ParameterSelection, QDeAreaType.InfoProvider, QDeMessageType.Error, 991, Variable(QDeDescriptionType.Text), "", "", "")
+            M = New QDbMessage(Variable, Variable.ParameterSelection, QDeAreaType.InfoProvider, QDeMessageType.Error, 991, Variable.Description(QDeDescriptionType.Text), "", "", "")
             Variable.ParameterSelection.Message = M
             iErrorList.Add(M, True)
         End If
         ' The replacement-by-variable test runs only when the replacement path passes, so at most
         ' one of 16 and 39 is raised.
         If Not Variable.CheckReplacementPath Then
-            M = New QDbMessage(Variable, Variable.ReplaceSourceText, QDeAreaType.InfoProvider, QDeMessageType.Error, 16, Variable(QDeDescriptionType.Text), "", "", "")
+            M = New QDbMessage(Variable, Variable.ReplaceSourceText, QDeAreaType.InfoProvider, QDeMessageType.Error, 16, Variable.Description(QDeDescriptionType.Text), "", "", "")
             Variable.ReplaceSourceText.Message = M
             iErrorList.Add(M, True)
         Else
             Dim replacementByVariable As String = ""
             If Not Variable.CheckReplacementByVariable(replacementByVariable) Then
-                M = New QDbMessage(Variable, Variable.ReplaceSourceText, QDeAreaType.InfoProvider, QDeMessageType.Error, 39, replacementByVariable, Variable(QDeDescriptionType.Text), "", "")
+                M = New QDbMessage(Variable, Variable.ReplaceSourceText, QDeAreaType.InfoProvider, QDeMessageType.Error, 39, replacementByVariable, Variable.Description(QDeDescriptionType.Text), "", "")
                 Variable.ReplaceSourceText.Message = M
                 iErrorList.Add(M, True)
             End If
         End If
         If Not Variable.CheckReferenceCharacteristic Then
-            M = New QDbMessage(Variable, Variable.CharacteristicReference, QDeAreaType.InfoProvider, QDeMessageType.Error, 18, Variable.CharacteristicReference.Value, Variable(QDeDescriptionType.Text), "", "")
+            M = New QDbMessage(Variable, Variable.CharacteristicReference, QDeAreaType.InfoProvider, QDeMessageType.Error, 18, Variable.CharacteristicReference.Value, Variable.Description(QDeDescriptionType.Text), "", "")
             Variable.CharacteristicReference.Message = M
             iErrorList.Add(M, True)
         End If
         If Not Variable.CheckAttributeValue Then
-            M = New QDbMessage(Variable, Variable.ReplaceSourceAttribute, QDeAreaType.InfoProvider, QDeMessageType.Error, 19, Variable.ReplaceSourceAttribute.Value, Variable(QDeDescriptionType.Text), "", "")
+            M = New QDbMessage(Variable, Variable.ReplaceSourceAttribute, QDeAreaType.InfoProvider, QDeMessageType.Error, 19, Variable.ReplaceSourceAttribute.Value, Variable.Description(QDeDescriptionType.Text), "", "")
             Variable.ReplaceSourceAttribute.Message = M
             iErrorList.Add(M, True)
         End If
@@ -727,14 +727,14 @@ Partial Friend Class QDbMessageManager
                         If .Count > 0 Then
                             .Item(0).ElementsGet(ElementsUsedByState, GetType(QDbVariable))
                             If ElementsUsedByState.Contains(Variable) Then
-                                iErrorList.Add(Element, QDeAreaType.FilterState, QDeMessageType.Error, 982, Variable(QDeDescriptionType.ObjectName), _
-                                               Variable(QDeDescriptionType.Text), QDgGlobal.TextPool("017", "Filter"), QDgGlobal.TextPool("054", "Dynamic filter"))
+                                iErrorList.Add(Element, QDeAreaType.FilterState, QDeMessageType.Error, 982, Variable.Description(QDeDescriptionType.ObjectName), _
+                                               Variable.Description(QDeDescriptionType.Text), QDgGlobal.TextPool("017", "Filter"), QDgGlobal.TextPool("054", "Dynamic filter"))
                             End If
                         End If
                     End With
                 End If
             Else
-                iErrorList.Add(Element, QDeAreaType.Nil, QDeMessageType.Error, 982, Variable(QDeDescriptionType.ObjectName), Variable(QDeDescriptionType.Text), Element(QDeDescriptionType.ObjectName), Element(QDeDescriptionType.Text))
+                iErrorList.Add(Element, QDeAreaType.Nil, QDeMessageType.Error, 982, Variable.Description(QDeDescriptionType.ObjectName), Variable.Description(QDeDescriptionType.Text), Element(QDeDescriptionType.ObjectName), Element(QDeDescriptionType.Text))
             End If
         Next     'Element
     End Sub
@@ -782,7 +782,7 @@ Partial Friend Class QDbMessageManager
         ' metadata, or the Empty metadata, means nothing is reported.
         If meta Is Nothing OrElse meta Is QDbHierarchyMeta.Empty Then Return
         If meta.IsExisting Then Return
-        Dim M As New QDbMessage(Drilldown, Drilldown.HierarchyText, QDeAreaType.FilterState, QDeMessageType.Warning, 983, Drilldown.PresentationHierarchy(False), iElement(QDeDescriptionType.ObjectName), iElement(QDeDescriptionType.Text), "")
+        Dim M As New QDbMessage(Drilldown, Drilldown.HierarchyText, QDeAreaType.FilterState, QDeMessageType.Warning, 983, Drilldown.PresentationHierarchy.Text(False), iElement(QDeDescriptionType.ObjectName), iElement(QDeDescriptionType.Text), "")
         Drilldown.HierarchyText.Message = M
         iErrorList.Add(M, False)
     End Sub
@@ -796,7 +796,7 @@ Partial Friend Class QDbMessageManager
         ElseIf Not Drilldown.CheckPresentationHierarchyForFilterState Then
             iErrorList.Add(iElement, QDeAreaType.FilterState, QDeMessageType.Error, 25, iElement(QDeDescriptionType.ObjectName), iElement(QDeDescriptionType.Text))
         ElseIf Not Drilldown.CheckFilterStateForPresentationHierarchy Then
-            iErrorList.Add(iElement, QDeAreaType.FilterState, QDeMessageType.Error, 26, iElement(QDeDescriptionType.ObjectName), iElement(QDeDescriptionType.Text), Drilldown.PresentationHierarchy(False), "")
+            iErrorList.Add(iElement, QDeAreaType.FilterState, QDeMessageType.Error, 26, iElement(QDeDescriptionType.ObjectName), iElement(QDeDescriptionType.Text), Drilldown.PresentationHierarchy.Text(False), "")
         End If
     End Sub
     Private Shared Sub CheckExcludedHierarchies(ByVal iQuery As QDbQuery, ByVal iElement As QDbElement, ByVal iErrorList As QDcMessage)

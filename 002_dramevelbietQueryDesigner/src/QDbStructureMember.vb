@@ -262,7 +262,7 @@ Implements IQDPropertyProvider
       If Not ParentStructure Is Nothing Then
          lQuery = ParentStructure.Parent(QDeElementType.Query)
          If Not lQuery Is Nothing Then
-            lPriority = New QDbPriority(lQuery, iStrMem)
+            lPriority = New QDbPriority(lQuery, CType(iStrMem, QDbElement))
             ' A priority is created only when the query has none for this member's Uid, so
             ' replaying undo rows doesn't stack entries.
             If Not lQuery.Priorities.Contains(iStrMem.Uid) Then
@@ -877,7 +877,7 @@ Implements IQDPropertyProvider
                         PasteAllowed = QDeRelativePositions.AboveAndBelow
                         lAllowed = False
                      Else
-                        If mChildMembers.Contains(cPasteInfo.Source) Then
+                        If mChildMembers.Contains(TryCast(cPasteInfo.Source, QDbElement)) Then
                            PasteAllowed = QDeRelativePositions.OnItem
                            lAllowed = False
                         End If

@@ -21,7 +21,7 @@ Friend Class QDfEditBase
 
  Protected Overrides Sub OnLoad(ByVal e As EventArgs)
   MyBase.OnLoad(e)
-  AddHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickHandler
+  AddHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickedHandler
   ' This is the accept button as set up when the form loaded. AcceptButtonChange falls back to it
   ' when given Nothing, and OnClosed restores it.
   mAcceptButton = AcceptButton

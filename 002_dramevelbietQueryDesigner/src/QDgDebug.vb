@@ -164,7 +164,7 @@ Friend Class QDgDebug
     ''' Setting the flag and starting with a fresh UidConversions table keeps mappings from an
     ''' earlier test run out of this one.
     ''' </summary>
-    Public Shared Sub AutomaticTestInit(ByVal iTestFilesPath As String, ByVal iNewFileFormat As Boolean)
+    Public Shared Sub AutomaticTestInit(ByVal iTestFilesPath As String, Optional ByVal iNewFileFormat As Boolean = False)
         IsAutomaticTest = True
         UidConversions = New Hashtable
         ' If iTestFilesPath is rooted, Path.Combine returns it unchanged and the fixed base

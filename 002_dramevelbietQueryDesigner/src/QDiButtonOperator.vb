@@ -76,7 +76,7 @@ Partial Friend Class QDiButtonOperator
         mDisplayContext = New QDbDisplayContext(QDeAreaType.FormulaEdit)
         ' The button caption is the token's text as it would display in the formula editor.
         mViewToken = CType(mToken.ToDisplayViewGet(mDisplayContext, ""), QDbViewToken)
-        mToken.ToDisplay(mViewToken, mDisplayContext)
+        CType(mToken, IQDDisplayable).ToDisplay(mViewToken, mDisplayContext)
         Me.Text = mViewToken.Text
 
         mTokens = iTokens

@@ -37,7 +37,7 @@ Friend Class QDpAggregationReference
 		rValuesAllowed = New QDcValue (lMetaCharacteristic, "QDpAggregationReference::ValuesAllowed")
 		
 		lMetaCharacteristic.GetValues (True)
-		rValuesAllowed.AddRange (lMetaCharacteristic.Values(QDeInfoObjectFilter.InDimensions), False)
+		rValuesAllowed.AddRange (lMetaCharacteristic.ValuesNonTechnical(QDeInfoObjectFilter.InDimensions), False)
 		
 		Return rValuesAllowed
 	End Function	

@@ -48,7 +48,7 @@ Friend Class QDpCharacteristicReference
 			lVariable = DirectCast(pOwner,QDbVariable)
 			If Not lVariable Is Nothing Then
 				Dim lMeta As QDmCharacteristic = QDmMetaBase.MetaCharacteristic
-				lMetaItems = lMeta.Values(QDeInfoObjectFilter.All)
+				lMetaItems = lMeta.ValuesNonTechnical(QDeInfoObjectFilter.All)
 				If lVariable.VariableType.Value = "1" Then		'Characteristic Value
 					If Not lVariable.Characteristic Is Nothing Then
 						rValue = lVariable.Characteristic.Name.Value
@@ -132,7 +132,7 @@ Friend Class QDpCharacteristicReference
 				
 				Case "4"
 					If lVariable.ProcessingType.Value = "1" Then
-						rValuesAllowed.AddRange(lMetaCharacteristic.Values(QDeInfoObjectFilter.All))
+						rValuesAllowed.AddRange(lMetaCharacteristic.ValuesNonTechnical(QDeInfoObjectFilter.All))
 					Else
 						rValuesAllowed.Add (lMetaCharacteristic.Values(lVariable.Characteristic.Name.Value))
 						If Not lVariable.Characteristic.IsBaseCharacteristic Then
@@ -142,7 +142,7 @@ Friend Class QDpCharacteristicReference
 					
 				Case "3"
 					If lVariable.ProcessingType.Value = "1" Then
-						rValuesAllowed.AddRange (lMetaCharacteristic.Values(QDeInfoObjectFilter.All))
+						rValuesAllowed.AddRange (lMetaCharacteristic.ValuesNonTechnical(QDeInfoObjectFilter.All))
 					Else
 						rValuesAllowed.Add (lMetaCharacteristic.Values(lVariable.Characteristic.Name.Value))
 						If Not lVariable.Characteristic.IsBaseCharacteristic then

@@ -176,6 +176,11 @@ End Class 'QDpParameterSelection
         Public Const SapExit As String = "4"
         Public Const ManualEntry As String = "5"
         Public Const Authority As String = "6"
+        ' Planning kinds named by the dimension sign and entry type; codes apart from the ones above.
+        Public Const EntryType As String = "7"
+        Public Const SingleValueList As String = "8"
+        Public Const OptionalList As String = "9"
+        Public Const OptionalSingleValue As String = "A"
 #End Region 'Class Members
 
 #Region " Class Implementation "
@@ -287,8 +292,8 @@ End Class 'QDpParameterSelection
                                 ' With no characteristics the reference keeps its previous value;
                                 ' if that is still initial, the variable's characteristic is left
                                 ' unchanged.
-                                If CharacteristicCollection.Item(QDeInfoObjectFilter.All).Count > 0 Then
-                                    var.CharacteristicReference.Value = CharacteristicCollection.Item(QDeInfoObjectFilter.All)(0).Name
+                                If CharacteristicCollection.ValuesNonTechnical(QDeInfoObjectFilter.All).Count > 0 Then
+                                    var.CharacteristicReference.Value = CharacteristicCollection.ValuesNonTechnical(QDeInfoObjectFilter.All)(0).Name
                                 End If
                                 If Not var.CharacteristicReference.IsInitial Then
                                     infoObject = CType(QDgGlobal.InfoObjects.Item(var.CharacteristicReference.Value), QDbCharacteristic)
@@ -312,8 +317,8 @@ End Class 'QDpParameterSelection
                             If Value.ToString() = "1" Then
                                 var.ReplaceObject.Value = "I"
                                 var.VarInput.Value = False
-                                If CharacteristicCollection.Item(QDeInfoObjectFilter.All).Count > 0 Then
-                                    var.CharacteristicReference.Value = CharacteristicCollection.Item(QDeInfoObjectFilter.All)(0).Name
+                                If CharacteristicCollection.ValuesNonTechnical(QDeInfoObjectFilter.All).Count > 0 Then
+                                    var.CharacteristicReference.Value = CharacteristicCollection.ValuesNonTechnical(QDeInfoObjectFilter.All)(0).Name
                                 End If
                                 If Not var.CharacteristicReference.IsInitial Then
                                     infoObject = CType(QDgGlobal.InfoObjects.Item(var.CharacteristicReference.Value), QDbCharacteristic)

@@ -36,6 +36,7 @@ Friend Class QDpReplaceWith : Inherits QDpEnumeratorBase
     Public Const Query As String = "5"
     Public Const HierarchyAttributeValue As String = "6"
     Public Const Variable As String = "8"
+    Public Const Date_Time As String = "7"
 
     Protected Overrides Sub Init()
         pValuesAllowedRestricted = True

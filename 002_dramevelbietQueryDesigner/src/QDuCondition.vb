@@ -440,7 +440,7 @@ Friend Class QDuCondition
         Dim lValueTo As String
         Dim lValueFrom As String
 
-        lOperator = QDmMetaBase.MetaOperator()
+        lOperator = QDmMetaBase.MetaOperator
 
         lStructureMember1 = Nothing
         lStructureMember2 = Nothing

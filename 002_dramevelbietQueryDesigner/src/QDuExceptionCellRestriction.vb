@@ -321,8 +321,8 @@ Partial Friend Class QDuExceptionCellRestriction
         Dim oOperator As QDpPropertyMulti = New QDpPropertyMulti
         Dim oValue As QDpPropertyMulti = New QDpPropertyMulti
 
-        oCharacteristic.Items.Clear()
-        oOperator.Items.Clear()
+        Me.oCharacteristic.Items.Clear()
+        Me.oOperator.Items.Clear()
         Me.oValue.Value = Nothing
 
         oCharacteristic.Add(mException.EditedCellRestriction.Characteristic)

@@ -248,7 +248,7 @@ Partial Friend Class QDuPropPageException
         If Not Me.CommandContext Is Nothing AndAlso Me.CommandContext.ViewsCount > 0 Then
             lCommandManager = QDgGlobal.CommandManager(Me)
             lQuery = lCommandManager.ApplicationData.Query
-            For Each lView In CommandContext.Views()
+            For Each lView In CommandContext.Views
                 ' Get the Types to Display
                 lException = lView.ModelObject
 

@@ -136,7 +136,7 @@ Friend Class QDuPropPages
 
         InitUI()
 
-        AddHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickHandler
+        AddHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickedHandler
     End Sub
 
     ''' <summary>
