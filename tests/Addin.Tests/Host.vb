@@ -59,6 +59,27 @@ Friend Module Host
         Return psWindow.Invoke(Function() CallByName(lApp, "Run", CallType.Method, lArgs.ToArray()))
     End Function
 
+    ''' <summary>The add-in's BExConnect that the host created.</summary>
+    Friend ReadOnly Property Connect() As Object
+        Get
+            Dim lApp As Object = App
+            Return GetType(Excel.HostProgram).GetField("psConnect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        End Get
+    End Property
+
+    ''' <summary>Waits until the condition, looked at on the host's thread, holds (background actions finish on their own).</summary>
+    Friend Function WaitUntil(ByVal iCondition As Func(Of Boolean)) As Boolean
+        Dim lUntil As Date = Now.AddSeconds(60)
+        Do While Now < lUntil
+            Thread.Sleep(200)
+            Try
+                If CBool(psWindow.Invoke(iCondition)) Then Return True
+            Catch ex As Exception
+            End Try
+        Loop
+        Return False
+    End Function
+
     ''' <summary>Runs an action on the host's thread.</summary>
     Friend Function OnHost(Of T)(ByVal iFunction As Func(Of T)) As T
         Dim lApp As Object = App
