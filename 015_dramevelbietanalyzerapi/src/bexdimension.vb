@@ -88,6 +88,16 @@ Option Strict On
         Rows
         Columns
         Slicer
+        CrossAxis
+        RowsAxis = Rows
+        YAXIS = Rows
+        ColumnsAxis = Columns
+        XAXIS = Columns
+        SlicerAxis = Slicer
+        Free = Slicer
+        FREECHARACTERISTICS = Slicer
+        FREE_CHARS = Slicer
+        biw_Filter = Slicer
     End Enum
     Public Enum BExActiveSelection
         None
