@@ -50,4 +50,14 @@ Friend Class QDuPropItemDefaultGroupPanelDesigner
         MyBase.OnPaintAdornments(e)
     End Sub
 
+    Private Sub DrawDesignTimeBorder(ByVal iGraphics As Graphics, ByVal iPanel As Panel)
+        Dim lRectangle As Rectangle = iPanel.ClientRectangle
+        lRectangle.Width -= 1
+        lRectangle.Height -= 1
+        Using lPen As New Pen(SystemColors.ControlDark)
+            lPen.DashStyle = Drawing2D.DashStyle.Dot
+            iGraphics.DrawRectangle(lPen, lRectangle)
+        End Using
+    End Sub
+
 End Class

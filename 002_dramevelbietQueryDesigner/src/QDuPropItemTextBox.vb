@@ -161,7 +161,7 @@ Partial Friend Class QDuPropItemTextBox
 	Private Function CheckCharacters(ByVal iName As String) As Boolean
 		Dim lValid As Boolean = False
 		Dim lMessage As QDbMessage = Nothing
-		Dim lMessages As New QDcMessage
+		Dim lMessages As New QDcMessage(QDgGlobal.DisplayClassAndMethod())
 
 		' This reads Me.EditText, not iName. The callers pass EditText, so both hold the same
 		' text.
@@ -198,7 +198,7 @@ Partial Friend Class QDuPropItemTextBox
 	Private Function CheckName(ByVal iName As String, ByVal iWithMessage As Boolean) As Boolean
 		Dim lValid As Boolean = False
 		Dim lMessage As QDbMessage = Nothing
-		Dim lMessages As New QDcMessage
+		Dim lMessages As New QDcMessage(QDgGlobal.DisplayClassAndMethod())
 
 		lValid = QDfSave.sCheckName2(Me.EditText, lMessages)
 

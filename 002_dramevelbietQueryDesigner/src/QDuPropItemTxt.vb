@@ -182,8 +182,6 @@ Friend Class QDuPropItemDate
             lMemberTable.Add(lMember)
 
             Dim lRfcException As RfcException = Nothing
-            Dim lMessageProperty As QDbMessageProperty
-
             Try
                 Dim lRZX0 As IRZX0 = CommunicationFactory.RZX0
                 Dim lDepTable As RZX0.RSRDEPTable
@@ -203,17 +201,14 @@ Friend Class QDuPropItemDate
             QDbMessageManager.GetServerError(iRetCode, lRfcException, lMessage, 1, "")
 
             ' Any message at all counts as failure. Only the first one is attached to this
-            ' item, under the control's Name.
+            ' item's property.
             If lMessage.Count = 0 Then
                 lMember = lMemberTable(0)
                 lResult = lMember.MEMBER_EXT
                 mIsError = False
             Else
                 mIsError = True
-                lMessageProperty = New QDbMessageProperty
-                lMessageProperty.Message = lMessage(0)
-                lMessageProperty.PropertyName = Me.Name
-                Message = lMessageProperty
+                Me.mProperty.Messages.Add(lMessage(0), False)
             End If
             mIsError = False
         Else
