@@ -203,7 +203,7 @@ namespace DataWarehouseServer
     {
         public const int Blank = 0, Header = 1, ColumnKey = 2, RowKey = 4, StructureMember = 6, Data = 9;
         public int X, Y, Type;
-        public string Data_ = "", Iobjnm = "", Value = "", Eltuid1 = "", TLevel = "", NodeIobjnm = "";
+        public string Text = "", Iobjnm = "", Value = "", Eltuid1 = "", TLevel = "", NodeIobjnm = "";
         public int Row, Column;
     }
 
@@ -246,7 +246,7 @@ namespace DataWarehouseServer
             MaxY = headerRows + rowTuples.Count;
 
             for (int j = 0; j < headerCols; j++)
-                Add(new GridCell { X = j + 1, Y = headerRows, Type = GridCell.Header, Data_ = Cube.InfoObjectText(state.Rows[j]), Iobjnm = state.Rows[j] });
+                Add(new GridCell { X = j + 1, Y = headerRows, Type = GridCell.Header, Text = Cube.InfoObjectText(state.Rows[j]), Iobjnm = state.Rows[j] });
             for (int c = 0; c < colTuples.Count; c++)
                 for (int i = 0; i < colTuples[c].Count; i++)
                     Add(HeaderCell(colTuples[c][i], headerCols + c + 1, i + 1, GridCell.ColumnKey, state));
@@ -261,7 +261,7 @@ namespace DataWarehouseServer
                     double value = Aggregate(cube, facts, rowTuples[r], colTuples[c], kf);
                     string text = value.ToString("N" + kf.Decimals, CultureInfo.InvariantCulture).Replace(",", "");
                     if (decimalSeparator == ",") text = text.Replace(".", ",");
-                    Add(new GridCell { X = headerCols + c + 1, Y = headerRows + r + 1, Type = GridCell.Data, Data_ = text, Eltuid1 = kf.Eltuid, Row = r + 1, Column = c + 1 });
+                    Add(new GridCell { X = headerCols + c + 1, Y = headerRows + r + 1, Type = GridCell.Data, Text = text, Eltuid1 = kf.Eltuid, Row = r + 1, Column = c + 1 });
                 }
             }
         }
@@ -273,11 +273,11 @@ namespace DataWarehouseServer
             var cell = new GridCell { X = x, Y = y, Iobjnm = m.Iobjnm, TLevel = m.Level == 0 ? "" : m.Level.ToString(), NodeIobjnm = m.NodeIobjnm };
             if (m.KeyFigure != null)
             {
-                cell.Type = GridCell.StructureMember; cell.Data_ = m.KeyFigure.Text; cell.Value = m.KeyFigure.Eltuid;
+                cell.Type = GridCell.StructureMember; cell.Text = m.KeyFigure.Text; cell.Value = m.KeyFigure.Eltuid;
             }
             else if (m.Result)
             {
-                cell.Type = type; cell.Data_ = "Overall Result";
+                cell.Type = type; cell.Text = "Overall Result";
             }
             else
             {
@@ -285,7 +285,7 @@ namespace DataWarehouseServer
                 string presentation;
                 state.Presentation.TryGetValue(m.Iobjnm, out presentation);
                 string text = Cube.ValueText(m.Iobjnm, m.Key);
-                cell.Data_ = presentation == "2" ? m.Key : presentation == "0" ? m.Key + " " + text : presentation == "3" ? text + " " + m.Key : presentation == "6" ? "" : text;
+                cell.Text = presentation == "2" ? m.Key : presentation == "0" ? m.Key + " " + text : presentation == "3" ? text + " " + m.Key : presentation == "6" ? "" : text;
             }
             return cell;
         }

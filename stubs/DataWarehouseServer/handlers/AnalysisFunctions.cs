@@ -580,7 +580,7 @@ namespace DataWarehouseServer
             foreach (GridCell c in result == null ? new List<GridCell>() : result.Cells)
                 grid.Add(new Row
                 {
-                    ["X"] = c.X, ["Y"] = c.Y, ["DATA"] = c.Data_, ["CONTENT"] = c.Type.ToString(CultureInfo.InvariantCulture), ["TLEVEL"] = c.TLevel,
+                    ["X"] = c.X, ["Y"] = c.Y, ["DATA"] = c.Text, ["CONTENT"] = c.Type.ToString(CultureInfo.InvariantCulture), ["TLEVEL"] = c.TLevel,
                     ["CHAVL_EXT"] = c.Value, ["IOBJNM"] = c.Iobjnm, ["ELTUID1"] = c.Eltuid1, ["ELTUID2"] = c.Type == GridCell.Data ? "0000000000000000000000000" : "",
                     ["ROW"] = c.Row, ["COLUMN"] = c.Column, ["NODE_IOBJNM"] = c.NodeIobjnm, ["INPUT"] = "",
                 });
