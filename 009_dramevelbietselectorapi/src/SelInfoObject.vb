@@ -108,7 +108,7 @@ Partial Friend Class SelInfoObject : Inherits SelCollectionEntryBase : Implement
         End Get
     End Property
 
-    Friend Property BaseCharName() As String
+    Friend Property BaseCharName() As String Implements ISelInfoObject.BaseCharName
         Get
             Return pBaseCharName
         End Get

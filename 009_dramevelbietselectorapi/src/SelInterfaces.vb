@@ -880,6 +880,7 @@ Public Interface ISelInfoObject
     ''' <returns>Name of the InfoProvider</returns>
     ''' <remarks>design time support for BEx Selector</remarks>
     Property InfoProviderName() As String
+    Property BaseCharName() As String
 
     ''' <summary>
     ''' List of all attributes of an infoObject/characteristic
