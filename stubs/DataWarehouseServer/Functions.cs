@@ -20,6 +20,8 @@ namespace DataWarehouseServer
             Register("RSR_NET_INTERFACE", NetInterface.Call);
             Register("RSWAD_URL_GET", UrlFunctions.UrlGet);
             Register("RSFEC_DATA_WRITE", FrontendFunctions.DataWrite);
+            Register("RSBEX_TEXTS_GET", TextFunctions.BExTextsGet);
+            Register("RSBEX_TEXTS_SET", TextFunctions.BExTextsSet);
         }
 
         public static void Register(string function, Action<Session, RfcCall> handler) { msTable[function] = handler; }
