@@ -163,14 +163,34 @@ Public Class DialogDriver
                End Function
     End Function
 
-    ''' <summary>Step: selects the tree node with this text once the tree shows it.</summary>
+    ''' <summary>Step: selects the tree node with this text once the tree shows it (any visible tree without a name).</summary>
     Public Shared Function SelectNode(ByVal iText As String, Optional ByVal iTreeName As String = "mTree") As Func(Of Boolean)
         Return Function()
-                   Dim lTree As TreeView = TryCast(Find(iTreeName), TreeView)
-                   If lTree Is Nothing Then Return False
-                   Dim lNode As TreeNode = FindNode(lTree.Nodes, iText)
-                   If lNode Is Nothing Then Return False
-                   lTree.SelectedNode = lNode
+                   Dim lTrees As IEnumerable(Of TreeView)
+                   If iTreeName = "" Then
+                       If TopForm() Is Nothing Then Return False
+                       lTrees = All(TopForm()).OfType(Of TreeView)().Where(Function(t) t.Visible)
+                   Else
+                       lTrees = {TryCast(Find(iTreeName), TreeView)}.Where(Function(t) t IsNot Nothing)
+                   End If
+                   For Each lTree As TreeView In lTrees
+                       Dim lNode As TreeNode = FindNode(lTree.Nodes, iText)
+                       If lNode IsNot Nothing Then
+                           lTree.SelectedNode = lNode
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step: posts a click on the button whose Tag is this id (the older dialogs' view buttons).</summary>
+    Public Shared Function ClickTagged(ByVal iTag As String) As Func(Of Boolean)
+        Return Function()
+                   If TopForm() Is Nothing Then Return False
+                   Dim lButton As Button = All(TopForm()).OfType(Of Button)().FirstOrDefault(Function(b) CStr(b.Tag) = iTag AndAlso b.Visible)
+                   If lButton Is Nothing Then Return False
+                   lButton.BeginInvoke(New MethodInvoker(AddressOf lButton.PerformClick))
                    Return True
                End Function
     End Function
