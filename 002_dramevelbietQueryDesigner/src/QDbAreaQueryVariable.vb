@@ -51,6 +51,7 @@ Friend Class QDbAreaQueryVariable
 
     Protected Overrides Sub OnElementChanged(ByVal iEventArgs As QDaChangeDetailEventArgs)
         MyBase.OnElementChanged(iEventArgs)
-        mQuery.Changed(False) = True
+        ' The base constructor names the area before mQuery is set.
+        If mQuery IsNot Nothing Then mQuery.Changed(False) = True
     End Sub
 End Class

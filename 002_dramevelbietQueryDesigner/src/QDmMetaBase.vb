@@ -82,6 +82,10 @@ Friend MustInherit Class QDmMetaBase
     ''' order. Create returns any instance already held under its name, so these fields and
     ''' later Create calls share one object per name.
     ''' </summary>
+    ' Declared so that the initializers run at first use and no earlier (QDgGlobal's collections must exist).
+    Shared Sub New()
+    End Sub
+
     Friend Shared MetaKeyfigure As QDmKeyfigure = QDmKeyfigure.Create
     Friend Shared MetaDate As QDmDate = QDmDate.Create
     Friend Shared MetaCalendarDay As QDmCalendarDay = QDmCalendarDay.Create
