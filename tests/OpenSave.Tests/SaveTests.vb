@@ -70,13 +70,42 @@ Public Class SaveTests
     End Sub
 
     <Fact>
-    Public Sub QueryUsedByAViewIsNotDeleted()
+    Public Sub QueryUsedByAViewIsNotDeletedAndItsUsesAreShown()
         Using New OpenSaveServer
-            Dim lResult As OSDeleteResult = OpenSaveServer.Services.DeleteObject(BExObjectType.Query, "4A1B00000000000000000QU01", False, True)
+            Dim lShown As String = ""
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("OSDialogFormWhereUsed"),
+                                            Function()
+                                                lShown = String.Join("|", CType(DialogDriver.Find("mTree"), TreeView).Nodes.Cast(Of TreeNode)().SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode)())).Select(Function(n) n.Text))
+                                                Return True
+                                            End Function,
+                                            DialogDriver.Click("btnOK"))
+            Dim lResult As OSDeleteResult = OpenSaveServer.Services.DeleteObject(BExObjectType.Query, "4A1B00000000000000000QU01", False, False)
+            Assert.True(lDriver.Done, lDriver.ToString())
             Assert.False(lResult.Deleted)
-            Assert.True(lResult.CheckResult.ObjExists)
             Assert.Equal(1, lResult.CheckResult.WhereUsedList.Count)
+            Assert.Contains("Sales Germany", lShown)
             Assert.NotNull(Store.Get("QUERY", "4A1B00000000000000000QU01"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FavoriteRemovedWhileTheQueryStays()
+        Using New OpenSaveServer
+            Dim lKey As String = OpenSaveServer.SaveObject("QUERY", "ZREMOVE_Q1", "Removable Query")
+            Dim lAdd As New DialogDriver(DialogDriver.Shown("OSFormCreateReference"), DialogDriver.SelectNode("Favorites"), DialogDriver.Click("btnOK"))
+            Assert.True(OpenSaveServer.Services.CreateObjectRefInFolder(BExObjectType.Query, lKey, "Removable Query", OSFolderView.Favorites).ReferenceCreated)
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("OSDialogForm"), DialogDriver.View("FA"),
+                                            DialogDriver.SelectEntry("Removable Query"), DialogDriver.ClickItem("btnDelete"),
+                                            DialogDriver.Shown("OSFormDelete"),
+                                            Function()
+                                                CType(DialogDriver.Find("rdbDeleteReference"), RadioButton).Checked = True
+                                                Return True
+                                            End Function,
+                                            DialogDriver.Click("btnOK"), DialogDriver.ListLacks("Removable Query"), DialogDriver.Click("btnCancel"))
+            OpenSaveServer.Services.OpenObject(BExObjectType.eQuery, New BExObjectType() {BExObjectType.eQuery})
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.DoesNotContain(Favorites(), Function(r) r.Text("KEY") = lKey)
+            Assert.NotNull(Store.Get("QUERY", lKey))
         End Using
     End Sub
 
