@@ -22,6 +22,26 @@ Friend Class QDpString
         End Set
     End Property
 
+    ''' <summary>An unset string reads as empty text; it still counts as default.</summary>
+    Protected Overrides Property pValue() As Object
+        Get
+            If MyBase.pValue Is Nothing Then Return ""
+            Return MyBase.pValue
+        End Get
+        Set(ByVal iValue As Object)
+            MyBase.pValue = iValue
+        End Set
+    End Property
+
+    Public Overrides Property IsDefault() As Boolean
+        Get
+            Return MyBase.pValue Is Nothing
+        End Get
+        Set(ByVal iValue As Boolean)
+            MyBase.IsDefault = iValue
+        End Set
+    End Property
+
     Public Overridable Shadows Function ValueDefault() As String
         Dim lValue As Object = MyBase.ValueDefault
         If lValue Is Nothing Then Return ""
