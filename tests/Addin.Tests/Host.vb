@@ -80,6 +80,15 @@ Friend Module Host
         Return False
     End Function
 
+    ''' <summary>Waits for the add-in's background action and its status bar animation (BExThreads), after which a new action is taken.</summary>
+    Friend Sub WaitForBackend()
+        Dim lThreads As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
+        For Each lName As String In {"psBackendThread", "psStatusBarThread"}
+            Dim lThread As Thread = CType(lThreads.GetField(lName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Thread)
+            If lThread IsNot Nothing Then lThread.Join(60000)
+        Next
+    End Sub
+
     ''' <summary>Runs an action on the host's thread.</summary>
     Friend Function OnHost(Of T)(ByVal iFunction As Func(Of T)) As T
         Dim lApp As Object = App

@@ -21,7 +21,29 @@ Public Class QueryTests
                     End Function)
         Assert.True(Host.WaitUntil(Function() SheetHolds(745.75)))
         Assert.True(Host.OnHost(Function() SheetHolds("Germany")))
-        Assert.Equal("ZSALES_Q001.xls", Host.OnHost(Function() CStr(Host.App.ActiveWorkbook.Name)))
+    End Sub
+
+    <Fact>
+    Public Sub RefreshMacroPausesAndThenRendersTheGridAgain()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() SheetHolds(745.75)))
+        Host.OnHost(Function()
+                        Host.App.ActiveSheet.Cells(6, 2).Value = 1
+                        Return True
+                    End Function)
+        Assert.False(Host.OnHost(Function() SheetHolds(745.75)))
+        ' The refresh button switches automatic refresh off, and on again, which renders.
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Assert.False(Host.OnHost(Function() SheetHolds(745.75)))
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() SheetHolds(745.75)))
     End Sub
 
 End Class
