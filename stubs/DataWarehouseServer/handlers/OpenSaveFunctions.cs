@@ -48,9 +48,11 @@ namespace DataWarehouseServer
             }
         }
 
+        private static XElement msSeed;
+
         internal static XElement Seed
         {
-            get { return Data.Document("opensave") ?? new XElement("opensave"); }
+            get { return msSeed ?? (msSeed = Data.Document("opensave") ?? new XElement("opensave")); }
         }
 
         /// <summary>Puts the objects of data/opensave.xml into the Store once (an object saved since keeps its values).</summary>
