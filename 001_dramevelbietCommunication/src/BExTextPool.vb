@@ -27,7 +27,7 @@ Public Class BExTextPool
         ASCII = EnumTextTLOGO.DOCU
         HTML = EnumTextTLOGO.HTML
         Message = EnumTextTLOGO.HTML
-        longtext = EnumTextTLOGO.HTML
+        longtext = EnumTextTLOGO.DOCU
         Assistant = EnumTextTLOGO.DOCU
     End Enum
 
