@@ -14,5 +14,6 @@ Public Enum UrlService
     HttpsBEx = 5 ' same as the above for few components, same as https for all other components
     HttpPortal = 6 ' used only to trace the portal
     WebApplication
+    Monitor
 
 End Enum
