@@ -286,7 +286,7 @@ namespace DataWarehouseServer
             return sel.Text("SIGN") == "E" ? !hit : hit;
         }
 
-        /// <summary>RSZ_X_VALUES_GET: the values of a characteristic with texts, restricted by I_T_SELOPT (and to the cube's facts), with the asked-for attributes.</summary>
+        /// <summary>RSZ_X_VALUES_GET: the values of a characteristic with texts, restricted by I_T_SELOPT (and to the cube's facts), at most 1ROWCOUNT of them, with the asked-for attributes.</summary>
         public static void ValuesGet(Session session, RfcCall call)
         {
             Row p = call.Table("I_T_PARAMS").FirstOrDefault() ?? new Row();
@@ -296,17 +296,20 @@ namespace DataWarehouseServer
             bool onlyFacts = (p.Text("ONLY_FACTS") == "X" || p.Text("ONLY_INFOCUBE") == "X") && cube != null && cube.Fields.ContainsKey(iobj);
             var attrs = call.Table("I_T_ATTRINM").Select(a => a.Text("ATTRINM")).ToList();
             if (p.Text("READ_ALL_ATR") == "X") attrs = MasterInfoObject(iobj)?.Elements("ATTRIBUTE").Select(a => A(a, "IOBJNM")).ToList() ?? attrs;
+            Row rowCount = call.Table("I_T_SELOPT").FirstOrDefault(s => s.Text("IOBJNM") == "1ROWCOUNT");
+            int limit = rowCount != null && int.TryParse(rowCount.Text("LOW"), out int l) ? l : int.MaxValue, omitted = 0;
             List<Row> values = call.Table("E_T_VALUES"), atrValues = call.Table("E_T_ATRVALUES");
             foreach (XElement v in Values(iobj))
             {
                 string key = A(v, "KEY");
                 if (sels.Count > 0 && !(sels.Where(s => s.Text("SIGN") != "E").DefaultIfEmpty().Any(s => s == null || Fits(key, s)) && sels.Where(s => s.Text("SIGN") == "E").All(s => Fits(key, s)))) continue;
                 if (onlyFacts && !cube.Facts.Any(f => cube.Value(f, iobj) == key)) continue;
+                if (values.Count >= limit) { omitted++; continue; }
                 values.Add(new Row { ["CHAVL"] = key, ["CHAVL_EXT"] = key, ["CHAVL_NC"] = key, ["CHAVL_EXT_NC"] = key, ["TEXT"] = A(v, "TEXT") });
                 foreach (string a in attrs)
                     atrValues.Add(new Row { ["CHAVL"] = key, ["IOBJNM"] = a, ["VALUE"] = A(v, "ATTR_" + a) });
             }
-            call.Table("E_T_PARAMS").Add(new Row { ["LINES_OMITTED"] = 0 });
+            call.Table("E_T_PARAMS").Add(new Row { ["LINES_OMITTED"] = omitted });
             call.Set("E_SUBRC", 0);
         }
 
@@ -318,7 +321,7 @@ namespace DataWarehouseServer
             return v == null ? null : A(v, "TEXT");
         }
 
-        /// <summary>RSZ_X_MEMBER_TEXT_GET: key and text of one value; with I_CHECK_EXISTANCE an unknown value is an error.</summary>
+        /// <summary>RSZ_X_MEMBER_TEXT_GET: key and text of one value (also as the C_T_DEP row); with I_CHECK_EXISTANCE an unknown value is an error.</summary>
         public static void MemberTextGet(Session session, RfcCall call)
         {
             Begin(session);
@@ -329,7 +332,8 @@ namespace DataWarehouseServer
             call.Set("E_MEMBER_INT", key);
             call.Set("E_TXTLG", text ?? "");
             call.Set("E_TXTSH", text ?? "");
-            call.Table("C_T_DEP");
+            call.Table("C_T_DEP").Clear();
+            if (text != null) call.Table("C_T_DEP").Add(new Row { ["CHANM"] = iobj, ["CHAVL_INT"] = key, ["CHAVL_EXT"] = key, ["TXTSH"] = text, ["TXTMD"] = text, ["TXTLG"] = text });
             call.Table("E_T_PARAMS");
             if (text == null && call.Text("I_CHECK_EXISTANCE") == "X") { Message(session, "108", key, iobj); call.Set("E_SUBRC", 8); return; }
             call.Set("E_SUBRC", 0);
