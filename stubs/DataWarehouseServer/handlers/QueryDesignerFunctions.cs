@@ -339,13 +339,25 @@ namespace DataWarehouseServer
             call.Set("E_SUBRC", 0);
         }
 
-        /// <summary>RSZ_X_MULTI_MEMBER_TEXT_GET: fills the keys and texts of C_T_MEMBERS.</summary>
+        /// <summary>RSZ_X_MULTI_MEMBER_TEXT_GET: fills the keys and texts of C_T_MEMBERS; dates are checked and converted.</summary>
         public static void MultiMemberTextGet(Session session, RfcCall call)
         {
             Begin(session);
             foreach (Row m in call.Table("C_T_MEMBERS"))
             {
                 string key = m.Text("MEMBER_EXT") != "" ? m.Text("MEMBER_EXT") : m.Text("MEMBER_INT");
+                if (A(MasterInfoObject(m.Text("IOBJNM")), "DATATP") == "DATS")
+                {
+                    // A date: typed in the user's date format (users.xml MASK_DATE) or internally (yyyyMMdd).
+                    string mask = (Data.FindUser(session.User) ?? new Row()).Text("MASK_DATE").Replace("DD", "dd").Replace("YYYY", "yyyy");
+                    DateTime date;
+                    if (!DateTime.TryParseExact(key.Trim(), new[] { mask, "yyyyMMdd" }, CultureInfo.InvariantCulture, DateTimeStyles.None, out date))
+                    { Message(session, "108", key, m.Text("IOBJNM")); continue; }
+                    m["MEMBER_INT"] = date.ToString("yyyyMMdd", CultureInfo.InvariantCulture);
+                    m["MEMBER_EXT"] = mask == "" ? m.Text("MEMBER_INT") : date.ToString(mask, CultureInfo.InvariantCulture);
+                    m["MEMBER_TXTLG"] = m["MEMBER_EXT"];
+                    continue;
+                }
                 string text = MemberText(m.Text("IOBJNM"), key);
                 m["MEMBER_EXT"] = key;
                 m["MEMBER_INT"] = key;
