@@ -108,19 +108,20 @@ namespace Syncfusion.Windows.Forms.Tools
     {
         readonly TreeNodeAdv owner;
         public TreeNodeAdvCollection(TreeNodeAdv owner) { this.owner = owner; }
+        public TreeNodeAdvCollection() { } // a plain list of nodes that belongs to no node
         public new TreeNodeAdv this[int index] { get => (TreeNodeAdv)base[index]; set { base[index] = value; Adopt(value); } }
-        void Adopt(object o) { if (o is TreeNodeAdv n) { n.parent?.Nodes.Detach(n); n.parent = owner; } owner.TreeView?.Changed(); }
+        void Adopt(object o) { if (owner == null) return; if (o is TreeNodeAdv n) { n.parent?.Nodes.Detach(n); n.parent = owner; } owner.TreeView?.Changed(); }
         void Detach(TreeNodeAdv n) { base.Remove(n); n.parent = null; }
         public override int Add(object value) { Adopt(value); return base.Add(value); }
         public override void AddRange(ICollection c) { foreach (var o in c) Adopt(o); base.AddRange(c); }
         public override void Insert(int index, object value) { Adopt(value); base.Insert(Math.Min(index, Count), value); }
-        public override void Remove(object obj) { var t = owner.TreeView; base.Remove(obj); if (obj is TreeNodeAdv n) { n.parent = null; t?.Forget(n); } }
+        public override void Remove(object obj) { var t = owner?.TreeView; base.Remove(obj); if (owner != null && obj is TreeNodeAdv n) { n.parent = null; t?.Forget(n); } }
         public override void RemoveAt(int index) => Remove(base[index]);
         internal void Reorder(List<TreeNodeAdv> order) { for (int i = 0; i < order.Count; i++) base[i] = order[i]; owner.TreeView?.Changed(); }
         public override void Clear()
         {
-            var t = owner.TreeView;
-            foreach (TreeNodeAdv n in this) { n.parent = null; t?.Forget(n); }
+            var t = owner?.TreeView;
+            if (owner != null) foreach (TreeNodeAdv n in this) { n.parent = null; t?.Forget(n); }
             base.Clear(); t?.Changed();
         }
     }
