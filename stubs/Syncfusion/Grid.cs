@@ -719,7 +719,7 @@ namespace Syncfusion.Windows.Forms.Grid
             if (s.Length == 0 && row == 0 && NumberedColHeaders && col > 0) s = ((char)('A' + (col - 1) % 26)).ToString();
             if (s.Length == 0 && col == 0 && NumberedRowHeaders && row > 0) s = row.ToString();
             var t = new GridDrawCellDisplayTextEventArgs(g, s, text, style);
-            OnDrawCellDisplayText(t);
+            if (s.Length > 0) OnDrawCellDisplayText(t);
             if (!t.Cancel && s.Length > 0)
                 using (var font = style.Font.GdipFont)
                 using (var brush = new SolidBrush(style.TextColor))

@@ -387,7 +387,23 @@ namespace Syncfusion.Windows.Forms.Tools
         public ParentBarItem HeaderMenuItem { get; } = new ParentBarItem();
         public Panel UpScroll { get; } = new Panel { Visible = false };
         public Panel DownScroll { get; } = new Panel { Visible = false };
-        public XPTaskPage[] TaskPages { get; set; } = new XPTaskPage[0];
+        XPTaskPage[] pages = new XPTaskPage[0];
+        /// Each task page gets an item in the header menu that selects it.
+        public XPTaskPage[] TaskPages
+        {
+            get => pages;
+            set
+            {
+                pages = value ?? new XPTaskPage[0];
+                HeaderMenuItem.Items.Clear();
+                foreach (var p in pages)
+                {
+                    var item = new BarItem(p.Title) { Tag = p };
+                    item.Click += (s, e) => SelectedPage = (XPTaskPage)((BarItem)s).Tag;
+                    HeaderMenuItem.Items.Add(item);
+                }
+            }
+        }
         public WizardContainer TaskPanePageContainer
         {
             get => container;
