@@ -22,6 +22,7 @@ namespace DataWarehouseServer
             Register("RSFEC_DATA_WRITE", FrontendFunctions.DataWrite);
             Register("RSBEX_TEXTS_GET", TextFunctions.BExTextsGet);
             Register("RSBEX_TEXTS_SET", TextFunctions.BExTextsSet);
+            Register("RSZ_X_VARIABLES_GET", SelectorFunctions.VariablesGet);
         }
 
         public static void Register(string function, Action<Session, RfcCall> handler) { msTable[function] = handler; }

@@ -29,14 +29,20 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The value at index 0, or "".</summary>
-        public string this[string name]
+        public string this[string name] { get { return Value(name, 0); } }
+
+        public string Value(string name, int index)
         {
-            get
-            {
-                SortedDictionary<int, string> values;
-                string value;
-                return mValues.TryGetValue(name, out values) && values.TryGetValue(0, out value) ? value : "";
-            }
+            SortedDictionary<int, string> values;
+            string value;
+            return mValues.TryGetValue(name, out values) && values.TryGetValue(index, out value) ? value : "";
+        }
+
+        /// <summary>The indexes (1, 2 ...) that a table parameter such as FILTER_OPTION has.</summary>
+        public IEnumerable<int> Indexes(string name)
+        {
+            SortedDictionary<int, string> values;
+            return mValues.TryGetValue(name, out values) ? values.Keys.Where(i => i > 0).ToList() : new List<int>();
         }
 
         public bool Has(string name) { return mValues.ContainsKey(name); }
@@ -44,7 +50,8 @@ namespace DataWarehouseServer
 
     /// <summary>
     /// RSR_NET_INTERFACE: I_INPUT holds the command (APPLICATION, CMD and its parameters), E_OUTPUT gets the answer
-    /// as XML. One handler per APPLICATION/CMD, registered below; an unknown command raises X_MESSAGE.
+    /// as XML. One handler per APPLICATION/CMD, registered below (CMD "*": every command of the APPLICATION without a
+    /// handler of its own); an unknown command raises X_MESSAGE.
     /// </summary>
     public static class NetInterface
     {
@@ -57,6 +64,7 @@ namespace DataWarehouseServer
             Register("SERVICES", "DEBUG_LEVEL_GET", SystemFunctions.DebugLevelGet);
             Register("SERVICES", "DEBUG_LEVEL_SET", SystemFunctions.DebugLevelSet);
             Register("SERVICES", "GET_TEXTS", TextFunctions.GetTexts);
+            Register("SELECTOR", "*", SelectorFunctions.Command);
         }
 
         public static void Register(string application, string command, Func<Session, NetRequest, XElement> handler)
@@ -68,7 +76,8 @@ namespace DataWarehouseServer
         {
             var request = new NetRequest(call.Text("I_INPUT"));
             Func<Session, NetRequest, XElement> handler;
-            if (!msCommands.TryGetValue(request["APPLICATION"] + "/" + request["CMD"], out handler))
+            if (!msCommands.TryGetValue(request["APPLICATION"] + "/" + request["CMD"], out handler)
+                && !msCommands.TryGetValue(request["APPLICATION"] + "/*", out handler))
                 throw new AbapError("X_MESSAGE", "Command " + request["APPLICATION"] + "/" + request["CMD"] + " is not supported");
             XElement answer = handler(session, request);
             call.Set("E_OUTPUT", answer == null ? "" : new XElement("RESULT", answer).ToString(SaveOptions.DisableFormatting));

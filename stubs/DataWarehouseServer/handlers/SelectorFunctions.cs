@@ -15,62 +15,15 @@ namespace System.Runtime.CompilerServices
 
 namespace DataWarehouseServer
 {
-    /// <summary>The parameters of one selector command: name to values by index.</summary>
-    public class SelectorRequest
+    /// <summary>The parameters of one command (the analysis commands read them under this name).</summary>
+    public class SelectorRequest : NetRequest
     {
-        private readonly Dictionary<string, SortedDictionary<int, string>> mValues =
-            new Dictionary<string, SortedDictionary<int, string>>(StringComparer.OrdinalIgnoreCase);
-
-        public SelectorRequest(string xml)
-        {
-            if (string.IsNullOrEmpty(xml)) return;
-            foreach (XElement e in XDocument.Parse(xml).Root.Elements())
-            {
-                string name = (string)e.Element("Name");
-                if (name == null) continue;
-                int index;
-                int.TryParse((string)e.Element("Index"), out index);
-                SortedDictionary<int, string> values;
-                if (!mValues.TryGetValue(name, out values)) mValues[name] = values = new SortedDictionary<int, string>();
-                values[index] = (string)e.Element("Value") ?? "";
-            }
-        }
-
-        public string this[string name] { get { return Value(name, 0); } }
-
-        public string Value(string name, int index)
-        {
-            SortedDictionary<int, string> values;
-            string value;
-            return mValues.TryGetValue(name, out values) && values.TryGetValue(index, out value) ? value : "";
-        }
-
-        /// <summary>The indexes (1, 2 ...) that a table parameter such as FILTER_OPTION has.</summary>
-        public IEnumerable<int> Indexes(string name)
-        {
-            SortedDictionary<int, string> values;
-            return mValues.TryGetValue(name, out values) ? values.Keys.Where(i => i > 0).ToList() : new List<int>();
-        }
+        public SelectorRequest(string xml) : base(xml) { }
     }
 
     public static class SelectorFunctions
     {
-        [System.Runtime.CompilerServices.ModuleInitializer]
-        internal static void Register()
-        {
-            Action<Session, RfcCall> other = Functions.Find("RSR_NET_INTERFACE");
-            Functions.Register("RSR_NET_INTERFACE", (session, call) =>
-            {
-                var request = new SelectorRequest(call.Text("I_INPUT"));
-                if (request["APPLICATION"] != "SELECTOR") { other(session, call); return; }
-                XElement page = Command(session, request);
-                call.Set("E_OUTPUT", new XElement("RESULT", page).ToString(SaveOptions.DisableFormatting));
-                call.Set("E_SUBRC", 0);
-            });
-            Functions.Register("RSZ_X_VARIABLES_GET", VariablesGet);
-        }
-
-        public static XElement Command(Session session, SelectorRequest r)
+        public static XElement Command(Session session, NetRequest r)
         {
             string iobj = r["IOBJNM"];
             switch (r["CMD"])
@@ -247,7 +200,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The value columns: the key (internal, external), its long text, then each requested attribute's key.</summary>
-        private static List<string[]> Columns(SelectorRequest r)
+        private static List<string[]> Columns(NetRequest r)
         {
             string iobj = r["IOBJNM"];
             var columns = new List<string[]> { new[] { "IOBJ", iobj, "INT" }, new[] { "IOBJ", iobj, "EXT" }, new[] { "IOBJ", iobj, "TXTLG" } };
@@ -279,7 +232,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The InfoObject's values that meet every search condition sent (on the key, its text or an attribute).</summary>
-        private static List<Row> Values(XElement io, SelectorRequest r)
+        private static List<Row> Values(XElement io, NetRequest r)
         {
             string iobj = io.Text("IOBJNM");
             int max;
@@ -351,7 +304,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>User sets ("U"): the sets as groups, or one set's values; other types: the values of all sets.</summary>
-        private static List<Row> Favourites(Session session, string iobj, SelectorRequest r)
+        private static List<Row> Favourites(Session session, string iobj, NetRequest r)
         {
             List<Row> sets = FavouriteSets(session, iobj);
             if (r["VALUE_SET_TYPE"] != "U")
@@ -364,7 +317,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The values whose low flag is one the client asked for ("P": single values only, "I": intervals only).</summary>
-        private static List<Row> Filter(List<Row> values, SelectorRequest r)
+        private static List<Row> Filter(List<Row> values, NetRequest r)
         {
             var flags = r.Indexes("PERS_LOW_FLAG").Select(i => new { Flag = r.Value("PERS_LOW_FLAG", i), Parsel = r.Value("PERS_PARSEL", i) }).ToList();
             if (flags.Count == 0) return values;
@@ -373,7 +326,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The values a save or a check sends as FILTER_* rows, with texts from the master data.</summary>
-        private static List<Row> Sent(SelectorRequest r, string iobj)
+        private static List<Row> Sent(NetRequest r, string iobj)
         {
             var rows = new List<Row>();
             var indexes = r.Indexes("FILTER_VALUE_LOW_EXT").Union(r.Indexes("FILTER_VALUE_LOW_INT")).Union(r.Indexes("FILTER_VALUE_LOW_EXT_NC")).Distinct().OrderBy(i => i);
