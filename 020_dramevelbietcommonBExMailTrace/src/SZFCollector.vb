@@ -17,7 +17,8 @@ Partial Public Class SZFMailer
                 Dim lText As String = MailString(mMsg, mEx)
                 Dim lDumpFN As String = ""
                 If mWithDump Then
-                    ZipFiles(ZipFilesWAD(mFrm), mFrm)
+                    ' ZipFilesWAD moves the form's progress directly, so it runs on the form's thread.
+                    ZipFiles(CType(mFrm.Invoke(New Func(Of FrmSendErrorLog, ArrayList)(AddressOf ZipFilesWAD), mFrm), ArrayList), mFrm)
                     lDumpFN = mSetting.LastEmailFN
                 End If
                 If mSetting.Mail AndAlso InitializeOutlook() Then
