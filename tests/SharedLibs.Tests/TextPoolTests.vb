@@ -1,0 +1,28 @@
+Imports dramevel.bi.et.Communication
+Imports dramevel.bi.et.common.BExTextsServices
+
+Public Class TextPoolTests
+
+    <Fact>
+    Public Sub TextSavedInTheMaintenanceDialogIsReadBackFromTheServer()
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Using lCloser As New DialogCloser(Sub(f)
+                                                  If f.GetType.Name <> "BExdlgTextpoolMaintenance" Then Return
+                                                  Dim lRow As DataRowView = CType(CType(Find(f, "dtgTextpool"), DataGrid).DataSource, DataView).AddNew
+                                                  lRow("KEY") = "tax"
+                                                  lRow("TEXT") = "Tax"
+                                                  lRow.EndEdit()
+                                                  CType(Find(f, "btnSave"), Button).PerformClick()
+                                              End Sub)
+                BExdlgTextpoolMaintenance.MaintainBExTextpool(Nothing)
+            End Using
+            Dim lSaved As DataRow() = BExdlgTextpoolMaintenance.DTABEXTexts.Select("KEY='TAX'")
+            Assert.Equal(1, lSaved.Length)
+            Assert.Equal("Tax", lSaved(0)("TEXT"))
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+End Class
