@@ -389,7 +389,66 @@ namespace DataWarehouseServer
 
         private static Dictionary<string, List<Row>> Element(string uid)
         {
+            SeedQueries();
             return string.IsNullOrEmpty(uid) ? null : Store.Get(cElements, uid) as Dictionary<string, List<Row>>;
+        }
+
+        private static bool msSeeded;
+
+        /// <summary>
+        /// Puts the queries of facts.xml into the store once, as the designer writes them: the query (uid = its key
+        /// in opensave.xml), a selection per characteristic on ROWS, COLUMNS and FREE (areas ROW, COL, AGG) and a
+        /// key figure structure in the columns whose members select each key figure of the cube.
+        /// </summary>
+        private static void SeedQueries()
+        {
+            lock (msLock)
+            {
+                if (msSeeded) return;
+                msSeeded = true;
+                XElement os = Data.Document("opensave") ?? new XElement("opensave");
+                foreach (Cube cube in Cube.All)
+                    foreach (XElement q in cube.Queries)
+                    {
+                        string name = A(q, "COMPID");
+                        string uid = A(os.Elements("object").FirstOrDefault(o => A(o, "TYPE") == "QU" && A(o, "TECHNAME") == name), "KEY");
+                        if (uid == "") uid = NewUid();
+                        var e = new Dictionary<string, Dictionary<string, List<Row>>>();
+                        Action<string, string, Row> add = (elt, table, row) =>
+                        {
+                            if (!e.ContainsKey(elt)) e[elt] = new Dictionary<string, List<Row>>();
+                            if (!e[elt].ContainsKey(table)) e[elt][table] = new List<Row>();
+                            e[elt][table].Add(row);
+                        };
+                        add(uid, "ELTDIR", new Row { ["ELTUID"] = uid, ["DEFTP"] = "REP", ["REUSABLE"] = "X", ["TXTLG"] = A(q, "TEXT") });
+                        add(uid, "COMPDIR", new Row { ["COMPUID"] = uid, ["COMPID"] = name, ["OWNER"] = "ADMIN", ["TIMESTMP"] = "20260101000000", ["TSTPNM"] = "ADMIN" });
+                        add(uid, "COMPIC", new Row { ["COMPUID"] = uid, ["GENUNIID"] = uid.Substring(0, 24) + "G", ["INFOCUBE"] = cube.Name, ["IS_MASTER"] = "X" });
+                        int n = 0, posn = 0;
+                        foreach (var area in new[] { Tuple.Create("ROWS", "ROW"), Tuple.Create("COLUMNS", "COL"), Tuple.Create("FREE", "AGG") })
+                            foreach (string iobj in NavState.Split(A(q, area.Item1)))
+                            {
+                                string sel = uid.Substring(0, 21) + (++n).ToString("D4");
+                                add(sel, "ELTDIR", new Row { ["ELTUID"] = sel, ["DEFTP"] = "SEL", ["TXTLG"] = Cube.InfoObjectText(iobj), ["DEFAULTTEXT"] = "X" });
+                                add(sel, "SELECT", new Row { ["ELTUID"] = sel, ["IOBJNM"] = iobj, ["SORT"] = "1" });
+                                add(uid, "ELTXREF", new Row { ["SELTUID"] = uid, ["TELTUID"] = sel, ["LAYTP"] = area.Item2, ["POSN"] = ++posn, ["FLAT_POSN"] = 0 });
+                            }
+                        string str = uid.Substring(0, 21) + (++n).ToString("D4");
+                        add(str, "ELTDIR", new Row { ["ELTUID"] = str, ["DEFTP"] = "STR", ["TXTLG"] = "Key Figures" });
+                        add(uid, "ELTXREF", new Row { ["SELTUID"] = uid, ["TELTUID"] = str, ["LAYTP"] = "COL", ["POSN"] = ++posn, ["FLAT_POSN"] = 0 });
+                        XElement data = CubeData(cube.Name);
+                        int m = 0;
+                        foreach (KeyFigure kf in cube.KeyFigures)
+                        {
+                            string kfName = A(data?.Elements("KEYFIGURE").FirstOrDefault(k => A(k, "FIELD") == kf.Field), "IOBJNM");
+                            string mem = uid.Substring(0, 21) + (++n).ToString("D4");
+                            add(mem, "ELTDIR", new Row { ["ELTUID"] = mem, ["DEFTP"] = "SEL", ["TXTLG"] = kf.Text });
+                            add(mem, "SELECT", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["SORT"] = "1" });
+                            add(mem, "RANGE", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["ENUM"] = 1, ["SELTP"] = "1", ["SIGN"] = "I", ["OPT"] = "EQ", ["LOW"] = kfName == "" ? kf.Field : kfName, ["LOWFLAG"] = "1" });
+                            add(str, "ELTXREF", new Row { ["SELTUID"] = str, ["TELTUID"] = mem, ["LAYTP"] = "", ["POSN"] = ++m, ["FLAT_POSN"] = 0 });
+                        }
+                        foreach (var x in e) Store.Put(cElements, x.Key, x.Value);
+                    }
+            }
         }
 
         private static List<Row> Rows(Dictionary<string, List<Row>> element, string table)
@@ -401,6 +460,7 @@ namespace DataWarehouseServer
         /// <summary>The uids of the stored components (elements with a COMPDIR row).</summary>
         private static List<string> Components()
         {
+            SeedQueries();
             return Store.Keys(cElements).Where(k => Rows(Element(k), "COMPDIR").Count > 0).ToList();
         }
 
