@@ -142,6 +142,9 @@ Partial Public Class BExExcelApplication
 
         Dim lProcedureTuple As WindowProcedureTuple
         Dim lHandle As Integer
+        ' Without the window library (user32) no window is subclassed: design mode works without
+        ' its right-click on items; the failure is traced.
+        Try
         For Each lHandle In SubWindowHandleList
             ' pWindowList is rebuilt on every call, so this check only skips handles listed twice
             ' in SubWindowHandleList.
@@ -155,6 +158,9 @@ Partial Public Class BExExcelApplication
                 pWindowList.Add(lHandle, lProcedureTuple)
             End If
         Next
+        Catch ex As TypeLoadException
+            Trace.WriteLine("BExExcelApplication.HookWMQForDesignMode: " + ex.Message)
+        End Try
 
     End Sub
 

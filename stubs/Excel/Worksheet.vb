@@ -307,6 +307,7 @@ Namespace Excel
         Public Property AlternativeText() As String = ""
         Public Property LockAspectRatio() As Integer
         Public Property Locked() As Boolean = True
+        Public Property Rotation() As Single
         Public ReadOnly Property ControlFormat() As ControlFormat = New ControlFormat()
         Public ReadOnly Property Hyperlink() As Hyperlink = New Hyperlink()
         Public ReadOnly Property Parent() As Worksheet

@@ -89,6 +89,14 @@ Friend Module Host
         Next
     End Sub
 
+    ''' <summary>Clicks the toolbar button with the tag on the host's thread, as the host window does.</summary>
+    Friend Sub ClickButton(ByVal iBar As String, ByVal iTag As String)
+        OnHost(Function()
+                   Dim lButton As Object = App.CommandBars(iBar).Controls(iTag)
+                   Return lButton.GetType().GetMethod("RaiseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lButton, Nothing)
+               End Function)
+    End Sub
+
     ''' <summary>Runs an action on the host's thread.</summary>
     Friend Function OnHost(Of T)(ByVal iFunction As Func(Of T)) As T
         Dim lApp As Object = App
