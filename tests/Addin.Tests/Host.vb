@@ -122,6 +122,31 @@ Friend Module Host
         lThread.Start()
     End Sub
 
+    ''' <summary>Closes the next form that opens beside the host window and returns its type name (Nothing when none opens).</summary>
+    Friend Function CloseNextDialog() As Func(Of String)
+        Dim lSeen As String = Nothing
+        Dim lThread As New Thread(
+            Sub()
+                Dim lUntil As Date = Now.AddSeconds(30)
+                Do While Now < lUntil AndAlso lSeen Is Nothing
+                    Thread.Sleep(100)
+                    For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                        If lForm IsNot psWindow AndAlso lForm.Visible Then
+                            lSeen = lForm.GetType().Name
+                            lForm.Invoke(Sub() lForm.Close())
+                            Exit For
+                        End If
+                    Next
+                Loop
+            End Sub)
+        lThread.IsBackground = True
+        lThread.Start()
+        Return Function()
+                   lThread.Join()
+                   Return lSeen
+               End Function
+    End Function
+
     Friend Function Find(ByVal iParent As Control, ByVal iName As String) As Control
         Dim lFound() As Control = iParent.Controls.Find(iName, True)
         If lFound.Length = 0 Then Return Nothing
