@@ -61,6 +61,7 @@ Public Class BExApplication
     Protected Enum AllowedDecimalSeparators
         Comma
         Dot
+        Point
     End Enum
 
     Protected Shared WriteOnly Property DecimalSeparator() As AllowedDecimalSeparators
@@ -73,6 +74,7 @@ Public Class BExApplication
         TransferBeforeNavigation
         ConfirmTransferBeforeNavigation
         DoNotTransferBeforeNavigation
+        AskWehtherToTransferBeforeNavigation
     End Enum
 
     Public Enum BExStatisticEventID

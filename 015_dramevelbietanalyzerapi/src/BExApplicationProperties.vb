@@ -39,6 +39,12 @@ Public NotInheritable Class BExApplicationProperties
     Public Enum BExApplicationMode
         Design
         Analysis
+        FrontendAnalysis
+        Maximal
+        SaveMode
+        AnalysisMode = Analysis
+        DesignMode = Design
+        eDesignMode = Design
     End Enum
 
     ''' <summary>
@@ -51,6 +57,12 @@ Public NotInheritable Class BExApplicationProperties
         Add
         Never
         StyleOff
+        AddNewStyles = Add
+        Inactive = StyleOff
+        NoUpdate = Never
+        UpdateAll = Always
+        UpdateAlways = Always
+        UpdateMissing = Add
     End Enum
 
 #End Region

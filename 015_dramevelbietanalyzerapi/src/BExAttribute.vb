@@ -311,6 +311,8 @@ Public Class BExAttribute
         MediumText = 5
         NoDisplay = 6
         undefined = 7
+        KeyAndText = KeyText
+        TextAndKey = TextKey
     End Enum
 
     Public Enum BExSortDirection

@@ -9,6 +9,9 @@ Public NotInheritable Class BExCell
 		Columns = 0
 		Rows = 1
 		Both = 2
+        BExColumn = Columns
+        BExLine = Rows
+        BExUseDefault
 	End Enum
 
        Public Enum BExPerCentLevel
@@ -25,6 +28,19 @@ Public NotInheritable Class BExCell
            AverageNonZero = 11
            SuppressValues = 12
            Undefined = 13
+        BExAverage = Average
+        BExAverageNonZero = AverageNonZero
+        BExCount = Count
+        BExCountNonZero = CountNonZero
+        BExMaximum = Maximum
+        BExMinimum = Minimum
+        BExNormOverallResult = NormOverallResult
+        BExNormQueryResult = NormQueryResult
+        BExNormResult = NormResult
+        BExRankedList = RankedList
+        BExRankedListOlympic = RankedListOlympic
+        BExSuppressValue = SuppressValues
+        BExUndefined = Undefined
        End Enum
 
 	Public Enum BExLocalAggregation
@@ -42,6 +58,20 @@ Public NotInheritable Class BExCell
 		FirstValue = 11
 		LastValue = 12
 		SummationOfRoundedValues = 13
+        BExAverage = Average
+        BExAverageNonZero = AverageNonZero
+        BExCount = Count
+        BExCountNonZero = CountNonZero
+        BExFirstValue = FirstValue
+        BExLastValue = LastValue
+        BExMaximum = Maximum
+        BExMinimum = Minimum
+        BExStandardDeviation = StandardDeviation
+        BExSummation = Summation
+        BExSummationOfRoundedValues = SummationOfRoundedValues
+        BExSuppressResult = SuppressResult
+        BExUndefined = Undefined
+        BExVariance = Variance
 	End Enum
 	Public Enum BExSortDirection
 

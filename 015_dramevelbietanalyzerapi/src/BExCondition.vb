@@ -9,6 +9,10 @@ Public Class BExCondition
         ListGeometry = 2
         Rivalry = 3
         Variable = 4
+        Condition_ON = Active
+        [VARIANT] = Variable
+        biw_none = Inactive
+        biw_true = Active
     End Enum
 
     Public ReadOnly Property Active() As BExConditionState

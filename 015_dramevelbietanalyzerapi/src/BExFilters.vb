@@ -60,11 +60,15 @@ Imports dramevel.bi.et.analyzer.common.table
         GreaterThan = 5
         LessThan = 6
         LessOrEqual = 7
+        OP_EQ = Equal
     End Enum
 
     Public Enum BExSign
         Excluding = 0
         Including = 1
+        Inbound = Including
+        SIGN_I = Including
+        cIncludes = Including
     End Enum
 
     'Structure facilitating to supply additional Information for set_Filter Command

@@ -40,6 +40,8 @@ Public Class BExMember
         ''' Customer member from formula editor
         ''' </summary>
         Calculation = 4
+        BExLocalFormula
+        LocalFormula
     End Enum
 
     ''' <summary>
@@ -49,6 +51,8 @@ Public Class BExMember
         Hidden = 0
         VeryHidden = 1
         Visible = 2
+        All
+        VISIBILITY_ON
     End Enum
 
 

@@ -653,6 +653,22 @@ Public Class BExMessage
     NODATAOPTION
     WARNINGNATOPTION
     SERVERERROR
+        Busy
+        Delete
+        INFO = Information
+        bA = Abort
+        bE = [Error]
+        ERr = [Error]
+        bI = Information
+        bP
+        bS = Success
+        bW = Warning
+        ABEND = Abort
+        Bad = [Error]
+        [EXIT] = Abort
+        ErrorMsg = [Error]
+        Good = Success
+        biw_error = [Error]
   End Enum
 
 

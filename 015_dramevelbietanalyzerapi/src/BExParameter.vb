@@ -140,7 +140,7 @@ Public Class BExParameter
     ''' <param name="iName">name of parameter</param>
     ''' <param name="iIndex">index of parameter</param>
     ''' <param name="iValue">value of the parameter</param>
-    Public Sub Add(ByVal iName As String, ByVal iIndex As Integer, ByVal iValue As String)
+    Public Sub Add(ByVal iName As String, Optional ByVal iIndex As Integer = 0, Optional ByVal iValue As String = "")
 
         Dim psDictionary As Hashtable
 

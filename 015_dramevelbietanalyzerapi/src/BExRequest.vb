@@ -538,5 +538,6 @@ Public Class BExReciever
         [URL]
         Unknown
         Workbook
+        RECR_BW_QUERY
     End Enum
 End Class

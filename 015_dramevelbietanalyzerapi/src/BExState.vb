@@ -316,12 +316,22 @@ Public NotInheritable Class BExState
         NoCurrencyAvailable
         NoCurrencyDefinition
         CurrencyDefinition
+        HasExceptionAggregation
+        HasNonAggregatedMember
+        eNone
     End Enum
 
     Public Enum BExInputMode
         Display
         Change
         NoInput
+        BEX_PLG_IPUT_ON
+        Constant
+        Distribution
+        Manual
+        RunTimePlanning
+        Input = Change
+        None = NoInput
     End Enum
 
     Public Enum SumPosition

@@ -47,6 +47,19 @@ Public Class BExSymbol
         '''  Available in BW 3.0
         ''' </summary>
         SortByValue
+        Document
+        Folder
+        MemberFolder
+        SortAttributeKeyAscending
+        SortAttributeTextAscending
+        SortAttributeTextDescending
+        SortKeyDescending
+        SortTextDescending
+        SortValueAscending
+        SortValueDescending
+        TextFolder
+        SortKeyAscending = SortKey
+        SortTextAscending = SortText
     End Enum
 
 

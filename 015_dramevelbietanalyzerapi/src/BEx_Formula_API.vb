@@ -22,6 +22,11 @@ Public Enum QueryType
     ''' Workbook
     ''' </summary>
     Workbook
+        Adaptor
+        BExReport
+        InfoCube
+        QueryView
+        ViewContainer
 End Enum
 ''' <summary>
 ''' This is a value type. A new instance has QueryType InfoProvider and every string Nothing. An

@@ -65,17 +65,47 @@ Option Strict On
         KeyAndTextshort
         KeyAndTextMiddle
         KeyAndTextLong
+        KeyAndMasterDataAttributes
+        MasterDataAttributes
+        MasterDataAttributesAndKey
+        MasterDataAttributesAndText
+        MasterDataAttributesText
+        TextAndKeyAndMasterDataAttributes
+        TextAndMasterDataAttributes
+        TruncatedText
+        Undefined
+        KEY_TEXT = KeyText
+        KeyAndText = KeyText
+        TEXT_KEY = TextKey
+        TextAndKey = TextKey
     End Enum
     Public Enum BExDimensionReadMode
         PostedValue
         DimensionTable
         MasterdataTable
+        Display
+        Fact
+        Master = MasterdataTable
+        PostedData = PostedValue
+        PostedValues = PostedValue
     End Enum
     Public Enum BExDimensionTextType
         [Short]
         Middle
         [Long]
         [Default]
+        Key
+        KeyFirst
+        KeyLast
+        TECHNICAL_NAME
+        Text
+        DefaultText = [Default]
+        LONG_TEXT = [Long]
+        LongText = [Long]
+        MIDDLE_TEXT = Middle
+        MiddleText = Middle
+        SHORT_TEXT = [Short]
+        ShortText = [Short]
     End Enum
     Public Enum BExSortType
         Hierarchy
@@ -83,6 +113,11 @@ Option Strict On
         Selection
         Text
         Keyfigure
+        SORT_DISPLAY
+        KeyOnly = Key
+        SortKey = Key
+        SortText = Text
+        TextOnly = Text
     End Enum
     Public Enum BExAxis
         Rows
@@ -111,6 +146,11 @@ Option Strict On
     Public Enum BExSortDirection
         Ascending
         Descending
+        ABC = Ascending
+        ASC = Ascending
+        BExAscending = Ascending
+        BExDescending = Descending
+        CBA = Descending
     End Enum
     Public Enum BExSuppressResult
         Never

@@ -31,6 +31,10 @@ Namespace variables
             Workbook
             Query
             None
+            _None = None
+            LocalWorkbook = Workbook
+            SAPMethod = Query
+            BExCUBE_BW = Query
         End Enum
         Private pVariants As IDictionary
         Private pMessages As BExMessages
