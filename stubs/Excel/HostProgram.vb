@@ -214,7 +214,7 @@ Namespace Excel
             Dim lParams As ParameterInfo() = m.GetParameters()
             Dim lArgs(lParams.Length - 1) As Object
             For i As Integer = 0 To lParams.Length - 1
-                If i = lParams.Length - 1 AndAlso lParams(i).ParameterType Is GetType(Object) AndAlso iArgs.Length > lParams.Length Then
+                If i = lParams.Length - 1 AndAlso lParams(i).ParameterType Is GetType(Object) AndAlso Not lParams(i).IsOptional Then
                     ' The last Object parameter takes the remaining arguments as a list (the macro's ParamArray).
                     lArgs(i) = iArgs.Skip(i).ToArray()
                 ElseIf i < iArgs.Length Then
