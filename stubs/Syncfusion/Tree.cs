@@ -115,8 +115,7 @@ namespace Syncfusion.Windows.Forms.Tools
         public override int Add(object value) { Adopt(value); return base.Add(value); }
         public override void AddRange(ICollection c) { foreach (var o in c) Adopt(o); base.AddRange(c); }
         public override void Insert(int index, object value) { Adopt(value); base.Insert(Math.Min(index, Count), value); }
-        public override void Remove(object obj) { var t = owner?.TreeView; base.Remove(obj); if (owner != null && obj is TreeNodeAdv n) { n.parent = null; t?.Forget(n); } }
-        public override void RemoveAt(int index) => Remove(base[index]);
+        public override void RemoveAt(int index) { var t = owner?.TreeView; var n = base[index] as TreeNodeAdv; base.RemoveAt(index); if (owner != null && n != null) { n.parent = null; t?.Forget(n); } }
         internal void Reorder(List<TreeNodeAdv> order) { for (int i = 0; i < order.Count; i++) base[i] = order[i]; owner.TreeView?.Changed(); }
         public override void Clear()
         {
