@@ -526,16 +526,16 @@ Public Class BExImageServices
             Return Nothing
         End Try
 
-        ' A library call that returns no picture is treated like a failure, and nothing is cached.
-        If tpicIcon Is Nothing Then Return Nothing
-
         Dim tptrIcon As IntPtr
 
         Dim tobjBitmap As Bitmap
         Dim tobjIcon As Icon
         ' These numbers match PICTYPE_ICON (3) and PICTYPE_BITMAP (1) in the enum above. No other
-        ' picture type is converted here.
-        If tpicIcon.Type = 3 Then 'PICTYPE_ICON
+        ' picture type is converted here. A library call that returns no picture gets a blank placeholder.
+        If tpicIcon Is Nothing Then
+            tobjBitmap = New Bitmap(16, 16)
+            tobjIcon = Icon.FromHandle(tobjBitmap.GetHicon())
+        ElseIf tpicIcon.Type = 3 Then 'PICTYPE_ICON
             tptrIcon = New IntPtr(tpicIcon.Handle)
             tobjIcon = Icon.FromHandle(tptrIcon)
             tobjBitmap = tobjIcon.ToBitmap()

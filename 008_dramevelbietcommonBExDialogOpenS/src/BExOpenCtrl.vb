@@ -1414,7 +1414,7 @@ Friend Class BExOpenCtrl
 				End If
 			End If
 		Next lTree_Node
-		ocxTreeAr(iView).Nodes(0).EnsureVisible()
+		ocxTreeAr(iView).Nodes(1).EnsureVisible()
 		ocxTreeAr(iView).ScreenUpdate = True
 
 	End Sub

@@ -7,11 +7,15 @@ using stdole;
 
 namespace SAPGUIResources
 {
-    /// <summary>The icon library, created by its ProgId; Item(position) is the icon at that position.</summary>
+    /// <summary>The icon library, created by its ProgId; Item(position) is the icon at that position (positions start at 0).</summary>
     [ComVisible(true), ProgId("SAPGUIResources.SAPGUIImages.1")]
     public class SAPGUIImages
     {
-        public SAPGUIImage Item(int index) { return new SAPGUIImage(); }
+        public SAPGUIImage Item(int index)
+        {
+            if (index < 0) throw new ArgumentOutOfRangeException(nameof(index));
+            return new SAPGUIImage();
+        }
     }
 
     public class SAPGUIImage

@@ -184,6 +184,22 @@ Public Class DialogDriver
                End Function
     End Function
 
+    ''' <summary>Step: the user clicks the tree node with this text in a visible tree (pointer over the node, then the tree's click).</summary>
+    Public Shared Function ClickNode(ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   If TopForm() Is Nothing Then Return False
+                   For Each lTree As TreeView In All(TopForm()).OfType(Of TreeView)().Where(Function(t) t.Visible)
+                       Dim lNode As TreeNode = FindNode(lTree.Nodes, iText)
+                       If lNode IsNot Nothing Then
+                           Cursor.Position = lTree.PointToScreen(New Point(lNode.Bounds.X + lNode.Bounds.Width \ 2, lNode.Bounds.Y + lNode.Bounds.Height \ 2))
+                           GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lTree, New Object() {EventArgs.Empty})
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
     ''' <summary>Step: posts a click on the button whose Tag is this id (the older dialogs' view buttons).</summary>
     Public Shared Function ClickTagged(ByVal iTag As String) As Func(Of Boolean)
         Return Function()

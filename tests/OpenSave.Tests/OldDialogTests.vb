@@ -29,7 +29,7 @@ Public Class OldDialogTests
             lDialog.CheckObject = True
             lDialog.Description = "Old Dialog Query"
             lDialog.Techname = "ZOLD_Q1"
-            Dim lDriver As New DialogDriver(DialogDriver.Shown("BExSaveForm"), DialogDriver.SelectNode("Favorites", ""), DialogDriver.Click("cmdSave"))
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("BExSaveForm"), DialogDriver.ClickNode(" (Favorites)"), DialogDriver.Click("cmdSave"))
             lDialog.Run()
             Assert.True(lDriver.Done, lDriver.ToString())
             Assert.Equal(0, lDialog.OKCode)
@@ -48,7 +48,7 @@ Public Class OldDialogTests
             lDialog.Description = "Sales by Country"
             lDialog.Techname = "ZSALES_Q001"
             Dim lDriver As DialogDriver = Nothing
-            lDriver = New DialogDriver(DialogDriver.Shown("BExSaveForm"), DialogDriver.SelectNode("Favorites", ""), DialogDriver.Click("cmdSave"),
+            lDriver = New DialogDriver(DialogDriver.Shown("BExSaveForm"), DialogDriver.ClickNode(" (Favorites)"), DialogDriver.Click("cmdSave"),
                                        Function() lDriver.AnswerMessage("BExSaveForm", "No")(), DialogDriver.Shown("BExSaveForm"), DialogDriver.Click("cmdCancel"))
             lDialog.Run()
             Assert.True(lDriver.Done, lDriver.ToString())
