@@ -4,6 +4,7 @@ Imports SAP.Connector
 ''' The query designer's model loaded from the server stand-in: a query saved there is read back through
 ''' RSZ_X_COMPONENT_GET as the open command does (QDbQuery.Load).
 ''' </summary>
+<Collection("Designer")>
 Public Class QueryLoadTests
     Implements IDisposable
 

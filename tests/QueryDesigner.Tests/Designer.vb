@@ -1,0 +1,169 @@
+''' <summary>
+''' One designer session for the job tests (the designer's commands are registered once per process): logged on to
+''' the server stand-in, the main window shown, and a small driver that acts as the user of the modal dialogs the
+''' commands open (a UI timer runs the steps in turn, each retried until it returns True; after 30 s the dialogs close).
+''' </summary>
+Friend Class Designer
+    Private Shared msApp As QDbApplicationData
+
+    Public Shared Function App() As QDbApplicationData
+        If Not CommunicationFactory.Connected Then
+            Dim lDest As New SAP.Connector.Destination
+            lDest.AppServerHost = "localhost"
+            lDest.Client = 1
+            lDest.Username = "testuser"
+            lDest.Password = "test1234"
+            lDest.Language = "EN"
+            CommunicationFactory.LogOn(lDest)
+        End If
+        If msApp Is Nothing Then
+            msApp = New QDbApplicationData
+            msApp.Init()
+            msApp.MainWindow.Show()
+            System.Windows.Forms.Application.DoEvents()
+        End If
+        Return msApp
+    End Function
+
+    ''' <summary>Runs the named command as the main window's command manager runs a menu command.</summary>
+    Public Shared Sub Execute(ByVal iCommandName As String)
+        Dim lManager As QDbCommandManager = App().MainCommandManager
+        lManager.DoExecuteCommand(lManager.CommandGet(iCommandName))
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>A new query on the InfoProvider, loaded as the new-query command loads it.</summary>
+    Public Shared Sub NewQuery(ByVal iInfoProvider As String)
+        App().SyncLoadInfoProvider(iInfoProvider)
+    End Sub
+
+    Public Shared Function Trees() As List(Of QDuHeaderTree)
+        Return All(App().MainWindow).OfType(Of QDuHeaderTree)().ToList()
+    End Function
+
+    Private ReadOnly mSteps As Func(Of Boolean)()
+    Private mIndex As Integer
+    Private mBusy As Boolean
+    Private ReadOnly mTimer As New Timer With {.Interval = 200}
+    Private ReadOnly mStart As DateTime = DateTime.Now
+
+    Public Sub New(ByVal ParamArray iSteps() As Func(Of Boolean))
+        mSteps = iSteps
+        AddHandler mTimer.Tick, AddressOf Tick
+        mTimer.Start()
+    End Sub
+
+    Public ReadOnly Property Done() As Boolean
+        Get
+            Return mIndex >= mSteps.Length
+        End Get
+    End Property
+
+    Public Overrides Function ToString() As String
+        Return "stopped at step " & (mIndex + 1) & " of " & mSteps.Length & "; top form: " & If(TopForm() Is Nothing, "", TopForm().Name)
+    End Function
+
+    Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
+        If mBusy Then Exit Sub
+        mBusy = True
+        Try
+            If mIndex < mSteps.Length AndAlso mSteps(mIndex)() Then mIndex += 1
+            If mIndex >= mSteps.Length Then
+                mTimer.Stop()
+            ElseIf (DateTime.Now - mStart).TotalSeconds > 30 Then
+                mTimer.Stop()
+                For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
+                    If Not TypeOf lForm Is QDfMain Then lForm.Close()
+                Next
+            End If
+        Catch
+        Finally
+            mBusy = False
+        End Try
+    End Sub
+
+    Public Shared Function TopForm() As Form
+        Dim lForms As FormCollection = System.Windows.Forms.Application.OpenForms
+        For i As Integer = lForms.Count - 1 To 0 Step -1
+            If lForms(i).Visible Then Return lForms(i)
+        Next
+        Return Nothing
+    End Function
+
+    Public Shared Function Find(ByVal iName As String) As Control
+        Dim lForm As Form = TopForm()
+        If lForm Is Nothing Then Return Nothing
+        If lForm.Name = iName Then Return lForm
+        Dim lFound() As Control = lForm.Controls.Find(iName, True)
+        Return If(lFound.Length > 0, lFound(0), Nothing)
+    End Function
+
+    Public Shared Function Shown(ByVal iFormName As String) As Func(Of Boolean)
+        Return Function() TopForm() IsNot Nothing AndAlso TopForm().Name = iFormName
+    End Function
+
+    Public Shared Function Click(ByVal iName As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lButton As Button = TryCast(Find(iName), Button)
+                   If lButton Is Nothing OrElse Not lButton.Enabled Then Return False
+                   lButton.BeginInvoke(New MethodInvoker(AddressOf lButton.PerformClick))
+                   Return True
+               End Function
+    End Function
+
+    Public Shared Function TypeText(ByVal iName As String, ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lBox As Control = Find(iName)
+                   If lBox Is Nothing Then Return False
+                   lBox.Text = iText
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: the open/save dialog shows the view with this id (FO: InfoAreas).</summary>
+    Public Shared Function View(ByVal iViewID As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lSelector As Object = Find("mViewSelector")
+                   If lSelector Is Nothing Then Return False
+                   For i As Integer = 0 To lSelector.GroupViewItems.Count - 1
+                       If CStr(lSelector.GroupViewItems(i).Tag) = iViewID Then
+                           lSelector.SelectedItem = i
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    Public Shared Function SelectEntry(ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
+                   If lList Is Nothing Then Return False
+                   For Each lItem As ListViewItem In lList.Items
+                       If lItem.Text = iText Then
+                           lList.SelectedItems.Clear()
+                           lItem.Selected = True
+                           lItem.Focused = True
+                           Return True
+                       End If
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step: a message box is open; it is closed and its text kept in Message.</summary>
+    Public Function CloseMessage() As Func(Of Boolean)
+        Return Function()
+                   Dim lForm As Form = TopForm()
+                   If lForm Is Nothing OrElse TypeOf lForm Is QDfMain Then Return False
+                   Message = lForm.Text & ": " & String.Join(" ", All(lForm).Select(Function(c) c.Text))
+                   lForm.BeginInvoke(New MethodInvoker(AddressOf lForm.Close))
+                   Return True
+               End Function
+    End Function
+    Public Message As String = ""
+
+    Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
+        Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+End Class
