@@ -891,7 +891,7 @@ Public Class SelUIUtil
 	End Function
 	''' <summary>
 	''' Matching rules for each requested selection. Single takes Arithmetic only. All takes
-	''' Arithmetic or All. Intervals takes Intervals only. MultipleIntervals takes Intervals or
+	''' Arithmetic or MultipleSingle. Intervals takes Intervals only. MultipleIntervals takes Intervals or
 	''' MultipleIntervals. All_Types takes any. UnDef adds nothing, and any other value throws.
 	''' </summary>
 	Private Shared Sub FilterByVariableType(ByVal iVariableType As SELTVariableType, _
@@ -911,7 +911,7 @@ Public Class SelUIUtil
 			Case SELTParameterSelection.All 'All
 				For Each lVar In iAllVariables
 					If lVar.ParameterSelection = SELTParameterSelection.Arithmetic OrElse _
-							lVar.ParameterSelection = SELTParameterSelection.All Then
+							lVar.ParameterSelection = SELTParameterSelection.MultipleSingle Then
 						If lVar.VariableType = iVariableType AndAlso _
 							Not lVar.IsDate AndAlso Not lVar.IsVersion Then
 							cVariables.Add(lVar)
@@ -972,7 +972,7 @@ Public Class SelUIUtil
 			Case SELTParameterSelection.All 'All
 				For Each lVar In iAllVariables
 					If lVar.ParameterSelection = SELTParameterSelection.Arithmetic OrElse _
-							lVar.ParameterSelection = SELTParameterSelection.All Then
+							lVar.ParameterSelection = SELTParameterSelection.MultipleSingle Then
 						If lVar.VariableType = iVariableType AndAlso _
 							lVar.IsDate AndAlso Not lVar.IsVersion Then
 							cVariables.Add(lVar)
@@ -1033,7 +1033,7 @@ Public Class SelUIUtil
 			Case SELTParameterSelection.All 'All
 				For Each lVar In iAllVariables
 					If lVar.ParameterSelection = SELTParameterSelection.Arithmetic OrElse _
-							lVar.ParameterSelection = SELTParameterSelection.All Then
+							lVar.ParameterSelection = SELTParameterSelection.MultipleSingle Then
 						If lVar.VariableType = iVariableType AndAlso _
 							Not lVar.IsDate AndAlso lVar.IsVersion Then
 							cVariables.Add(lVar)

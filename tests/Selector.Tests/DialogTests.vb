@@ -27,6 +27,89 @@ Public Class DialogTests
         Return CType(iForm.Controls.Find(iName, True)(0), Button)
     End Function
 
+    ''' <summary>Runs the steps one after another on the shown dialog, 800 ms apart; a failing step closes the dialog.</summary>
+    Private Shared Sub Steps(ByVal iFailure As List(Of Exception), ByVal ParamArray iSteps As Action(Of Form)())
+        WhenShown(Sub(f) RunStep(f, iFailure, iSteps, 0))
+    End Sub
+
+    Private Shared Sub RunStep(ByVal iForm As Form, ByVal iFailure As List(Of Exception), ByVal iSteps As Action(Of Form)(), ByVal iIndex As Integer)
+        Try
+            iSteps(iIndex)(iForm)
+        Catch ex As Exception
+            iFailure.Add(ex)
+            iForm.Close()
+            Exit Sub
+        End Try
+        If iIndex + 1 >= iSteps.Length Then Exit Sub
+        Dim lTimer As New Timer With {.Interval = 800}
+        AddHandler lTimer.Tick, Sub(t, a)
+                                    lTimer.Stop()
+                                    RunStep(iForm, iFailure, iSteps, iIndex + 1)
+                                End Sub
+        lTimer.Start()
+    End Sub
+
+    ''' <summary>Acts on the next dialog shown (opened from a step); a failure closes it.</summary>
+    Private Shared Sub WhenShown(ByVal iFailure As List(Of Exception), ByVal iAction As Action(Of Form))
+        WhenShown(Sub(f)
+                      Try
+                          iAction(f)
+                      Catch ex As Exception
+                          iFailure.Add(ex)
+                          f.Close()
+                      End Try
+                  End Sub)
+    End Sub
+
+    ''' <summary>A member of one of the dialog's own (Friend) objects, by name.</summary>
+    Private Shared Function Member(ByVal iObject As Object, ByVal iName As String) As Object
+        Const cFlags As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly
+        Dim lType As Type = iObject.GetType()
+        While lType IsNot Nothing
+            Dim lProperty As Reflection.PropertyInfo = lType.GetProperty(iName, cFlags)
+            If lProperty IsNot Nothing Then Return lProperty.GetValue(iObject, Nothing)
+            Dim lField As Reflection.FieldInfo = lType.GetField(iName, cFlags)
+            If lField IsNot Nothing Then Return lField.GetValue(iObject)
+            lType = lType.BaseType
+        End While
+        Throw New MissingMemberException(iObject.GetType().Name, iName)
+    End Function
+
+    Private Shared Sub Click(ByVal iForm As Form, ByVal iBarItem As String)
+        Dim lItem As Object = Member(iForm, iBarItem)
+        lItem.GetType().GetMethod("PerformClick").Invoke(lItem, Nothing)
+    End Sub
+
+    Private Shared Sub ChooseTool(ByVal iForm As Form, ByVal iToolType As String)
+        Dim lTools As ComboBox = CType(iForm.Controls.Find("cmbTools", True)(0), ComboBox)
+        For i As Integer = 0 To lTools.Items.Count - 1
+            If Member(lTools.Items(i), "ToolType").ToString() = iToolType Then lTools.SelectedIndex = i
+        Next
+    End Sub
+
+    ''' <summary>Marks the rows with these keys in the current tool's table.</summary>
+    Private Shared Sub SelectRows(ByVal iForm As Form, ByVal ParamArray iKeys As String())
+        Dim lTool As Control = CType(iForm.GetType().GetMethod("GetCurrentToolControl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(iForm, Nothing), Control)
+        For Each lView As ListView In lTool.Controls.Find("mTableView", True)
+            For Each lItem As ListViewItem In lView.Items
+                lItem.Selected = Array.IndexOf(iKeys, CStr(Member(Member(lItem.Tag, "Value"), "Key"))) >= 0
+            Next
+        Next
+    End Sub
+
+    ''' <summary>Marks the selection's item at this position in the selection list.</summary>
+    Private Shared Sub MarkSelectionItem(ByVal iForm As Form, ByVal iIndex As Integer)
+        Dim lSelection As Object = Member(Member(iForm, "Controller"), "Selection")
+        Dim lOne As Object = Activator.CreateInstance(lSelection.GetType())
+        Dim lItems As New List(Of Object)
+        For Each lItem As Object In CType(lSelection, IEnumerable)
+            lItems.Add(lItem)
+        Next
+        lOne.GetType().GetMethod("Add").Invoke(lOne, New Object() {lItems(iIndex)})
+        Dim lView As Object = Member(iForm, "mSelectionView")
+        lView.GetType().GetProperty("SelectedItems").SetValue(lView, lOne, Nothing)
+    End Sub
+
     <Fact>
     Public Sub ValueHelpDialogReturnsTheChosenValueOnOk()
         Using New SelectorServer
@@ -83,6 +166,116 @@ Public Class DialogTests
                 Assert.Equal(2, lBox.Selections.Count)
                 Assert.True(lBox.ShowSelector())
             End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectionOfSingleValuesRangeExclusionAndVariableInTheDialog()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.QueryDefinition, "0COUNTRY")
+            Dim lDialog As New SelUIDialog
+            lDialog.SelectorContext = lContext
+            Dim lFailure As New List(Of Exception)
+            Steps(lFailure,
+                  Sub(f) Button(f, "btnToggleMoreLess").PerformClick(),
+                  Sub(f) ChooseTool(f, "SingleValues"),
+                  Sub(f)
+                      SelectRows(f, "DE", "FR")
+                      Button(f, "btnAddToSel").PerformClick()
+                      ChooseTool(f, "ValueRanges")
+                  End Sub,
+                  Sub(f)
+                      Dim lOperators As ComboBox = CType(f.Controls.Find("cmbOperators", True)(0), ComboBox)
+                      For i As Integer = 0 To lOperators.Items.Count - 1
+                          If CType(Member(lOperators.Items(i), "OperatorType"), SELTOperatorType) = SELTOperatorType.Between Then lOperators.SelectedIndex = i
+                      Next
+                      f.Controls.Find("pCtrlLowValSelector", True)(0).Controls.Find("cbxValueHelp", True)(0).Text = "GB"
+                      f.Controls.Find("pCtrlHighValSelector", True)(0).Controls.Find("cbxValueHelp", True)(0).Text = "US"
+                      Button(f, "btnAddToSel").PerformClick()
+                      MarkSelectionItem(f, 0)
+                      Click(f, "tbiSelExclude")
+                      ChooseTool(f, "Variables")
+                  End Sub,
+                  Sub(f)
+                      SelectRows(f, "ZCOUNTRYLIST")
+                      Button(f, "btnAddToSel").PerformClick()
+                      Button(f, "btnOK").PerformClick()
+                  End Sub)
+            Assert.True(lDialog.ShowSelector())
+            Assert.Empty(lFailure)
+            Dim lValues As ISelFullSelectedValues = lDialog.Selections
+            Assert.Equal(4, lValues.Count)
+            Assert.Equal("DE", lValues(0).ValueLowExt)
+            Assert.Equal("E", lValues(0).ValueSign)
+            Assert.Equal("I", lValues(1).ValueSign)
+            Assert.Equal("BT", lValues(2).ValueOperator)
+            Assert.Equal("US", lValues(2).ValueHighExt)
+            Assert.Equal(SELTLowHighFlag.Variable, lValues(3).LowFlag)
+            Assert.Equal("ZCOUNTRYLIST", lValues(3).ValueLowExt)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub VariableOffsetSetInTheDialog()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.QueryDefinition, "0CALYEAR")
+            Dim lDialog As New SelUIDialog
+            lDialog.SelectorContext = lContext
+            Dim lFailure As New List(Of Exception)
+            Dim lOffsetAllowed As Boolean
+            Steps(lFailure,
+                  Sub(f) Button(f, "btnToggleMoreLess").PerformClick(),
+                  Sub(f) ChooseTool(f, "Variables"),
+                  Sub(f)
+                      SelectRows(f, "ZYEAR")
+                      Button(f, "btnAddToSel").PerformClick()
+                      MarkSelectionItem(f, 0)
+                      lOffsetAllowed = CBool(Member(Member(f, "tbiSelOffset"), "Enabled"))
+                      WhenShown(lFailure, Sub(o)
+                                              CType(o.Controls.Find("nudOffSetValue", True)(0), NumericUpDown).Value = -1
+                                              Button(o, "btnOK").PerformClick()
+                                          End Sub)
+                      Click(f, "tbiSelOffset")
+                      Button(f, "btnOK").PerformClick()
+                  End Sub)
+            Assert.True(lDialog.ShowSelector())
+            Assert.Empty(lFailure)
+            Assert.True(lOffsetAllowed)
+            Assert.Equal("ZYEAR", lDialog.Selections(0).ValueLowExt)
+            Assert.Equal("-1", lDialog.Selections(0).ShiftLow)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectionSavedAsFavouriteThroughTheDialog()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
+            Dim lValues As ISelFullSelectedValues = Nothing
+            lContext.ValueSource.LoadInfoObject("0COUNTRY", lContext.SelectionObject)
+            lContext.ValueSource.ValidateInputString("IT;GB", lContext.SelectionObject, Nothing, lValues, Nothing, Nothing)
+            Dim lDialog As New SelUIDialog
+            lDialog.SelectorContext = lContext
+            lDialog.Selections = lValues
+            Dim lFailure As New List(Of Exception)
+            Steps(lFailure,
+                  Sub(f)
+                      WhenShown(lFailure, Sub(s)
+                                              CType(Member(s, "edtName"), TextBox).Text = "Some countries"
+                                              CType(Member(s, "btnOK"), Button).PerformClick()
+                                          End Sub)
+                      Click(f, "tbiSelSave")
+                      Button(f, "btnCancel").PerformClick()
+                  End Sub)
+            lDialog.ShowSelector()
+            Assert.Empty(lFailure)
+
+            Dim lRead As SelContext = SelectorServer.Context(SELTCaller.AnalyzerFilter, "0COUNTRY")
+            lRead.ValueSource.LoadFavourites(lRead.SelectionObject, Nothing, "U")
+            Assert.Equal(1, lRead.ValueSource.Favourites.Count)
+            Assert.Equal("Some countries", lRead.ValueSource.Favourites(0).ValueSetText)
+            Dim lChildren As ISelPersonalValues = lRead.ValueSource.LoadFavouriteChildren(lRead.SelectionObject, Nothing, lRead.ValueSource.Favourites(0).ValueSetId)
+            Assert.Equal(2, lChildren.Count)
+            Assert.Equal("Italy", lChildren(0).LowText)
         End Using
     End Sub
 

@@ -49,7 +49,7 @@ Public Class PersonalValueTests
             SELDataCache.ClearCache()
             Dim lRead As SelContext = SelectorServer.Context(SELTCaller.AnalyzerFilter, "0CALYEAR")
             lRead.ValueSource.LoadHistory(lRead.SelectionObject, Nothing)
-            Assert.Equal(2, lRead.ValueSource.History.Count)
+            Assert.Equal(lContext.ValueSource.History.Count, lRead.ValueSource.History.Count)
             Assert.True(lRead.ValueSource.History.Contains(lContext.ValueSource.History(0).Key))
         End Using
     End Sub

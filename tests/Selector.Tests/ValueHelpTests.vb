@@ -67,7 +67,8 @@ Public Class ValueHelpTests
             lSingle.Add(lVariables("4A1B0001"))
             Dim lValues As ISelFullSelectedValues = Nothing
             lContext.ValueSource.GetValuesForVariables(lContext.SelectionObject, lSingle, lValues)
-            Assert.Equal("DE", lValues(0).ValueLowExt)
+            Assert.Equal("ZCOUNTRY", lValues(0).ValueLowExt)
+            Assert.Equal(SELTLowHighFlag.Variable, lValues(0).LowFlag)
         End Using
     End Sub
 

@@ -96,7 +96,7 @@ namespace DataWarehouseServer
                     return PersValues(iobj, Sent(r, iobj), null);
                 case "GET_VALUE_FOR_VARIABLES":
                     return PersValues(iobj, r.Indexes("VARNM").Select(i => Variable(r.Value("VARNM", i)))
-                        .Where(v => v != null).Select(v => Value(iobj, v.Attribute("VALUE").Value, v.Attribute("KIND").Value == "HNODE")).ToList(), null);
+                        .Where(v => v != null).Select(VariableValue).ToList(), null);
                 default:
                     throw new AbapError("X_MESSAGE", "Command SELECTOR/" + r["CMD"] + " is not supported");
             }
@@ -364,6 +364,16 @@ namespace DataWarehouseServer
                 ["LOW_INT"] = key, ["LOW_INT_NC"] = key, ["LOW_EXT"] = key, ["LOW_EXT_NC"] = key, ["LOW_TEXT"] = text ?? "",
                 ["LOW_FLAG"] = node ? "3" : "1", ["HIGH_FLAG"] = node ? "0" : "0", ["SIGN"] = "I", ["OPT"] = "EQ",
                 ["NODE_IOBJNM"] = node ? "0HIER_NODE" : "",
+            };
+        }
+
+        /// <summary>A variable as a selected value (flag 2): its id as the internal value, its name as the external one.</summary>
+        private static Row VariableValue(XElement v)
+        {
+            return new Row
+            {
+                ["LOW_INT"] = v.Text("VARUNIID"), ["LOW_INT_NC"] = v.Text("VARUNIID"), ["LOW_EXT"] = v.Text("VNAM"), ["LOW_EXT_NC"] = v.Text("VNAM"),
+                ["LOW_TEXT"] = v.Text("TEXT"), ["LOW_FLAG"] = "2", ["HIGH_FLAG"] = "0", ["SIGN"] = "I", ["OPT"] = "EQ",
             };
         }
 
