@@ -151,6 +151,7 @@ Public Class CAServiceDialogTests
             lRow.REFOBJTYPE = lRef(0)
             lRow.REFOBJID = lRef(1)
             lRow.REFOBJTEXT = lRef(2)
+            If lRef(0) = "WB" Then lRow.REFOBJICON = "5"
         Next
         Dim lDialog As New CACommonGuiServices.UseListDialog
         lDialog.SetObjectInfo("IO", "Customer", "0CUSTOMER")

@@ -3,14 +3,15 @@ Namespace CACommonGuiServices
 		Inherits BExTree.NBExTableTree
 		Implements System.ComponentModel.ISupportInitialize
         ''' <summary>
-        ''' Converts the SAP image index numbers into images, then adds the node with them through
-        ''' NodesAddEx.
+        ''' Converts the SAP image index numbers into positions in the shared image list, then adds the
+        ''' node with them through NodesAddEx (an image list cannot look up an image it holds).
         ''' </summary>
         Public Function NodesAddEx2(ByVal iRoot As BExTree.IBExTreeNode, ByVal iAddType As BExTree.BExTreeConst.TreeAddType, ByVal iItemOpenKey As String, ByVal iObj As Object, ByVal iImgNr As Integer, ByVal iSelectedImgNr As Integer, ByVal iNodeType As BExTree.BExTreeConst.TreeNodeType) As BExTree.IBExTreeNode
-            Dim lImage As System.Drawing.Image
-            Dim lSelectedImage As System.Drawing.Image
-            lImage = BExImageServices.SAPImageBySAPIndex(iImgNr, -1)
-            lSelectedImage = BExImageServices.SAPImageBySAPIndex(iSelectedImgNr, -1)
+            Dim lImage As Integer
+            Dim lSelectedImage As Integer
+            MyBase.ImageList = BExImageServices.ImageList
+            lImage = BExImageServices.SAPImageListIndex(iImgNr, -1)
+            lSelectedImage = BExImageServices.SAPImageListIndex(iSelectedImgNr, -1)
             NodesAddEx2 = NodesAddEx(iRoot, iAddType, iItemOpenKey, iObj, lImage, lSelectedImage, iNodeType)
         End Function
         ''' <summary>
