@@ -1,7 +1,8 @@
 ''' <summary>
 ''' One designer session for the job tests (the designer's commands are registered once per process): logged on to
 ''' the server stand-in, the main window shown, and a small driver that acts as the user of the modal dialogs the
-''' commands open (a UI timer runs the steps in turn, each retried until it returns True; after 30 s the dialogs close).
+''' commands open (a UI timer runs the steps in turn, each retried until it returns True, then closes the message boxes
+''' that follow, keeping their text in Message; after 30 s it stops and closes the dialogs).
 ''' </summary>
 Friend Class Designer
     Private Shared msApp As QDbApplicationData
@@ -25,10 +26,9 @@ Friend Class Designer
         Return msApp
     End Function
 
-    ''' <summary>Runs the named command as the main window's command manager runs a menu command.</summary>
+    ''' <summary>Runs the named command as a click on its menu item does (the shared command in the current context).</summary>
     Public Shared Sub Execute(ByVal iCommandName As String)
-        Dim lManager As QDbCommandManager = App().MainCommandManager
-        lManager.DoExecuteCommand(lManager.CommandGet(iCommandName))
+        App().CurrentCommandManager.DoExecuteCommand(QDbApplicationData.Commands().Item(iCommandName))
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
@@ -47,7 +47,11 @@ Friend Class Designer
     Private ReadOnly mTimer As New Timer With {.Interval = 200}
     Private ReadOnly mStart As DateTime = DateTime.Now
 
+    Private Shared msCurrent As Designer
+
     Public Sub New(ByVal ParamArray iSteps() As Func(Of Boolean))
+        If msCurrent IsNot Nothing Then msCurrent.mTimer.Stop()
+        msCurrent = Me
         mSteps = iSteps
         AddHandler mTimer.Tick, AddressOf Tick
         mTimer.Start()
@@ -67,10 +71,12 @@ Friend Class Designer
         If mBusy Then Exit Sub
         mBusy = True
         Try
-            If mIndex < mSteps.Length AndAlso mSteps(mIndex)() Then mIndex += 1
-            If mIndex >= mSteps.Length Then
-                mTimer.Stop()
-            ElseIf (DateTime.Now - mStart).TotalSeconds > 30 Then
+            If mIndex < mSteps.Length Then
+                If mSteps(mIndex)() Then mIndex += 1
+            Else
+                CloseMessage()()
+            End If
+            If (DateTime.Now - mStart).TotalSeconds > 30 Then
                 mTimer.Stop()
                 For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
                     If Not TypeOf lForm Is QDfMain Then lForm.Close()
@@ -111,6 +117,10 @@ Friend Class Designer
                End Function
     End Function
 
+    Public Shared Function Disabled(ByVal iName As String) As Func(Of Boolean)
+        Return Function() Find(iName) IsNot Nothing AndAlso Not Find(iName).Enabled
+    End Function
+
     Public Shared Function TypeText(ByVal iName As String, ByVal iText As String) As Func(Of Boolean)
         Return Function()
                    Dim lBox As Control = Find(iName)
@@ -120,48 +130,18 @@ Friend Class Designer
                End Function
     End Function
 
-    ''' <summary>Step: the open/save dialog shows the view with this id (FO: InfoAreas).</summary>
-    Public Shared Function View(ByVal iViewID As String) As Func(Of Boolean)
-        Return Function()
-                   Dim lSelector As Object = Find("mViewSelector")
-                   If lSelector Is Nothing Then Return False
-                   For i As Integer = 0 To lSelector.GroupViewItems.Count - 1
-                       If CStr(lSelector.GroupViewItems(i).Tag) = iViewID Then
-                           lSelector.SelectedItem = i
-                           Return True
-                       End If
-                   Next
-                   Return False
-               End Function
-    End Function
-
-    Public Shared Function SelectEntry(ByVal iText As String) As Func(Of Boolean)
-        Return Function()
-                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
-                   If lList Is Nothing Then Return False
-                   For Each lItem As ListViewItem In lList.Items
-                       If lItem.Text = iText Then
-                           lList.SelectedItems.Clear()
-                           lItem.Selected = True
-                           lItem.Focused = True
-                           Return True
-                       End If
-                   Next
-                   Return False
-               End Function
-    End Function
-
     ''' <summary>Step: a message box is open; it is closed and its text kept in Message.</summary>
-    Public Function CloseMessage() As Func(Of Boolean)
+    Public Shared Function CloseMessage() As Func(Of Boolean)
         Return Function()
-                   Dim lForm As Form = TopForm()
+                   Dim lForm As Form = If(Form.ActiveForm, TopForm())
                    If lForm Is Nothing OrElse TypeOf lForm Is QDfMain Then Return False
-                   Message = lForm.Text & ": " & String.Join(" ", All(lForm).Select(Function(c) c.Text))
+                   Message &= lForm.Text & ": " & String.Join(" ", All(lForm).Select(Function(c) c.Text)) & " | "
                    lForm.BeginInvoke(New MethodInvoker(AddressOf lForm.Close))
                    Return True
                End Function
     End Function
-    Public Message As String = ""
+    Public Shared Message As String = ""
+
 
     Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
         Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))

@@ -60,4 +60,17 @@ Public Class JobTests
         Next
         Assert.Contains(108, lNumbers)
     End Sub
+    <Fact>
+    Public Sub SaveAsRefusesAnEmptyNameThenSavesAndTheQueryOpensAgain()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", ""), Designer.TypeText("edtDescription", "Saved by the designer"),
+                                    Designer.Disabled("btnOK"), Designer.TypeText("edtTechName", "ZQD_SAVEAS"), Designer.Click("btnOK"))
+        Designer.Execute("SaveAsQuery")
+        Assert.True(lDriver.Done, lDriver.ToString())
+
+        Designer.NewQuery("ZSALES_C1")
+        Designer.App().SyncLoadQuery("ZQD_SAVEAS")
+        Assert.Equal("ZQD_SAVEAS", Designer.App().Query.Name.Value)
+        Assert.Equal("Saved by the designer", Designer.App().Query.Text.Value)
+    End Sub
 End Class
