@@ -29,26 +29,7 @@ Public Class JobTests
     <Fact>
     Public Sub CheckOfAQueryRestrictedOnAnUnknownValueShowsTheServersMessage()
         Designer.App()
-        Dim lTables As New Hashtable
-        Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lCompDir As New RSZ_X_COMPDIRTable, lCompIc As New RSZ_X_COMPICTable
-        Dim lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
-        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-1", .DEFTP = "REP", .REUSABLE = "X", .TXTLG = "Countries"})
-        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-2", .DEFTP = "SEL", .TXTLG = "Country XX"})
-        lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!VIRTUAL-1", .TELTUID = "!VIRTUAL-2", .LAYTP = "COL", .POSN = "1", .FLAT_POSN = "0"})
-        lCompDir.Add(New RSZ_X_COMPDIR With {.COMPUID = "!VIRTUAL-1", .COMPID = "ZQD_CHECK_TEST"})
-        lCompIc.Add(New RSZ_X_COMPIC With {.COMPUID = "!VIRTUAL-1", .INFOCUBE = "ZSALES_C1"})
-        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!VIRTUAL-2", .IOBJNM = "0COUNTRY"})
-        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!VIRTUAL-2", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = "XX", .LOWFLAG = "1"})
-        lTables.Add(IRZX0.QueryTableName.RszEltDir, lDir)
-        lTables.Add(IRZX0.QueryTableName.RszEltXRef, lXRef)
-        lTables.Add(IRZX0.QueryTableName.RszCompDir, lCompDir)
-        lTables.Add(IRZX0.QueryTableName.RszCompIc, lCompIc)
-        lTables.Add(IRZX0.QueryTableName.RszSelect, lSelect)
-        lTables.Add(IRZX0.QueryTableName.RszRange, lRange)
-        lTables.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
-        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
-        CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
-        Assert.Equal(4, lSubrc)
+        Assert.Equal(4, Designer.SaveOnServer("ZQD_CHECK_TEST", "XX"))
 
         Designer.App().SyncLoadQuery("ZQD_CHECK_TEST")
         Assert.Equal("ZQD_CHECK_TEST", Designer.App().Query.Name.Value)
