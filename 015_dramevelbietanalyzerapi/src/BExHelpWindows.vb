@@ -121,6 +121,7 @@ Public Class BExHelpWindows
                     ' PostProcessSaveAsNew runs only if it returns True.
                     Dim lSaveAsNewSuccess As Boolean = iDoSaving.Invoke(lOSSaveAsNewResult.ObjectInfo.ObjTechName, lOSSaveAsNewResult.ObjectInfo.ObjText)
                     If lSaveAsNewSuccess Then
+                        lOSSaveAsNewResult.ObjectInfo.ObjKey = lOSSaveAsNewResult.ObjectInfo.ObjTechName
                         lOpenSaveServicesProvider.PostProcessSaveAsNew(lOSSaveAsNewResult)
                     End If
                 Catch ex As OSFatalServerMsgException

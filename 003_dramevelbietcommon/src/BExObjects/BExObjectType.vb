@@ -48,8 +48,8 @@ Namespace BExObjects
         BExObjectTypePageTemplate
         BExBroadcastSetting
         BExBWProcessChain
-        View
         UndefinedType = Undefined
+        View = QueryView
         BExObjectTypeQuery = Query
         BExObjectTypeWorkbook = ExcelWorkbook
         BExObjectTypeInfoProvider = InfoProvider
