@@ -202,7 +202,7 @@ namespace DataWarehouseServer
             if (cube == null) { Message(session, "101", call.Text("I_INFOCUBE")); Subrc(session, call); return; }
             call.Set("E_TXTLG", cube.Text);
             call.Set("E_TXTSH", cube.Name);
-            call.Table("E_T_COBPRO").AddRange(InfoObjects(cube));
+            call.Table("E_T_COB_PRO").AddRange(InfoObjects(cube));
             XElement data = CubeData(cube.Name);
             if (data != null)
                 call.Table("E_T_DIMET").AddRange(data.Elements("DIMENSION").Select(d => new Row { ["INFOCUBE"] = cube.Name, ["DIMENSION"] = A(d, "ID"), ["TXTLG"] = A(d, "TEXT") }));
