@@ -454,7 +454,7 @@ Class QDcMessage
     Public Shared Operator Or(ByVal iLeft As QDcMessage, ByVal iRight As QDcMessage) As QDcMessage
         Dim lResult As New QDcMessage(QDgGlobal.DisplayClassAndMethod)
         If iLeft IsNot Nothing Then lResult.AddRange(iLeft, False)
-        If iRight IsNot Nothing Then lResult.AddRange(iRight, False)
+        If iRight IsNot Nothing Then lResult.AddRange(iRight, True)
         Return lResult
     End Operator
 
