@@ -1,4 +1,4 @@
-''' <summary>The cell function BexGetData (data provider, member keys), worked out by the host through the macro workbook.</summary>
+''' <summary>The cell functions BexGetData, BexSetData (data provider, member keys) and BexGetCellData, worked out by the host through the macro workbook.</summary>
 Public Class CellFunctionTests
 
     <Fact>
@@ -15,6 +15,37 @@ Public Class CellFunctionTests
                                                Return lCell.Value
                                            End Function)
         Assert.Equal("200.50", CStr(lValue))
+    End Sub
+
+    Private Shared Function Evaluate(ByVal iFormula As String) As Object
+        Return Host.OnHost(Function()
+                               Dim lCell As Object = Host.App.ActiveSheet.Range("H1")
+                               lCell.Formula = iFormula
+                               Return lCell.Value
+                           End Function)
+    End Function
+
+    <Fact>
+    Public Sub BexSetDataChangesTheValueThatBexGetDataReads()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.Equal(500.0, Evaluate("=BexSetData(500,""DATA_PROVIDER_1"",""FR"",""4KF0000000000000000000001"")"))
+        Assert.Equal("500", CStr(Evaluate("=BexGetData(""DATA_PROVIDER_1"",""FR"",""4KF0000000000000000000001"")")))
+    End Sub
+
+    <Fact>
+    Public Sub BexGetCellDataReadsTheFirstValueOfAStructureMember()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.Equal("16", CStr(Evaluate("=BexGetCellData(""4KF0000000000000000000002"","""",""DATA_PROVIDER_1"")")))
     End Sub
 
 End Class
