@@ -164,6 +164,7 @@ namespace Syncfusion.Windows.Forms.Tools
         {
             if (!entries.TryGetValue(c, out var e) || e.Visible == visible) return;
             e.Visible = visible;
+            c.Visible = visible;
             if (visible) { e.Host.Tabs.TabPages.Add(e.Page); e.Host.Tabs.SelectedTab = e.Page; }
             else e.Host.Tabs.TabPages.Remove(e.Page);
             Refresh(e.Host);
