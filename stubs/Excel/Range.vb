@@ -255,8 +255,8 @@ Namespace Excel
             Return Item(RowIndex, ColumnIndex)
         End Function
 
-        ''' <summary>Item(row, column) relative to the top left cell; Item(n) alone counts along rows, columns or cells.</summary>
-        Default Public ReadOnly Property Item(ByVal RowIndex As Object, Optional ByVal ColumnIndex As Object = Nothing) As Range
+        ''' <summary>Item(row, column) relative to the top left cell; Item(n) alone counts along rows, columns or cells. A value set through it goes into that cell.</summary>
+        Default Public Property Item(ByVal RowIndex As Object, Optional ByVal ColumnIndex As Object = Nothing) As Object
             Get
                 Dim r As Integer, c As Integer
                 If ColumnIndex IsNot Nothing Then
@@ -273,6 +273,9 @@ Namespace Excel
                 End If
                 Return New Range(Sheet, New Rectangle(First.Left + c, First.Top + r, 1, 1))
             End Get
+            Set(ByVal value As Object)
+                Item(RowIndex, ColumnIndex).Value = value
+            End Set
         End Property
 
         Public ReadOnly Property Areas(Optional ByVal Index As Object = Nothing) As Object

@@ -182,6 +182,8 @@ Namespace Excel
                     c.Value = d
                 ElseIf s IsNot Nothing AndAlso s = "" Then
                     c.Value = Nothing
+                ElseIf s IsNot Nothing AndAlso s.StartsWith("'") Then
+                    c.Value = s.Substring(1) ' the leading apostrophe keeps the rest as text
                 Else
                     c.Value = iValue
                 End If

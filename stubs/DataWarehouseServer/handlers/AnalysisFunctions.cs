@@ -415,7 +415,7 @@ namespace DataWarehouseServer
                     new XElement("STATE", new XElement("TEMP_QUERY", 0),
                         new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => i != Cube.Structure)), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => i != Cube.Structure)),
                         new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => i == Cube.Structure)), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => i == Cube.Structure)),
-                        new XElement("STRUC1_IOBJNM", Cube.Structure))),
+                        new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""))),
                 new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)),
                 new XElement("QUERY", dp.Query), new XElement("INFOCUBE", dp.Cube.Name), new XElement("INFOCUBETEXT", dp.Cube.Text));
         }
