@@ -290,6 +290,9 @@ Public Class BExUserSettings
             Case dramevel.bi.et.common.BExObjects.BExObjectType.View
                 lQueryDescription.QueryType = QueryType.View
                 lQueryDescription.ViewName = iObjectDescription.ObjTechName
+            Case dramevel.bi.et.common.BExObjects.BExObjectType.ExcelWorkbook
+                lQueryDescription.QueryType = QueryType.Workbook
+                lQueryDescription.WorkbookId = iObjectDescription.ObjKey
             Case Else
                 BExXMessage.RaiseXMessage(New Exception("Invalid Object Type: " & iObjectDescription.ObjType))
         End Select

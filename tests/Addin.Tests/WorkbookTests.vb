@@ -1,0 +1,51 @@
+''' <summary>Saving the workbook to the server through the open/save dialog and opening it again.</summary>
+Public Class WorkbookTests
+
+    Private Shared Function Caption() As String
+        Return CStr(Host.App.ActiveWorkbook.Windows(1).Caption)
+    End Function
+
+    Private Shared Sub OpenFromFavourites(ByVal iText As String)
+        Dim lOpened As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.SelectEntry(iText), ViewTests.Click("btnOK"))
+        Host.RunMacro("MenuOpenWorkbook")
+        Assert.True(lOpened())
+        Assert.True(Host.WaitUntil(Function() Caption() = iText))
+    End Sub
+
+    <Fact>
+    Public Sub WorkbookSavedToTheServerOpensAgainAndSavesInPlace()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
+        Dim lSaved As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.TypeText("edtDescription", "Saved Sales Book"), ViewTests.Click("btnOK"))
+        Host.RunMacro("MenuSaveNewWorkbook")
+        Assert.True(lSaved())
+        Host.WaitForBackend()
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
+
+        OpenFromFavourites("Saved Sales Book")
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
+
+        ' Saved again in place under the same ID, the changed workbook is what opens next.
+        Host.OnHost(Function()
+                        Host.App.ActiveSheet.Cells(40, 1).Value = "changed"
+                        Return True
+                    End Function)
+        Host.RunMacro("MenuSaveExistingWorkbook")
+        Host.WaitForBackend()
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
+        OpenFromFavourites("Saved Sales Book")
+        Assert.Equal("changed", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Cells(40, 1).Value)))
+    End Sub
+
+End Class
