@@ -17,6 +17,30 @@ Public Class MainWindowTests
         Assert.False(lCommand.Checked)
     End Sub
 
+    <Fact>
+    Public Sub PreviewOpensTheStartUrlOfTheSavedQueryInTheBrowser()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lBrowser As New Browser
+        Dim lField As Reflection.FieldInfo = GetType(QDbQuery).Assembly.GetType("dramevel.bi.et.QueryDesigner.QDbLateBinding").GetField("mInternetExplorer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        lField.SetValue(Nothing, lBrowser)
+        Try
+            Designer.Execute("Preview")
+        Finally
+            lField.SetValue(Nothing, Nothing)
+        End Try
+        Settle()
+        Assert.StartsWith("http://" & Environment.MachineName.ToLowerInvariant() & ":8000/bw/start?OBJTYPE=QU&TECHNAME=ZSALES_Q001&VARIABLE_SCREEN=X&DUMMY=", lBrowser.Url)
+    End Sub
+
+    ''' <summary>The browser the designer drives late bound (none here): keeps the address it is sent to.</summary>
+    Public Class Browser
+        Public Visible, AddressBar As Boolean
+        Public Url As String
+        Public Sub Navigate(ByVal iUrl As String, ByVal iFlags As Object)
+            Url = iUrl
+        End Sub
+    End Class
+
     Private Shared Sub Settle()
         Dim lEnd As DateTime = DateTime.Now.AddMilliseconds(400)
         While DateTime.Now < lEnd
