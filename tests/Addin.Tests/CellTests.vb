@@ -1,6 +1,7 @@
 Imports System.Threading
+Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -55,6 +56,34 @@ Public Class CellTests
         PickWhenAsked("France")
         Host.RunMacro("F4ValueHelp")
         Assert.Equal("FR", Host.OnHost(Function() Host.App.ActiveSheet.Range("A7").Value))
+    End Sub
+
+    ''' <summary>
+    ''' Right-click on the cell without the popup: builds the grid's context menu as the right-click does and runs the
+    ''' entry with the text as ShowContextMenu runs the entry that TrackPopupMenu (user32) would return.
+    ''' </summary>
+    Private Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String)
+        Host.OnHost(Function()
+                        Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                        Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
+                        Dim lAddin As Assembly = lGrid.GetType().Assembly
+                        Dim lMenu As Object = Activator.CreateInstance(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemGridContextMenu"), lFlags, Nothing, {lGrid}, Nothing)
+                        lMenu.GetType().GetMethod("BuildMenu", lFlags).Invoke(lMenu, {Host.App.ActiveSheet.Range(iAddress).Areas})
+                        Dim lEntries As ArrayList = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu").GetField("pMenuDefList", lFlags).GetValue(lMenu)
+                        Dim lCommand As Object = (From e As Object In lEntries Where e.Text = iText Select e.Command).First()
+                        Dim lThreads As Type = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
+                        If Not lCommand.UserInteractionThread Then lCommand = Activator.CreateInstance(lThreads.GetNestedType("ProcessExecuteAndRenderExecuter"), {lGrid.Application, lCommand})
+                        Return lThreads.GetMethod("Execute", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, {lCommand})
+                    End Function)
+    End Sub
+
+    <Fact>
+    Public Sub SwapAxesFromTheContextMenuTurnsTheGrid()
+        OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A2", "Swap Axes")
+        Host.WaitForBackend()
+        Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
+        Assert.Equal("Revenue", Host.OnHost(Function() Host.App.ActiveSheet.Range("A2").Value))
     End Sub
 
 End Class
