@@ -115,6 +115,7 @@ namespace Syncfusion.Windows.Forms.Tools
             }
             var page = new TabPage(c.Text) { Tag = c };
             c.Dock = DockStyle.Fill;
+            c.Visible = true;
             page.Controls.Add(c);
             entries[c] = new Entry { Host = host, Page = page };
             host.Tabs.TabPages.Add(page);
@@ -166,7 +167,12 @@ namespace Syncfusion.Windows.Forms.Tools
             e.Visible = visible;
             c.Visible = visible;
             if (visible) { e.Host.Tabs.TabPages.Add(e.Page); e.Host.Tabs.SelectedTab = e.Page; }
-            else e.Host.Tabs.TabPages.Remove(e.Page);
+            else
+            {
+                var tabs = e.Host.Tabs;
+                if (tabs.SelectedTab == e.Page && tabs.TabCount > 1) tabs.SelectedIndex = tabs.SelectedIndex == 0 ? 1 : 0;
+                tabs.TabPages.Remove(e.Page);
+            }
             Refresh(e.Host);
             DockVisibilityChanged?.Invoke(this, new DockVisibilityChangedEventArgs(c));
         }

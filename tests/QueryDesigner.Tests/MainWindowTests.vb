@@ -41,6 +41,45 @@ Public Class MainWindowTests
         End Sub
     End Class
 
+    <Fact>
+    Public Sub OptionsChangedAndConfirmedAreKeptAndTheChosenLayoutIsApplied()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lMain As QDfMain = Designer.App().MainWindow
+        Dim lBefore As QDgUserSettings.QDsUserSettings = QDgUserSettings.Settings
+        Dim lDriver As New Designer(Designer.Shown("QDfOptions"),
+                                    Function() Check("oRdbQDLayout2"),
+                                    Function() Pick("oCmbTechnicalNamePresentation", 3),
+                                    Designer.Click("oOK"))
+        Try
+            Designer.Execute("Options")
+            Settle()
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.Equal(QDeTechnicalNamePresentation.Key, Designer.App().TechnicalNamePresentation)
+            Assert.True(lMain.oFilter.Visible AndAlso lMain.oQueryView.Visible)
+            GetType(QDgUserSettings).TypeInitializer.Invoke(Nothing, Nothing)
+            Assert.Equal(1, QDgUserSettings.Layout)
+            Assert.Equal(3, QDgUserSettings.TechnicalNamePresentation)
+        Finally
+            QDgUserSettings.FromUndo(lBefore)
+            QDgUserSettings.Save()
+            Designer.App().ApplyUserSettings()
+        End Try
+    End Sub
+
+    Private Shared Function Check(ByVal iName As String) As Boolean
+        Dim lButton As RadioButton = TryCast(Designer.Find(iName), RadioButton)
+        If lButton Is Nothing Then Return False
+        lButton.Checked = True
+        Return True
+    End Function
+
+    Private Shared Function Pick(ByVal iName As String, ByVal iIndex As Integer) As Boolean
+        Dim lBox As ComboBox = TryCast(Designer.Find(iName), ComboBox)
+        If lBox Is Nothing OrElse lBox.Items.Count <= iIndex Then Return False
+        lBox.SelectedIndex = iIndex
+        Return True
+    End Function
+
     Private Shared Sub Settle()
         Dim lEnd As DateTime = DateTime.Now.AddMilliseconds(400)
         While DateTime.Now < lEnd
