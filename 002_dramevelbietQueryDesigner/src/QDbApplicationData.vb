@@ -807,6 +807,7 @@ Friend Class QDbApplicationData
       RemoveExceptionHandler()
 
       If mStartedAsApplication Then
+        MainWindow.mIsExiting = True
         System.Windows.Forms.Application.Exit()
       Else
         MainWindow.Hide()

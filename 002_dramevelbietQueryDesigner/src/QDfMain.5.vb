@@ -10,7 +10,8 @@ Partial Friend Class QDfMain
     Inherits dramevel.bi.et.QueryDesigner.QDfForm
 
 #Region "Members"
-
+    ''' <summary>Set by the Quit and Exit commands before their Application.Exit, which closes the window.</summary>
+    Friend mIsExiting As Boolean
 #End Region
 
 #Region "Event Handlers"
@@ -418,9 +419,9 @@ Partial Friend Class QDfMain
         Dim OnToolbarClicked As Boolean
         QDiBarItem.OnToolbarClicked(OnToolbarClicked)
         Me.SaveCurrentUIState()
-
-        ' Closing is always cancelled here; shutdown goes through the Quit command. The UI
-        ' layout is saved before that command runs.
+        ' Mono raises Closing also on Application.Exit: then the window closes. Any other closing
+        ' is cancelled here and goes through the Quit command. The UI layout is saved before.
+        If mIsExiting Then Exit Sub
         e.Cancel = True 'disable close, process async
         Dim lCommand As QDbCommandBase = Me.CommandManager.CommandGet("Quit")
         Me.CommandManager.DoExecuteCommand(lCommand)

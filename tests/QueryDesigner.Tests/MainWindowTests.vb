@@ -66,6 +66,35 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub QuitEndsTheRunOfTheDesignerStartedAsAProgram()
+        If Environment.GetEnvironmentVariable("QD_RUN_AS_PROGRAM") Is Nothing Then
+            ' The run ends every window of its process, so it runs in a test process of its own.
+            Dim lStart As New ProcessStartInfo("mono", """" & Environment.GetCommandLineArgs()(0) & """ """ & GetType(MainWindowTests).Assembly.Location & """ -noshadow -method " & GetType(MainWindowTests).FullName & ".QuitEndsTheRunOfTheDesignerStartedAsAProgram")
+            lStart.UseShellExecute = False
+            lStart.RedirectStandardOutput = True
+            lStart.EnvironmentVariables("QD_RUN_AS_PROGRAM") = "1"
+            Dim lOutput As New Text.StringBuilder
+            Using lRun As Process = Process.Start(lStart)
+                AddHandler lRun.OutputDataReceived, Sub(iSender, iLine) lOutput.AppendLine(iLine.Data)
+                lRun.BeginOutputReadLine()
+                If Not lRun.WaitForExit(60000) Then lRun.Kill()
+                lRun.WaitForExit()
+            End Using
+            Assert.Contains("Total: 1, Errors: 0, Failed: 0", lOutput.ToString())
+            Return
+        End If
+        Dim lApp As QDbApplicationData = Designer.App()
+        ' The menu item's click runs the command; the driver's Execute would pump the messages and take the run's end.
+        Dim lDriver As New Designer(Function()
+                                        lApp.CurrentCommandManager.DoExecuteCommand(QDbApplicationData.Commands().Item("Quit"))
+                                        Return True
+                                    End Function)
+        Assert.False(lApp.Run(True))
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Assert.True(lApp.MainWindow.IsDisposed)
+    End Sub
+
     Private Shared Function Check(ByVal iName As String) As Boolean
         Dim lButton As RadioButton = TryCast(Designer.Find(iName), RadioButton)
         If lButton Is Nothing Then Return False
