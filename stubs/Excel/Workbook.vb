@@ -231,9 +231,9 @@ Namespace Excel
         Public Sub SaveAs(Optional ByVal Filename As Object = Nothing, Optional ByVal FileFormat As Object = Nothing)
             Dim lFull As String = IO.Path.GetFullPath(CStr(Filename).Replace("\"c, IO.Path.DirectorySeparatorChar))
             Dim lOld As String = pName
+            App.RaiseBeforeSave(Me)
             pPath = IO.Path.GetDirectoryName(lFull)
             pName = IO.Path.GetFileName(lFull)
-            App.RaiseBeforeSave(Me)
             WorkbookFile.Save(Me, lFull)
             If lOld <> pName Then App.Changed()
         End Sub

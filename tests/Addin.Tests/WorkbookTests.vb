@@ -5,7 +5,19 @@ Public Class WorkbookTests
         Return CStr(Host.App.ActiveWorkbook.Windows(1).Caption)
     End Function
 
-    Private Shared Sub OpenFromFavourites(ByVal iText As String)
+    ''' <summary>Saves the active workbook to the server as a new workbook in the favourites, and closes it.</summary>
+    Friend Shared Sub SaveNewAndClose(ByVal iText As String)
+        Dim lSaved As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.TypeText("edtDescription", iText), ViewTests.Click("btnOK"))
+        Host.RunMacro("MenuSaveNewWorkbook")
+        Assert.True(lSaved())
+        Host.WaitForBackend()
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
+    End Sub
+
+    Friend Shared Sub OpenFromFavourites(ByVal iText As String)
         Dim lOpened As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.SelectEntry(iText), ViewTests.Click("btnOK"))
         Host.RunMacro("MenuOpenWorkbook")
         Assert.True(lOpened())
@@ -21,15 +33,7 @@ Public Class WorkbookTests
                     End Function)
         Host.WaitForBackend()
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
-        Dim lSaved As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.TypeText("edtDescription", "Saved Sales Book"), ViewTests.Click("btnOK"))
-        Host.RunMacro("MenuSaveNewWorkbook")
-        Assert.True(lSaved())
-        Host.WaitForBackend()
-        Host.OnHost(Function()
-                        Host.App.ActiveWorkbook.Close(False)
-                        Return True
-                    End Function)
-
+        SaveNewAndClose("Saved Sales Book")
         OpenFromFavourites("Saved Sales Book")
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
 

@@ -1,0 +1,78 @@
+Imports dramevel.bi.et.analyzer.addin
+
+''' <summary>The global settings and the workbook settings dialogs, opened from their toolbar buttons.</summary>
+Public Class SettingsTests
+
+    ''' <summary>On its own thread: when a form of the type opens, runs iAction on the form's thread.</summary>
+    Private Shared Function WhenOpens(ByVal iType As String, ByVal iAction As Action(Of Form)) As Func(Of Boolean)
+        Dim lDone As Boolean
+        Dim lThread As New Threading.Thread(
+            Sub()
+                Dim lUntil As Date = Now.AddSeconds(30)
+                Do While Now < lUntil AndAlso Not lDone
+                    Threading.Thread.Sleep(200)
+                    For Each f As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
+                        If f.GetType().Name = iType AndAlso f.Visible Then
+                            f.Invoke(Sub() iAction(f))
+                            lDone = True
+                            Exit For
+                        End If
+                    Next
+                Loop
+            End Sub)
+        lThread.IsBackground = True
+        lThread.Start()
+        Return Function()
+                   lThread.Join()
+                   Return lDone
+               End Function
+    End Function
+
+    Private Shared Function ActiveProperties() As dramevel.bi.et.analyzer.api.BExApplicationProperties
+        Return BExExcelApplication.BExApplication(CStr(Host.App.ActiveWorkbook.Name)).Properties
+    End Function
+
+    <Fact>
+    Public Sub GlobalSettingsTakeTheHistorySizeAndGuiLogon()
+        Dim lHistory As Integer = BExUserSettings.MaximumHistoryEntries
+        Dim lGui As Boolean = BExUserSettings.LogOnWithGUIAttached
+        Dim lDone As Func(Of Boolean) = WhenOpens("BEXHWindGlobalSettings",
+            Sub(f)
+                CType(Host.Find(f, "nudObjectsInHistory"), NumericUpDown).Value = 3
+                CType(Host.Find(f, "cbxLogOnWithGuiAttached"), CheckBox).Checked = Not lGui
+                CType(Host.Find(f, "btnOkay"), Button).PerformClick()
+            End Sub)
+        Host.ClickButton("BEx Analysis Toolbox", "BExStatus")
+        Assert.True(lDone())
+        Try
+            Assert.Equal(3, BExUserSettings.MaximumHistoryEntries)
+            Assert.Equal(Not lGui, BExUserSettings.LogOnWithGUIAttached)
+        Finally
+            BExUserSettings.MaximumHistoryEntries = lHistory
+            BExUserSettings.LogOnWithGUIAttached = lGui
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WorkbookSettingsAreKeptWithTheWorkbook()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Dim lDone As Func(Of Boolean) = WhenOpens("BExWBProperties",
+            Sub(f)
+                CType(Host.Find(f, "chxProcessVariableOnRefresh"), CheckBox).Checked = True
+                CType(Host.Find(f, "cmdOk"), Button).PerformClick()
+            End Sub)
+        Host.ClickButton("BEx Design Toolbox", "BExWorkbookProperties")
+        Assert.True(lDone())
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Assert.True(Host.OnHost(Function() ActiveProperties().ProcessVariableOnRefresh))
+        WorkbookTests.SaveNewAndClose("Book With Settings")
+        WorkbookTests.OpenFromFavourites("Book With Settings")
+        Assert.True(Host.OnHost(Function() ActiveProperties().ProcessVariableOnRefresh))
+    End Sub
+
+End Class
