@@ -157,6 +157,8 @@ Friend Module Host
     Friend Sub LogOnWhenAsked()
         WhenFormOpens("LogonDialog",
             Sub(f)
+                ' Another test's watcher may have answered this dialog already.
+                If Find(f, "txtUser") Is Nothing Then Return
                 Find(f, "txtUser").Text = "testuser"
                 Find(f, "txtPassword").Text = "test1234"
                 CType(Find(f, "btnOK"), Button).PerformClick()
