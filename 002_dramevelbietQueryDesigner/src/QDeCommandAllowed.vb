@@ -16,6 +16,6 @@ Friend Enum QDeCommandAllowed
     Yes = 2
     No = 3
 
-    DontCare = Nil
+    DontCare = AskArea
 
 End Enum

@@ -191,6 +191,8 @@ namespace DataWarehouseServer
                     ["AGGRGEN"] = "SUM", ["AGGREXC"] = "SUM", ["INTTP"] = "P", ["KYFDECIM"] = kf.Decimals.ToString(CultureInfo.InvariantCulture),
                 });
             }
+            // the key figure structure's characteristic, on which a key figure's selection stands
+            rows.Add(new Row { ["INFOCUBE"] = cube.Name, ["DIMENSION"] = "", ["IOBJNM"] = Cube.Structure, ["IOBJTP"] = "MTA", ["CHABASNM"] = Cube.Structure, ["TXTLG"] = "Key Figures", ["TXTSH"] = "Key Figures", ["INTTP"] = "C" });
             return rows;
         }
 

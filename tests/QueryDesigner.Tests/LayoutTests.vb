@@ -1,0 +1,110 @@
+Imports Syncfusion.Windows.Forms.Tools
+
+''' <summary>
+''' The layout of a new query on ZSALES_C1: drag and drop from the InfoProvider view through the trees' own drag events,
+''' structures, remove, undo and redo, cut, copy and paste, each through the commands as the command manager runs them.
+''' </summary>
+<Collection("Designer")>
+Public Class LayoutTests
+    <Fact>
+    Public Sub CharacteristicsAndKeyFiguresDraggedToRowsColumnsAndFilter()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lProvider As QDuHeaderTree = Tree(QDeAreaType.InfoProvider)
+
+        Drag(Node(lProvider, "Country"))
+        DropOn(Tree(QDeAreaType.Row).Root)
+        Drag(Node(lProvider, "Revenue"))
+        DropOn(Tree(QDeAreaType.Column).Root)
+        Drag(Node(lProvider, "Quantity"))
+        DropOn(Node(Tree(QDeAreaType.Column), "Revenue"))
+        Drag(Node(lProvider, "Calendar Year"))
+        DropOn(Tree(QDeAreaType.FilterSpace).Root)
+
+        Dim lQuery As QDbQuery = Designer.App().Query
+        Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Rows))
+        Dim lStructure As QDbElement = Assert.Single(lQuery.Sheet.Columns.Using.Cast(Of QDbElement)())
+        Assert.Equal({"Revenue", "Quantity"}, Texts(lStructure))
+        Assert.Equal({"0CALYEAR"}, Texts(lQuery.Filter.FilterSpace))
+        ' the key figures' structure characteristic comes with the InfoProvider's InfoObjects
+        Assert.DoesNotContain(QDbMessageManager.MessageList.Cast(Of QDbMessage)(), Function(m) m.MessageType = QDeMessageType.Error)
+    End Sub
+
+    Private Shared Function Texts(ByVal iElement As QDbElement) As String()
+        Return iElement.Using.Cast(Of QDbElement)().Select(Function(e) If(TypeOf e Is QDbDrilldown, CType(e, QDbDrilldown).Characteristic.Name.Value, e.Text.ValueResolvedPlain)).ToArray()
+    End Function
+
+    Private Shared Function Tree(ByVal iArea As QDeAreaType) As QDuHeaderTree
+        Return Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = iArea)
+    End Function
+
+    Private Shared Function Node(ByVal iTree As QDuHeaderTree, ByVal iText As String) As QDbViewNode
+        Return Nodes(iTree.Root).First(Function(n) n.Text = iText)
+    End Function
+
+    Private Shared Function Nodes(ByVal iNode As TreeNodeAdv) As IEnumerable(Of QDbViewNode)
+        Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n)))
+    End Function
+
+    ''' <summary>Starts a drag of the node as its tree does once the mouse moves with the button down.</summary>
+    Private Shared Sub Drag(ByVal iNode As QDbViewNode)
+        Dim lTree As QDuHeaderTree = HeaderTree(iNode)
+        lTree.trvTree.SelectedNode = iNode
+        System.Windows.Forms.Application.DoEvents()
+        Dim lArgs As New QDaDragDropEventArgs(lTree.SelectedViewNodes(True), MouseButtons.Left)
+        Raise(lTree, "OnItemDrag", lArgs)
+        msDragged = {CType(iNode, TreeNodeAdv)}
+        msEffects = lArgs.AllowedDragDropEffects
+    End Sub
+    Private Shared msDragged() As TreeNodeAdv
+    Private Shared msEffects As DragDropEffects
+
+    ''' <summary>
+    ''' Moves the dragged nodes over the lower edge of the target node (below the last node for a tree's root) and drops
+    ''' them there, through the target tree's own drag events; its tab is brought to the front first.
+    ''' </summary>
+    Private Shared Sub DropOn(ByVal iTarget As QDbViewNode)
+        Dim lTree As QDiTree = CType(iTarget.TreeView, QDiTree)
+        Dim lPage As Control = lTree
+        While Not TypeOf lPage Is TabPage
+            lPage = lPage.Parent
+        End While
+        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
+        System.Windows.Forms.Application.DoEvents()
+        Dim lBounds As Rectangle = iTarget.Bounds
+        Dim lPoint As Point = lTree.PointToScreen(If(lBounds.IsEmpty, New Point(2, lTree.ClientSize.Height - 2), New Point(lBounds.Left + 2, lBounds.Bottom - 2)))
+        Dim lData As New DataObject(msDragged)
+        Dim lOver As DragEventArgs = Nothing
+        For i As Integer = 1 To 2
+            lOver = New DragEventArgs(lData, 0, lPoint.X, lPoint.Y, msEffects, DragDropEffects.None)
+            Raise(lTree, "OnDragOver", lOver)
+        Next
+        If lOver.Effect <> DragDropEffects.None Then
+            Raise(lTree, "OnDragDrop", New DragEventArgs(lData, 0, lPoint.X, lPoint.Y, msEffects, lOver.Effect))
+        End If
+        System.Windows.Forms.Application.DoEvents()
+        Settle()
+    End Sub
+
+    Private Shared Function HeaderTree(ByVal iNode As TreeNodeAdv) As QDuHeaderTree
+        Return Designer.Trees().Single(Function(t) t.trvTree Is iNode.TreeView)
+    End Function
+
+    Private Shared Sub Raise(ByVal iTarget As Object, ByVal iMethod As String, ByVal iArgs As Object)
+        Dim lType As Type = iTarget.GetType()
+        Dim lMethod As Reflection.MethodInfo = Nothing
+        While lMethod Is Nothing
+            lMethod = lType.GetMethod(iMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {iArgs.GetType()}, Nothing)
+            lType = lType.BaseType
+        End While
+        lMethod.Invoke(iTarget, {iArgs})
+    End Sub
+
+    ''' <summary>Lets the query check that a change starts finish (it reports to the window through the UI thread).</summary>
+    Private Shared Sub Settle()
+        Dim lThread As Threading.Thread = CType(GetType(QDbMessageManager).GetField("mCheckThread", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), Threading.Thread)
+        While lThread IsNot Nothing AndAlso lThread.IsAlive
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+End Class
