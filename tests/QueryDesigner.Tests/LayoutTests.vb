@@ -6,6 +6,22 @@ Imports Syncfusion.Windows.Forms.Tools
 ''' </summary>
 <Collection("Designer")>
 Public Class LayoutTests
+    Implements IDisposable
+
+    ''' <summary>Leaves a new query behind, the changed one dropped as the user does (No to saving it).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim lDriver As New Designer(Designer.Shown("QDfMessageBox"), AddressOf AnswerNo)
+        Designer.NewQuery("ZSALES_C1")
+        Settle()
+    End Sub
+
+    Private Shared Function AnswerNo() As Boolean
+        Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
+        If lNo Is Nothing Then Return False
+        lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
+        Return True
+    End Function
+
     <Fact>
     Public Sub CharacteristicsAndKeyFiguresDraggedToRowsColumnsAndFilter()
         Designer.NewQuery("ZSALES_C1")
@@ -27,6 +43,105 @@ Public Class LayoutTests
         Assert.Equal({"0CALYEAR"}, Texts(lQuery.Filter.FilterSpace))
         ' the key figures' structure characteristic comes with the InfoProvider's InfoObjects
         Assert.DoesNotContain(QDbMessageManager.MessageList.Cast(Of QDbMessage)(), Function(m) m.MessageType = QDeMessageType.Error)
+    End Sub
+
+    <Fact>
+    Public Sub NewStructureInTheRowsTakesANewSelection()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lRows As QDuHeaderTree = Tree(QDeAreaType.Row)
+
+        SelectNode(lRows.Root)
+        Run("NewStructure")
+        Dim lStructure As QDbStructure = Assert.IsType(Of QDbStructure)(Assert.Single(Designer.App().Query.Sheet.Rows.Using.Cast(Of QDbElement)()))
+        SelectNode(Nodes(lRows.Root).Single(Function(n) n.ModelObject Is lStructure))
+        Run("NewSelection")
+
+        Assert.IsType(Of QDbStructureMemberSelection)(Assert.Single(lStructure.Using.Cast(Of QDbElement)()))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveTakesTheSelectedElementOutOfTheQuery()
+        Designer.NewQuery("ZSALES_C1")
+        Drag(Node(Tree(QDeAreaType.InfoProvider), "Revenue"))
+        DropOn(Tree(QDeAreaType.Column).Root)
+        Drag(Node(Tree(QDeAreaType.InfoProvider), "Quantity"))
+        DropOn(Node(Tree(QDeAreaType.Column), "Revenue"))
+
+        SelectNode(Node(Tree(QDeAreaType.Column), "Revenue"))
+        Run("RemoveModelObject")
+
+        Assert.Equal({"Quantity"}, Texts(Designer.App().Query.Sheet.Columns.Using.Cast(Of QDbElement)().Single()))
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoADropAndARemove()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lRows As QDbElement = Designer.App().Query.Sheet.Rows
+        Drag(Node(Tree(QDeAreaType.InfoProvider), "Country"))
+        DropOn(Tree(QDeAreaType.Row).Root)
+
+        Undo()
+        Assert.Empty(Texts(lRows))
+        Redo()
+        Assert.Equal({"0COUNTRY"}, Texts(lRows))
+
+        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Run("RemoveModelObject")
+        Assert.Empty(Texts(lRows))
+        Undo()
+        Assert.Equal({"0COUNTRY"}, Texts(lRows))
+    End Sub
+
+    <Fact>
+    Public Sub CopyAndCutArePastedAtTheSelectedTarget()
+        Designer.NewQuery("ZSALES_C1")
+        Drag(Node(Tree(QDeAreaType.InfoProvider), "Country"))
+        DropOn(Tree(QDeAreaType.Row).Root)
+        Dim lQuery As QDbQuery = Designer.App().Query
+
+        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Run("Copy")
+        SelectNode(Tree(QDeAreaType.FilterSpace).Root)
+        Run("Paste")
+        Assert.Equal({"0COUNTRY"}, Texts(lQuery.Filter.FilterSpace))
+        Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Rows))
+
+        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Run("Cut")
+        SelectNode(Tree(QDeAreaType.Column).Root)
+        Run("Paste")
+        Assert.Empty(Texts(lQuery.Sheet.Rows))
+        Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Columns))
+    End Sub
+
+    ''' <summary>Selects the node as a click on it does (its tab in front).</summary>
+    Private Shared Sub SelectNode(ByVal iNode As QDbViewNode)
+        Front(iNode)
+        iNode.TreeView.SelectedNode = iNode
+        System.Windows.Forms.Application.DoEvents()
+        Assert.Same(iNode, Designer.App().CurrentCommandManager.CurrentCommandContext.FirstView)
+    End Sub
+
+    ''' <summary>Runs the command as its menu item does, which only an enabled command offers.</summary>
+    Private Shared Sub Run(ByVal iCommand As String)
+        Assert.True(QDbApplicationData.Commands().Item(iCommand).Enabled, iCommand & " is disabled")
+        Designer.Execute(iCommand)
+        Settle()
+    End Sub
+
+    ''' <summary>Picks the newest entry of the undo list (the undo button offers it only to debug users).</summary>
+    Private Shared Sub Undo()
+        Pick(Designer.App().MainWindow.barUndoList)
+    End Sub
+
+    Private Shared Sub Redo()
+        Pick(Designer.App().MainWindow.barRedoList)
+    End Sub
+
+    Private Shared Sub Pick(ByVal iList As Syncfusion.Windows.Forms.Tools.XPMenus.ListBarItem)
+        Assert.NotEmpty(iList.ChildCaptions)
+        GetType(Syncfusion.Windows.Forms.Tools.XPMenus.BarItem).GetMethod("Clicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(iList, {0})
+        Settle()
     End Sub
 
     Private Shared Function Texts(ByVal iElement As QDbElement) As String()
@@ -64,12 +179,7 @@ Public Class LayoutTests
     ''' </summary>
     Private Shared Sub DropOn(ByVal iTarget As QDbViewNode)
         Dim lTree As QDiTree = CType(iTarget.TreeView, QDiTree)
-        Dim lPage As Control = lTree
-        While Not TypeOf lPage Is TabPage
-            lPage = lPage.Parent
-        End While
-        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
-        System.Windows.Forms.Application.DoEvents()
+        Front(iTarget)
         Dim lBounds As Rectangle = iTarget.Bounds
         Dim lPoint As Point = lTree.PointToScreen(If(lBounds.IsEmpty, New Point(2, lTree.ClientSize.Height - 2), New Point(lBounds.Left + 2, lBounds.Bottom - 2)))
         Dim lData As New DataObject(msDragged)
@@ -83,6 +193,15 @@ Public Class LayoutTests
         End If
         System.Windows.Forms.Application.DoEvents()
         Settle()
+    End Sub
+
+    Private Shared Sub Front(ByVal iNode As TreeNodeAdv)
+        Dim lPage As Control = iNode.TreeView
+        While Not TypeOf lPage Is TabPage
+            lPage = lPage.Parent
+        End While
+        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
+        System.Windows.Forms.Application.DoEvents()
     End Sub
 
     Private Shared Function HeaderTree(ByVal iNode As TreeNodeAdv) As QDuHeaderTree
