@@ -108,6 +108,8 @@ namespace DataWarehouseServer
                 case "SET_PROVIDE_RESULT_OFFLINE":
                     return null;
             }
+            // An item's properties dialog names the item and its data provider but no workbook: nothing to keep here.
+            if (dp == null && cmd == "SET_PROPERTIES" && r["ITEM_NAME"] != "") return null;
             if (dp == null || dp.Cube == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " has no query");
             if (cmd == "BACK")
             {

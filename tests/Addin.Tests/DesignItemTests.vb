@@ -1,0 +1,113 @@
+''' <summary>Items inserted from the design toolbox in design mode, and their properties dialogs.</summary>
+Public Class DesignItemTests
+
+    ''' <summary>Toolbox button tags and the item classes they insert.</summary>
+    Private Shared ReadOnly psItems As String(,) = {
+        {"BExItemGrid", "BExItemGrid"}, {"BExItemNavBlock", "BExItemNavBlock"}, {"BExItemFilter", "BExItemFilter"},
+        {"BExItemButton", "BExItemButton"}, {"BExItemDropDown", "BExItemDropDownBox"}, {"BExItemCheckBox", "BExItemCheckbox"},
+        {"BExItemRadio", "BExItemRadio"}, {"BExItemConditionList", "BExItemConditionList"},
+        {"BExItemExceptionList", "BExItemExceptionList"}, {"BExItemText", "BExItemTextElement"}, {"BExItemMessageList", "BExItemMessageList"}}
+
+    Private Shared Function Items() As List(Of Object)
+        Return Host.OnHost(Function()
+                               Dim lItems As New List(Of Object)
+                               For Each lItem As Object In Host.Connect.Application(Host.App.ActiveWorkbook.Name).Items
+                                   lItems.Add(lItem)
+                               Next
+                               Return lItems
+                           End Function)
+    End Function
+
+    ''' <summary>Opens the query into a new workbook, then inserts each toolbox item in a free cell of row 10; returns the new items.</summary>
+    Private Shared Function InsertAll() As List(Of Object)
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Dim lNew As New List(Of Object)
+        For i As Integer = 0 To psItems.GetLength(0) - 1
+            Dim lBefore As List(Of Object) = Items()
+            Dim lColumn As Integer = 2 * i + 1
+            Host.OnHost(Function() Host.App.ActiveSheet.Cells(10, lColumn).Select())
+            Host.ClickButton("BEx Design Toolbox", psItems(i, 0))
+            Host.WaitForBackend()
+            lNew.Add(Items().Except(lBefore).SingleOrDefault())
+        Next
+        Return lNew
+    End Function
+
+    Private Shared Function ShapeName(ByVal iItem As Object) As String
+        Dim lShape As Object = iItem.GetType().GetProperty("DesignShape", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(iItem)
+        Return lShape.Name
+    End Function
+
+    Private Shared Sub DesignModeOff()
+        If Host.OnHost(Function() CInt(Host.App.CommandBars("BEx Design Toolbox").Controls("BExDesignMode").State)) <> 0 Then
+            Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        End If
+    End Sub
+
+    <Fact>
+    Public Sub EachToolboxButtonInsertsItsItemWithItsDesignShape()
+        Dim lItems As List(Of Object) = InsertAll()
+        Try
+            Dim lBook As String = Host.OnHost(Function() CStr(Host.App.ActiveWorkbook.Name))
+            For i As Integer = 0 To psItems.GetLength(0) - 1
+                Assert.Equal(psItems(i, 1), lItems(i)?.GetType().Name)
+                Assert.NotNull(Host.RunMacro("GetShape", ShapeName(lItems(i)), lBook))
+            Next
+        Finally
+            DesignModeOff()
+        End Try
+    End Sub
+
+    Private Shared Function Prop(ByVal iItem As Object, ByVal iName As String) As String
+        Return Host.OnHost(Function() CStr(dramevel.bi.et.analyzer.addin.BExExcelItem.CopyTo(iItem.Serialize()).Item(iName)))
+    End Function
+
+    ''' <summary>Once the dialog has loaded the item: the button text, the message list's warnings or else the data provider is changed, then OK.</summary>
+    Private Shared Function ChangeAndOk(ByVal iClass As String) As Func(Of Form, Boolean)
+        Return Function(f)
+                   If If(Host.Find(f, "tbxItemName"), Host.Find(f, "txbItemName")).Text = "" Then Return False
+                   Select Case iClass
+                       Case "BExItemButton"
+                           Host.Find(f, "tbxButtonText").Text = "Go"
+                       Case "BExItemMessageList"
+                           CType(Host.Find(f, "chxDisplayWarnings"), CheckBox).Checked = False
+                       Case Else
+                           CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
+                   End Select
+                   Return ViewTests.Click("cmdOkay")(f)
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub PropertiesDialogOfEachItemChangesIt()
+        Dim lItems As List(Of Object) = InsertAll()
+        Dim lCaller As Reflection.FieldInfo = GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Try
+            For Each lItem As Object In lItems
+                Dim lClass As String = lItem.GetType().Name
+                Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lClass & "Properties", ChangeAndOk(lClass))
+                ' A click on the item's design shape runs its macro with the shape as caller.
+                lCaller.SetValue(Nothing, ShapeName(lItem))
+                Host.RunMacro("DesignIconClicked")
+                Host.WaitForBackend()
+                Assert.True(lDone(), lClass)
+                Select Case lClass
+                    Case "BExItemButton"
+                        Assert.Equal("Go", Prop(lItem, "BUTTONTEXT"))
+                    Case "BExItemMessageList"
+                        Assert.Equal("", Prop(lItem, "DISPLAYWARNINGS"))
+                    Case Else
+                        Assert.Equal("DATA_PROVIDER_1", Prop(lItem, "DATA_PROVIDER"))
+                End Select
+            Next
+        Finally
+            DesignModeOff()
+        End Try
+    End Sub
+
+End Class
