@@ -11,7 +11,7 @@ using Syncfusion.Drawing;
 namespace Syncfusion.Windows.Forms.Tools
 {
     public enum TreeSelectionMode { Single, MultiSelectSameLevel, MultiSelectAll, MultiSelectMultiLevel }
-    [Flags] public enum TreeViewDropPositions { None = 0, AboveNode = 1, OnNode = 2, BelowNode = 4 }
+    [Flags] public enum TreeViewDropPositions { None = 0, OnNode = 1, AboveNode = 2, BelowNode = 4 }
     public enum TreeNodeAdvSortType { Text, Custom }
     public enum TreeViewAdvAction { Unknown, ByMouse, ByKeyboard }
 
