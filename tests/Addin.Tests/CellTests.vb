@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -84,6 +84,21 @@ Public Class CellTests
         Host.WaitForBackend()
         Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
         Assert.Equal("Revenue", Host.OnHost(Function() Host.App.ActiveSheet.Range("A2").Value))
+    End Sub
+
+    <Fact>
+    Public Sub LocalFormulaFromTheContextMenuAddsAComputedColumn()
+        OpenQuery("ZSALES_Q001")
+        Host.WhenFormOpens("BExHWindLocalFormula",
+            Sub(f)
+                Host.Find(f, "tbxName").Text = "Price"
+                Host.Find(f, "tbxText").Text = "'Revenue' / 'Quantity'"
+                CType(Host.Find(f, "btnOkay"), Button).PerformClick()
+            End Sub)
+        ChooseInContextMenu("B1", "Add local formula")
+        Host.WaitForBackend()
+        Assert.Equal("Price", Host.OnHost(Function() Host.App.ActiveSheet.Range("D1").Value))
+        Assert.Equal(12.53, Host.OnHost(Function() Host.App.ActiveSheet.Range("D2").Value))
     End Sub
 
 End Class

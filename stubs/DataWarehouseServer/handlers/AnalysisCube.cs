@@ -13,6 +13,9 @@ namespace DataWarehouseServer
     {
         public string Eltuid, Field, Text;
         public int Decimals;
+        /// <summary>A local formula's steps by id (operator, operand type 1, operand 1, type 2, operand 2) and its top step; none for a key figure of the facts.</summary>
+        public Dictionary<string, string[]> Steps;
+        public string Top;
     }
 
     /// <summary>A cube: its characteristics (InfoObject to fact field), key figures, queries and facts.</summary>
@@ -222,15 +225,18 @@ namespace DataWarehouseServer
         public readonly List<GridCell> Cells = new List<GridCell>();
         public int MaxX, MaxY;
 
-        public ResultSet(Cube cube, NavState state, IDictionary<string, List<Selection>> variableFilters, string decimalSeparator)
+        private readonly List<KeyFigure> mKeyFigures;
+
+        public ResultSet(Cube cube, NavState state, IDictionary<string, List<Selection>> variableFilters, string decimalSeparator, IEnumerable<KeyFigure> formulas)
         {
+            mKeyFigures = cube.KeyFigures.Concat(formulas).ToList();
             List<XElement> facts = cube.Facts.Where(f => Selected(cube, f, state.Filters) && Selected(cube, f, variableFilters)).ToList();
             List<List<Member>> rowTuples = Tuples(cube, state, state.Rows, facts);
             List<List<Member>> colTuples = Tuples(cube, state, state.Columns, facts);
 
             if (state.SortKeyFigure != "" && !state.Rows.Contains(Cube.Structure))
             {
-                KeyFigure kf = cube.KeyFigures.FirstOrDefault(k => k.Eltuid == state.SortKeyFigure);
+                KeyFigure kf = mKeyFigures.FirstOrDefault(k => k.Eltuid == state.SortKeyFigure);
                 if (kf != null)
                 {
                     var details = rowTuples.Where(t => !t.Any(m => m.Result)).ToList();
@@ -321,7 +327,7 @@ namespace DataWarehouseServer
         }
 
         /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result.</summary>
-        private static List<List<Member>> Tuples(Cube cube, NavState state, List<string> axis, List<XElement> facts)
+        private List<List<Member>> Tuples(Cube cube, NavState state, List<string> axis, List<XElement> facts)
         {
             var tuples = new List<List<Member>> { new List<Member>() };
             foreach (string iobj in axis)
@@ -340,10 +346,10 @@ namespace DataWarehouseServer
             return tuples.Where(t => t.Count > 0).ToList();
         }
 
-        private static IEnumerable<Member> Members(Cube cube, NavState state, string iobj, List<XElement> facts)
+        private IEnumerable<Member> Members(Cube cube, NavState state, string iobj, List<XElement> facts)
         {
             if (iobj == Cube.Structure)
-                return cube.KeyFigures.Select(k => new Member { Iobjnm = iobj, KeyFigure = k });
+                return mKeyFigures.Select(k => new Member { Iobjnm = iobj, KeyFigure = k });
             var keys = facts.Select(f => cube.Value(f, iobj)).Distinct().ToList();
             if (state.HierarchyIobj == iobj && Cube.Hierarchy(iobj) != null)
                 return HierarchyMembers(Cube.Hierarchy(iobj), "", 1, state, keys);
@@ -383,9 +389,38 @@ namespace DataWarehouseServer
             return true;
         }
 
-        private static double Aggregate(Cube cube, List<XElement> facts, List<Member> row, List<Member> col, KeyFigure kf)
+        private double Aggregate(Cube cube, List<XElement> facts, List<Member> row, List<Member> col, KeyFigure kf)
         {
+            if (kf.Steps != null) return Step(kf, kf.Top, k => Aggregate(cube, facts, row, col, k));
             return facts.Where(f => Matches(cube, f, row) && Matches(cube, f, col)).Sum(f => Cube.Number(f, kf));
+        }
+
+        /// <summary>A step of a local formula on the values of the cell's key figures.</summary>
+        private double Step(KeyFigure formula, string id, Func<KeyFigure, double> value)
+        {
+            string[] s = formula.Steps[id];
+            Func<string, string, double> operand = (type, o) =>
+            {
+                double d;
+                if (type == "FORMULA") return Step(formula, o, value);
+                if (type == "ELEMENT") return value(mKeyFigures.First(k => k.Eltuid == o));
+                double.TryParse(o, NumberStyles.Float, CultureInfo.CurrentCulture, out d);
+                return d;
+            };
+            double a = operand(s[1], s[2]), b = s[3] == "NULL" ? 0 : operand(s[3], s[4]);
+            switch (s[0])
+            {
+                case "+": return a + b;
+                case "-": return a - b;
+                case "*": return a * b;
+                case "/": return a / b;
+                case "**": return Math.Pow(a, b);
+                case "EXP": return Math.Exp(a);
+                case "LOG": return Math.Log(a);
+                case "LOG10": return Math.Log10(a);
+                case "SQRT": return Math.Sqrt(a);
+                default: return a; // "=" and NODIM
+            }
         }
     }
 }

@@ -17,6 +17,7 @@ namespace DataWarehouseServer
         public XElement QueryDef;
         public NavState State;
         public readonly Stack<NavState> History = new Stack<NavState>();
+        public readonly List<KeyFigure> Formulas = new List<KeyFigure>();
     }
 
     public class AnalysisPage
@@ -37,7 +38,7 @@ namespace DataWarehouseServer
             "", "INIT", "GET_TEMPLATE", "SET_DATA_PROVIDER", "RESET_DATA_PROVIDER", "PAGE_FREE", "SET_NAV_STATE", "SWITCH_AXES", "EXCHANGE",
             "EXPAND", "COLLAPSE", "SET_FILTER", "REMOVE_FILTER", "SORT", "SET_PRESENTATION", "SET_SUPPRESSION", "SET_HIERARCHY",
             "SET_HIERARCHY_STATE", "SET_DRILL_STATE", "DRILL_TO_LEVEL", "BACK", "RESET", "SET_PROPERTIES", "SAVE", "VALUE_CHECK",
-            "SET_REFERENCE_VIEW", "SET_PROVIDE_RESULT_OFFLINE", "PROCESS_VARIABLES",
+            "SET_REFERENCE_VIEW", "SET_PROVIDE_RESULT_OFFLINE", "PROCESS_VARIABLES", "CHECK_FORMULA", "SET_FORMULA",
         };
 
         [System.Runtime.CompilerServices.ModuleInitializer]
@@ -111,6 +112,7 @@ namespace DataWarehouseServer
             // An item's properties dialog names the item and its data provider but no workbook: nothing to keep here.
             if (dp == null && cmd == "SET_PROPERTIES" && r["ITEM_NAME"] != "") return null;
             if (dp == null || dp.Cube == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " has no query");
+            if (cmd == "CHECK_FORMULA" || cmd == "SET_FORMULA") return Formula(dp, r, cmd == "SET_FORMULA");
             if (cmd == "BACK")
             {
                 if (dp.History.Count > 0) dp.State = dp.History.Pop();
@@ -259,6 +261,26 @@ namespace DataWarehouseServer
             }
         }
 
+        /// <summary>CHECK_FORMULA and SET_FORMULA: a local formula of the structure from its steps (FORMULA_STEP n); an unknown element is refused.</summary>
+        private static XElement Formula(AnalysisDataProvider dp, SelectorRequest r, bool set)
+        {
+            var formula = new KeyFigure { Eltuid = r["FORMULA_ID"], Text = r["FORMULA_DESCRIPTION"], Decimals = 2, Steps = new Dictionary<string, string[]>() };
+            foreach (int i in r.Indexes("FORMULA_STEP"))
+                formula.Steps[r.Value("FORMULA_STEP", i)] = new[] { r.Value("FORMULA_OPERATOR", i), r.Value("FORMULA_OPERANT_TYPE_1", i), r.Value("FORMULA_OPERANT_1", i),
+                    r.Value("FORMULA_OPERANT_TYPE_2", i), r.Value("FORMULA_OPERANT_2", i) };
+            formula.Top = formula.Steps.Keys.FirstOrDefault(id => !formula.Steps.Values.Any(s => (s[1] == "FORMULA" && s[2] == id) || (s[3] == "FORMULA" && s[4] == id)));
+            var known = dp.Cube.KeyFigures.Concat(dp.Formulas).Select(k => k.Eltuid).ToList();
+            string unknown = formula.Steps.Values.SelectMany(s => new[] { s[1] == "ELEMENT" ? s[2] : null, s[3] == "ELEMENT" ? s[4] : null }).FirstOrDefault(e => e != null && !known.Contains(e));
+            if (formula.Top == null || unknown != null)
+                return new XElement("PAGE", Messages(new[] { Message("E", "Formula " + formula.Text + " is not valid") }));
+            if (set)
+            {
+                dp.Formulas.RemoveAll(k => k.Eltuid == formula.Eltuid);
+                dp.Formulas.Add(formula);
+            }
+            return null;
+        }
+
         private static string First(params string[] values) { return values.FirstOrDefault(v => v != "") ?? ""; }
 
         private static void SetDataProvider(AnalysisPage page, SelectorRequest r)
@@ -395,11 +417,11 @@ namespace DataWarehouseServer
                     new XElement("MAXTLEVEL", 0), new XElement("MINTLEVEL", 0), new XElement("HIESID", 0)));
             }
             int posit = 0;
-            foreach (KeyFigure kf in dp.Cube.KeyFigures)
+            foreach (KeyFigure kf in dp.Cube.KeyFigures.Concat(dp.Formulas))
                 members.Add(new XElement("RSR_XLS_S_MEM", new XElement("IOBJNM", Cube.Structure), new XElement("CHAVL", kf.Eltuid),
-                    new XElement("CHAVLTXT", kf.Text), new XElement("POSIT", posit++), new XElement("HIDDEN", ""), new XElement("MEM_TYPE", "S"),
+                    new XElement("CHAVLTXT", kf.Text), new XElement("POSIT", posit++), new XElement("HIDDEN", ""), new XElement("MEM_TYPE", kf.Steps == null ? "S" : "C"),
                     new XElement("DRILLSTATE", "")));
-            var cells = dp.Cube.KeyFigures.Select(kf => new XElement("RRX_CEL", new XElement("ELTUID1", kf.Eltuid),
+            var cells = dp.Cube.KeyFigures.Concat(dp.Formulas).Select(kf => new XElement("RRX_CEL", new XElement("ELTUID1", kf.Eltuid),
                 new XElement("ELTUID2", "0000000000000000000000000"), new XElement("NUM_SCALE", "0"), new XElement("NUM_PREC", kf.Decimals),
                 new XElement("EMPHASIS", ""), new XElement("PLEVEL", ""), new XElement("CUMUL", ""), new XElement("LAGGR", "00"),
                 new XElement("NSUBR", ""), new XElement("FLAT_S_TYP", "K"), new XElement("FLAT_S_DIR", "A")));
@@ -576,7 +598,7 @@ namespace DataWarehouseServer
             AnalysisDataProvider dp;
             if (!page.DataProviders.TryGetValue(call.Text("I_DATAPROVIDERNM"), out dp))
                 throw new AbapError("X_MESSAGE", "Data provider " + call.Text("I_DATAPROVIDERNM") + " does not exist");
-            ResultSet result = dp.Cube == null ? null : new ResultSet(dp.Cube, dp.State, VariableFilters(page), page.DecimalSeparator);
+            ResultSet result = dp.Cube == null ? null : new ResultSet(dp.Cube, dp.State, VariableFilters(page), page.DecimalSeparator, dp.Formulas);
             List<Row> grid = call.Table("E_T_GRID");
             grid.Clear();
             foreach (GridCell c in result == null ? new List<GridCell>() : result.Cells)
