@@ -75,7 +75,7 @@ Public Class DesignItemTests
                        Case "BExItemButton"
                            Host.Find(f, "tbxButtonText").Text = "Go"
                        Case "BExItemMessageList"
-                           CType(Host.Find(f, "chxDisplayWarnings"), CheckBox).Checked = False
+                           CType(Host.Find(f, "chxDisplayWarnings"), CheckBox).Checked = True
                        Case Else
                            CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
                    End Select
@@ -100,7 +100,7 @@ Public Class DesignItemTests
                     Case "BExItemButton"
                         Assert.Equal("Go", Prop(lItem, "BUTTONTEXT"))
                     Case "BExItemMessageList"
-                        Assert.Equal("", Prop(lItem, "DISPLAYWARNINGS"))
+                        Assert.Equal("X", Prop(lItem, "DISPLAYWARNINGS"))
                     Case Else
                         Assert.Equal("DATA_PROVIDER_1", Prop(lItem, "DATA_PROVIDER"))
                 End Select
