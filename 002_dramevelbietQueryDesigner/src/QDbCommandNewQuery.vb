@@ -40,7 +40,7 @@ Friend Class QDbCommandNewQuery
             lInfoProviderName = "DALSEGNO"
         End If
 
-        lOk = OpenDialog(lPrompt, lQueryName, lInfoProviderName, common.BExObjects.BExObjectType.Query)
+        lOk = OpenDialog(lPrompt, lQueryName, lInfoProviderName, common.BExObjects.BExObjectType.InfoProvider)
         If lOk Then
             Dim lPositive As Boolean
             Dim lRfcException As RfcException = Nothing

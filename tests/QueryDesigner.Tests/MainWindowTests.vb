@@ -95,6 +95,17 @@ Public Class MainWindowTests
         Assert.True(lApp.MainWindow.IsDisposed)
     End Sub
 
+    <Fact>
+    Public Sub NewQueryAsksForTheInfoProviderAndLoadsIt()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtName", "ZSALES_C1"), Designer.Click("btnOK"))
+        Designer.Execute("NewQuery")
+        Settle()
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Assert.True(Designer.App().Query.IsNew)
+        Assert.Equal("ZSALES_C1", Designer.App().Query.InfoProvider.Name.Value)
+    End Sub
+
     Private Shared Function Check(ByVal iName As String) As Boolean
         Dim lButton As RadioButton = TryCast(Designer.Find(iName), RadioButton)
         If lButton Is Nothing Then Return False
