@@ -105,6 +105,11 @@ Public Class DesignItemTests
                         Assert.Equal("DATA_PROVIDER_1", Prop(lItem, "DATA_PROVIDER"))
                 End Select
             Next
+            ' Back in runtime mode the new grid renders its data provider at its cell and the button shows its text.
+            DesignModeOff()
+            Host.WaitForBackend()
+            Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Cells(11, 1).Value))
+            Assert.Equal("Go", Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItems(3).Name).Object.Caption))
         Finally
             DesignModeOff()
         End Try
