@@ -1,4 +1,4 @@
-''' <summary>The cell functions BexGetData, BexSetData (data provider, member keys) and BexGetCellData, worked out by the host through the macro workbook.</summary>
+''' <summary>The cell functions BexGetData, BexSetData (data provider, member keys), BexGetCellData and the old SAPBEX* calls, worked out by the host through the macro workbook.</summary>
 Public Class CellFunctionTests
 
     <Fact>
@@ -46,6 +46,27 @@ Public Class CellFunctionTests
                     End Function)
         Host.WaitForBackend()
         Assert.Equal("16", CStr(Evaluate("=BexGetCellData(""4KF0000000000000000000002"","""",""DATA_PROVIDER_1"")")))
+    End Sub
+
+    <Fact>
+    Public Sub OldCallsReadTheWorkbookIDAndOpenTheWorkbookByIt()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        WorkbookTests.SaveNewAndClose("Old Call Book")
+        WorkbookTests.OpenFromFavourites("Old Call Book")
+        Dim lID As String = CStr(Evaluate("=SAPBEXgetWorkbookID(""" & Host.OnHost(Function() CStr(Host.App.ActiveWorkbook.Name)) & """)"))
+        Assert.NotEqual("", lID)
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
+        Evaluate("=SAPBEXreadWorkbook(""" & lID & """)")
+        Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(745.75)))
+        Assert.Equal(lID, CStr(Evaluate("=SAPBEXgetWorkbookID(""" & Host.OnHost(Function() CStr(Host.App.ActiveWorkbook.Name)) & """)")))
     End Sub
 
 End Class
