@@ -12,7 +12,7 @@ namespace DataWarehouseServer
         private const string cDeleted = "%DELETE%";
 
         /// <summary>
-        /// The texts of a language: texts.xml with what RSBEX_TEXTS_SET saved (Store kind TEXT, key LANGU|KEY) over it.
+        /// The texts of a language: texts.xml and the R9 messages with what RSBEX_TEXTS_SET saved (Store kind TEXT, key LANGU|KEY) over it.
         /// Rows: KEY (CLASS/OBJECT/KEY), TEXT, DOCU.
         /// </summary>
         private static IEnumerable<Row> Texts(string language)
@@ -20,6 +20,9 @@ namespace DataWarehouseServer
             var texts = new Dictionary<string, Row>(StringComparer.OrdinalIgnoreCase);
             foreach (Row t in Data.Rows("texts").Where(t => string.Equals(t.Text("LANGU"), language, StringComparison.OrdinalIgnoreCase)))
                 texts[t.Text("KEY")] = t;
+            // The query designer's messages (class R9) stand in querydesigner.xml, in every language.
+            foreach (XElement m in (Data.Document("querydesigner") ?? new XElement("QUERYDESIGNER")).Elements("MESSAGE"))
+                texts["MESG/R9/" + (string)m.Attribute("NO")] = new Row { ["KEY"] = "MESG/R9/" + (string)m.Attribute("NO"), ["TEXT"] = (string)m.Attribute("TEXT"), ["DOCU"] = m.Attribute("DOCU") == null ? "" : "X" };
             foreach (string k in Store.Keys("TEXT").Where(k => k.StartsWith(language + "|", StringComparison.OrdinalIgnoreCase)))
             {
                 string key = k.Substring(language.Length + 1), text = (string)Store.Get("TEXT", k);

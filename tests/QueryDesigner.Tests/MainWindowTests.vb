@@ -106,6 +106,17 @@ Public Class MainWindowTests
         Assert.Equal("ZSALES_C1", Designer.App().Query.InfoProvider.Name.Value)
     End Sub
 
+    <Fact>
+    Public Sub OpeningAQueryMissingOnTheServerShowsTheServersMessageText()
+        Designer.App().SyncLoadQuery("ZQD_NOT_THERE")
+        Settle()
+        Dim lTexts As New List(Of String)
+        For Each lMessage As QDbMessage In QDbMessageManager.MessageList
+            lTexts.Add(lMessage.Text)
+        Next
+        Assert.Contains(lTexts, Function(t) t.Contains("Component ZQD_NOT_THERE does not exist"))
+    End Sub
+
     Private Shared Function Check(ByVal iName As String) As Boolean
         Dim lButton As RadioButton = TryCast(Designer.Find(iName), RadioButton)
         If lButton Is Nothing Then Return False
