@@ -426,15 +426,16 @@ namespace DataWarehouseServer
                         add(uid, "COMPDIR", new Row { ["COMPUID"] = uid, ["COMPID"] = name, ["OWNER"] = "ADMIN", ["TIMESTMP"] = "20260101000000", ["TSTPNM"] = "ADMIN" });
                         add(uid, "COMPIC", new Row { ["COMPUID"] = uid, ["GENUNIID"] = uid.Substring(0, 24) + "G", ["INFOCUBE"] = cube.Name, ["IS_MASTER"] = "X" });
                         int n = 0, posn = 0;
+                        string pre = uid.Substring(0, 17) + uid.Substring(21); // the queries' keys differ in their last places only
                         foreach (var area in new[] { Tuple.Create("ROWS", "ROW"), Tuple.Create("COLUMNS", "COL"), Tuple.Create("FREE", "AGG") })
                             foreach (string iobj in NavState.Split(A(q, area.Item1)))
                             {
-                                string sel = uid.Substring(0, 21) + (++n).ToString("D4");
+                                string sel = pre + (++n).ToString("D4");
                                 add(sel, "ELTDIR", new Row { ["ELTUID"] = sel, ["DEFTP"] = "SEL", ["TXTLG"] = Cube.InfoObjectText(iobj), ["DEFAULTTEXT"] = "X" });
                                 add(sel, "SELECT", new Row { ["ELTUID"] = sel, ["IOBJNM"] = iobj, ["SORT"] = "1" });
                                 add(uid, "ELTXREF", new Row { ["SELTUID"] = uid, ["TELTUID"] = sel, ["LAYTP"] = area.Item2, ["POSN"] = ++posn, ["FLAT_POSN"] = 0 });
                             }
-                        string str = uid.Substring(0, 21) + (++n).ToString("D4");
+                        string str = pre + (++n).ToString("D4");
                         add(str, "ELTDIR", new Row { ["ELTUID"] = str, ["DEFTP"] = "STR", ["TXTLG"] = "Key Figures" });
                         add(uid, "ELTXREF", new Row { ["SELTUID"] = uid, ["TELTUID"] = str, ["LAYTP"] = "COL", ["POSN"] = ++posn, ["FLAT_POSN"] = 0 });
                         XElement data = CubeData(cube.Name);
@@ -442,7 +443,7 @@ namespace DataWarehouseServer
                         foreach (KeyFigure kf in cube.KeyFigures)
                         {
                             string kfName = A(data?.Elements("KEYFIGURE").FirstOrDefault(k => A(k, "FIELD") == kf.Field), "IOBJNM");
-                            string mem = uid.Substring(0, 21) + (++n).ToString("D4");
+                            string mem = pre + (++n).ToString("D4");
                             add(mem, "ELTDIR", new Row { ["ELTUID"] = mem, ["DEFTP"] = "SEL", ["TXTLG"] = kf.Text });
                             add(mem, "SELECT", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["SORT"] = "1" });
                             add(mem, "RANGE", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["ENUM"] = 1, ["SELTP"] = "1", ["SIGN"] = "I", ["OPT"] = "EQ", ["LOW"] = kfName == "" ? kf.Field : kfName, ["LOWFLAG"] = "1" });
