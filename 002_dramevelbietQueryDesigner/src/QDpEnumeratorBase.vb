@@ -49,6 +49,8 @@ Friend MustInherit Class QDpEnumeratorBase
             Dim eIsValueAllowed As Boolean = False
             Dim eValuesAllowed As QDcValue = Nothing
 
+            ' The query check's thread uses the same cached list as the UI thread.
+            SyncLock QDgGlobal.ConnectionSync
             eValuesAllowed = ValuesAllowed()
             ' No list means the value is not allowed.
             If Not eValuesAllowed Is Nothing Then
@@ -62,6 +64,7 @@ Friend MustInherit Class QDpEnumeratorBase
                 ' because the base method hands out the same cached instance.
                 eValuesAllowed.Clear()
             End If
+            End SyncLock
             Return eIsValueAllowed
         End Get
     End Property
@@ -71,6 +74,7 @@ Friend MustInherit Class QDpEnumeratorBase
     Public Overrides Function ValuesAllowed() As QDcValue
         ' One list instance is cached per property and cleared and refilled on every call.
         ' Without a characteristic it comes back empty.
+        SyncLock QDgGlobal.ConnectionSync
         If mValuesAllowed Is Nothing Then
             mValuesAllowed = New QDcValue(pCharacteristic, QDgGlobal.DisplayClassAndMethod)
         End If
@@ -80,6 +84,7 @@ Friend MustInherit Class QDpEnumeratorBase
             mValuesAllowed.AddRange(pCharacteristic.Values, True)
         End If
         Return mValuesAllowed
+        End SyncLock
     End Function
 
     ''' <summary>Checks if the selection restriction dialog can be shown</summary>

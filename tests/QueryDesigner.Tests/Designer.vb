@@ -23,8 +23,23 @@ Friend Class Designer
             msApp.MainWindow.Show()
             System.Windows.Forms.Application.DoEvents()
         End If
+        WaitForCheck()
         Return msApp
     End Function
+
+    ''' <summary>
+    ''' Pumps the UI thread until the designer's background query check has ended (it shows its messages through the
+    ''' main window's Invoke, and while it runs the server's messages of a command are not fetched).
+    ''' </summary>
+    Public Shared Sub WaitForCheck()
+        Dim lField As Reflection.FieldInfo = GetType(QDbMessageManager).GetField("mCheckThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Dim lEnd As DateTime = DateTime.Now.AddSeconds(30)
+        Do
+            System.Windows.Forms.Application.DoEvents()
+            Dim lThread As System.Threading.Thread = CType(lField.GetValue(Nothing), System.Threading.Thread)
+            If lThread Is Nothing OrElse lThread.Join(20) OrElse DateTime.Now > lEnd Then Exit Do
+        Loop
+    End Sub
 
     ''' <summary>Runs the named command as a click on its menu item does (the shared command in the current context).</summary>
     Public Shared Sub Execute(ByVal iCommandName As String)
@@ -171,4 +186,17 @@ Friend Class Designer
     Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
         Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
+End Class
+
+''' <summary>The designer session's end: a query check still running is let finish (else the process does not end).</summary>
+<CollectionDefinition("Designer")>
+Public Class DesignerCollection
+    Implements ICollectionFixture(Of DesignerSession)
+End Class
+
+Public Class DesignerSession
+    Implements IDisposable
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Designer.WaitForCheck()
+    End Sub
 End Class

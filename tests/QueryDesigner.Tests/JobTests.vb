@@ -34,6 +34,7 @@ Public Class JobTests
         Designer.App().SyncLoadQuery("ZQD_CHECK_TEST")
         Assert.Equal("ZQD_CHECK_TEST", Designer.App().Query.Name.Value)
         Designer.Execute("Check")
+        Designer.WaitForCheck()
 
         Dim lNumbers As New List(Of Integer)
         For Each lMessage As QDbMessage In QDbMessageManager.MessageList

@@ -1,25 +1,12 @@
-Imports SAP.Connector
-
 ''' <summary>
 ''' The query designer's model loaded from the server stand-in: a query saved there is read back through
 ''' RSZ_X_COMPONENT_GET as the open command does (QDbQuery.Load).
 ''' </summary>
 <Collection("Designer")>
 Public Class QueryLoadTests
-    Implements IDisposable
 
     Public Sub New()
-        Dim lDest As New Destination
-        lDest.AppServerHost = "localhost"
-        lDest.Client = 1
-        lDest.Username = "testuser"
-        lDest.Password = "test1234"
-        lDest.Language = "EN"
-        CommunicationFactory.LogOn(lDest)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        CommunicationFactory.LogOff()
+        Designer.App()
     End Sub
 
     <Fact>
