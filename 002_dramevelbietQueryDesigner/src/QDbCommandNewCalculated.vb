@@ -47,7 +47,7 @@ Friend Class QDbCommandNewCalculated
             ' 0.
             lIndex = lCalculatedKeyfigures.IndexOf(CType(lModel, QDbElement)) + 1
         End If
-        lCalculatedKeyfigure = New QDbCalculatedKeyfigure(True)
+        lCalculatedKeyfigure = New QDbCalculatedKeyfigure()
         lCalculatedKeyfigure.InfoProvider = lInfoProvider
         lCalculatedKeyfigure.Changed = True
         ' The name is generated before the key figure is inserted into the group.

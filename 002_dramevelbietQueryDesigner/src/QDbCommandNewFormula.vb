@@ -55,20 +55,20 @@ Friend Class QDbCommandNewFormula
         ' after that member, so a member at index 3 gives 4.
         If TypeOf (lModel) Is QDbStructure Then
             lParent = lModel
-            lFormula = New QDbStructureMemberFormula(True)
+            lFormula = New QDbStructureMemberFormula()
             lIndex = 0
         ElseIf TypeOf (lModel) Is IQDStructureMember Then
 
             lParent = CType(lModel, IQDStructureMember).ParentStructure
-            lFormula = New QDbStructureMemberFormula(True)
+            lFormula = New QDbStructureMemberFormula()
             lIndex = lParent.UsingIndexOf(lModel) + 1
         ElseIf TypeOf (lModel) Is QDbAreaCellExternal Then
             lParent = lModel
-            lFormula = New QDbCellFormula(True)
+            lFormula = New QDbCellFormula()
         ElseIf TypeOf (lModel) Is QDbAreaCell Then
             ' Normal cells take the row and column source from the cell view, which must be a
             ' QDbViewCellRoot.
-            Dim lNewCellFormula As New QDbCellFormula(True)
+            Dim lNewCellFormula As New QDbCellFormula()
             Dim lView1 As QDbViewCellRoot = CType(lView, QDbViewCellRoot)
             lNewCellFormula.Coordinate1 = lView1.RowSource
             lNewCellFormula.Coordinate2 = lView1.ColumnSource

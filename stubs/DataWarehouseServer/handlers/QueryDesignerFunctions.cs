@@ -520,7 +520,7 @@ namespace DataWarehouseServer
                 .Select(r => new Row { ["ELTUID"] = r.Text("ELTUID"), ["LINE_NUMBER"] = 1, ["TXTLG"] = r.Text("TXTLG") }));
         }
 
-        /// <summary>The variables of masterdata.xml for an InfoObject as VAR and ELTDIR rows (uid = VARUNIID).</summary>
+        /// <summary>The variables of masterdata.xml for an InfoObject as VAR, ELTDIR and COMPDIR rows (uid = VARUNIID).</summary>
         private static void PutMasterVariables(RfcCall call, string iobj, Func<string, bool> typeOk)
         {
             foreach (XElement v in Cube.MasterData.Elements("VARIABLE").Where(v => A(v, "IOBJNM") == iobj))
@@ -534,6 +534,7 @@ namespace DataWarehouseServer
                     ["IOBJNM"] = iobj, ["VPARSEL"] = A(v, "VPARSEL"), ["VARINPUT"] = "X", ["ENTRYTP"] = "1", ["LOW"] = A(v, "VALUE"), ["CONTEXT_FREE"] = "X",
                 });
                 call.Table("C_T_ELTDIR").Add(new Row { ["ELTUID"] = A(v, "VARUNIID"), ["DEFTP"] = "VAR", ["REUSABLE"] = "X", ["TXTLG"] = A(v, "TEXT") });
+                call.Table("C_T_COMPDIR").Add(new Row { ["COMPUID"] = A(v, "VARUNIID"), ["COMPID"] = A(v, "VNAM") });
             }
         }
 
