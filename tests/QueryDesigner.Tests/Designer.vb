@@ -111,11 +111,15 @@ Friend Class Designer
         If mBusy Then Exit Sub
         mBusy = True
         Try
-            If mIndex < mSteps.Length Then
-                If mSteps(mIndex)() Then mIndex += 1
-            Else
-                CloseMessage()()
-            End If
+            ' A step that throws is retried; the time limit below still closes its dialog.
+            Try
+                If mIndex < mSteps.Length Then
+                    If mSteps(mIndex)() Then mIndex += 1
+                Else
+                    CloseMessage()()
+                End If
+            Catch
+            End Try
             If (DateTime.Now - mStart).TotalSeconds > 30 Then
                 mTimer.Stop()
                 For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().ToList()
