@@ -182,7 +182,7 @@ Friend Class QDuPropItemTextBoxNamedObject
 
         If TextValidating = True Then
             If cText = "" Then
-                mProperty.Messages.Clear()
+                If mProperty IsNot Nothing Then mProperty.Messages.Clear()
                 Me.Value = Nothing
 
                 TextValidating = True

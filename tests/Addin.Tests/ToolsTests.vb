@@ -1,4 +1,4 @@
-''' <summary>The query designer started from the add-in's Tools menu on the active query.</summary>
+''' <summary>The query designer started from the add-in's Tools menu on the active query; the user closes it.</summary>
 Public Class ToolsTests
 
     <Fact>
@@ -10,6 +10,8 @@ Public Class ToolsTests
                     End Function)
         Host.WaitForBackend()
         Dim lTitle As String = Nothing
+        Dim lError As String = Nothing
+        Dim lClosed As Boolean = False
         Dim lThread As New Threading.Thread(
             Sub()
                 Dim lUntil As Date = Now.AddSeconds(30)
@@ -18,11 +20,16 @@ Public Class ToolsTests
                     Dim lForms As List(Of Form) = New ArrayList(System.Windows.Forms.Application.OpenForms).Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name <> "HostWindow").ToList()
                     Dim lDesigner As Form = lForms.FirstOrDefault(Function(f) f.Name = "QDfMain" AndAlso f.Text.Contains("Sales by Country"))
                     If lDesigner Is Nothing Then Continue Do
-                    Threading.Thread.Sleep(1000)
                     lTitle = lDesigner.Text
-                    For Each f As Form In New ArrayList(System.Windows.Forms.Application.OpenForms).Cast(Of Form)().Reverse()
-                        If f.GetType().Name <> "HostWindow" Then f.Invoke(Sub() f.Close())
-                    Next
+                    lDesigner.BeginInvoke(Sub() lDesigner.Close())
+                    Do While Now < lUntil AndAlso System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Contains(lDesigner)
+                        Threading.Thread.Sleep(200)
+                        For Each f As Form In New ArrayList(System.Windows.Forms.Application.OpenForms).Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
+                            lError = String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text))
+                            f.BeginInvoke(Sub() f.Close())
+                        Next
+                    Loop
+                    lClosed = Not System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Contains(lDesigner)
                     Exit Do
                 Loop
             End Sub)
@@ -31,6 +38,8 @@ Public Class ToolsTests
         Host.RunMacro("MenuToolsQueryDesigner")
         lThread.Join()
         Assert.Equal("BEx Query Designer - Query: Sales by Country", lTitle)
+        Assert.Null(lError)
+        Assert.True(lClosed)
     End Sub
 
 End Class
