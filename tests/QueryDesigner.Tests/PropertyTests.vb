@@ -1,0 +1,49 @@
+''' <summary>
+''' The properties view of a new query on ZSALES_C1: a property changed through its page's control as the user changes it.
+''' </summary>
+<Collection("Designer")>
+Public Class PropertyTests
+    Implements IDisposable
+
+    ''' <summary>Leaves a new query behind, the changed one dropped (No to saving it).</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim lDriver As New Designer(Designer.Shown("QDfMessageBox"),
+                                    Function()
+                                        Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
+                                        If lNo Is Nothing Then Return False
+                                        lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
+                                        Return True
+                                    End Function)
+        Designer.NewQuery("ZSALES_C1")
+        Designer.WaitForCheck()
+    End Sub
+
+    <Fact>
+    Public Sub DescriptionTypedOnTheQueryPageIsTheQuerysText()
+        Designer.NewQuery("ZSALES_C1")
+        Designer.Execute("PropertiesQuery")
+        Designer.WaitForCheck()
+        Dim lPage As QDuPropPageQuery = All(Designer.App().MainWindow).OfType(Of QDuPropPageQuery)().Single(Function(p) p.Visible)
+        Dim lEdit As TextBox = CType(lPage.oTextBoxDescription.Controls.Find("oEdit", True).Single(), TextBox)
+
+        lEdit.Text = "Sales by country"
+        Raise(lEdit, "OnLeave", EventArgs.Empty)
+        Designer.WaitForCheck()
+
+        Assert.Equal("Sales by country", Designer.App().Query.Text.Value)
+    End Sub
+
+    Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
+        Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
+    End Function
+
+    Private Shared Sub Raise(ByVal iTarget As Object, ByVal iMethod As String, ByVal iArgs As Object)
+        Dim lType As Type = iTarget.GetType()
+        Dim lMethod As Reflection.MethodInfo = Nothing
+        While lMethod Is Nothing
+            lMethod = lType.GetMethod(iMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {iArgs.GetType()}, Nothing)
+            lType = lType.BaseType
+        End While
+        lMethod.Invoke(iTarget, {iArgs})
+    End Sub
+End Class
