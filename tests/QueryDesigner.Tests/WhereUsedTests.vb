@@ -1,0 +1,84 @@
+Imports Syncfusion.Windows.Forms.Tools
+
+''' <summary>
+''' The where-used command on a reusable restricted key figure: the external references, fetched from the server
+''' (RSZ_X_WHERE_USED_LIST_GET) once their node is expanded, show the query that uses it.
+''' </summary>
+<Collection("Designer")>
+Public Class WhereUsedTests
+
+    <Fact>
+    Public Sub WhereUsedListShowsTheQueryThatUsesAReusableKeyFigure()
+        Designer.App()
+        Dim lRkf As New Hashtable, lSubrc As Integer = -1, lGen As String = Nothing
+        Dim lDir As New RSZ_X_ELTDIRTable, lCompDir As New RSZ_X_COMPDIRTable, lCompIc As New RSZ_X_COMPICTable
+        Dim lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
+        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-5", .DEFTP = "SEL", .REUSABLE = "X", .TXTLG = "Revenue Italy"})
+        lCompDir.Add(New RSZ_X_COMPDIR With {.COMPUID = "!VIRTUAL-5", .COMPID = "ZQD_WU_RKF"})
+        lCompIc.Add(New RSZ_X_COMPIC With {.COMPUID = "!VIRTUAL-5", .INFOCUBE = "ZSALES_C1"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!VIRTUAL-5", .IOBJNM = "0COUNTRY"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!VIRTUAL-5", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = "IT", .LOWFLAG = "1"})
+        lRkf.Add(IRZX0.QueryTableName.RszEltDir, lDir)
+        lRkf.Add(IRZX0.QueryTableName.RszCompDir, lCompDir)
+        lRkf.Add(IRZX0.QueryTableName.RszCompIc, lCompIc)
+        lRkf.Add(IRZX0.QueryTableName.RszSelect, lSelect)
+        lRkf.Add(IRZX0.QueryTableName.RszRange, lRange)
+        lRkf.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
+        CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-5", Nothing, Nothing, Nothing, "0000000000", lRkf, lGen, lSubrc)
+        Assert.Equal(0, lSubrc)
+        Dim lRkfUid As String = CType(lRkf(IRZX0.QueryTableName.RszUidServer), RSZ_X_UID_SERVERTable).Cast(Of RSZ_X_UID_SERVER).Single().ACTUAL
+
+        SaveUser("ZQD_WU_REPORT", "Italy report", lRkfUid)
+        SaveUser("ZQD_WU_USER", "Italy overview", lRkfUid)
+
+        Designer.App().SyncLoadQuery("ZQD_WU_USER")
+        Designer.WaitForCheck()
+        Dim lColumns As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.Column)
+        Dim lNode As QDbViewNode = Nodes(lColumns.Root).First(Function(n) n.Text = "Revenue Italy")
+        Front(lNode)
+        lNode.TreeView.SelectedNode = lNode
+        System.Windows.Forms.Application.DoEvents()
+        Designer.Execute("WhereUsed")
+
+        Dim lWhereUsed As QDuHeaderTree = Designer.App().MainWindow.oWhereUsed
+        Dim lExternal As QDbViewNode = Nodes(lWhereUsed.Root).First(Function(n) TypeOf n.ModelObject Is QDbWhereUsedInfo AndAlso CType(n.ModelObject, QDbWhereUsedInfo).Type = QDeWhereUsedType.UsedNodeExternal)
+        lWhereUsed.trvTree.SelectedNode = lExternal
+        lExternal.Expanded = True
+        Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
+        Do
+            System.Windows.Forms.Application.DoEvents()
+        Loop Until Nodes(lWhereUsed.Root).Any(Function(n) n.Text.Contains("Italy report")) OrElse DateTime.Now > lEnd
+
+        Assert.Contains(Nodes(lWhereUsed.Root), Function(n) n.Text.Contains("Italy report"))
+    End Sub
+
+    ''' <summary>Stores a query on ZSALES_C1 whose columns hold the element iUsedUid.</summary>
+    Private Shared Sub SaveUser(ByVal iName As String, ByVal iText As String, ByVal iUsedUid As String)
+        Dim lQuery As New Hashtable, lGen As String = Nothing, lSubrc As Integer = -1
+        Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lCompDir As New RSZ_X_COMPDIRTable, lCompIc As New RSZ_X_COMPICTable
+        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-1", .DEFTP = "REP", .REUSABLE = "X", .TXTLG = iText})
+        lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!VIRTUAL-1", .TELTUID = iUsedUid, .LAYTP = "COL", .POSN = "1", .FLAT_POSN = "0"})
+        lCompDir.Add(New RSZ_X_COMPDIR With {.COMPUID = "!VIRTUAL-1", .COMPID = iName})
+        lCompIc.Add(New RSZ_X_COMPIC With {.COMPUID = "!VIRTUAL-1", .INFOCUBE = "ZSALES_C1"})
+        lQuery.Add(IRZX0.QueryTableName.RszEltDir, lDir)
+        lQuery.Add(IRZX0.QueryTableName.RszEltXRef, lXRef)
+        lQuery.Add(IRZX0.QueryTableName.RszCompDir, lCompDir)
+        lQuery.Add(IRZX0.QueryTableName.RszCompIc, lCompIc)
+        lQuery.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
+        CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-1", Nothing, Nothing, Nothing, "0000000000", lQuery, lGen, lSubrc)
+        Assert.Equal(0, lSubrc)
+    End Sub
+
+    Private Shared Function Nodes(ByVal iNode As TreeNodeAdv) As IEnumerable(Of QDbViewNode)
+        Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n))).ToList()
+    End Function
+
+    Private Shared Sub Front(ByVal iNode As TreeNodeAdv)
+        Dim lPage As Control = iNode.TreeView
+        While Not TypeOf lPage Is TabPage
+            lPage = lPage.Parent
+        End While
+        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+End Class
