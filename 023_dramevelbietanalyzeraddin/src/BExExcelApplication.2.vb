@@ -317,6 +317,7 @@ Partial Public Class BExExcelApplication
                         ElseIf lWorkbook.CustomDocumentProperties.Item("BExAnalyzer_OldName").Value = Me.pWorkbookName Then
                             ' Workbook was re-Named via SaveAs
                             BExShape.ChangeKeys(Me.pWorkbookName, lWorkbook.Name)
+                            If psDic(Me.pWorkbookName) Is Me Then psDic.Remove(Me.pWorkbookName) : psDic(lWorkbook.Name) = Me
                             Me.pWorkbookName = lWorkbook.Name
                             Me.pAdjustName = False
                             Exit For
@@ -336,6 +337,7 @@ Partial Public Class BExExcelApplication
                         If lWorkbook.CustomDocumentProperties.Item("BExAnalyzer_OldName").Value = Me.pWorkbookName Then
                             ' Workbook was re-Named via SaveAs
                             BExShape.ChangeKeys(Me.pWorkbookName, lWorkbook.Name)
+                            If psDic(Me.pWorkbookName) Is Me Then psDic.Remove(Me.pWorkbookName) : psDic(lWorkbook.Name) = Me
 
                             Me.pWorkbookName = lWorkbook.Name
                             Me.pAdjustName = False

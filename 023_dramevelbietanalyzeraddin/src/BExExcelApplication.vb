@@ -110,14 +110,14 @@ Public Shared ReadOnly Property BExApplication(ByVal iName As String) As BExExce
             Dim bx As BExExcelApplication
 
             ' first supposing that the seeked BExApp will be the first of the list, being so recently in it...
-            For Each bx In psDic.Values
+            For Each bx In New ArrayList(psDic.Values)
                 ' A pending rename is resolved by reusing the instance whose workbook already
                 ' carries the requested name and has custom document properties. It is
-                ' re-keyed from the name stored in "BExAnalyzer_OldName" to the new name. The
-                ' loop is left at once after changing psDic.
+                ' re-keyed from the name stored in "BExAnalyzer_OldName" to the new name
+                ' (reading WorkbookName may have moved it already).
                 If (bx.WorkbookName = iName) AndAlso (bx.Workbook.CustomDocumentProperties.count > 0) Then
-                    psDic.Remove(bx.Workbook.CustomDocumentProperties.Item("BExAnalyzer_OldName").Value)
-                    psDic.Add(iName, bx)
+                    If psDic(bx.Workbook.CustomDocumentProperties.Item("BExAnalyzer_OldName").Value) Is bx Then psDic.Remove(bx.Workbook.CustomDocumentProperties.Item("BExAnalyzer_OldName").Value)
+                    psDic(iName) = bx
                     Return bx
                 End If
             Next
