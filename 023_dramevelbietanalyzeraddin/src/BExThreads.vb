@@ -637,8 +637,9 @@ Friend NotInheritable Class BExThreads
 
         Public Overrides Sub Execute()
             Try
+                Dim lAxis As dramevel.bi.et.analyzer.api.BExDimension.BExAxis = pFilters.Dimension.Axis
                 pFilters.SetFilterValues(pValues, True)
-                pDrillDimension.Expand(dramevel.bi.et.analyzer.api.BExDimension.BExAxis.biw_Filter)
+                pDrillDimension.Expand(lAxis)
             Catch ex As Exception
                 BExXMessage.RaiseXMessage(ex)
             End Try

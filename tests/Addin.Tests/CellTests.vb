@@ -62,7 +62,7 @@ Public Class CellTests
     ''' Right-click on the cell without the popup: builds the grid's context menu as the right-click does and runs the
     ''' entry with the text as ShowContextMenu runs the entry that TrackPopupMenu (user32) would return.
     ''' </summary>
-    Private Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String)
+    Private Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String, Optional ByVal iCaption As String = Nothing)
         Host.OnHost(Function()
                         Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
                         Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
@@ -70,7 +70,7 @@ Public Class CellTests
                         Dim lMenu As Object = Activator.CreateInstance(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemGridContextMenu"), lFlags, Nothing, {lGrid}, Nothing)
                         lMenu.GetType().GetMethod("BuildMenu", lFlags).Invoke(lMenu, {Host.App.ActiveSheet.Range(iAddress).Areas})
                         Dim lEntries As ArrayList = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu").GetField("pMenuDefList", lFlags).GetValue(lMenu)
-                        Dim lCommand As Object = (From e As Object In lEntries Where e.Text = iText Select e.Command).First()
+                        Dim lCommand As Object = (From e As Object In lEntries.Cast(Of Object)().SkipWhile(Function(c) iCaption IsNot Nothing AndAlso c.Text <> iCaption) Where e.Text = iText Select e.Command).First()
                         Dim lThreads As Type = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
                         If Not lCommand.UserInteractionThread Then lCommand = Activator.CreateInstance(lThreads.GetNestedType("ProcessExecuteAndRenderExecuter"), {lGrid.Application, lCommand})
                         Return lThreads.GetMethod("Execute", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, {lCommand})
@@ -84,6 +84,57 @@ Public Class CellTests
         Host.WaitForBackend()
         Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
         Assert.Equal("Revenue", Host.OnHost(Function() Host.App.ActiveSheet.Range("A2").Value))
+    End Sub
+
+    Private Shared Function Column(ByVal iColumn As String, ByVal iRows As Integer) As String
+        Return Host.OnHost(Function() String.Join(",", Enumerable.Range(1, iRows).Select(Function(r) CStr(Host.App.ActiveSheet.Range(iColumn & r).Value))))
+    End Function
+
+    <Fact>
+    Public Sub DrillAcrossFromTheContextMenuAndBackTurnTheGrid()
+        OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A2", "Drill Calendar Year across")
+        Host.WaitForBackend()
+        Assert.Equal("Country,Germany,Germany,France", Column("A", 4))
+        Assert.Equal("Calendar Year,2025,2026,2025", Column("B", 4))
+        ChooseInContextMenu("B2", "Back")
+        Host.WaitForBackend()
+        Assert.Equal("Country,Germany,France", Column("A", 3))
+        Assert.Equal("Revenue,200.5,135.25", Column("B", 3))
+    End Sub
+
+    <Fact>
+    Public Sub FilterFromTheContextMenuKeepsTheValueAndRemoveFilterBringsTheOthersBack()
+        OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A3", "&Keep Filter Value")
+        Host.WaitForBackend()
+        Assert.Equal("Country,France,Overall Result,", Column("A", 4))
+        ChooseInContextMenu("A2", "Remove Filter")
+        Host.WaitForBackend()
+        Assert.Equal("Country,Germany,France,Italy", Column("A", 4))
+    End Sub
+
+    <Fact>
+    Public Sub FilterAndDrillDownFromTheContextMenuThenRemoveDrilldownKeepsTheFilter()
+        OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A3", "Calendar Year", "Filter and Drill Down")
+        Host.WaitForBackend()
+        Assert.Equal("Calendar Year,2025,2026,Overall Result", Column("A", 4))
+        Assert.Equal("Revenue,95.25,40,135.25", Column("B", 4))
+        ChooseInContextMenu("A2", "Remove Drilldown")
+        Host.WaitForBackend()
+        Assert.Equal("Revenue,135.25", Column("A", 2))
+    End Sub
+
+    <Fact>
+    Public Sub SortFromTheContextMenuOrdersTheRows()
+        OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A2", "Sort Descending by Key")
+        Host.WaitForBackend()
+        Assert.Equal("Country,United States,Italy,France,Germany,Overall Result", Column("A", 6))
+        ChooseInContextMenu("A2", "Sort Ascending by Text")
+        Host.WaitForBackend()
+        Assert.Equal("Country,France,Germany,Italy,United States,Overall Result", Column("A", 6))
     End Sub
 
     <Fact>

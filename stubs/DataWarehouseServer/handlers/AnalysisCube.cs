@@ -326,7 +326,7 @@ namespace DataWarehouseServer
             return children.SelectMany(c => Leaves(h, (string)c.Attribute("KEY"))).ToList();
         }
 
-        /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result.</summary>
+        /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result; an empty axis has one empty tuple (the totals).</summary>
         private List<List<Member>> Tuples(Cube cube, NavState state, List<string> axis, List<XElement> facts)
         {
             var tuples = new List<List<Member>> { new List<Member>() };
@@ -343,7 +343,7 @@ namespace DataWarehouseServer
                 }
                 tuples = next;
             }
-            return tuples.Where(t => t.Count > 0).ToList();
+            return axis.Count == 0 ? tuples : tuples.Where(t => t.Count > 0).ToList();
         }
 
         private IEnumerable<Member> Members(Cube cube, NavState state, string iobj, List<XElement> facts)
