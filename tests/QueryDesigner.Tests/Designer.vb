@@ -187,9 +187,54 @@ Friend Class Designer
     Public Shared Message As String = ""
 
 
-    Private Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
+    Public Shared Function All(ByVal iControl As Control) As IEnumerable(Of Control)
         Return iControl.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
+
+    Public Shared Function Nodes(ByVal iNode As Syncfusion.Windows.Forms.Tools.TreeNodeAdv) As IEnumerable(Of QDbViewNode)
+        Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n))).ToList()
+    End Function
+
+    ''' <summary>Brings the tab holding the node's tree to the front.</summary>
+    Public Shared Sub Front(ByVal iNode As Syncfusion.Windows.Forms.Tools.TreeNodeAdv)
+        Dim lPage As Control = iNode.TreeView
+        While Not TypeOf lPage Is TabPage
+            lPage = lPage.Parent
+        End While
+        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>Selects the node as a click on it does (its tab in front).</summary>
+    Public Shared Sub SelectNode(ByVal iNode As QDbViewNode)
+        Front(iNode)
+        iNode.TreeView.SelectedNode = iNode
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    ''' <summary>Calls the control's protected event method (OnX) as its own event handling does.</summary>
+    Public Shared Sub Raise(ByVal iTarget As Object, ByVal iMethod As String, ByVal iArgs As Object)
+        Dim lType As Type = iTarget.GetType()
+        Dim lMethod As Reflection.MethodInfo = Nothing
+        While lMethod Is Nothing
+            lMethod = lType.GetMethod(iMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {iArgs.GetType()}, Nothing)
+            lType = lType.BaseType
+        End While
+        lMethod.Invoke(iTarget, {iArgs})
+    End Sub
+
+    ''' <summary>Leaves a new query behind, a changed one dropped as the user does (No to saving it).</summary>
+    Public Shared Sub DiscardQuery()
+        Dim lDriver As New Designer(Shown("QDfMessageBox"),
+                                    Function()
+                                        Dim lNo As Button = TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
+                                        If lNo Is Nothing Then Return False
+                                        lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
+                                        Return True
+                                    End Function)
+        NewQuery("ZSALES_C1")
+        WaitForCheck()
+    End Sub
 End Class
 
 ''' <summary>The designer session's end: a query check still running is let finish (else the process does not end).</summary>

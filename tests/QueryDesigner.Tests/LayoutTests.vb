@@ -8,19 +8,9 @@ Imports Syncfusion.Windows.Forms.Tools
 Public Class LayoutTests
     Implements IDisposable
 
-    ''' <summary>Leaves a new query behind, the changed one dropped as the user does (No to saving it).</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim lDriver As New Designer(Designer.Shown("QDfMessageBox"), AddressOf AnswerNo)
-        Designer.NewQuery("ZSALES_C1")
-        Settle()
+        Designer.DiscardQuery()
     End Sub
-
-    Private Shared Function AnswerNo() As Boolean
-        Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
-        If lNo Is Nothing Then Return False
-        lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
-        Return True
-    End Function
 
     <Fact>
     Public Sub CharacteristicsAndKeyFiguresDraggedToRowsColumnsAndFilter()
@@ -50,10 +40,10 @@ Public Class LayoutTests
         Designer.NewQuery("ZSALES_C1")
         Dim lRows As QDuHeaderTree = Tree(QDeAreaType.Row)
 
-        SelectNode(lRows.Root)
+        Designer.SelectNode(lRows.Root)
         Run("NewStructure")
         Dim lStructure As QDbStructure = Assert.IsType(Of QDbStructure)(Assert.Single(Designer.App().Query.Sheet.Rows.Using.Cast(Of QDbElement)()))
-        SelectNode(Nodes(lRows.Root).Single(Function(n) n.ModelObject Is lStructure))
+        Designer.SelectNode(Designer.Nodes(lRows.Root).Single(Function(n) n.ModelObject Is lStructure))
         Run("NewSelection")
 
         Assert.IsType(Of QDbStructureMemberSelection)(Assert.Single(lStructure.Using.Cast(Of QDbElement)()))
@@ -67,7 +57,7 @@ Public Class LayoutTests
         Drag(Node(Tree(QDeAreaType.InfoProvider), "Quantity"))
         DropOn(Node(Tree(QDeAreaType.Column), "Revenue"))
 
-        SelectNode(Node(Tree(QDeAreaType.Column), "Revenue"))
+        Designer.SelectNode(Node(Tree(QDeAreaType.Column), "Revenue"))
         Run("RemoveModelObject")
 
         Assert.Equal({"Quantity"}, Texts(Designer.App().Query.Sheet.Columns.Using.Cast(Of QDbElement)().Single()))
@@ -85,7 +75,7 @@ Public Class LayoutTests
         Redo()
         Assert.Equal({"0COUNTRY"}, Texts(lRows))
 
-        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Designer.SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
         Run("RemoveModelObject")
         Assert.Empty(Texts(lRows))
         Undo()
@@ -99,34 +89,26 @@ Public Class LayoutTests
         DropOn(Tree(QDeAreaType.Row).Root)
         Dim lQuery As QDbQuery = Designer.App().Query
 
-        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Designer.SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
         Run("Copy")
-        SelectNode(Tree(QDeAreaType.FilterSpace).Root)
+        Designer.SelectNode(Tree(QDeAreaType.FilterSpace).Root)
         Run("Paste")
         Assert.Equal({"0COUNTRY"}, Texts(lQuery.Filter.FilterSpace))
         Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Rows))
 
-        SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
+        Designer.SelectNode(Node(Tree(QDeAreaType.Row), "Country"))
         Run("Cut")
-        SelectNode(Tree(QDeAreaType.Column).Root)
+        Designer.SelectNode(Tree(QDeAreaType.Column).Root)
         Run("Paste")
         Assert.Empty(Texts(lQuery.Sheet.Rows))
         Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Columns))
-    End Sub
-
-    ''' <summary>Selects the node as a click on it does (its tab in front).</summary>
-    Private Shared Sub SelectNode(ByVal iNode As QDbViewNode)
-        Front(iNode)
-        iNode.TreeView.SelectedNode = iNode
-        System.Windows.Forms.Application.DoEvents()
-        Assert.Same(iNode, Designer.App().CurrentCommandManager.CurrentCommandContext.FirstView)
     End Sub
 
     ''' <summary>Runs the command as its menu item does, which only an enabled command offers.</summary>
     Private Shared Sub Run(ByVal iCommand As String)
         Assert.True(QDbApplicationData.Commands().Item(iCommand).Enabled, iCommand & " is disabled")
         Designer.Execute(iCommand)
-        Settle()
+        Designer.WaitForCheck()
     End Sub
 
     ''' <summary>Picks the newest entry of the undo list (the undo button offers it only to debug users).</summary>
@@ -141,7 +123,7 @@ Public Class LayoutTests
     Private Shared Sub Pick(ByVal iList As Syncfusion.Windows.Forms.Tools.XPMenus.ListBarItem)
         Assert.NotEmpty(iList.ChildCaptions)
         GetType(Syncfusion.Windows.Forms.Tools.XPMenus.BarItem).GetMethod("Clicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(iList, {0})
-        Settle()
+        Designer.WaitForCheck()
     End Sub
 
     Private Shared Function Texts(ByVal iElement As QDbElement) As String()
@@ -153,11 +135,7 @@ Public Class LayoutTests
     End Function
 
     Private Shared Function Node(ByVal iTree As QDuHeaderTree, ByVal iText As String) As QDbViewNode
-        Return Nodes(iTree.Root).First(Function(n) n.Text = iText)
-    End Function
-
-    Private Shared Function Nodes(ByVal iNode As TreeNodeAdv) As IEnumerable(Of QDbViewNode)
-        Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n)))
+        Return Designer.Nodes(iTree.Root).First(Function(n) n.Text = iText)
     End Function
 
     ''' <summary>Starts a drag of the node as its tree does once the mouse moves with the button down.</summary>
@@ -166,7 +144,7 @@ Public Class LayoutTests
         lTree.trvTree.SelectedNode = iNode
         System.Windows.Forms.Application.DoEvents()
         Dim lArgs As New QDaDragDropEventArgs(lTree.SelectedViewNodes(True), MouseButtons.Left)
-        Raise(lTree, "OnItemDrag", lArgs)
+        Designer.Raise(lTree, "OnItemDrag", lArgs)
         msDragged = {CType(iNode, TreeNodeAdv)}
         msEffects = lArgs.AllowedDragDropEffects
     End Sub
@@ -179,51 +157,23 @@ Public Class LayoutTests
     ''' </summary>
     Private Shared Sub DropOn(ByVal iTarget As QDbViewNode)
         Dim lTree As QDiTree = CType(iTarget.TreeView, QDiTree)
-        Front(iTarget)
+        Designer.Front(iTarget)
         Dim lBounds As Rectangle = iTarget.Bounds
         Dim lPoint As Point = lTree.PointToScreen(If(lBounds.IsEmpty, New Point(2, lTree.ClientSize.Height - 2), New Point(lBounds.Left + 2, lBounds.Bottom - 2)))
         Dim lData As New DataObject(msDragged)
         Dim lOver As DragEventArgs = Nothing
         For i As Integer = 1 To 2
             lOver = New DragEventArgs(lData, 0, lPoint.X, lPoint.Y, msEffects, DragDropEffects.None)
-            Raise(lTree, "OnDragOver", lOver)
+            Designer.Raise(lTree, "OnDragOver", lOver)
         Next
         If lOver.Effect <> DragDropEffects.None Then
-            Raise(lTree, "OnDragDrop", New DragEventArgs(lData, 0, lPoint.X, lPoint.Y, msEffects, lOver.Effect))
+            Designer.Raise(lTree, "OnDragDrop", New DragEventArgs(lData, 0, lPoint.X, lPoint.Y, msEffects, lOver.Effect))
         End If
         System.Windows.Forms.Application.DoEvents()
-        Settle()
-    End Sub
-
-    Private Shared Sub Front(ByVal iNode As TreeNodeAdv)
-        Dim lPage As Control = iNode.TreeView
-        While Not TypeOf lPage Is TabPage
-            lPage = lPage.Parent
-        End While
-        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
-        System.Windows.Forms.Application.DoEvents()
+        Designer.WaitForCheck()
     End Sub
 
     Private Shared Function HeaderTree(ByVal iNode As TreeNodeAdv) As QDuHeaderTree
         Return Designer.Trees().Single(Function(t) t.trvTree Is iNode.TreeView)
     End Function
-
-    Private Shared Sub Raise(ByVal iTarget As Object, ByVal iMethod As String, ByVal iArgs As Object)
-        Dim lType As Type = iTarget.GetType()
-        Dim lMethod As Reflection.MethodInfo = Nothing
-        While lMethod Is Nothing
-            lMethod = lType.GetMethod(iMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, {iArgs.GetType()}, Nothing)
-            lType = lType.BaseType
-        End While
-        lMethod.Invoke(iTarget, {iArgs})
-    End Sub
-
-    ''' <summary>Lets the query check that a change starts finish (it reports to the window through the UI thread).</summary>
-    Private Shared Sub Settle()
-        Dim lThread As Threading.Thread = CType(GetType(QDbMessageManager).GetField("mCheckThread", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), Threading.Thread)
-        While lThread IsNot Nothing AndAlso lThread.IsAlive
-            System.Windows.Forms.Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
 End Class

@@ -34,22 +34,22 @@ Public Class WhereUsedTests
         Designer.App().SyncLoadQuery("ZQD_WU_USER")
         Designer.WaitForCheck()
         Dim lColumns As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.Column)
-        Dim lNode As QDbViewNode = Nodes(lColumns.Root).First(Function(n) n.Text = "Revenue Italy")
-        Front(lNode)
+        Dim lNode As QDbViewNode = Designer.Nodes(lColumns.Root).First(Function(n) n.Text = "Revenue Italy")
+        Designer.Front(lNode)
         lNode.TreeView.SelectedNode = lNode
         System.Windows.Forms.Application.DoEvents()
         Designer.Execute("WhereUsed")
 
         Dim lWhereUsed As QDuHeaderTree = Designer.App().MainWindow.oWhereUsed
-        Dim lExternal As QDbViewNode = Nodes(lWhereUsed.Root).First(Function(n) TypeOf n.ModelObject Is QDbWhereUsedInfo AndAlso CType(n.ModelObject, QDbWhereUsedInfo).Type = QDeWhereUsedType.UsedNodeExternal)
+        Dim lExternal As QDbViewNode = Designer.Nodes(lWhereUsed.Root).First(Function(n) TypeOf n.ModelObject Is QDbWhereUsedInfo AndAlso CType(n.ModelObject, QDbWhereUsedInfo).Type = QDeWhereUsedType.UsedNodeExternal)
         lWhereUsed.trvTree.SelectedNode = lExternal
         lExternal.Expanded = True
         Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
         Do
             System.Windows.Forms.Application.DoEvents()
-        Loop Until Nodes(lWhereUsed.Root).Any(Function(n) n.Text.Contains("Italy report")) OrElse DateTime.Now > lEnd
+        Loop Until Designer.Nodes(lWhereUsed.Root).Any(Function(n) n.Text.Contains("Italy report")) OrElse DateTime.Now > lEnd
 
-        Assert.Contains(Nodes(lWhereUsed.Root), Function(n) n.Text.Contains("Italy report"))
+        Assert.Contains(Designer.Nodes(lWhereUsed.Root), Function(n) n.Text.Contains("Italy report"))
     End Sub
 
     ''' <summary>Stores a query on ZSALES_C1 whose columns hold the element iUsedUid.</summary>
@@ -67,18 +67,5 @@ Public Class WhereUsedTests
         lQuery.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
         CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-1", Nothing, Nothing, Nothing, "0000000000", lQuery, lGen, lSubrc)
         Assert.Equal(0, lSubrc)
-    End Sub
-
-    Private Shared Function Nodes(ByVal iNode As TreeNodeAdv) As IEnumerable(Of QDbViewNode)
-        Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n))).ToList()
-    End Function
-
-    Private Shared Sub Front(ByVal iNode As TreeNodeAdv)
-        Dim lPage As Control = iNode.TreeView
-        While Not TypeOf lPage Is TabPage
-            lPage = lPage.Parent
-        End While
-        CType(lPage.Parent, TabControl).SelectedTab = CType(lPage, TabPage)
-        System.Windows.Forms.Application.DoEvents()
     End Sub
 End Class
