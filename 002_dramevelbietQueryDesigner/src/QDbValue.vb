@@ -67,6 +67,13 @@ Friend Class QDbValue
 #End Region ' Constructors
 
 #Region " Properties"
+    ''' <summary>The default of Text (found by its name, see QDpPropertyBase.CanProvideDefault): a value without a text shows its key.</summary>
+    Private ReadOnly Property TextDefault() As String
+        Get
+            Return Name
+        End Get
+    End Property
+
     Public Overrides ReadOnly Property LowHighFlag() As QDeLowHighFlag
         Get
             If mIsConstantValue Then

@@ -3,7 +3,8 @@ Option Strict On
 
 ''' <summary>
 ''' A property holding the UID of a member of a structure; the members of that structure are the
-''' values allowed.
+''' values allowed. Without a structure of its own (a new condition line) it restricts nothing and
+''' leaves the shared provider to the editor that points it at a structure.
 ''' </summary>
 Friend Class QDpStructureMember
     Inherits QDpEnumeratorBase
@@ -13,7 +14,7 @@ Friend Class QDpStructureMember
     Private mStructure As QDbStructure
 
     Protected Overrides Sub Init()
-        pValuesAllowedRestricted = True
+        pValuesAllowedRestricted = False
         pCharacteristic = QDmMetaBase.MetaStructure
     End Sub
 
@@ -27,11 +28,12 @@ Friend Class QDpStructureMember
         End Get
         Set(ByVal Value As QDbStructure)
             mStructure = Value
+            pValuesAllowedRestricted = Value IsNot Nothing
         End Set
     End Property
 
     Public Overrides Function ValuesAllowed() As QDcValue
-        QDmMetaBase.MetaStructure.Structure = mStructure
+        If mStructure IsNot Nothing Then QDmMetaBase.MetaStructure.Structure = mStructure
         Return MyBase.ValuesAllowed()
     End Function
 

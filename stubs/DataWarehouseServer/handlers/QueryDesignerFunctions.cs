@@ -447,7 +447,7 @@ namespace DataWarehouseServer
                             add(mem, "ELTDIR", new Row { ["ELTUID"] = mem, ["DEFTP"] = "SEL", ["TXTLG"] = kf.Text });
                             add(mem, "SELECT", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["SORT"] = "1" });
                             add(mem, "RANGE", new Row { ["ELTUID"] = mem, ["IOBJNM"] = Cube.Structure, ["ENUM"] = 1, ["SELTP"] = "1", ["SIGN"] = "I", ["OPT"] = "EQ", ["LOW"] = kfName == "" ? kf.Field : kfName, ["LOWFLAG"] = "1" });
-                            add(str, "ELTXREF", new Row { ["SELTUID"] = str, ["TELTUID"] = mem, ["LAYTP"] = "", ["POSN"] = ++m, ["FLAT_POSN"] = 0 });
+                            add(str, "ELTXREF", new Row { ["SELTUID"] = str, ["TELTUID"] = mem, ["LAYTP"] = "NIL", ["POSN"] = ++m, ["FLAT_POSN"] = 0 });
                         }
                         foreach (var x in e) Store.Put(cElements, x.Key, x.Value);
                     }
@@ -602,7 +602,7 @@ namespace DataWarehouseServer
             {
                 Cube cube = Cube.Find(name);
                 if (cube == null) { Message(session, "101", name); continue; }
-                var known = new HashSet<string>(InfoObjects(cube).Select(r => r.Text("IOBJNM"))) { Cube.Structure, "1CUDIM", "" };
+                var known = new HashSet<string>(InfoObjects(cube).Select(r => r.Text("IOBJNM"))) { Cube.Structure, "1CUDIM", "1CONDITION", "1EXCEPTION", "" };
                 foreach (Row r in T("SELECT").Concat(T("RANGE")))
                     if (!known.Contains(r.Text("IOBJNM")) && !known.Contains(Regex.Replace(r.Text("IOBJNM"), "__.*$", ""))) Message(session, "105", r.Text("IOBJNM"), name);
                 foreach (Row r in T("RANGE").Where(r => r.Text("LOWFLAG") == "1" && r.Text("LOW") != "" && cube.Fields.ContainsKey(r.Text("IOBJNM"))))

@@ -1,0 +1,91 @@
+''' <summary>
+''' Conditions and exceptions of a stored query: created by their commands, a line added in their editor as the user adds
+''' it (OK), the query saved under a new name and opened again.
+''' </summary>
+<Collection("Designer")>
+Public Class ConditionTests
+
+    <Fact>
+    Public Sub ConditionWithALineIsSavedWithTheQueryAndOpensAgain()
+        Dim lCondition As QDbCondition = CType(NewWithLine("NewCondition", Designer.App().Query.Conditions, Pick("oStructure1", "Revenue")), QDbCondition)
+        Dim lLine As QDbConditionLine = lCondition.ConditionLines.Cast(Of QDbConditionLine)().Single()
+        Assert.Equal("Revenue", CType(QDgGlobal.Elements(lLine.StructureMember1.Value), QDbElement).Text.Value)
+
+        SaveAndOpen("ZQD_COND")
+        lLine = Designer.App().Query.Conditions.Using.OfType(Of QDbCondition)().Single().ConditionLines.Cast(Of QDbConditionLine)().Single()
+        Assert.Equal("GT", lLine.Operator.Value)
+        Assert.Equal("100", lLine.Low.Value.Name)
+    End Sub
+
+    <Fact>
+    Public Sub ExceptionWithAnAlertLevelIsSavedWithTheQueryAndOpensAgain()
+        Dim lException As QDbException = CType(NewWithLine("NewException", Designer.App().Query.Exceptions, Pick("oLevel", "Bad 1")), QDbException)
+        Assert.Single(lException.ExceptionValues.Cast(Of QDbExceptionValue)())
+
+        SaveAndOpen("ZQD_EXC")
+        Dim lValue As QDbExceptionValue = Designer.App().Query.Exceptions.Using.OfType(Of QDbException)().Single().ExceptionValues.Cast(Of QDbExceptionValue)().Single()
+        Assert.Equal("07", lValue.AlertLevel.Value)
+        Assert.Equal("GT", lValue.OperatorValue.Value)
+        Assert.Equal("100", lValue.LowValue.Value.Name)
+    End Sub
+
+    ''' <summary>
+    ''' Opens ZSALES_Q001, runs the new-command with the area's root selected, and in the new element's editor adds a line
+    ''' (the given pick, operator Greater than, value 100), OK; returns the new element.
+    ''' </summary>
+    Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iArea As QDbArea, ByVal iPick As Func(Of Boolean)) As QDbElement
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lArea As QDeAreaType = If(iCommand = "NewCondition", QDeAreaType.Condition, QDeAreaType.Exception)
+        If Not Designer.Trees().Any(Function(t) t.DisplayContext.AreaType = lArea) Then Designer.Execute(If(lArea = QDeAreaType.Condition, "ViewConditions", "ViewExceptions"))
+        Dim lTree As QDuHeaderTree = Designer.Trees().First(Function(t) t.DisplayContext.AreaType = lArea)
+        lTree.trvTree.SelectedNode = lTree.Root
+        Designer.Execute(iCommand)
+        Dim lElement As QDbElement = CType(If(lArea = QDeAreaType.Condition, Designer.App().Query.Conditions, Designer.App().Query.Exceptions).Using(0), QDbElement)
+
+        Designer.App().CurrentCommandManager.CalculateContext(lElement)
+        Dim lDriver As New Designer(Designer.Shown("QDfEditVariable"), Designer.Click("oNew"), iPick, Pick("oOperator", "GT"), Enter("oValueFrom", "100"),
+                                    Designer.Click("oAdd"), Designer.Click("oOK"))
+        Designer.Execute("EditElement")
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Return lElement
+    End Function
+
+    ''' <summary>Saves the query under a new name (save-as dialog), drops it (No to saving changes) and opens the saved one.</summary>
+    Private Shared Sub SaveAndOpen(ByVal iName As String)
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", iName), Designer.Click("btnOK"))
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+        Designer.Execute("SaveAsQuery")
+        Assert.True(lDriver.Done, lDriver.ToString())
+        lDriver = New Designer(Function()
+                                   Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
+                                   If lNo Is Nothing Then Return False
+                                   lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
+                                   Return True
+                               End Function)
+        Designer.NewQuery("ZSALES_C1")
+        Designer.App().SyncLoadQuery(iName)
+        Assert.Equal(iName, Designer.App().Query.Name.Value)
+    End Sub
+
+    ''' <summary>Step: picks the entry with this key or text in the drop-down of the editor's field.</summary>
+    Private Shared Function Pick(ByVal iField As String, ByVal iKey As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lBox As ComboBox = Designer.Find(iField).Controls.Find("oDropDown", True).OfType(Of ComboBox)().Single()
+                   Dim lItem As Object = lBox.Items.OfType(Of IQDNamedObject)().FirstOrDefault(Function(i) i.Key = iKey OrElse i.ToString() = iKey)
+                   If lItem Is Nothing Then Return False
+                   lBox.SelectedItem = lItem
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: types the text into the editor's field and moves on to the Add button (the field takes its value as it is left).</summary>
+    Private Shared Function Enter(ByVal iField As String, ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lEdit As TextBox = Designer.Find(iField).Controls.Find("oEdit", True).OfType(Of TextBox)().Single()
+                   lEdit.Focus()
+                   lEdit.Text = iText
+                   lEdit.FindForm().ActiveControl = Designer.Find("oAdd")
+                   Return True
+               End Function
+    End Function
+End Class
