@@ -46,7 +46,8 @@ Friend Class QDbViewManager
             If (Not lView.RedisplayControl Is Nothing) Then
                 ' view is drawn, not disposed
                 ' add change details
-                lDisplayContext.RedisplayDetails = lDisplayContext.RedisplayDetails.Merge(iChangeDetails)
+                ' No details (hidden or hierarchy-active flag changed) mean all changed, as the setter takes Nothing.
+                lDisplayContext.RedisplayDetails = If(iChangeDetails Is Nothing, Nothing, lDisplayContext.RedisplayDetails.Merge(iChangeDetails))
 
                 ' queue the view for redisplay
                 If msNeedRefresh.Contains(lView) Then

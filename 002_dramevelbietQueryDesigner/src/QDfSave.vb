@@ -341,9 +341,9 @@ Partial Friend Class QDfSave
 
         If iOk Then
             mOk = True
-            ' Hide ends ShowDialog but keeps the text boxes alive for Save to read. A failed check
-            ' leaves the dialog open.
-            Me.Hide()
+            ' The dialog result ends ShowDialog but keeps the text boxes alive for Save to read (Hide
+            ' left the windows below disabled under Mono). A failed check leaves the dialog open.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End If
     End Sub
 
