@@ -20,6 +20,8 @@ Namespace Excel
         Friend ReadOnly BookList As New List(Of Workbook)
         Friend MacroBook As Workbook
         Friend BookCounter As Integer
+        ''' <summary>The workbook the host started with, while the user has not changed it.</summary>
+        Friend StartBook As Workbook
         Friend Host As IHostWindow
         Friend HostHandle As Integer
         Friend SelectedShape As Shape
@@ -241,11 +243,14 @@ Namespace Excel
 
         ' ---- host side ----
 
-        ''' <summary>A new workbook raises no open event, an opened file does.</summary>
+        ''' <summary>A new workbook raises no open event, an opened file does and takes the place of the untouched start workbook.</summary>
         Friend Sub OpenBook(ByVal iBook As Workbook, ByVal iFromFile As Boolean)
+            Dim lStart As Workbook = If(iFromFile, StartBook, Nothing)
+            StartBook = Nothing
             BookList.Add(iBook)
             If iFromFile AndAlso EnableEvents Then RaiseEvent WorkbookOpen(iBook)
             ActivateBook(iBook)
+            If lStart IsNot Nothing AndAlso BookList.Contains(lStart) Then CloseBook(lStart)
         End Sub
 
         Friend Sub ActivateBook(ByVal iBook As Workbook)
@@ -281,6 +286,7 @@ Namespace Excel
 
         ''' <summary>A value typed in the window: stored, then the sheet change event.</summary>
         Friend Sub EnterValue(ByVal iRange As Range, ByVal iText As String)
+            If iRange.Sheet.Book Is StartBook Then StartBook = Nothing
             iRange.Value = iText
             If EnableEvents Then RaiseEvent SheetChange(iRange.Sheet, iRange)
         End Sub

@@ -31,7 +31,7 @@ Namespace Excel
             psApp.MacroRunner = AddressOf RunMacro
             psApp.FunctionResolver = AddressOf CallFunction
             CreateMacroBook()
-            DirectCast(psApp.Workbooks, Workbooks).Add()
+            psApp.StartBook = DirectCast(psApp.Workbooks, Workbooks).Add()
             AddHandler psWindow.Shown, Sub(s, e) StartAddIn()
             psWindow.RefreshView()
             System.Windows.Forms.Application.Run(psWindow)

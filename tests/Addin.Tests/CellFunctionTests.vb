@@ -62,6 +62,7 @@ Public Class CellFunctionTests
         Assert.NotEqual("", lID)
         Host.OnHost(Function()
                         Host.App.ActiveWorkbook.Close(False)
+                        Host.App.Workbooks.Add()
                         Return True
                     End Function)
         Evaluate("=SAPBEXreadWorkbook(""" & lID & """)")

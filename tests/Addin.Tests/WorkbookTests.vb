@@ -50,6 +50,14 @@ Public Class WorkbookTests
                     End Function)
         OpenFromFavourites("Saved Sales Book")
         Assert.Equal("changed", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Cells(40, 1).Value)))
+
+        ' The same query runs again into a new workbook of this host.
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
     End Sub
 
 End Class
