@@ -67,7 +67,7 @@ Public Class ComponentTests
         Assert.Equal({"REP", "SEL"}, CType(lRead(IRZX0.QueryTableName.RszEltDir), RSZ_X_ELTDIRTable).Cast(Of RSZ_X_ELTDIR).Select(Function(e) e.DEFTP).OrderBy(Function(d) d).ToArray())
         Assert.Equal("DE", CType(lRead(IRZX0.QueryTableName.RszRange), RSZ_X_RANGETable).Cast(Of RSZ_X_RANGE).Single().LOW)
         Assert.NotEqual("", CType(lRead(IRZX0.QueryTableName.RszCompDir), RSZ_X_COMPDIRTable).Cast(Of RSZ_X_COMPDIR).Single().TIMESTMP)
-        Dim lListed As DataWarehouseServer.Row = CType(DataWarehouseServer.Store.Get("QUERY", lCompUid), DataWarehouseServer.Row)
+        Dim lListed As DataWarehouseServer.Row = CType(DataWarehouseServer.Store.Get("QUERY", lGenUniId), DataWarehouseServer.Row)
         Assert.Equal("ZQD_SAVE_TEST", lListed.Text("TECHNAME"))
         Assert.Equal("ZSALES_C1", lListed.Text("INFOPROV"))
 

@@ -7,7 +7,7 @@ Public Class ConditionTests
 
     <Fact>
     Public Sub ConditionWithALineIsSavedWithTheQueryAndOpensAgain()
-        Dim lCondition As QDbCondition = CType(NewWithLine("NewCondition", Designer.App().Query.Conditions, Pick("oStructure1", "Revenue")), QDbCondition)
+        Dim lCondition As QDbCondition = CType(NewWithLine("NewCondition", Pick("oStructure1", "Revenue")), QDbCondition)
         Dim lLine As QDbConditionLine = lCondition.ConditionLines.Cast(Of QDbConditionLine)().Single()
         Assert.Equal("Revenue", CType(QDgGlobal.Elements(lLine.StructureMember1.Value), QDbElement).Text.Value)
 
@@ -19,7 +19,7 @@ Public Class ConditionTests
 
     <Fact>
     Public Sub ExceptionWithAnAlertLevelIsSavedWithTheQueryAndOpensAgain()
-        Dim lException As QDbException = CType(NewWithLine("NewException", Designer.App().Query.Exceptions, Pick("oLevel", "Bad 1")), QDbException)
+        Dim lException As QDbException = CType(NewWithLine("NewException", Pick("oLevel", "Bad 1")), QDbException)
         Assert.Single(lException.ExceptionValues.Cast(Of QDbExceptionValue)())
 
         SaveAndOpen("ZQD_EXC")
@@ -33,7 +33,7 @@ Public Class ConditionTests
     ''' Opens ZSALES_Q001, runs the new-command with the area's root selected, and in the new element's editor adds a line
     ''' (the given pick, operator Greater than, value 100), OK; returns the new element.
     ''' </summary>
-    Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iArea As QDbArea, ByVal iPick As Func(Of Boolean)) As QDbElement
+    Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iPick As Func(Of Boolean)) As QDbElement
         Designer.App().SyncLoadQuery("ZSALES_Q001")
         Dim lArea As QDeAreaType = If(iCommand = "NewCondition", QDeAreaType.Condition, QDeAreaType.Exception)
         If Not Designer.Trees().Any(Function(t) t.DisplayContext.AreaType = lArea) Then Designer.Execute(If(lArea = QDeAreaType.Condition, "ViewConditions", "ViewExceptions"))
@@ -50,18 +50,14 @@ Public Class ConditionTests
         Return lElement
     End Function
 
-    ''' <summary>Saves the query under a new name (save-as dialog), drops it (No to saving changes) and opens the saved one.</summary>
+    ''' <summary>Saves the query under a new name (save-as dialog; the designer then shows the saved query unchanged), opens a new one and the saved one again.</summary>
     Private Shared Sub SaveAndOpen(ByVal iName As String)
-        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", iName), Designer.Click("btnOK"))
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", iName), Designer.TypeText("edtDescription", iName),
+                                    Designer.Click("btnOK"))
         Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
         Designer.Execute("SaveAsQuery")
         Assert.True(lDriver.Done, lDriver.ToString())
-        lDriver = New Designer(Function()
-                                   Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
-                                   If lNo Is Nothing Then Return False
-                                   lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
-                                   Return True
-                               End Function)
+        Assert.False(Designer.App().Query.Changed, Designer.Message)
         Designer.NewQuery("ZSALES_C1")
         Designer.App().SyncLoadQuery(iName)
         Assert.Equal(iName, Designer.App().Query.Name.Value)

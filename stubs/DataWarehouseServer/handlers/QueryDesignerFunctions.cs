@@ -2,7 +2,8 @@
 // (components, InfoProviders, checks, texts, messages), answered from data/querydesigner.xml, the cubes of
 // data/facts.xml, data/masterdata.xml and the components saved in the Store.
 // Saved elements: Store kind QD_ELEMENT, key = element uid, value = the element's rows by table (ELTDIR, ELTXREF ...).
-// A saved query is also put under Store kind QUERY (see OpenSaveFunctions) so the open dialog lists it.
+// A saved query is also put under Store kind QUERY, keyed by its GENUNIID (the key the designer files it under in the
+// open dialog, see OpenSaveFunctions), so the open dialog lists it.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -424,7 +425,7 @@ namespace DataWarehouseServer
                         };
                         add(uid, "ELTDIR", new Row { ["ELTUID"] = uid, ["DEFTP"] = "REP", ["REUSABLE"] = "X", ["TXTLG"] = A(q, "TEXT") });
                         add(uid, "COMPDIR", new Row { ["COMPUID"] = uid, ["COMPID"] = name, ["OWNER"] = "ADMIN", ["TIMESTMP"] = "20260101000000", ["TSTPNM"] = "ADMIN" });
-                        add(uid, "COMPIC", new Row { ["COMPUID"] = uid, ["GENUNIID"] = uid.Substring(0, 24) + "G", ["INFOCUBE"] = cube.Name, ["IS_MASTER"] = "X" });
+                        add(uid, "COMPIC", new Row { ["COMPUID"] = uid, ["GENUNIID"] = uid, ["INFOCUBE"] = cube.Name, ["IS_MASTER"] = "X" });
                         int n = 0, posn = 0;
                         string pre = uid.Substring(0, 17) + uid.Substring(21); // the queries' keys differ in their last places only
                         foreach (var area in new[] { Tuple.Create("ROWS", "ROW"), Tuple.Create("COLUMNS", "COL"), Tuple.Create("FREE", "AGG") })
@@ -781,13 +782,13 @@ namespace DataWarehouseServer
             {
                 Row info = Info(dir.Text("COMPUID"));
                 if (info.Text("DEFTP") != "REP") continue;
-                var obj = Store.Get("QUERY", info.Text("COMPUID")) as Row ?? new Row();
+                var obj = Store.Get("QUERY", info.Text("GENUNIID")) as Row ?? new Row();
                 obj["TECHNAME"] = info.Text("COMPID");
                 obj["TEXT"] = info.Text("TXTLG");
                 obj["INFOPROV"] = info.Text("INFOCUBE");
                 obj["LAST_CHANGED"] = now;
                 obj["LAST_CHANGED_BY"] = session.User;
-                Store.Put("QUERY", info.Text("COMPUID"), obj);
+                Store.Put("QUERY", info.Text("GENUNIID"), obj);
             }
             string root = call.Text("I_COMPUID");
             if (map.ContainsKey(root)) root = map[root];
@@ -813,6 +814,7 @@ namespace DataWarehouseServer
             if (owner != null) { Message(session, "109", Info(uid).Text("COMPID"), owner); Subrc(session, call); return; }
             lock (msLock)
             {
+                Store.Remove("QUERY", Info(uid).Text("GENUNIID"));
                 List<string> closure = Closure(uid);
                 foreach (string e in closure)
                 {
@@ -820,7 +822,6 @@ namespace DataWarehouseServer
                     bool variable = Info(e).Text("DEFTP") == "VAR" && call.Text("I_DELETE_VARIABLES") == "X";
                     if ((own || variable) && Components().Where(c => !closure.Contains(c)).All(c => !Closure(c).Contains(e))) Store.Remove(cElements, e);
                 }
-                Store.Remove("QUERY", uid);
                 Store.Remove(cLocks, uid);
             }
             call.Set("E_SUBRC", 0);
