@@ -779,6 +779,7 @@ Public MustInherit Class BExExcelItem
             pRange = Nothing
             pDragAndDropProcessor = Nothing
             pWorksheet = Nothing
+            oBExApplication = Nothing
             pIsDisposed = True
         End If
     End Sub

@@ -246,8 +246,8 @@ Namespace Excel
         End Sub
         Private Shared Sub OnWorkbookBeforeClose(ByVal Wb As Workbook, ByRef Cancel As Boolean)
             Guard(Sub()
-                      psConnect.CloseWorkbook(Wb)
                       psConnect.AdjustToolbar(True)
+                      psConnect.CloseWorkbook(Wb)
                   End Sub)
         End Sub
         Private Shared Sub OnWorkbookBeforeSave(ByVal Wb As Workbook, ByVal SaveAsUI As Boolean, ByRef Cancel As Boolean)

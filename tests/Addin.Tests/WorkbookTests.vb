@@ -34,6 +34,17 @@ Public Class WorkbookTests
         Host.WaitForBackend()
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
         SaveNewAndClose("Saved Sales Book")
+        ' The same query runs again into a new workbook of this host.
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q001")
+                        Return True
+                    End Function)
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
+        ' Design mode switches on and off with the saved workbook closed.
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Assert.Equal(0, Host.OnHost(Function() CInt(Host.App.CommandBars("BEx Design Toolbox").Controls("BExDesignMode").State)))
         OpenFromFavourites("Saved Sales Book")
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
 
@@ -50,14 +61,6 @@ Public Class WorkbookTests
                     End Function)
         OpenFromFavourites("Saved Sales Book")
         Assert.Equal("changed", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Cells(40, 1).Value)))
-
-        ' The same query runs again into a new workbook of this host.
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
-        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
     End Sub
 
 End Class
