@@ -22,13 +22,14 @@ Friend Class QDpString
         End Set
     End Property
 
-    ''' <summary>An unset string reads as empty text; it still counts as default.</summary>
+    ''' <summary>An unset string reads as empty text and empty text sets it back to default (so a default saved as empty text loads as default).</summary>
     Protected Overrides Property pValue() As Object
         Get
             If MyBase.pValue Is Nothing Then Return ""
             Return MyBase.pValue
         End Get
         Set(ByVal iValue As Object)
+            If "".Equals(iValue) Then iValue = Nothing
             MyBase.pValue = iValue
         End Set
     End Property

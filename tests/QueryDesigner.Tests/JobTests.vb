@@ -54,5 +54,6 @@ Public Class JobTests
         Designer.App().SyncLoadQuery("ZQD_SAVEAS")
         Assert.Equal("ZQD_SAVEAS", Designer.App().Query.Name.Value)
         Assert.Equal("Saved by the designer", Designer.App().Query.Text.Value)
+        Assert.DoesNotContain(QDbMessageManager.MessageList.Cast(Of QDbMessage)(), Function(m) m.Number = 30)
     End Sub
 End Class
