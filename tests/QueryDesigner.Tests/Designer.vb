@@ -77,6 +77,37 @@ Friend Class Designer
         Return lSubrc
     End Function
 
+    ''' <summary>Stores a reusable restricted key figure on ZSALES_C1 (0COUNTRY = iValue) on the server; returns its UID there.</summary>
+    Public Shared Function SaveRestrictedOnServer(ByVal iName As String, ByVal iText As String, ByVal iValue As String) As String
+        App()
+        Dim lTables As New Hashtable, lSubrc As Integer = -1, lGen As String = Nothing
+        Dim lDir As New RSZ_X_ELTDIRTable, lCompDir As New RSZ_X_COMPDIRTable, lCompIc As New RSZ_X_COMPICTable
+        Dim lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
+        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-1", .DEFTP = "SEL", .REUSABLE = "X", .TXTLG = iText})
+        lCompDir.Add(New RSZ_X_COMPDIR With {.COMPUID = "!VIRTUAL-1", .COMPID = iName})
+        lCompIc.Add(New RSZ_X_COMPIC With {.COMPUID = "!VIRTUAL-1", .INFOCUBE = "ZSALES_C1"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!VIRTUAL-1", .IOBJNM = "0COUNTRY"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!VIRTUAL-1", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = iValue, .LOWFLAG = "1"})
+        lTables.Add(IRZX0.QueryTableName.RszEltDir, lDir)
+        lTables.Add(IRZX0.QueryTableName.RszCompDir, lCompDir)
+        lTables.Add(IRZX0.QueryTableName.RszCompIc, lCompIc)
+        lTables.Add(IRZX0.QueryTableName.RszSelect, lSelect)
+        lTables.Add(IRZX0.QueryTableName.RszRange, lRange)
+        lTables.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
+        CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-1", Nothing, Nothing, Nothing, "0000000000", lTables, lGen, lSubrc)
+        Assert.Equal(0, lSubrc)
+        Return CType(lTables(IRZX0.QueryTableName.RszUidServer), RSZ_X_UID_SERVERTable).Cast(Of RSZ_X_UID_SERVER).Single().ACTUAL
+    End Function
+
+    ''' <summary>Expands the folder node and waits (10 s at most) until its loading thread has put in a node that iFound accepts.</summary>
+    Public Shared Sub Expand(ByVal iFolder As QDbViewNode, ByVal iFound As Func(Of QDbViewNode, Boolean))
+        iFolder.Expanded = True
+        Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
+        Do
+            System.Windows.Forms.Application.DoEvents()
+        Loop Until Nodes(iFolder).Any(iFound) OrElse DateTime.Now > lEnd
+    End Sub
+
     Public Shared Function Trees() As List(Of QDuHeaderTree)
         Return All(App().MainWindow).OfType(Of QDuHeaderTree)().ToList()
     End Function

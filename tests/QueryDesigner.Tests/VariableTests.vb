@@ -11,11 +11,7 @@ Public Class VariableTests
         Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
         Dim lCountry As QDbViewNode = Designer.Nodes(lTree.Root).First(Function(n) n.Text = "Country")
         Dim lFolder As QDbViewNode = Designer.Nodes(lCountry).First(Function(n) n.Text = "Variables")
-        lFolder.Expanded = True
-        Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
-        Do
-            System.Windows.Forms.Application.DoEvents()
-        Loop Until Designer.Nodes(lFolder).Any(Function(n) TypeOf n.ModelObject Is QDbVariable) OrElse DateTime.Now > lEnd
+        Designer.Expand(lFolder, Function(n) TypeOf n.ModelObject Is QDbVariable)
         Designer.SelectNode(lFolder)
         Designer.Execute("NewVariable")
         Designer.SelectNode(Designer.Nodes(lCountry).First(Function(n) n.Text = "New Variable"))

@@ -9,24 +9,7 @@ Public Class WhereUsedTests
 
     <Fact>
     Public Sub WhereUsedListShowsTheQueryThatUsesAReusableKeyFigure()
-        Designer.App()
-        Dim lRkf As New Hashtable, lSubrc As Integer = -1, lGen As String = Nothing
-        Dim lDir As New RSZ_X_ELTDIRTable, lCompDir As New RSZ_X_COMPDIRTable, lCompIc As New RSZ_X_COMPICTable
-        Dim lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
-        lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!VIRTUAL-5", .DEFTP = "SEL", .REUSABLE = "X", .TXTLG = "Revenue Italy"})
-        lCompDir.Add(New RSZ_X_COMPDIR With {.COMPUID = "!VIRTUAL-5", .COMPID = "ZQD_WU_RKF"})
-        lCompIc.Add(New RSZ_X_COMPIC With {.COMPUID = "!VIRTUAL-5", .INFOCUBE = "ZSALES_C1"})
-        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!VIRTUAL-5", .IOBJNM = "0COUNTRY"})
-        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!VIRTUAL-5", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = "IT", .LOWFLAG = "1"})
-        lRkf.Add(IRZX0.QueryTableName.RszEltDir, lDir)
-        lRkf.Add(IRZX0.QueryTableName.RszCompDir, lCompDir)
-        lRkf.Add(IRZX0.QueryTableName.RszCompIc, lCompIc)
-        lRkf.Add(IRZX0.QueryTableName.RszSelect, lSelect)
-        lRkf.Add(IRZX0.QueryTableName.RszRange, lRange)
-        lRkf.Add(IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable)
-        CommunicationFactory.RZX0.rszxComponentSetNew("!VIRTUAL-5", Nothing, Nothing, Nothing, "0000000000", lRkf, lGen, lSubrc)
-        Assert.Equal(0, lSubrc)
-        Dim lRkfUid As String = CType(lRkf(IRZX0.QueryTableName.RszUidServer), RSZ_X_UID_SERVERTable).Cast(Of RSZ_X_UID_SERVER).Single().ACTUAL
+        Dim lRkfUid As String = Designer.SaveRestrictedOnServer("ZQD_WU_RKF", "Revenue Italy", "IT")
 
         SaveUser("ZQD_WU_REPORT", "Italy report", lRkfUid)
         SaveUser("ZQD_WU_USER", "Italy overview", lRkfUid)
@@ -35,19 +18,13 @@ Public Class WhereUsedTests
         Designer.WaitForCheck()
         Dim lColumns As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.Column)
         Dim lNode As QDbViewNode = Designer.Nodes(lColumns.Root).First(Function(n) n.Text = "Revenue Italy")
-        Designer.Front(lNode)
-        lNode.TreeView.SelectedNode = lNode
-        System.Windows.Forms.Application.DoEvents()
+        Designer.SelectNode(lNode)
         Designer.Execute("WhereUsed")
 
         Dim lWhereUsed As QDuHeaderTree = Designer.App().MainWindow.oWhereUsed
         Dim lExternal As QDbViewNode = Designer.Nodes(lWhereUsed.Root).First(Function(n) TypeOf n.ModelObject Is QDbWhereUsedInfo AndAlso CType(n.ModelObject, QDbWhereUsedInfo).Type = QDeWhereUsedType.UsedNodeExternal)
         lWhereUsed.trvTree.SelectedNode = lExternal
-        lExternal.Expanded = True
-        Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
-        Do
-            System.Windows.Forms.Application.DoEvents()
-        Loop Until Designer.Nodes(lWhereUsed.Root).Any(Function(n) n.Text.Contains("Italy report")) OrElse DateTime.Now > lEnd
+        Designer.Expand(lExternal, Function(n) n.Text.Contains("Italy report"))
 
         Assert.Contains(Designer.Nodes(lWhereUsed.Root), Function(n) n.Text.Contains("Italy report"))
     End Sub
