@@ -1,0 +1,89 @@
+''' <summary>
+''' Reusable key figures made with the designer's commands on the key figures of the InfoProvider view: the new key figure's
+''' editor is driven as the user drives it, the key figure saved from the editor under a name, OK; the server then holds it.
+''' </summary>
+<Collection("Designer")>
+Public Class ReusableKeyFigureTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Designer.DiscardQuery()
+    End Sub
+
+    <Fact>
+    Public Sub NewCalculatedKeyFigureHoldsTheFormulaEnteredInItsEditorAndIsStoredOnTheServer()
+        Dim lCkf As QDbCalculatedKeyfigure = CType(NewKeyFigure("NewCalculated", "ZQD_NEWCKF",
+                                    Function()
+                                        Tree("LeftTree").SelectedNode = Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue")
+                                        If Tree("LeftTree").SelectedNode Is Nothing Then Return False
+                                        Designer.Execute("InsertToken")
+                                        Return True
+                                    End Function, Designer.Click("oKeyMultiply"), Designer.Click("oKey2")), QDbCalculatedKeyfigure)
+
+        Assert.True(lCkf.IsCorrect)
+        Dim lLine As QDbFormulaLine = Assert.Single(lCkf.FormulaLines.Cast(Of QDbFormulaLine)())
+        Assert.Equal("Revenue", CType(lLine.Operand1, QDbKeyFigure).Text.Value)
+        Assert.Equal("*", lLine.Operator.Key)
+    End Sub
+
+    <Fact>
+    Public Sub NewRestrictedKeyFigureHoldsTheKeyFigureAndValuePastedInItsEditorAndIsStoredOnTheServer()
+        Dim lRkf As QDbRestrictedKeyfigure = CType(NewKeyFigure("NewRestricted", "ZQD_NEWRKF",
+                                    Function()
+                                        For Each lFolder As QDbViewNode In Nodes(Tree("LeftTree").Nodes).Where(Function(n) TypeOf n.Parent Is QDbViewNode AndAlso CType(n.Parent, QDbViewNode).Text = "Country").ToList()
+                                            lFolder.Expanded = True
+                                        Next
+                                        Dim lPicked As List(Of QDbViewNode) = {Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue"),
+                                                                               Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbValue AndAlso CType(n.ModelObject, QDbValue).Name = "DE")}.ToList()
+                                        If lPicked.Contains(Nothing) Then Return False
+                                        For Each lNode As QDbViewNode In lPicked
+                                            Tree("LeftTree").SelectedNode = lNode
+                                            Designer.Execute("Copy")
+                                            Tree("RightTree").SelectedNode = Tree("RightTree").Root
+                                            Designer.Execute("Paste")
+                                        Next
+                                        Return True
+                                    End Function), QDbRestrictedKeyfigure)
+
+        Assert.Equal("Revenue", CType(lRkf.Keyfigure, QDbKeyFigure).Text.Value)
+        Dim lLine As QDbSelectionLine = Assert.Single(lRkf.SelectionLinesSpace.Cast(Of QDbSelectionLine)().Where(Function(l) l.Characteristic.Name.Value = "0COUNTRY"))
+        Assert.Equal("DE", Assert.Single(lLine.Ranges.Cast(Of QDbRange)()).Low.Name)
+    End Sub
+
+    ''' <summary>
+    ''' New query on ZSALES_C1, the command on a key figure of the InfoProvider view, the new key figure's editor driven by
+    ''' the steps, saved from the editor as iName, OK; asserts the server holds iName on ZSALES_C1. Returns the key figure.
+    ''' </summary>
+    Private Shared Function NewKeyFigure(ByVal iCommand As String, ByVal iName As String, ByVal ParamArray iSteps() As Func(Of Boolean)) As QDbElement
+        Designer.NewQuery("ZSALES_C1")
+        Designer.WaitForCheck()
+        Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
+        Designer.SelectNode(Designer.Nodes(lTree.Root).First(Function(n) TypeOf n.ModelObject Is QDbKeyFigure))
+        Designer.Execute(iCommand)
+        Dim lNew As QDbElement = Assert.Single(Designer.App().InfoProvider.CalculatedKeyfigures.Cast(Of QDbElement)().Concat(Designer.App().InfoProvider.RestrictedKeyfigures.Cast(Of QDbElement)()).Where(Function(e) e.IsNew))
+        Designer.App().CurrentCommandManager.CalculateContext(lNew)
+        Dim lDriver As New Designer({Designer.Shown("QDfElement")}.Concat(iSteps).Concat({
+                                    Function()
+                                        Designer.App().MainWindow.BeginInvoke(New MethodInvoker(Sub() Designer.Execute("SaveElement")))
+                                        Return True
+                                    End Function,
+                                    Designer.Shown("QDfSave"), Designer.TypeText("oTextBoxName", iName), Designer.TypeText("oTextBoxText", iName),
+                                    Designer.Click("oButtonOk"), Designer.Shown("QDfElement"), Designer.Click("oOK")}).ToArray())
+        Designer.Execute("EditElement")
+        Assert.True(lDriver.Done, lDriver.ToString())
+
+        Dim lId As String = Nothing, lUid As String = Nothing, lNotFound As Boolean = True, lDefTp As String = Nothing, lCube As String = Nothing, lText As String = Nothing, lSubrc As Integer
+        CommunicationFactory.RZX0.rszxComponentExist(iName, "", True, False, False, lId, lUid, lNotFound, lDefTp, lCube, lText, lSubrc)
+        Assert.False(lNotFound)
+        Assert.Equal("ZSALES_C1", lCube)
+        Return lNew
+    End Function
+
+    Private Shared Function Tree(ByVal iName As String) As QDuHeaderTree
+        Return CType(Designer.Find("QDfElement").Controls.Find(iName, True)(0), QDuHeaderTree)
+    End Function
+
+    Private Shared Function Nodes(ByVal iNodes As Syncfusion.Windows.Forms.Tools.TreeNodeAdvCollection) As IEnumerable(Of QDbViewNode)
+        Return iNodes.Cast(Of Object)().OfType(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+End Class
