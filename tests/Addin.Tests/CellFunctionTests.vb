@@ -3,12 +3,7 @@ Public Class CellFunctionTests
 
     <Fact>
     Public Sub BexGetDataReadsTheGridValueOfAMember()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Dim lValue As Object = Host.OnHost(Function()
                                                Dim lCell As Object = Host.App.ActiveSheet.Range("H1")
                                                lCell.Formula = "=BexGetData(""DATA_PROVIDER_1"",""DE"",""4KF0000000000000000000001"")"
@@ -27,35 +22,20 @@ Public Class CellFunctionTests
 
     <Fact>
     Public Sub BexSetDataChangesTheValueThatBexGetDataReads()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.Equal(500.0, Evaluate("=BexSetData(500,""DATA_PROVIDER_1"",""FR"",""4KF0000000000000000000001"")"))
         Assert.Equal("500", CStr(Evaluate("=BexGetData(""DATA_PROVIDER_1"",""FR"",""4KF0000000000000000000001"")")))
     End Sub
 
     <Fact>
     Public Sub BexGetCellDataReadsTheFirstValueOfAStructureMember()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.Equal("16", CStr(Evaluate("=BexGetCellData(""4KF0000000000000000000002"","""",""DATA_PROVIDER_1"")")))
     End Sub
 
     <Fact>
     Public Sub OldCallsReadTheWorkbookIDAndOpenTheWorkbookByIt()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         WorkbookTests.SaveNewAndClose("Old Call Book")
         WorkbookTests.OpenFromFavourites("Old Call Book")
         Dim lID As String = CStr(Evaluate("=SAPBEXgetWorkbookID(""" & Host.OnHost(Function() CStr(Host.App.ActiveWorkbook.Name)) & """)"))

@@ -40,18 +40,9 @@ Public Class CellTests
         lThread.Start()
     End Sub
 
-    Private Shared Sub OpenQuery(ByVal iQuery As String)
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery(iQuery)
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
-    End Sub
-
     <Fact>
     Public Sub F4BelowAnInputReadyGridWritesThePickedValueIntoTheCell()
-        OpenQuery("ZSALES_Q003")
+        Host.OpenQuery("ZSALES_Q003")
         Host.OnHost(Function() Host.App.ActiveSheet.Range("A7").Select())
         PickWhenAsked("France")
         Host.RunMacro("F4ValueHelp")
@@ -79,7 +70,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub SwapAxesFromTheContextMenuTurnsTheGrid()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A2", "Swap Axes")
         Host.WaitForBackend()
         Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
@@ -92,7 +83,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub DrillAcrossFromTheContextMenuAndBackTurnTheGrid()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A2", "Drill Calendar Year across")
         Host.WaitForBackend()
         Assert.Equal("Country,Germany,Germany,France", Column("A", 4))
@@ -105,7 +96,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub FilterFromTheContextMenuKeepsTheValueAndRemoveFilterBringsTheOthersBack()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A3", "&Keep Filter Value")
         Host.WaitForBackend()
         Assert.Equal("Country,France,Overall Result,", Column("A", 4))
@@ -116,7 +107,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub FilterAndDrillDownFromTheContextMenuThenRemoveDrilldownKeepsTheFilter()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A3", "Calendar Year", "Filter and Drill Down")
         Host.WaitForBackend()
         Assert.Equal("Calendar Year,2025,2026,Overall Result", Column("A", 4))
@@ -128,7 +119,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub SortFromTheContextMenuOrdersTheRows()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A2", "Sort Descending by Key")
         Host.WaitForBackend()
         Assert.Equal("Country,United States,Italy,France,Germany,Overall Result", Column("A", 6))
@@ -139,7 +130,7 @@ Public Class CellTests
 
     <Fact>
     Public Sub LocalFormulaFromTheContextMenuAddsAComputedColumn()
-        OpenQuery("ZSALES_Q001")
+        Host.OpenQuery("ZSALES_Q001")
         Host.WhenFormOpens("BExHWindLocalFormula",
             Sub(f)
                 Host.Find(f, "tbxName").Text = "Price"

@@ -20,12 +20,7 @@ Public Class DesignItemTests
 
     ''' <summary>Opens the query into a new workbook, then inserts each toolbox item in a free cell of row 10; returns the new items.</summary>
     Private Shared Function InsertAll() As List(Of Object)
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Dim lNew As New List(Of Object)
         For i As Integer = 0 To psItems.GetLength(0) - 1
             Dim lBefore As List(Of Object) = Items()

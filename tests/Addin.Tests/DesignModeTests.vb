@@ -7,12 +7,7 @@ Public Class DesignModeTests
 
     <Fact>
     Public Sub DesignModeButtonSwitchesTheWorkbookIntoDesignModeAndBack()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.Equal(0, DesignButtonState())
         Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
         Assert.Equal(-1, DesignButtonState())

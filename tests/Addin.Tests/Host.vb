@@ -161,6 +161,16 @@ Friend Module Host
         Return lFound(0)
     End Function
 
+    ''' <summary>Opens the query into a new workbook as the add-in's RunQuery does, logging on when asked, and waits for its grid.</summary>
+    Friend Sub OpenQuery(ByVal iQuery As String)
+        LogOnWhenAsked()
+        OnHost(Function()
+                   Connect.RunQuery(iQuery)
+                   Return True
+               End Function)
+        WaitForBackend()
+    End Sub
+
     ''' <summary>Fills the logon dialog with the server stand-in's test user.</summary>
     Friend Sub LogOnWhenAsked()
         WhenFormOpens("LogonDialog",

@@ -25,12 +25,7 @@ Public Class QueryTests
 
     <Fact>
     Public Sub RefreshMacroPausesAndThenRendersTheGridAgain()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() SheetHolds(745.75)))
         Host.OnHost(Function()
                         Host.App.ActiveSheet.Cells(6, 2).Value = 1

@@ -55,12 +55,7 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub WorkbookSettingsAreKeptWithTheWorkbook()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Dim lDone As Func(Of Boolean) = WhenOpens("BExWBProperties",
             Sub(f)
                 CType(Host.Find(f, "chxProcessVariableOnRefresh"), CheckBox).Checked = True

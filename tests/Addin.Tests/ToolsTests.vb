@@ -3,12 +3,7 @@ Public Class ToolsTests
 
     <Fact>
     Public Sub ToolsMenuStartsTheQueryDesignerOnTheActiveQuery()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Dim lTitle As String = Nothing
         Dim lError As String = Nothing
         Dim lClosed As Boolean = False

@@ -84,12 +84,7 @@ Public Class ViewTests
 
     <Fact>
     Public Sub ViewSavedToTheServerOpensAgain()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
         Dim lSaved As Func(Of Boolean) = DriveDialog("OSDialogForm", View("FA"), TypeText("edtTechName", "ZADDIN_V1"), TypeText("edtDescription", "Addin View"), Click("btnOK"))
         Host.RunMacro("MenuSaveView")

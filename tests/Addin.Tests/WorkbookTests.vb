@@ -26,20 +26,11 @@ Public Class WorkbookTests
 
     <Fact>
     Public Sub WorkbookSavedToTheServerOpensAgainAndSavesInPlace()
-        Host.LogOnWhenAsked()
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
         SaveNewAndClose("Saved Sales Book")
         ' The same query runs again into a new workbook of this host.
-        Host.OnHost(Function()
-                        Host.Connect.RunQuery("ZSALES_Q001")
-                        Return True
-                    End Function)
-        Host.WaitForBackend()
+        Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
         ' Design mode switches on and off with the saved workbook closed.
         Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
