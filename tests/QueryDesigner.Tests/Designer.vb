@@ -226,6 +226,33 @@ Friend Class Designer
         Return iNode.Nodes.Cast(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n))).ToList()
     End Function
 
+    Public Shared Function Nodes(ByVal iNodes As Syncfusion.Windows.Forms.Tools.TreeNodeAdvCollection) As IEnumerable(Of QDbViewNode)
+        Return iNodes.Cast(Of Object)().OfType(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
+    End Function
+
+    ''' <summary>A tree of the open element editor (LeftTree: the InfoProvider, RightTree: the details).</summary>
+    Public Shared Function EditorTree(ByVal iName As String) As QDuHeaderTree
+        Return CType(Find("QDfElement").Controls.Find(iName, True)(0), QDuHeaderTree)
+    End Function
+
+    ''' <summary>Step of the element editor: Country's folders expanded, the node each of iNodes picks copied to the details.</summary>
+    Public Shared Function CopyToDetails(ByVal ParamArray iNodes() As Func(Of QDbViewNode, Boolean)) As Func(Of Boolean)
+        Return Function()
+                   For Each lFolder As QDbViewNode In Nodes(EditorTree("LeftTree").Nodes).Where(Function(n) TypeOf n.Parent Is QDbViewNode AndAlso CType(n.Parent, QDbViewNode).Text = "Country").ToList()
+                       lFolder.Expanded = True
+                   Next
+                   Dim lPicked As List(Of QDbViewNode) = iNodes.Select(Function(p) Nodes(EditorTree("LeftTree").Nodes).FirstOrDefault(p)).ToList()
+                   If lPicked.Contains(Nothing) Then Return False
+                   For Each lNode As QDbViewNode In lPicked
+                       EditorTree("LeftTree").SelectedNode = lNode
+                       Execute("Copy")
+                       EditorTree("RightTree").SelectedNode = EditorTree("RightTree").Root
+                       Execute("Paste")
+                   Next
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>Brings the tab holding the node's tree to the front.</summary>
     Public Shared Sub Front(ByVal iNode As Syncfusion.Windows.Forms.Tools.TreeNodeAdv)
         Dim lPage As Control = iNode.TreeView

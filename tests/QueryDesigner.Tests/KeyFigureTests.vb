@@ -7,16 +7,8 @@
 Public Class KeyFigureTests
     Implements IDisposable
 
-    ''' <summary>Leaves a new query behind, the changed one dropped (No to saving it).</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim lDriver As New Designer(Designer.Shown("QDfMessageBox"),
-                                    Function()
-                                        Dim lNo As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.No)
-                                        If lNo Is Nothing Then Return False
-                                        lNo.BeginInvoke(New MethodInvoker(AddressOf lNo.PerformClick))
-                                        Return True
-                                    End Function)
-        Designer.NewQuery("ZSALES_C1")
+        Designer.DiscardQuery()
     End Sub
 
     <Fact>
@@ -41,8 +33,8 @@ Public Class KeyFigureTests
         Designer.App().CurrentCommandManager.CalculateContext(lFormula)
         Dim lDriver As New Designer(Designer.Shown("QDfElement"),
                                     Function()
-                                        Tree("LeftTree").SelectedNode = Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) n.ModelObject Is lSelection)
-                                        If Tree("LeftTree").SelectedNode Is Nothing Then Return False
+                                        Designer.EditorTree("LeftTree").SelectedNode = Designer.Nodes(Designer.EditorTree("LeftTree").Nodes).FirstOrDefault(Function(n) n.ModelObject Is lSelection)
+                                        If Designer.EditorTree("LeftTree").SelectedNode Is Nothing Then Return False
                                         Designer.Execute("InsertToken")
                                         Return True
                                     End Function, Designer.Click("oKeyMultiply"), Designer.Click("oKey2"), Designer.Click("oOK"))
@@ -80,30 +72,8 @@ Public Class KeyFigureTests
     ''' <summary>Opens the selection's editor, copies each node of the InfoProvider tree (Country's folders expanded) to the details, OK.</summary>
     Private Shared Sub Edit(ByVal iSelection As QDbSelection, ByVal ParamArray iNodes() As Func(Of QDbViewNode, Boolean))
         Designer.App().CurrentCommandManager.CalculateContext(iSelection)
-        Dim lDriver As New Designer(Designer.Shown("QDfElement"),
-                                    Function()
-                                        For Each lFolder As QDbViewNode In Nodes(Tree("LeftTree").Nodes).Where(Function(n) TypeOf n.Parent Is QDbViewNode AndAlso CType(n.Parent, QDbViewNode).Text = "Country").ToList()
-                                            lFolder.Expanded = True
-                                        Next
-                                        Dim lPicked As List(Of QDbViewNode) = iNodes.Select(Function(p) Nodes(Tree("LeftTree").Nodes).FirstOrDefault(p)).ToList()
-                                        If lPicked.Contains(Nothing) Then Return False
-                                        For Each lNode As QDbViewNode In lPicked
-                                            Tree("LeftTree").SelectedNode = lNode
-                                            Designer.Execute("Copy")
-                                            Tree("RightTree").SelectedNode = Tree("RightTree").Root
-                                            Designer.Execute("Paste")
-                                        Next
-                                        Return True
-                                    End Function, Designer.Click("oOK"))
+        Dim lDriver As New Designer(Designer.Shown("QDfElement"), Designer.CopyToDetails(iNodes), Designer.Click("oOK"))
         Designer.Execute("EditElement")
         Assert.True(lDriver.Done, lDriver.ToString())
     End Sub
-
-    Private Shared Function Tree(ByVal iName As String) As QDuHeaderTree
-        Return CType(Designer.Find("QDfElement").Controls.Find(iName, True)(0), QDuHeaderTree)
-    End Function
-
-    Private Shared Function Nodes(ByVal iNodes As Syncfusion.Windows.Forms.Tools.TreeNodeAdvCollection) As IEnumerable(Of QDbViewNode)
-        Return iNodes.Cast(Of Object)().OfType(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
-    End Function
 End Class

@@ -14,8 +14,8 @@ Public Class ReusableKeyFigureTests
     Public Sub NewCalculatedKeyFigureHoldsTheFormulaEnteredInItsEditorAndIsStoredOnTheServer()
         Dim lCkf As QDbCalculatedKeyfigure = CType(NewKeyFigure("NewCalculated", "ZQD_NEWCKF",
                                     Function()
-                                        Tree("LeftTree").SelectedNode = Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue")
-                                        If Tree("LeftTree").SelectedNode Is Nothing Then Return False
+                                        Designer.EditorTree("LeftTree").SelectedNode = Designer.Nodes(Designer.EditorTree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue")
+                                        If Designer.EditorTree("LeftTree").SelectedNode Is Nothing Then Return False
                                         Designer.Execute("InsertToken")
                                         Return True
                                     End Function, Designer.Click("oKeyMultiply"), Designer.Click("oKey2")), QDbCalculatedKeyfigure)
@@ -29,21 +29,8 @@ Public Class ReusableKeyFigureTests
     <Fact>
     Public Sub NewRestrictedKeyFigureHoldsTheKeyFigureAndValuePastedInItsEditorAndIsStoredOnTheServer()
         Dim lRkf As QDbRestrictedKeyfigure = CType(NewKeyFigure("NewRestricted", "ZQD_NEWRKF",
-                                    Function()
-                                        For Each lFolder As QDbViewNode In Nodes(Tree("LeftTree").Nodes).Where(Function(n) TypeOf n.Parent Is QDbViewNode AndAlso CType(n.Parent, QDbViewNode).Text = "Country").ToList()
-                                            lFolder.Expanded = True
-                                        Next
-                                        Dim lPicked As List(Of QDbViewNode) = {Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue"),
-                                                                               Nodes(Tree("LeftTree").Nodes).FirstOrDefault(Function(n) TypeOf n.ModelObject Is QDbValue AndAlso CType(n.ModelObject, QDbValue).Name = "DE")}.ToList()
-                                        If lPicked.Contains(Nothing) Then Return False
-                                        For Each lNode As QDbViewNode In lPicked
-                                            Tree("LeftTree").SelectedNode = lNode
-                                            Designer.Execute("Copy")
-                                            Tree("RightTree").SelectedNode = Tree("RightTree").Root
-                                            Designer.Execute("Paste")
-                                        Next
-                                        Return True
-                                    End Function), QDbRestrictedKeyfigure)
+                                    Designer.CopyToDetails(Function(n) TypeOf n.ModelObject Is QDbKeyFigure AndAlso n.Text = "Revenue",
+                                                           Function(n) TypeOf n.ModelObject Is QDbValue AndAlso CType(n.ModelObject, QDbValue).Name = "DE")), QDbRestrictedKeyfigure)
 
         Assert.Equal("Revenue", CType(lRkf.Keyfigure, QDbKeyFigure).Text.Value)
         Dim lLine As QDbSelectionLine = Assert.Single(lRkf.SelectionLinesSpace.Cast(Of QDbSelectionLine)().Where(Function(l) l.Characteristic.Name.Value = "0COUNTRY"))
@@ -77,13 +64,5 @@ Public Class ReusableKeyFigureTests
         Assert.False(lNotFound)
         Assert.Equal("ZSALES_C1", lCube)
         Return lNew
-    End Function
-
-    Private Shared Function Tree(ByVal iName As String) As QDuHeaderTree
-        Return CType(Designer.Find("QDfElement").Controls.Find(iName, True)(0), QDuHeaderTree)
-    End Function
-
-    Private Shared Function Nodes(ByVal iNodes As Syncfusion.Windows.Forms.Tools.TreeNodeAdvCollection) As IEnumerable(Of QDbViewNode)
-        Return iNodes.Cast(Of Object)().OfType(Of QDbViewNode)().SelectMany(Function(n) {n}.Concat(Nodes(n.Nodes)))
     End Function
 End Class
