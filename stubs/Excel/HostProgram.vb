@@ -23,6 +23,12 @@ Namespace Excel
         <STAThread()>
         Public Shared Sub Main()
             System.Windows.Forms.Application.EnableVisualStyles()
+            ' Mono's text layout keeps one table of kerning fonts for all threads, which two UI threads filling it at
+            ' once break (the add-in's dialogs and status on their own threads): the default font goes in first, here.
+            Using lBox As New TextBox
+                lBox.CreateControl()
+                lBox.Text = "AVAWTo testuser"
+            End Using
             psApp = New Application()
             psWindow = New HostWindow(psApp)
             psApp.Host = psWindow

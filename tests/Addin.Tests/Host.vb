@@ -36,14 +36,6 @@ Friend Module Host
                 Dim lStarted As Boolean = CBool(psWindow.Invoke(Function() HasBar("BEx Analysis Toolbox")))
                 If lStarted Then
                     psApp = lField.GetValue(Nothing)
-                    ' Mono's text layout keeps one table of kerning fonts for all threads, which two UI threads filling
-                    ' it at once break (a dialog on its own thread): the default font goes in first, here.
-                    psWindow.Invoke(Sub()
-                                        Using lBox As New TextBox
-                                            lBox.CreateControl()
-                                            lBox.Text = "AVAWTo testuser"
-                                        End Using
-                                    End Sub)
                     Return
                 End If
             End If
