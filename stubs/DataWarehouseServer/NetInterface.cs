@@ -46,6 +46,9 @@ namespace DataWarehouseServer
         }
 
         public bool Has(string name) { return mValues.ContainsKey(name); }
+
+        /// <summary>The names of the parameters sent.</summary>
+        public IEnumerable<string> Names { get { return mValues.Keys; } }
     }
 
     /// <summary>

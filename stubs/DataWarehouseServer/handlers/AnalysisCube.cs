@@ -13,6 +13,8 @@ namespace DataWarehouseServer
     {
         public string Eltuid, Field, Text;
         public int Decimals;
+        /// <summary>The restriction of a restricted key figure (of a query the designer stored), else null.</summary>
+        public Dictionary<string, List<Selection>> Filter;
         /// <summary>A local formula's steps by id (operator, operand type 1, operand 1, type 2, operand 2) and its top step; none for a key figure of the facts.</summary>
         public Dictionary<string, string[]> Steps;
         public string Top;
@@ -81,6 +83,7 @@ namespace DataWarehouseServer
 
         public static string ValueText(string iobj, string key)
         {
+            if (key == "") return "Not assigned";
             XElement e = InfoObject(iobj);
             XElement v = e == null ? null : e.Elements("VALUE").FirstOrDefault(x => (string)x.Attribute("KEY") == key);
             if (v != null) return (string)v.Attribute("TEXT");
@@ -150,7 +153,7 @@ namespace DataWarehouseServer
             var s = new NavState();
             s.Rows.AddRange(Split((string)query.Attribute("ROWS")));
             s.Columns.AddRange(Split((string)query.Attribute("COLUMNS")));
-            s.Columns.Add(Cube.Structure);
+            if (!s.Rows.Contains(Cube.Structure) && !s.Columns.Contains(Cube.Structure)) s.Columns.Add(Cube.Structure);
             s.Free.AddRange(Split((string)query.Attribute("FREE")));
             return s;
         }
@@ -206,6 +209,7 @@ namespace DataWarehouseServer
     {
         public const int Blank = 0, Header = 1, ColumnKey = 2, RowKey = 4, StructureMember = 6, Data = 9;
         public int X, Y, Type;
+        public bool Result;
         public string Text = "", Iobjnm = "", Value = "", Eltuid1 = "", TLevel = "", NodeIobjnm = "";
         public int Row, Column;
     }
@@ -227,10 +231,11 @@ namespace DataWarehouseServer
 
         private readonly List<KeyFigure> mKeyFigures;
 
-        public ResultSet(Cube cube, NavState state, IDictionary<string, List<Selection>> variableFilters, string decimalSeparator, IEnumerable<KeyFigure> formulas)
+        /// <summary>The grid of the state on the facts that pass its filters and the others given (variables, the query's fixed filter), with the key figures (the query's and local formulas).</summary>
+        public ResultSet(Cube cube, NavState state, IEnumerable<IDictionary<string, List<Selection>>> filters, string decimalSeparator, IEnumerable<KeyFigure> keyFigures)
         {
-            mKeyFigures = cube.KeyFigures.Concat(formulas).ToList();
-            List<XElement> facts = cube.Facts.Where(f => Selected(cube, f, state.Filters) && Selected(cube, f, variableFilters)).ToList();
+            mKeyFigures = keyFigures.ToList();
+            List<XElement> facts = cube.Facts.Where(f => Selected(cube, f, state.Filters) && filters.All(x => Selected(cube, f, x))).ToList();
             List<List<Member>> rowTuples = Tuples(cube, state, state.Rows, facts);
             List<List<Member>> colTuples = Tuples(cube, state, state.Columns, facts);
 
@@ -283,7 +288,7 @@ namespace DataWarehouseServer
             }
             else if (m.Result)
             {
-                cell.Type = type; cell.Text = "Overall Result";
+                cell.Type = type; cell.Text = "Overall Result"; cell.Result = true;
             }
             else
             {
@@ -326,7 +331,7 @@ namespace DataWarehouseServer
             return children.SelectMany(c => Leaves(h, (string)c.Attribute("KEY"))).ToList();
         }
 
-        /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result; an empty axis has one empty tuple (the totals).</summary>
+        /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result (split by the key figures when the structure follows); an empty axis has one empty tuple (the totals).</summary>
         private List<List<Member>> Tuples(Cube cube, NavState state, List<string> axis, List<XElement> facts)
         {
             var tuples = new List<List<Member>> { new List<Member>() };
@@ -335,7 +340,7 @@ namespace DataWarehouseServer
                 var next = new List<List<Member>>();
                 foreach (List<Member> t in tuples)
                 {
-                    if (t.Any(m => m.Result)) { next.Add(t.Concat(new[] { new Member { Iobjnm = iobj, Result = true } }).ToList()); continue; }
+                    if (t.Any(m => m.Result) && iobj != Cube.Structure) { next.Add(t.Concat(new[] { new Member { Iobjnm = iobj, Result = true } }).ToList()); continue; }
                     foreach (Member m in Members(cube, state, iobj, facts.Where(f => Matches(cube, f, t)).ToList()))
                         next.Add(t.Concat(new[] { m }).ToList());
                     if (iobj != Cube.Structure && !state.NoResults.Contains(iobj) && t.All(m => m.KeyFigure == null) && t.Count == 0 && state.HierarchyIobj != iobj)
@@ -392,7 +397,7 @@ namespace DataWarehouseServer
         private double Aggregate(Cube cube, List<XElement> facts, List<Member> row, List<Member> col, KeyFigure kf)
         {
             if (kf.Steps != null) return Step(kf, kf.Top, k => Aggregate(cube, facts, row, col, k));
-            return facts.Where(f => Matches(cube, f, row) && Matches(cube, f, col)).Sum(f => Cube.Number(f, kf));
+            return facts.Where(f => Matches(cube, f, row) && Matches(cube, f, col) && (kf.Filter == null || Selected(cube, f, kf.Filter))).Sum(f => Cube.Number(f, kf));
         }
 
         /// <summary>A step of a local formula on the values of the cell's key figures.</summary>

@@ -1,7 +1,8 @@
 // Stand-in for the remote data-warehouse server (not the real server): the analysis commands of RSR_NET_INTERFACE
 // (pages, data providers, navigation, variables, variants, views) and RSR_NET_RESULTSET_GET. A page is kept per
-// session and workbook name; its data providers run queries of data/facts.xml (see AnalysisCube.cs). Saved views
-// go to the Store as kind VIEW (as the open/save services list them), variants as kind VARIANT.
+// session and workbook name; its data providers run the queries the query designer stored (see QueryDesignerFunctions)
+// or those of data/facts.xml (see AnalysisCube.cs). Saved views go to the Store as kind VIEW (as the open/save
+// services list them), variants as kind VARIANT; values typed into an input-ready query become facts of the cube.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -18,12 +19,19 @@ namespace DataWarehouseServer
         public NavState State;
         public readonly Stack<NavState> History = new Stack<NavState>();
         public readonly List<KeyFigure> Formulas = new List<KeyFigure>();
+        /// <summary>The query's key figures and fixed filter.</summary>
+        public List<KeyFigure> KeyFigures;
+        public readonly Dictionary<string, List<Selection>> Fixed = new Dictionary<string, List<Selection>>();
+        /// <summary>The flags SET_PROVIDE_RESULT_OFFLINE and SET_REFERENCE_VIEW set.</summary>
+        public string ResultOffline = "", ReferenceView = "";
     }
 
     public class AnalysisPage
     {
         public readonly Dictionary<string, AnalysisDataProvider> DataProviders = new Dictionary<string, AnalysisDataProvider>();
         public readonly Dictionary<string, List<Selection>> Variables = new Dictionary<string, List<Selection>>();
+        /// <summary>The variable screen's values as last checked, submitted or set from a variant (null: the submitted ones).</summary>
+        public Dictionary<string, List<Selection>> Screen;
         public bool VariablesSubmitted;
         public string DecimalSeparator = ".";
     }
@@ -58,7 +66,7 @@ namespace DataWarehouseServer
                 }
                 bool statistic = application == "SERVICES" && request["CMD"] == "STATISTIC_EVENT";
                 if (!statistic && (application == "" ? !msCommands.Contains(request["CMD"]) : application != "VARIANTS")) { other(session, call); return; }
-                XElement answer = statistic ? null : application == "VARIANTS" ? Variant(session, request) : Command(session, request);
+                XElement answer = statistic ? null : application == "VARIANTS" ? Variant(session, request) : Command(session, request, call.Table("E_T_MESSAGE"));
                 call.Set("E_OUTPUT", answer == null ? "" : new XElement("RESULT", answer).ToString(SaveOptions.DisableFormatting));
                 call.Set("E_SUBRC", 0);
             });
@@ -78,7 +86,7 @@ namespace DataWarehouseServer
             }
         }
 
-        private static XElement Command(Session session, SelectorRequest r)
+        private static XElement Command(Session session, SelectorRequest r, List<Row> messages)
         {
             string cmd = r["CMD"];
             if (cmd == "") return null; // statistics step close
@@ -104,15 +112,22 @@ namespace DataWarehouseServer
                     return ProcessVariables(page, r);
                 case "SAVE":
                     return SaveView(session, page, dp, r);
-                case "VALUE_CHECK":
-                case "SET_REFERENCE_VIEW":
-                case "SET_PROVIDE_RESULT_OFFLINE":
-                    return null;
             }
             // An item's properties dialog names the item and its data provider but no workbook: nothing to keep here.
             if (dp == null && cmd == "SET_PROPERTIES" && r["ITEM_NAME"] != "") return null;
             if (dp == null || dp.Cube == null) throw new AbapError("X_MESSAGE", "Data provider " + r["DATA_PROVIDER"] + " has no query");
             if (cmd == "CHECK_FORMULA" || cmd == "SET_FORMULA") return Formula(dp, r, cmd == "SET_FORMULA");
+            if (cmd == "VALUE_CHECK")
+            {
+                ValueCheck(page, dp, r, messages);
+                return null;
+            }
+            if (cmd == "SET_PROVIDE_RESULT_OFFLINE" || cmd == "SET_REFERENCE_VIEW")
+            {
+                if (cmd == "SET_REFERENCE_VIEW") dp.ReferenceView = r["RQV"];
+                else dp.ResultOffline = r["PROFF"];
+                return null;
+            }
             if (cmd == "BACK")
             {
                 if (dp.History.Count > 0) dp.State = dp.History.Pop();
@@ -269,7 +284,7 @@ namespace DataWarehouseServer
                 formula.Steps[r.Value("FORMULA_STEP", i)] = new[] { r.Value("FORMULA_OPERATOR", i), r.Value("FORMULA_OPERANT_TYPE_1", i), r.Value("FORMULA_OPERANT_1", i),
                     r.Value("FORMULA_OPERANT_TYPE_2", i), r.Value("FORMULA_OPERANT_2", i) };
             formula.Top = formula.Steps.Keys.FirstOrDefault(id => !formula.Steps.Values.Any(s => (s[1] == "FORMULA" && s[2] == id) || (s[3] == "FORMULA" && s[4] == id)));
-            var known = dp.Cube.KeyFigures.Concat(dp.Formulas).Select(k => k.Eltuid).ToList();
+            var known = dp.KeyFigures.Concat(dp.Formulas).Select(k => k.Eltuid).ToList();
             string unknown = formula.Steps.Values.SelectMany(s => new[] { s[1] == "ELEMENT" ? s[2] : null, s[3] == "ELEMENT" ? s[4] : null }).FirstOrDefault(e => e != null && !known.Contains(e));
             if (formula.Top == null || unknown != null)
                 return new XElement("PAGE", Messages(new[] { Message("E", "Formula " + formula.Text + " is not valid") }));
@@ -296,24 +311,25 @@ namespace DataWarehouseServer
             {
                 Row view = FindView(r["DATA_PROVIDER_ID"]);
                 if (view == null) throw new AbapError("X_MESSAGE", "Query view " + r["DATA_PROVIDER_ID"] + " does not exist");
-                dp.QueryDef = Cube.FindQuery(QueryName(view.Text("QUERY")), out dp.Cube);
+                FindQuery(dp, QueryName(view.Text("QUERY")), "");
                 if (dp.QueryDef == null) throw new AbapError("X_MESSAGE", "Query of view " + r["DATA_PROVIDER_ID"] + " does not exist");
-                dp.State = view.Text("NAVSTATE") != "" ? NavState.Load(view.Text("NAVSTATE")) : NavState.FromQuery(dp.QueryDef);
+                if (view.Text("NAVSTATE") != "") dp.State = NavState.Load(view.Text("NAVSTATE"));
                 dp.Text = view.Text("TEXT");
             }
             else
             {
                 string query = r["QUERY"];
                 if (query.Contains("/!")) query = "";
-                dp.QueryDef = query == "" ? null : Cube.FindQuery(query, out dp.Cube);
+                if (query != "" || r["GENUNIID"] != "") FindQuery(dp, query, r["GENUNIID"]);
                 if (dp.QueryDef == null)
                 {
                     dp.Cube = Cube.Find(r["INFOCUBE"]);
                     if (dp.Cube == null) throw new AbapError("X_MESSAGE", "Query " + r["QUERY"] + " does not exist");
                     dp.QueryDef = new XElement("QUERY", new XAttribute("COMPID", "!" + dp.Cube.Name), new XAttribute("TEXT", dp.Cube.Text),
                         new XAttribute("ROWS", ""), new XAttribute("FREE", string.Join(" ", dp.Cube.Fields.Keys)));
+                    dp.KeyFigures = dp.Cube.KeyFigures;
+                    dp.State = NavState.FromQuery(dp.QueryDef);
                 }
-                dp.State = NavState.FromQuery(dp.QueryDef);
                 dp.Text = (string)dp.QueryDef.Attribute("TEXT");
             }
             dp.Query = (string)dp.QueryDef.Attribute("COMPID");
@@ -324,6 +340,121 @@ namespace DataWarehouseServer
                     page.Variables[vnam] = new List<Selection>();
                     page.VariablesSubmitted = false;
                 }
+        }
+
+        /// <summary>
+        /// Sets the query of a data provider with its start state: one the query designer stored (by technical name or
+        /// GENUNIID), else one of facts.xml; the variables and input readiness of the facts.xml query of that name stay.
+        /// </summary>
+        private static void FindQuery(AnalysisDataProvider dp, string name, string genUniId)
+        {
+            Cube cube = null;
+            XElement known = name == "" ? null : Cube.FindQuery(name, out cube);
+            if (!DesignerQuery(dp, name, genUniId))
+            {
+                dp.QueryDef = known;
+                dp.Cube = cube;
+                if (known == null) return;
+                dp.KeyFigures = cube.KeyFigures;
+                dp.State = NavState.FromQuery(known);
+                return;
+            }
+            if (known != null)
+                foreach (string a in new[] { "VARIABLES", "MANDATORY", "INPUT" }) dp.QueryDef.SetAttributeValue(a, (string)known.Attribute(a));
+        }
+
+        // ---- queries the query designer stored (QueryDesignerFunctions keeps each element's tables under Store kind QD_ELEMENT) ----
+
+        private static Dictionary<string, List<Row>> Element(string uid)
+        {
+            return uid == "" ? null : Store.Get("QD_ELEMENT", uid) as Dictionary<string, List<Row>>;
+        }
+
+        private static List<Row> Rows(Dictionary<string, List<Row>> element, string table)
+        {
+            List<Row> rows;
+            return element != null && element.TryGetValue(table, out rows) ? rows : new List<Row>();
+        }
+
+        /// <summary>The ELTXREF rows of an element in their order (POSN).</summary>
+        private static IEnumerable<Row> Refs(Dictionary<string, List<Row>> element)
+        {
+            return Rows(element, "ELTXREF").OrderBy(x => ParseInt(x.Text("POSN")));
+        }
+
+        /// <summary>
+        /// The stored query: its sheet (or the query itself in the older layout) puts characteristics on ROW, COL and AGG and
+        /// the key figure structure on ROW or COL; the constant values of the characteristics' ranges on the sheet and in
+        /// its filter (SOB) restrict the data, fixed in the selection space (SOTP 0, 1, 3), else as the start filter.
+        /// </summary>
+        private static bool DesignerQuery(AnalysisDataProvider dp, string name, string genUniId)
+        {
+            string uid = Store.Keys("QD_ELEMENT").FirstOrDefault(k => Rows(Element(k), "ELTDIR").Any(e => e.Text("DEFTP") == "REP")
+                && (name != "" ? Rows(Element(k), "COMPDIR").Any(c => string.Equals(c.Text("COMPID"), name, StringComparison.OrdinalIgnoreCase))
+                               : Rows(Element(k), "COMPIC").Any(c => c.Text("GENUNIID") == genUniId)));
+            var query = Element(uid ?? "");
+            Cube cube = query == null ? null : Cube.Find(Rows(query, "COMPIC").Select(c => c.Text("INFOCUBE")).FirstOrDefault() ?? "");
+            if (cube == null) return false;
+            var axes = new Dictionary<string, List<string>> { ["ROW"] = new List<string>(), ["COL"] = new List<string>(), ["AGG"] = new List<string>() };
+            var selections = new List<Dictionary<string, List<Row>>>();
+            var start = new Dictionary<string, List<Selection>>();
+            dp.KeyFigures = new List<KeyFigure>();
+            dp.Fixed.Clear();
+            foreach (Row x in Refs(query).Concat(Refs(query).Where(x => x.Text("LAYTP") == "SHT").SelectMany(x => Refs(Element(x.Text("TELTUID"))))))
+            {
+                var e = Element(x.Text("TELTUID"));
+                if (x.Text("LAYTP") == "SOB") selections.AddRange(Refs(e).Select(s => Element(s.Text("TELTUID"))));
+                if (!axes.ContainsKey(x.Text("LAYTP"))) continue;
+                if (Rows(e, "ELTDIR").Any(d => d.Text("DEFTP") == "STR"))
+                {
+                    axes[x.Text("LAYTP")].Add(Cube.Structure);
+                    foreach (Row m in Refs(e)) AddKeyFigure(dp, cube, m.Text("TELTUID"));
+                    continue;
+                }
+                string iobj = Rows(e, "SELECT").Select(r => r.Text("IOBJNM")).FirstOrDefault(i => cube.Fields.ContainsKey(i));
+                if (iobj != null && !axes.Values.Any(a => a.Contains(iobj))) axes[x.Text("LAYTP")].Add(iobj);
+                selections.Add(e);
+            }
+            foreach (Row r in selections.Distinct().SelectMany(e => Rows(e, "RANGE")).Where(r => cube.Fields.ContainsKey(r.Text("IOBJNM")) && ParseInt(r.Text("LOWFLAG")) <= 1))
+            {
+                var target = ParseInt(r.Text("SOTP")) == 2 ? start : dp.Fixed;
+                if (!target.ContainsKey(r.Text("IOBJNM"))) target[r.Text("IOBJNM")] = new List<Selection>();
+                target[r.Text("IOBJNM")].Add(Range(r));
+            }
+            dp.Cube = cube;
+            dp.QueryDef = new XElement("QUERY", new XAttribute("COMPID", Rows(query, "COMPDIR").Select(c => c.Text("COMPID")).FirstOrDefault() ?? name),
+                new XAttribute("TEXT", Rows(query, "ELTDIR")[0].Text("TXTLG")),
+                new XAttribute("ROWS", string.Join(" ", axes["ROW"])), new XAttribute("COLUMNS", string.Join(" ", axes["COL"])),
+                new XAttribute("FREE", string.Join(" ", axes["AGG"])));
+            dp.State = NavState.FromQuery(dp.QueryDef);
+            foreach (var f in start) dp.State.Filters[f.Key] = f.Value;
+            return true;
+        }
+
+        private static Selection Range(Row r)
+        {
+            return new Selection { Sign = r.Text("SIGN") == "E" ? "E" : "I", Opt = r.Text("OPT") == "BT" ? "BT" : "EQ", Low = r.Text("LOW"), High = r.Text("HIGH") };
+        }
+
+        /// <summary>A member of the key figure structure: a selection of a key figure (1KYFNM), restricted by its other ranges; a basic one keeps the cube's key figure id.</summary>
+        private static void AddKeyFigure(AnalysisDataProvider dp, Cube cube, string uid)
+        {
+            var e = Element(uid);
+            Row kfRange = Rows(e, "RANGE").FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
+            XElement names = (Data.Document("querydesigner") ?? new XElement("QUERYDESIGNER")).Elements("CUBE").Where(c => (string)c.Attribute("INFOCUBE") == cube.Name).Elements("KEYFIGURE")
+                .FirstOrDefault(k => kfRange != null && (string)k.Attribute("IOBJNM") == kfRange.Text("LOW"));
+            KeyFigure basic = kfRange == null ? null : cube.KeyFigures.FirstOrDefault(k => k.Field == kfRange.Text("LOW") || (names != null && k.Field == (string)names.Attribute("FIELD")));
+            if (basic == null) return;
+            var filter = new Dictionary<string, List<Selection>>();
+            foreach (Row r in Rows(e, "RANGE").Where(r => cube.Fields.ContainsKey(r.Text("IOBJNM")) && ParseInt(r.Text("LOWFLAG")) <= 1))
+            {
+                if (!filter.ContainsKey(r.Text("IOBJNM"))) filter[r.Text("IOBJNM")] = new List<Selection>();
+                filter[r.Text("IOBJNM")].Add(Range(r));
+            }
+            string text = Rows(e, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "";
+            bool own = filter.Count == 0 && !dp.KeyFigures.Any(k => k.Eltuid == basic.Eltuid);
+            dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
+                Filter = filter.Count > 0 ? filter : null });
         }
 
         /// <summary>A query's technical name from its key in the Store (a view names its query by key).</summary>
@@ -417,11 +548,11 @@ namespace DataWarehouseServer
                     new XElement("MAXTLEVEL", 0), new XElement("MINTLEVEL", 0), new XElement("HIESID", 0)));
             }
             int posit = 0;
-            foreach (KeyFigure kf in dp.Cube.KeyFigures.Concat(dp.Formulas))
+            foreach (KeyFigure kf in dp.KeyFigures.Concat(dp.Formulas))
                 members.Add(new XElement("RSR_XLS_S_MEM", new XElement("IOBJNM", Cube.Structure), new XElement("CHAVL", kf.Eltuid),
                     new XElement("CHAVLTXT", kf.Text), new XElement("POSIT", posit++), new XElement("HIDDEN", ""), new XElement("MEM_TYPE", kf.Steps == null ? "S" : "C"),
                     new XElement("DRILLSTATE", "")));
-            var cells = dp.Cube.KeyFigures.Concat(dp.Formulas).Select(kf => new XElement("RRX_CEL", new XElement("ELTUID1", kf.Eltuid),
+            var cells = dp.KeyFigures.Concat(dp.Formulas).Select(kf => new XElement("RRX_CEL", new XElement("ELTUID1", kf.Eltuid),
                 new XElement("ELTUID2", "0000000000000000000000000"), new XElement("NUM_SCALE", "0"), new XElement("NUM_PREC", kf.Decimals),
                 new XElement("EMPHASIS", ""), new XElement("PLEVEL", ""), new XElement("CUMUL", ""), new XElement("LAGGR", "00"),
                 new XElement("NSUBR", ""), new XElement("FLAT_S_TYP", "K"), new XElement("FLAT_S_DIR", "A")));
@@ -440,7 +571,7 @@ namespace DataWarehouseServer
                         new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => i != Cube.Structure)), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => i != Cube.Structure)),
                         new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => i == Cube.Structure)), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => i == Cube.Structure)),
                         new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""))),
-                new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)),
+                new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)), new XElement("PROFF", dp.ResultOffline), new XElement("RQV", dp.ReferenceView),
                 new XElement("QUERY", dp.Query), new XElement("INFOCUBE", dp.Cube.Name), new XElement("INFOCUBETEXT", dp.Cube.Text));
         }
 
@@ -456,6 +587,7 @@ namespace DataWarehouseServer
             return page.DataProviders.Values.Any(dp => dp.QueryDef != null && NavState.Split((string)dp.QueryDef.Attribute("MANDATORY")).Contains(vnam));
         }
 
+        /// <summary>The variables with their values: the screen's (a check's, a variant's) in a CONTAINER, the submitted ones in the page.</summary>
         private static XElement VariableContainer(string element, AnalysisPage page, IEnumerable<XElement> messages)
         {
             var defs = VariableDefinitions(page).ToList();
@@ -474,12 +606,18 @@ namespace DataWarehouseServer
                 new XElement("T_VALUE", defs.Select(v =>
                 {
                     string vnam = (string)v.Attribute("VNAM"), iobj = (string)v.Attribute("IOBJNM");
-                    return new XElement("RSR_S_VARIABLE_VALUES", VarId(vnam), new XElement("VALUES", page.Variables[vnam].Select(s =>
+                    return new XElement("RSR_S_VARIABLE_VALUES", VarId(vnam), new XElement("VALUES", (element == "CONTAINER" ? ScreenValues(page, vnam) : page.Variables[vnam]).Select(s =>
                         new XElement("RSRRANGEEXT", new XElement("SIGN", s.Sign), new XElement("OPT", s.Opt), new XElement("LOW", s.Low),
                             new XElement("LOW_EXT", s.Low), new XElement("HIGH", s.High), new XElement("HIGH_EXT", s.High),
                             new XElement("LOWTXT", Cube.ValueText(iobj, s.Low)), new XElement("HIGHTXT", s.High == "" ? "" : Cube.ValueText(iobj, s.High))))));
                 })),
                 new XElement("T_MESSAGE", messages));
+        }
+
+        private static List<Selection> ScreenValues(AnalysisPage page, string vnam)
+        {
+            List<Selection> values;
+            return page.Screen != null && page.Screen.TryGetValue(vnam, out values) ? values : page.Variables[vnam];
         }
 
         private static XElement VarId(string vnam)
@@ -495,9 +633,13 @@ namespace DataWarehouseServer
 
         private static XElement Messages(IEnumerable<XElement> messages) { return new XElement("T_MESSAGES", messages); }
 
-        /// <summary>PROCESS_VARIABLES: VAR_CHECK checks the sent values, VAR_SUBMIT takes them when they pass (a mandatory variable needs a value).</summary>
+        /// <summary>
+        /// PROCESS_VARIABLES: VAR_CHECK checks the sent values and keeps them as the screen's, VAR_SUBMIT takes them when
+        /// they pass (a mandatory variable needs a value); VAR_GET_F4_PARAMETERS gives a variable's value help.
+        /// </summary>
         private static XElement ProcessVariables(AnalysisPage page, SelectorRequest r)
         {
+            if (r["SUBCMD"] == "VAR_GET_F4_PARAMETERS") return F4Parameters(page, r["VAR_ID"]);
             var sent = new Dictionary<string, List<Selection>>();
             foreach (int i in r.Indexes("VAR_ID"))
             {
@@ -522,27 +664,37 @@ namespace DataWarehouseServer
                         if (!(Cube.ValueExists(iobj, key) || ((string)v.Attribute("KIND") == "HNODE" && Cube.ValueText(iobj, key) != key)))
                             messages.Add(Message("E", "Value " + key + " does not exist for " + Cube.InfoObjectText(iobj)));
             }
+            page.Screen = VariableDefinitions(page).Select(v => (string)v.Attribute("VNAM")).ToDictionary(vnam => vnam, vnam => sent.ContainsKey(vnam) ? sent[vnam] : new List<Selection>());
             if (messages.Count == 0 && r["SUBCMD"] == "VAR_SUBMIT")
             {
-                foreach (XElement v in VariableDefinitions(page).ToList())
-                {
-                    string vnam = (string)v.Attribute("VNAM");
-                    List<Selection> values;
-                    page.Variables[vnam] = sent.TryGetValue(vnam, out values) ? values : new List<Selection>();
-                }
+                foreach (var v in page.Screen) page.Variables[v.Key] = v.Value;
                 page.VariablesSubmitted = true;
             }
             return VariableContainer("CONTAINER", page, messages);
         }
 
-        /// <summary>The filters the submitted variables put on the facts of a data provider.</summary>
-        private static Dictionary<string, List<Selection>> VariableFilters(AnalysisPage page)
+        /// <summary>VAR_GET_F4_PARAMETERS: the value help of a variable (VAR_ID: name and handle) on its characteristic, the InfoProvider of a query that has it, the hierarchy of a node variable.</summary>
+        private static XElement F4Parameters(AnalysisPage page, string id)
         {
-            var filters = new Dictionary<string, List<Selection>>();
-            foreach (XElement v in VariableDefinitions(page))
-                if (page.Variables[(string)v.Attribute("VNAM")].Count > 0)
-                    filters[(string)v.Attribute("IOBJNM")] = page.Variables[(string)v.Attribute("VNAM")];
-            return filters;
+            string vnam = (id.Length > 30 ? id.Substring(0, 30) : id).Trim();
+            XElement v = VariableDefinitions(page).FirstOrDefault(e => (string)e.Attribute("VNAM") == vnam);
+            if (v == null) throw new AbapError("X_MESSAGE", "Variable " + vnam + " does not exist");
+            string iobj = (string)v.Attribute("IOBJNM");
+            AnalysisDataProvider dp = page.DataProviders.Values.FirstOrDefault(d => d.Cube != null && d.Cube.Fields.ContainsKey(iobj));
+            XElement h = (string)v.Attribute("KIND") == "HNODE" ? Cube.Hierarchy(iobj) : null;
+            return new XElement("F4_PARAMETERS", VarId(vnam), new XElement("IOBJNM", iobj), new XElement("F4_MODE", "M"), new XElement("PRSNT1", "1"),
+                new XElement("INFOPROV", dp == null ? "" : dp.Cube.Name), new XElement("KEY_DATE", DateTime.Today.ToString("yyyyMMdd", CultureInfo.InvariantCulture)),
+                new XElement("VAR_TX_HIERARCHY", h == null ? null : new XElement("RRX_XLS_DIM", new XElement("IOBJNM", iobj), new XElement("HIENM", (string)h.Attribute("HIENM")),
+                    new XElement("VERSION", (string)h.Attribute("VERSION")), new XElement("DATETO", (string)h.Attribute("DATETO")),
+                    new XElement("HIESID", Cube.MasterData.Elements("HIERARCHY").ToList().IndexOf(h) + 1))),
+                new XElement("VAR_TX_SELDR"));
+        }
+
+        /// <summary>The filters the submitted variables put on the facts of a data provider, one a variable (two on one characteristic both hold).</summary>
+        private static IEnumerable<Dictionary<string, List<Selection>>> VariableFilters(AnalysisPage page)
+        {
+            return VariableDefinitions(page).Where(v => page.Variables[(string)v.Attribute("VNAM")].Count > 0)
+                .Select(v => new Dictionary<string, List<Selection>> { [(string)v.Attribute("IOBJNM")] = page.Variables[(string)v.Attribute("VNAM")] }).ToList();
         }
 
         // ---- variants (APPLICATION VARIANTS) ----
@@ -560,7 +712,7 @@ namespace DataWarehouseServer
                 case "SAVE_VARIANT":
                     {
                         string name = new string(r["TEXT"].ToUpperInvariant().Select(c => char.IsLetterOrDigit(c) ? c : '_').ToArray());
-                        Store.Put("VARIANT", prefix + name, new Row { ["TEXT"] = r["TEXT"], ["VALUES"] = page.Variables.ToDictionary(v => v.Key, v => new List<Selection>(v.Value)) });
+                        Store.Put("VARIANT", prefix + name, new Row { ["TEXT"] = r["TEXT"], ["VALUES"] = page.Variables.Keys.ToDictionary(v => v, v => new List<Selection>(ScreenValues(page, v))) });
                         return null;
                     }
                 case "CHANGE_VARIANT":
@@ -576,8 +728,9 @@ namespace DataWarehouseServer
                     {
                         var row = Store.Get("VARIANT", VariantKey(session, r)) as Row;
                         if (row == null) throw new AbapError("X_MESSAGE", "Variant " + r["OBJNM"] + " does not exist");
+                        page.Screen = page.Variables.Keys.ToDictionary(v => v, v => ScreenValues(page, v));
                         foreach (var v in (Dictionary<string, List<Selection>>)row["VALUES"])
-                            if (page.Variables.ContainsKey(v.Key)) page.Variables[v.Key] = new List<Selection>(v.Value);
+                            if (page.Variables.ContainsKey(v.Key)) page.Screen[v.Key] = new List<Selection>(v.Value);
                         return VariableContainer("CONTAINER", page, new XElement[0]);
                     }
             }
@@ -590,6 +743,95 @@ namespace DataWarehouseServer
             return Store.Keys("VARIANT").FirstOrDefault(k => k.StartsWith(session.User + "|") && k.EndsWith("|" + r["OBJNM"])) ?? "";
         }
 
+        private static ResultSet Result(AnalysisPage page, AnalysisDataProvider dp)
+        {
+            return new ResultSet(dp.Cube, dp.State, VariableFilters(page).Concat(new[] { dp.Fixed }), page.DecimalSeparator, dp.KeyFigures.Concat(dp.Formulas));
+        }
+
+        // ---- input-ready queries (VALUE_CHECK) ----
+
+        /// <summary>
+        /// VALUE_CHECK: values typed into the grid become facts of the cube for the life of the process. A changed data cell
+        /// (VALUE_c with index r: result column c, row r) gets the difference to its value; a new line below the grid gives
+        /// NEW_VALUE n with its characteristic values #K_iobj n (keys) or #T_iobj n (texts), n counting the cells of the new
+        /// lines row by row, so the key figure and the column's values are those of grid column n. A characteristic the cell
+        /// does not name takes the single value it is restricted to, else none. Results, nodes and formulas take no input.
+        /// </summary>
+        private static void ValueCheck(AnalysisPage page, AnalysisDataProvider dp, SelectorRequest r, List<Row> messages)
+        {
+            ResultSet result = Result(page, dp);
+            string separator = r["DECIMAL_SEPARATOR"] == "" ? page.DecimalSeparator : r["DECIMAL_SEPARATOR"];
+            var headers = result.Cells.Where(c => c.Type == GridCell.ColumnKey || c.Type == GridCell.RowKey || c.Type == GridCell.StructureMember).ToList();
+            foreach (string name in r.Names.Where(n => n.StartsWith("VALUE_")))
+                foreach (int row in r.Indexes(name))
+                {
+                    GridCell cell = result.Cells.FirstOrDefault(c => c.Type == GridCell.Data && c.Row == row && c.Column == ParseInt(name.Substring(6)));
+                    if (cell != null) Post(page, dp, headers.Where(h => (h.X == cell.X && h.Y < cell.Y) || (h.Y == cell.Y && h.X < cell.X)), new Dictionary<string, string>(),
+                        r.Value(name, row), Number(cell.Text, page.DecimalSeparator), separator, messages);
+                }
+            foreach (int n in r.Indexes("NEW_VALUE"))
+            {
+                var line = new Dictionary<string, string>();
+                int errors = messages.Count;
+                foreach (string name in r.Names.Where(k => (k.StartsWith("#K_") || k.StartsWith("#T_")) && r.Value(k, n) != ""))
+                {
+                    string iobj = name.Substring(3), value = r.Value(name, n).Trim();
+                    var values = Cube.InfoObject(iobj)?.Elements("VALUE") ?? Enumerable.Empty<XElement>();
+                    XElement v = values.FirstOrDefault(x => (string)x.Attribute("KEY") == value)
+                        ?? values.FirstOrDefault(x => string.Equals((string)x.Attribute("TEXT"), value, StringComparison.OrdinalIgnoreCase));
+                    if (v == null) messages.Add(Error("Value " + value + " does not exist for " + Cube.InfoObjectText(iobj)));
+                    else line[iobj] = (string)v.Attribute("KEY");
+                }
+                int x = (n - 1) % result.MaxX + 1;
+                if (messages.Count == errors) Post(page, dp, headers.Where(h => h.X == x && h.Type != GridCell.RowKey), line, r.Value("NEW_VALUE", n), 0, separator, messages);
+            }
+        }
+
+        /// <summary>Adds a fact of the value less the old one, on the key figure and characteristic values of the header cells and the line.</summary>
+        private static void Post(AnalysisPage page, AnalysisDataProvider dp, IEnumerable<GridCell> headers, Dictionary<string, string> line, string text, double old, string separator, List<Row> messages)
+        {
+            KeyFigure kf = null;
+            foreach (GridCell h in headers)
+            {
+                if (h.Result || h.NodeIobjnm != "") return;
+                if (h.Type == GridCell.StructureMember) kf = dp.KeyFigures.FirstOrDefault(k => k.Eltuid == h.Value);
+                else if (!line.ContainsKey(h.Iobjnm)) line[h.Iobjnm] = h.Value;
+            }
+            if (kf == null) return;
+            double value;
+            if (!double.TryParse(text.Replace(separator == "," ? "." : ",", "").Replace(separator, "."), NumberStyles.Float, CultureInfo.InvariantCulture, out value))
+            {
+                messages.Add(Error("Value " + text + " is not a number"));
+                return;
+            }
+            var fact = new XElement("FACT");
+            foreach (var f in dp.Cube.Fields)
+            {
+                string v;
+                if (!line.TryGetValue(f.Key, out v))
+                {
+                    var single = new[] { dp.State.Filters, dp.Fixed, kf.Filter ?? new Dictionary<string, List<Selection>>() }.Concat(VariableFilters(page))
+                        .Select(d => d.ContainsKey(f.Key) ? d[f.Key] : null).FirstOrDefault(l => l != null && l.Count == 1 && l[0].Sign == "I" && l[0].Opt == "EQ" && Cube.ValueExists(f.Key, l[0].Low));
+                    v = single == null ? "" : single[0].Low;
+                }
+                fact.SetAttributeValue(f.Value, v);
+            }
+            fact.SetAttributeValue(kf.Field, (value - old).ToString(CultureInfo.InvariantCulture));
+            lock (dp.Cube.Facts) dp.Cube.Facts.Add(fact);
+        }
+
+        private static double Number(string text, string separator)
+        {
+            double d;
+            double.TryParse(separator == "," ? text.Replace(",", ".") : text, NumberStyles.Float, CultureInfo.InvariantCulture, out d);
+            return d;
+        }
+
+        private static Row Error(string text)
+        {
+            return new Row { ["MSGTY"] = "E", ["MSGID"] = "RSR_VALUES", ["MSGNO"] = "001", ["TEXT"] = text };
+        }
+
         // ---- RSR_NET_RESULTSET_GET ----
 
         private static void ResultSetGet(Session session, RfcCall call)
@@ -598,7 +840,7 @@ namespace DataWarehouseServer
             AnalysisDataProvider dp;
             if (!page.DataProviders.TryGetValue(call.Text("I_DATAPROVIDERNM"), out dp))
                 throw new AbapError("X_MESSAGE", "Data provider " + call.Text("I_DATAPROVIDERNM") + " does not exist");
-            ResultSet result = dp.Cube == null ? null : new ResultSet(dp.Cube, dp.State, VariableFilters(page), page.DecimalSeparator, dp.Formulas);
+            ResultSet result = dp.Cube == null ? null : Result(page, dp);
             List<Row> grid = call.Table("E_T_GRID");
             grid.Clear();
             foreach (GridCell c in result == null ? new List<GridCell>() : result.Cells)
