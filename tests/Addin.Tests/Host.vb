@@ -103,15 +103,15 @@ Friend Module Host
         Return CType(psWindow.Invoke(iFunction), T)
     End Function
 
-    ''' <summary>When a form with the name opens, runs iAction on it on its own thread (a modal dialog blocks the macro until it closes).</summary>
-    Friend Sub WhenFormOpens(ByVal iName As String, ByVal iAction As Action(Of Form))
+    ''' <summary>When a form with the name opens (and iReady holds for it), runs iAction on it on its own thread (a modal dialog blocks the macro until it closes).</summary>
+    Friend Sub WhenFormOpens(ByVal iName As String, ByVal iAction As Action(Of Form), Optional ByVal iReady As Func(Of Form, Boolean) = Nothing)
         Dim lThread As New Thread(
             Sub()
                 Dim lUntil As Date = Now.AddSeconds(30)
                 Do While Now < lUntil
                     Thread.Sleep(100)
                     For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
-                        If lForm.Name = iName AndAlso lForm.Visible Then
+                        If lForm.Name = iName AndAlso lForm.Visible AndAlso (iReady Is Nothing OrElse CBool(lForm.Invoke(Function() iReady(lForm)))) Then
                             lForm.Invoke(Sub() iAction(lForm))
                             Return
                         End If

@@ -24,6 +24,42 @@ Public Class QueryTests
     End Sub
 
     <Fact>
+    Public Sub QueryStoredByTheDesignerRunsWithItsLayoutAndFixedFilter()
+        Host.OpenQuery("ZSALES_Q001")
+        ' as the designer stores it: the query's sheet has Country (fixed to DE and FR) in the rows, Calendar Year and the
+        ' key figure structure (Revenue) in the columns
+        Dim lTables As New Hashtable
+        Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
+        For Each lElement As String() In {({"1", "REP"}), ({"2", "SHT"}), ({"3", "SEL"}), ({"4", "SEL"}), ({"5", "STR"}), ({"6", "SEL"})}
+            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = "Sales DE FR"})
+        Next
+        For Each lRef As String() In {({"1", "2", "SHT"}), ({"2", "3", "ROW"}), ({"2", "4", "COL"}), ({"2", "5", "COL"}), ({"5", "6", "NIL"})}
+            lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!" & lRef(0), .TELTUID = "!" & lRef(1), .LAYTP = lRef(2), .POSN = CStr(lXRef.Count)})
+        Next
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!3", .IOBJNM = "0COUNTRY", .SOTP = "3"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!4", .IOBJNM = "0CALYEAR"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!6", .IOBJNM = "1KYFNM"})
+        For Each lLow As String In {"DE", "FR"}
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!3", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = lLow, .LOWFLAG = "1", .SOTP = "1"})
+        Next
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!6", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZREVENUE", .LOWFLAG = "1"})
+        Dim lCompDir As New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QDEFR"}}
+        Dim lCompIc As New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}
+        For Each lTable As Object() In {({IRZX0.QueryTableName.RszEltDir, lDir}), ({IRZX0.QueryTableName.RszEltXRef, lXRef}), ({IRZX0.QueryTableName.RszSelect, lSelect}),
+                                        ({IRZX0.QueryTableName.RszRange, lRange}), ({IRZX0.QueryTableName.RszCompDir, lCompDir}), ({IRZX0.QueryTableName.RszCompIc, lCompIc}),
+                                        ({IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable})}
+            lTables.Add(lTable(0), lTable(1))
+        Next
+        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
+        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
+        Assert.Equal(0, lSubrc)
+
+        Host.OpenQuery("ZSALES_QDEFR")
+        ' Revenue of 2025 (DE 120.50 + FR 95.25) and of both years, without the United States
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(215.75) AndAlso QueryTests.SheetHolds(335.75) AndAlso Not QueryTests.SheetHolds("United States")))
+    End Sub
+
+    <Fact>
     Public Sub RefreshMacroPausesAndThenRendersTheGridAgain()
         Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() SheetHolds(745.75)))

@@ -10,6 +10,58 @@ Public Class VariableTests
             End Sub)
     End Sub
 
+    ''' <summary>Opens ZSALES_Q002; on its variable screen iOnScreen acts as the user, then OK is pressed.</summary>
+    Private Shared Sub OpenWithScreen(ByVal iOnScreen As Action(Of Form))
+        Host.LogOnWhenAsked()
+        Host.WhenFormOpens("BExVarScreen",
+            Sub(f)
+                iOnScreen(f)
+                CType(Host.Find(f, "cmdOk"), Button).PerformClick()
+            End Sub)
+        Host.OnHost(Function()
+                        Host.Connect.RunQuery("ZSALES_Q002")
+                        Return True
+                    End Function)
+    End Sub
+
+    <Fact>
+    Public Sub ValueHelpOfTheVariableEntersTheValueChosenInTheSelector()
+        Dim lAfterHelp As DialogResult = DialogResult.Abort
+        OpenWithScreen(
+            Sub(f)
+                Host.WhenFormOpens("SelUIDialogForm",
+                    Sub(s)
+                        For Each lItem As ListViewItem In s.Controls.Find("mTableView", True).Cast(Of ListView)().SelectMany(Function(v) v.Items.Cast(Of ListViewItem)())
+                            lItem.Selected = lItem.Text = "France"
+                        Next
+                        CType(Host.Find(s, "btnOK"), Button).PerformClick()
+                    End Sub,
+                    Function(s) s.Controls.Find("mTableView", True).Cast(Of ListView)().Any(Function(v) v.Items.Count > 0))
+                CType(Host.Find(f, "cmdValueHelp"), Button).PerformClick()
+                lAfterHelp = f.DialogResult
+            End Sub)
+        Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(135.25)))
+        ' the screen stays open after the value help (it was ended for want of the value help's parameters)
+        Assert.Equal(DialogResult.None, lAfterHelp)
+    End Sub
+
+    <Fact>
+    Public Sub VariantSavedAsKeepsTheValuesOnTheScreen()
+        OpenWithScreen(
+            Sub(f)
+                Host.Find(f, "cbxValueHelp").Text = "FR"
+                Host.WhenFormOpens("BExSaveAsVariant",
+                    Sub(d)
+                        Host.Find(d, "txtDescription").Text = "France only"
+                        CType(Host.Find(d, "cmdOk"), Button).PerformClick()
+                    End Sub)
+                CType(Host.Find(f, "cmdSaveAs"), Button).PerformClick()
+            End Sub)
+        Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(135.25)))
+        Dim lVariant As DataWarehouseServer.Row = CType(DataWarehouseServer.Store.Get("VARIANT", "TESTUSER|ZSALES_Q002|FRANCE_ONLY"), DataWarehouseServer.Row)
+        Assert.Equal("FR", CType(lVariant("VALUES"), Dictionary(Of String, List(Of DataWarehouseServer.Selection)))("ZCOUNTRY").Single().Low)
+    End Sub
+
     <Fact>
     Public Sub ChangeVariableValuesRendersTheGridForTheNewValue()
         Host.LogOnWhenAsked()
