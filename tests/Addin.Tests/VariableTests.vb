@@ -19,6 +19,8 @@ Public Class VariableTests
                         Return True
                     End Function)
         Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(200.5)))
+        ' The toolbar drops a click while the add-in's backend thread is still busy, as it does for a user.
+        Host.WaitForBackend()
         EnterVariableWhenAsked("US")
         Host.ClickButton("BEx Analysis Toolbox", "BExRefreshVariables")
         Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(350.0)))
