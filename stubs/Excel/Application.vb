@@ -13,6 +13,7 @@ Namespace Excel
         Function CellAtScreenPoint(ByVal x As Integer, ByVal y As Integer, ByRef oCell As Point) As Boolean
         Sub ModelChanged()
         Sub CloseHost()
+        Function RunOnHostThread(ByVal iCall As Func(Of Object)) As Object
     End Interface
 
     <ComVisible(True), ProgId("Excel.Application")>
@@ -204,14 +205,20 @@ Namespace Excel
             Return New Range(r1.Sheet, lAreas)
         End Function
 
-        ''' <summary>Runs a macro: "BExAnalyzer.xla!Name" or "Name"; arguments passed by reference come back changed.</summary>
+        ''' <summary>
+        ''' Runs a macro: "BExAnalyzer.xla!Name" or "Name"; arguments passed by reference come back changed.
+        ''' A call from another thread runs on the window thread, as the host marshals calls into its object model.
+        ''' </summary>
         Public Function Run(ByVal Macro As Object, Optional ByRef Arg1 As Object = Nothing, Optional ByRef Arg2 As Object = Nothing,
                             Optional ByRef Arg3 As Object = Nothing, Optional ByRef Arg4 As Object = Nothing,
                             Optional ByRef Arg5 As Object = Nothing, Optional ByRef Arg6 As Object = Nothing) As Object
             Dim lArgs As Object() = {Arg1, Arg2, Arg3, Arg4, Arg5, Arg6}
             Dim lResult As Object
-            ' Runs on the calling thread: the add-in's worker threads call while the window thread may wait for them.
-            lResult = RunMacro(CStr(Macro), lArgs)
+            If Host Is Nothing Then
+                lResult = RunMacro(CStr(Macro), lArgs)
+            Else
+                lResult = Host.RunOnHostThread(Function() RunMacro(CStr(Macro), lArgs))
+            End If
             Arg1 = lArgs(0) : Arg2 = lArgs(1) : Arg3 = lArgs(2)
             Arg4 = lArgs(3) : Arg5 = lArgs(4) : Arg6 = lArgs(5)
             Return lResult

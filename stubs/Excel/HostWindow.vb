@@ -25,11 +25,13 @@ Namespace Excel
         Private pRefreshPending As Boolean
         Private pFilling As Boolean
         Private pObjectList As New List(Of Object)
+        Private ReadOnly pThread As System.Threading.Thread
         ''' <summary>Runs the event sub of a form control on a sheet (the macro workbook's part, set by the host program).</summary>
         Friend ControlEventRunner As Action(Of Worksheet, OLEObject)
 
         Friend Sub New(ByVal iApp As Application)
             pApp = iApp
+            pThread = System.Threading.Thread.CurrentThread
             Text = pApp.Caption
             Name = "HostWindow"
             ClientSize = New Size(1000, 650)
@@ -80,6 +82,41 @@ Namespace Excel
         Friend Sub CloseHost() Implements IHostWindow.CloseHost
             If InvokeRequired Then BeginInvoke(New MethodInvoker(AddressOf Close)) Else Close()
         End Sub
+
+        ''' <summary>
+        ''' Runs a call of another thread on the window thread and waits for it. While the window thread is blocked
+        ''' (it joins or waits for the add-in's worker thread, where the host's message pump still serves calls)
+        ''' or has ended, the call runs on the calling thread instead.
+        ''' </summary>
+        Friend Function RunOnHostThread(ByVal iCall As Func(Of Object)) As Object Implements IHostWindow.RunOnHostThread
+            If Not InvokeRequired OrElse Not IsHandleCreated OrElse IsDisposed Then Return iCall()
+            Dim lTaken As Integer, lResult As Object = Nothing, lError As Exception = Nothing
+            Dim lRun As MethodInvoker = Sub()
+                                            Try
+                                                lResult = iCall()
+                                            Catch ex As Exception
+                                                lError = ex
+                                            End Try
+                                        End Sub
+            Dim lDone As IAsyncResult
+            Try
+                lDone = BeginInvoke(New MethodInvoker(Sub() If System.Threading.Interlocked.Exchange(lTaken, 1) = 0 Then lRun()))
+            Catch ex As InvalidOperationException
+                ' The window has closed meanwhile.
+                Return iCall()
+            End Try
+            ' Blocked is seen twice in a row, so a short wait of the pumping thread does not count.
+            Dim lBlocked As Integer
+            Do Until lDone.AsyncWaitHandle.WaitOne(20)
+                lBlocked = If((pThread.ThreadState And (System.Threading.ThreadState.WaitSleepJoin Or System.Threading.ThreadState.Stopped)) <> 0, lBlocked + 1, 0)
+                If lBlocked >= 2 AndAlso System.Threading.Interlocked.Exchange(lTaken, 1) = 0 Then
+                    lRun()
+                    Exit Do
+                End If
+            Loop
+            If lError IsNot Nothing Then System.Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(lError).Throw()
+            Return lResult
+        End Function
 
         Friend Sub ShowBalloon(ByVal iText As String)
             pBalloon.Text = iText
