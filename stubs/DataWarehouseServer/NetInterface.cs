@@ -64,6 +64,7 @@ namespace DataWarehouseServer
             Register("SERVICES", "DEBUG_LEVEL_GET", SystemFunctions.DebugLevelGet);
             Register("SERVICES", "DEBUG_LEVEL_SET", SystemFunctions.DebugLevelSet);
             Register("SERVICES", "GET_TEXTS", TextFunctions.GetTexts);
+            Register("SERVICES", "GET_CURRENCY_TRANSLATION", SystemFunctions.GetCurrencyTranslation);
             Register("SELECTOR", "*", SelectorFunctions.Command);
         }
 

@@ -72,6 +72,20 @@ namespace DataWarehouseServer
             return null;
         }
 
+        /// <summary>
+        /// SERVICES/GET_CURRENCY_TRANSLATION: the currencies, the values of 0CURRENCY in masterdata.xml; no translation
+        /// types, as the stand-in converts no currency.
+        /// </summary>
+        public static XElement GetCurrencyTranslation(Session session, NetRequest request)
+        {
+            XElement master = Data.Document("masterdata") ?? new XElement("MASTERDATA");
+            return new XElement("PAGE",
+                new XElement("CURRENCY", master.Elements("INFOOBJECT").Where(i => (string)i.Attribute("IOBJNM") == "0CURRENCY")
+                    .Elements("VALUE").Select(v => new XElement("RSW0_S_CURRENCIES",
+                        new XElement("WAERS", (string)v.Attribute("KEY")), new XElement("TXTLG", (string)v.Attribute("TEXT"))))),
+                new XElement("TRANSLATION"));
+        }
+
         private static string UserDebugLevel(Session session)
         {
             Row user = Data.FindUser(session.User);
