@@ -1,0 +1,42 @@
+''' <summary>The grid's dialogs: the query properties of a data cell, Change Data Provider from the grid's properties in design mode.</summary>
+Public Class GridDialogTests
+
+    <Fact>
+    Public Sub DoubleClickOnADataCellShowsTheQueryProperties()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lSeen As String = Nothing
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
+            Function(f)
+                Dim lRows As ListBox = CType(Host.Find(f, "lbxRows"), ListBox)
+                lSeen = f.Text & ": " & String.Join(",", lRows.Items.Cast(Of Object)().Select(Function(i) lRows.GetItemText(i)))
+                Return True
+            End Function, ViewTests.Click("btnCancel"))
+        ' The host's double-click on B3 (France's revenue), as its grid raises it.
+        Host.OnHost(Function() Host.App.GetType().GetMethod("DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("B3")}))
+        Assert.True(lDone())
+        Assert.Equal("Local Query Properties of Sales by Country: Country", lSeen)
+    End Sub
+
+    <Fact>
+    Public Sub ChangeDataProviderAssignsAnotherQueryToTheGrid()
+        Host.OpenQuery("ZSALES_Q001")
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Host.WaitForBackend()
+        Dim lGrid As Object = Host.OnHost(Function() CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First())
+        Dim lShape As Object = lGrid.GetType().GetProperty("DesignShape", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lGrid)
+        Dim lProperties As Func(Of Boolean) = ViewTests.DriveDialog("BExItemGridProperties", ViewTests.Click("cmdDataProviderChange"), ViewTests.Click("cmdOkay"))
+        Dim lChanged As Func(Of Boolean) = ViewTests.DriveDialog("BExChangeDataProvider", ViewTests.Click("BExAssignQuery"),
+            Function(f) Host.Find(f, "tbxQueryView").Text = "Sales by Year", ViewTests.Click("btnOkayButton"))
+        Dim lOpened As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.TypeText("edtName", "Sales by Year"), ViewTests.Click("btnOK"))
+        ' A click on the grid's design shape runs its macro with the shape as caller.
+        GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, lShape.Name)
+        Host.RunMacro("DesignIconClicked")
+        Host.WaitForBackend()
+        Assert.True(lOpened() AndAlso lChanged() AndAlso lProperties())
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Host.WaitForBackend()
+        ' The grid shows the years of the other query: 2025 sums 120.50, 95.25 and 200.
+        Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(415.75) AndAlso Not QueryTests.SheetHolds("Germany")))
+    End Sub
+
+End Class
