@@ -1,6 +1,8 @@
 ''' <summary>
 ''' Creates a data provider of the workbook under a new name for a query, query view or InfoProvider chosen
-''' in the open dialog, the same way BExChangeDataProvider assigns one.
+''' in the open dialog, the same way BExChangeDataProvider assigns one. Without a free name given (the item
+''' dialogs hand in their combo's selection, empty or taken) it takes the lowest free DATA_PROVIDER_n, as
+''' the workbook settings do.
 ''' </summary>
 Friend NotInheritable Class BExCreateDataprovider
 
@@ -14,6 +16,11 @@ Friend NotInheritable Class BExCreateDataprovider
         If lOpenResult Is Nothing Then Return Nothing
         Dim lObject As BExOpenSaveServices.OSObjectInformation = lOpenResult.SelectedObjectInfo
         Dim lParameter As New api.BExParameter
+        Dim i As Integer
+        Do While iDPName = "" OrElse Not iApplication.DataProviders(iDPName) Is Nothing
+            i += 1
+            iDPName = "DATA_PROVIDER_" & i
+        Loop
         If lObject.ObjType = dramevel.bi.et.common.BExObjects.BExObjectType.QueryView Then
             lParameter.Add("DATA_PROVIDER_ID", 0, lObject.ObjTechName)
         Else

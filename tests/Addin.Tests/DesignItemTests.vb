@@ -38,6 +38,12 @@ Public Class DesignItemTests
         Return lShape.Name
     End Function
 
+    ''' <summary>A click on the item's design shape runs its macro with the shape as caller: the item's properties dialog.</summary>
+    Private Shared Sub ClickDesignShape(ByVal iItem As Object)
+        GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, ShapeName(iItem))
+        Host.RunMacro("DesignIconClicked")
+    End Sub
+
     Private Shared Sub DesignModeOff()
         If Host.OnHost(Function() CInt(Host.App.CommandBars("BEx Design Toolbox").Controls("BExDesignMode").State)) <> 0 Then
             Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
@@ -81,14 +87,11 @@ Public Class DesignItemTests
     <Fact>
     Public Sub PropertiesDialogOfEachItemChangesIt()
         Dim lItems As List(Of Object) = InsertAll()
-        Dim lCaller As Reflection.FieldInfo = GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         Try
             For Each lItem As Object In lItems
                 Dim lClass As String = lItem.GetType().Name
                 Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lClass & "Properties", ChangeAndOk(lClass))
-                ' A click on the item's design shape runs its macro with the shape as caller.
-                lCaller.SetValue(Nothing, ShapeName(lItem))
-                Host.RunMacro("DesignIconClicked")
+                ClickDesignShape(lItem)
                 Host.WaitForBackend()
                 Assert.True(lDone(), lClass)
                 Select Case lClass
@@ -108,6 +111,34 @@ Public Class DesignItemTests
         Finally
             DesignModeOff()
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub GridGetsAFreeDataProviderNameFromCreateAndANavigationPaneFollows()
+        Host.LogOnWhenAsked()
+        Host.OnHost(Function() Host.App.Workbooks.Add())
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Host.OnHost(Function() Host.App.ActiveSheet.Cells(3, 2).Select())
+        Host.ClickButton("BEx Design Toolbox", "BExItemGrid")
+        Dim lGrid As Object = Items().Single()
+        ' Create: the query picked in the open dialog gets a new data provider, named though the combo's selection is empty.
+        Dim lCreated As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("SE"), ViewTests.TypeText("edtSearchString", "Sales by*"),
+                                                                ViewTests.Click("btnStartSearch"), ViewTests.SelectEntry("Sales by Country"), ViewTests.Click("btnOK"))
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemGridProperties", ViewTests.Click("cmdDataProviderCreate"),
+            Function(f) CType(Host.Find(f, "cbxDataProviderName"), ComboBox).Items.Count > 1 AndAlso ViewTests.Click("cmdOkay")(f))
+        ClickDesignShape(lGrid)
+        Assert.True(lCreated())
+        Assert.True(lDone())
+        Assert.Equal("DATA_PROVIDER_1", Prop(lGrid, "DATA_PROVIDER"))
+        ' A navigation pane inserted next is no command of a data provider named "" (the server refused it and closed the connection).
+        Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
+        Host.OnHost(Function() Host.App.ActiveSheet.Cells(3, 6).Select())
+        Host.ClickButton("BEx Design Toolbox", "BExItemNavBlock")
+        Host.WaitForBackend()
+        Assert.True(dramevel.bi.et.Communication.CommunicationFactory.Connected)
+        DesignModeOff()
+        Host.WaitForBackend()
+        Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Cells(4, 2).Value))
     End Sub
 
 End Class

@@ -80,12 +80,12 @@ Friend Module Host
         Return False
     End Function
 
-    ''' <summary>Waits for the add-in's background action and its status bar animation (BExThreads), after which a new action is taken.</summary>
+    ''' <summary>Waits for the add-in's background action and its status bar animation (BExThreads), after which a new action is taken (the animation's thread stands unstarted until the first action).</summary>
     Friend Sub WaitForBackend()
         Dim lThreads As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
         For Each lName As String In {"psBackendThread", "psStatusBarThread"}
             Dim lThread As Thread = CType(lThreads.GetField(lName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Thread)
-            If lThread IsNot Nothing Then lThread.Join(60000)
+            If lThread IsNot Nothing AndAlso (lThread.ThreadState And ThreadState.Unstarted) = 0 Then lThread.Join(60000)
         Next
     End Sub
 
