@@ -345,7 +345,11 @@ namespace DataWarehouseServer
             return null;
         }
 
-        /// <summary>INIT: data providers the client's page holds by reference (query and InfoCube) that the server does not know yet.</summary>
+        /// <summary>
+        /// INIT: data providers of the client's page that the server does not know yet, held by reference (query and
+        /// InfoCube) or with their request state (query and InfoCube among its properties, the characteristics' axes),
+        /// as a workbook opened again holds them.
+        /// </summary>
         private static void InitFromPageDefinition(AnalysisPage page, string xml)
         {
             if (string.IsNullOrEmpty(xml)) return;
@@ -353,10 +357,18 @@ namespace DataWarehouseServer
             foreach (XElement d in def.Descendants("RSR_SX_DATAPROVIDER"))
             {
                 string name = (string)d.Element("NAME") ?? "";
-                if (name == "" || page.DataProviders.ContainsKey(name) || (string)d.Element("QUERY") == null) continue;
+                var request = d.Elements("REQUEST").Elements("PRPTIES").Elements("RRX_PROPERTIES");
+                Func<string, string> property = id => (string)d.Element(id) ?? request.Where(p => (string)p.Element("ID") == id).Select(p => (string)p.Element("VALUE")).FirstOrDefault();
+                if (name == "" || page.DataProviders.ContainsKey(name) || property("QUERY") == null) continue;
                 var r = new SelectorRequest(new XElement("R",
-                    Param("DATA_PROVIDER", name), Param("QUERY", (string)d.Element("QUERY")), Param("INFOCUBE", (string)d.Element("INFOCUBE") ?? "")).ToString());
+                    Param("DATA_PROVIDER", name), Param("QUERY", property("QUERY")), Param("INFOCUBE", property("INFOCUBE") ?? "")).ToString());
                 SetDataProvider(page, r);
+                AnalysisDataProvider dp = page.DataProviders[name];
+                foreach (XElement dim in d.Elements("REQUEST").Elements("DIM").Elements("RRX_XLS_DIM").OrderBy(e => int.TryParse((string)e.Element("POSIT"), out int p) ? p : 0))
+                {
+                    string iobj = (string)dim.Element("IOBJNM") ?? "";
+                    if (dp.Cube.Fields.ContainsKey(iobj) || iobj == Cube.Structure) dp.State.Move(iobj, (string)dim.Element("AXIS"), 0);
+                }
             }
         }
 
