@@ -392,6 +392,7 @@ Imports dramevel.bi.et.common
             If ikey.Substring(ikey.LastIndexOf("!") + 1) = iOldWorkbookName Then
 
                 ishape = psShapes.Item(ikey)
+                ishape.pWorkbookName = iNewWorkbookName
                 iNewKey = ikey.Substring(0, ikey.LastIndexOf("!") + 1) & iNewWorkbookName
                 hstKeys.add(iNewKey, ishape)
                 iDeleteKeys.Add(ikey)

@@ -5,12 +5,17 @@ Public Class WorkbookTests
         Return CStr(Host.App.ActiveWorkbook.Windows(1).Caption)
     End Function
 
-    ''' <summary>Saves the active workbook to the server as a new workbook in the favourites, and closes it.</summary>
-    Friend Shared Sub SaveNewAndClose(ByVal iText As String)
+    ''' <summary>Saves the active workbook to the server as a new workbook in the favourites.</summary>
+    Friend Shared Sub SaveNew(ByVal iText As String)
         Dim lSaved As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.TypeText("edtDescription", iText), ViewTests.Click("btnOK"))
         Host.RunMacro("MenuSaveNewWorkbook")
         Assert.True(lSaved())
         Host.WaitForBackend()
+    End Sub
+
+    ''' <summary>Saves the active workbook to the server as a new workbook in the favourites, and closes it.</summary>
+    Friend Shared Sub SaveNewAndClose(ByVal iText As String)
+        SaveNew(iText)
         Host.OnHost(Function()
                         Host.App.ActiveWorkbook.Close(False)
                         Return True
