@@ -1039,7 +1039,7 @@ Public NotInheritable Class BExConnect
     Public Sub SetConnectionFromHandle(ByVal iComConnection As Object)
 
 
-        Communication.CommunicationFactory.LogOn(iComConnection)
+        Communication.CommunicationFactory.LogOnCOM(iComConnection)
     End Sub
 
     Public Function SetExcel(ByVal iExcel As Object) As Boolean

@@ -10,10 +10,11 @@ Imports Microsoft.Office.Core
 Namespace Excel
 
     Public NotInheritable Class HostProgram
-        Private Const cMacroBook As String = "BExAnalyzer.xla"
+        Friend Const cMacroBook As String = "BExAnalyzer.xla"
         Private Shared psApp As Application
         Private Shared psWindow As HostWindow
         Private Shared psConnect As Object
+        Private Shared psLaunched As LaunchedConnection
         ''' <summary>Name of the shape whose macro runs (Application.Caller of the macro workbook).</summary>
         Friend Shared Caller As String
 
@@ -49,9 +50,24 @@ Namespace Excel
             Console.Error.WriteLine("Excel stand-in: " & iException.ToString())
         End Sub
 
+        ''' <summary>
+        ''' The macro workbook opened in an application that this program did not start (CreateObject, as a precalculation
+        ''' does): the application takes its macros; RunAutoMacros(1) then starts the add-in. One host a process.
+        ''' </summary>
+        Friend Shared Function OpenMacroBook(ByVal iApp As Application) As Workbook
+            If iApp.MacroBook Is Nothing Then
+                psApp = iApp
+                psApp.MacroRunner = AddressOf RunMacro
+                psApp.FunctionResolver = AddressOf CallFunction
+                CreateMacroBook()
+            End If
+            Return iApp.MacroBook
+        End Function
+
         ''' <summary>The macro workbook: sheet "BEx" and the two template toolbars whose buttons the add-in wires up.</summary>
         Private Shared Sub CreateMacroBook()
             psApp.MacroBook = New Workbook(psApp, cMacroBook, psApp.Path)
+            psApp.MacroBook.Custom.Value("Version") = GetType(HostProgram).Assembly.GetName().Version.ToString()
             Dim lSheet As Worksheet = New Sheets(psApp.MacroBook).Add()
             lSheet.Name = "BEx"
             Dim lBars As CommandBars = DirectCast(psApp.CommandBars, CommandBars)
@@ -72,7 +88,8 @@ Namespace Excel
         End Sub
 
         ''' <summary>Loads BExAddin.dll from this program's folder, creates BExConnect and calls SetExcel.</summary>
-        Private Shared Sub StartAddIn()
+        Friend Shared Sub StartAddIn()
+            If psConnect IsNot Nothing Then Return
             Try
                 Dim lFile As String = IO.Path.Combine(psApp.Path, "BExAddin.dll")
                 If Not IO.File.Exists(lFile) Then
@@ -159,6 +176,23 @@ Namespace Excel
                     a(0).Object.Caption = a(1)
                 Case "getbex"
                     Return BExOf(psApp.ActiveWorkbook.Name)
+                Case "getpid"
+                    ' In another program's process (CreateObject) the host has no process of its own to end.
+                    Return If(Assembly.GetEntryAssembly() Is GetType(HostProgram).Assembly, Process.GetCurrentProcess().Id, 0)
+                Case "sapbex0serverlaunch"
+                    ' (system number, user, gateway service, gateway host, session id, message): the add-in takes the
+                    ' server session that started the precalculation; the handle is 0 when it is not connected.
+                    psLaunched = New LaunchedConnection(CInt(a(4)))
+                    psConnect.SetConnectionFromHandle(psLaunched)
+                    If IsConnected() Then Return psLaunched.ConnectionHandle
+                    a(5) = CStr(a(5)) & "no connection to session " & CStr(a(4))
+                    Return 0
+                Case "isconnected"
+                    Return IsConnected()
+                Case "menurefreshprecalc"
+                    ' (variables, file name, trace, variant): 1 once the workbook is refreshed.
+                    psConnect.MenuRefreshPrecalc(a(0), a(1))
+                    Return 1
                 Case "sapbexrefresh"
                     psConnect.MenuRefresh()
                     Return 0
@@ -186,6 +220,12 @@ Namespace Excel
                     Return m.Invoke(psConnect, a.Take(m.GetParameters().Length).ToArray())
             End Select
             Return Nothing
+        End Function
+
+        ''' <summary>Whether the add-in holds a server connection (its CommunicationFactory.Connected).</summary>
+        Private Shared Function IsConnected() As Boolean
+            Dim lFactory As Type = Type.GetType("dramevel.bi.et.Communication.CommunicationFactory, BExCommunication")
+            Return psLaunched IsNot Nothing AndAlso CBool(lFactory.GetProperty("Connected").GetValue(Nothing))
         End Function
 
         Private Shared Function Book(ByVal iName As Object) As Workbook
@@ -313,6 +353,23 @@ Namespace Excel
                 Next
                 Guard(Sub() CallByName(BExOf(iSheet.Book.Name), mc.Groups(1).Value, CallType.Method, lArgs.ToArray()))
             Next
+        End Sub
+    End Class
+
+    ''' <summary>The connection of a server launch: the logon control's connection to a server session opened by the caller.</summary>
+    Friend Class LaunchedConnection
+        Implements SAPLogonCtrl._CSAPLogonConnection
+        Private ReadOnly pHandle As Integer
+        Friend Sub New(ByVal iHandle As Integer)
+            pHandle = iHandle
+        End Sub
+        Public ReadOnly Property ConnectionHandle() As Integer Implements SAPLogonCtrl._CSAPLogonConnection.ConnectionHandle
+            Get
+                Return pHandle
+            End Get
+        End Property
+        ''' <summary>The session stays with the caller that opened it.</summary>
+        Public Sub Logoff() Implements SAPLogonCtrl._CSAPLogonConnection.Logoff
         End Sub
     End Class
 

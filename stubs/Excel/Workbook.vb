@@ -71,13 +71,23 @@ Namespace Excel
             Return b
         End Function
 
+        ''' <summary>A workbook file; the macro workbook, by its file name in whatever folder, is the one this host holds.</summary>
         Public Function Open(ByVal Filename As String, Optional ByVal UpdateLinks As Object = Nothing, Optional ByVal [ReadOnly] As Object = Nothing) As Workbook
+            If String.Equals(IO.Path.GetFileName(Filename.Replace("\"c, "/"c)), HostProgram.cMacroBook, StringComparison.OrdinalIgnoreCase) Then
+                Return HostProgram.OpenMacroBook(pApp)
+            End If
             Dim lFull As String = IO.Path.GetFullPath(Filename.Replace("\"c, IO.Path.DirectorySeparatorChar))
             If Not File.Exists(lFull) Then Throw New COMException("File not found: " & Filename)
             Dim b As Workbook = WorkbookFile.Load(pApp, lFull)
             pApp.OpenBook(b, True)
             Return b
         End Function
+
+        Public Sub Close()
+            For Each b As Workbook In pApp.BookList.ToArray()
+                b.Close()
+            Next
+        End Sub
     End Class
 
     Public Class Workbook
@@ -137,6 +147,8 @@ Namespace Excel
             End Set
         End Property
         Public Property UpdateLinks() As Object
+        ''' <summary>Whether the workbook counts as saved; this host asks about no unsaved workbook.</summary>
+        Public Property Saved() As Boolean
 
         Public ReadOnly Property Sheets(Optional ByVal Index As Object = Nothing) As Object
             Get
@@ -243,6 +255,15 @@ Namespace Excel
                 If Filename IsNot Nothing Then SaveAs(Filename) Else Save()
             End If
             App.CloseBook(Me)
+        End Sub
+
+        ''' <summary>This host's workbooks hold no links to other files: there is none to break.</summary>
+        Public Sub BreakLink(ByVal Name As String, ByVal Type As Integer)
+        End Sub
+
+        ''' <summary>1 runs the workbook's Auto_Open: the macro workbook's starts the add-in.</summary>
+        Public Sub RunAutoMacros(ByVal Which As Integer)
+            If Which = 1 AndAlso Me Is App.MacroBook Then HostProgram.StartAddIn()
         End Sub
 
         Friend Sub Rename(ByVal iName As String)

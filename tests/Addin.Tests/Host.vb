@@ -63,6 +63,13 @@ Friend Module Host
     Friend ReadOnly Property Connect() As Object
         Get
             Dim lApp As Object = App
+            Return AddIn
+        End Get
+    End Property
+
+    ''' <summary>The add-in's BExConnect, wherever the macro workbook started it (also in a precalculation's application).</summary>
+    Friend ReadOnly Property AddIn() As Object
+        Get
             Return GetType(Excel.HostProgram).GetField("psConnect", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
         End Get
     End Property
