@@ -258,8 +258,8 @@ Friend Class BEXHWindGlobalSettings
      WB.Windows(1).DisplayGridlines = False
      WB.Sheets(1).activate()
 
-     ' The dialog hides so the new workbook can be seen. No settings are applied here.
-     Me.Hide()
+     ' The dialog ends so the new workbook can be seen. No settings are applied here.
+     Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
      BExConnect.ExcelApplication().ScreenUpdating = bStatusBarStorage
 	End Sub
 
@@ -286,7 +286,7 @@ Friend Class BEXHWindGlobalSettings
      ' once.
      BExExcelTraceListener.TraceActive = cbxRecordTrace.Checked
      BExUserSettings.CollectStatisticInformation = cbxKeepStatistic.Checked
-     Me.Hide()
+     Me.DialogResult = System.Windows.Forms.DialogResult.OK
    End Sub
 
    Private Sub btnSAP_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSAP.Click

@@ -25,7 +25,7 @@ Friend NotInheritable Class BExHWindAttrProperties
       pDataRow.Item("Presentation") = cmbPresentation.SelectedValue
       pDataRow.Item("TextType") = cmbText.SelectedValue
 
-      Hide()
+      Me.DialogResult = System.Windows.Forms.DialogResult.OK
    End Sub
 
 #End Region

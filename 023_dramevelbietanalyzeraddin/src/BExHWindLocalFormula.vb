@@ -196,8 +196,8 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
             End If
 
             Cursor = System.Windows.Forms.Cursors.Default
-            ' The dialog is hidden before SubmitDialog runs through BExThreads.Process.
-            Me.Hide()
+            ' The dialog result ends the dialog; SubmitDialog runs through BExThreads.Process.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             BExThreads.Process(New BExThreads.SubmitDialogue(AddressOf SubmitDialog))
         Catch lEx As Exception
             BExXMessage.RaiseXMessage(lEx)

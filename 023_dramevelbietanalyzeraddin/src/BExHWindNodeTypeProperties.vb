@@ -25,7 +25,7 @@ Friend NotInheritable Class BExHWindNodeTypeProperties
         ' not display text. Only OK writes to the row; Cancel leaves it untouched.
         pDataRow.Item("Presentation") = Me.cmbPresentation.SelectedValue
         pDataRow.Item("TextType") = Me.cmbText.SelectedValue
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
 #End Region

@@ -164,8 +164,8 @@ Imports System.Windows.Forms
 
         pItem.Application.Process(lParameter)
 
-        ' The form is hidden, not closed, so it is not disposed here.
-        Me.Hide()
+        ' The dialog result ends ShowDialog; the form is not disposed here.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdInvokeWBProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -68,7 +68,7 @@ Friend Class BExItemConditionListProperties
 
         lParameter.Add("CMD", 0, "SET_PROPERTIES")
         pItem.Application.Process(lParameter)
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdInvokeWBProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs)

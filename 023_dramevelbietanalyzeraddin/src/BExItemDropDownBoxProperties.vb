@@ -146,12 +146,12 @@ Public Class BExItemDropDownBoxProperties
     psDefaultTabName = TabControl1.SelectedTab.Name
     Try
       pItem.Application.Process(Parameter)
-      Me.Hide()
+      Me.DialogResult = System.Windows.Forms.DialogResult.OK
     Catch xLostConnection As BExApplication.BExConnectionLostException
-      Me.Hide()
+      Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
       BExTools.ShowServerErrorBox(xLostConnection)
     Catch xex As Exception
-      Me.Hide()
+      Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
       BExXMessage.RaiseXMessage(xex)
     End Try
   End Sub

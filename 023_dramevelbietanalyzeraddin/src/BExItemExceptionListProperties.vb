@@ -65,8 +65,8 @@ Public Class BExItemExceptionListProperties
 
         pItem.Application.Process(lCmd)
 
-        ' The form is hidden rather than closed, and OK sets no DialogResult.
-        Me.Hide()
+        ' The dialog result ends ShowDialog; the form is not disposed.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdInvokeWBProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

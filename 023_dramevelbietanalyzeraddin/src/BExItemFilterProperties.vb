@@ -186,8 +186,8 @@ Partial Public Class BExItemFilterProperties
         psDefaultTabName = TabControl1.SelectedTab.Name
 
         pItem.Application.Process(lParam)
-        ' The form is hidden, not disposed.
-        Me.Hide()
+        ' The dialog result ends ShowDialog; the form is not disposed.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdTechnicalNames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTechnicalNames.Click

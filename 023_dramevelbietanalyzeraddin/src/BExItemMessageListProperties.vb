@@ -90,8 +90,8 @@ Public Class BExItemMessageListProperties
            ' The tab is remembered only on OK, so cancelling leaves the earlier choice in place.
            psDefaultTabName = tbcProperties.SelectedTab.Name
            pItem.Application.Process(lParameter)
-           ' The form is hidden, not closed, so this instance can be shown again.
-           Hide()
+           ' The dialog result ends ShowDialog; the form is not disposed, so this instance can be shown again.
+           Me.DialogResult = System.Windows.Forms.DialogResult.OK
        End Sub
 
        Private Sub cmdInvokeWBProperties_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -268,7 +268,7 @@ Imports dramevel.bi.et.Communication
         lParam.Add("CMD", 0, "SET_PROPERTIES")
 
         pItem.Application.Process(lParam)
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdTechnicalNames_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdTechnicalNames.Click

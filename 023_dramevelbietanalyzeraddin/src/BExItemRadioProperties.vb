@@ -125,7 +125,7 @@ Imports dramevel.bi.et.analyzer.api
             BExXMessage.RaiseXMessage(lException)
         End Try
 
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub cmdInvokeWBProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs)

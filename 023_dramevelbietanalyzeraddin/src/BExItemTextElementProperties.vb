@@ -146,7 +146,7 @@ Public Class BExItemTextElementProperties
         pItem.Application.Process(parameter)
 
         ' Hide Windows 
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Protected Sub ChangeDataProvider() Handles pDataProviderDisplay.DataProviderChanged

@@ -18,17 +18,21 @@ Public Class DesignItemTests
                            End Function)
     End Function
 
+    ''' <summary>Inserts the item of the toolbox button at the cell; returns the new item.</summary>
+    Private Shared Function Insert(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal iTag As String) As Object
+        Dim lBefore As List(Of Object) = Items()
+        Host.OnHost(Function() Host.App.ActiveSheet.Cells(iRow, iColumn).Select())
+        Host.ClickButton("BEx Design Toolbox", iTag)
+        Host.WaitForBackend()
+        Return Items().Except(lBefore).SingleOrDefault()
+    End Function
+
     ''' <summary>Opens the query into a new workbook, then inserts each toolbox item in a free cell of row 10; returns the new items.</summary>
     Private Shared Function InsertAll() As List(Of Object)
         Host.OpenQuery("ZSALES_Q001")
         Dim lNew As New List(Of Object)
         For i As Integer = 0 To psItems.GetLength(0) - 1
-            Dim lBefore As List(Of Object) = Items()
-            Dim lColumn As Integer = 2 * i + 1
-            Host.OnHost(Function() Host.App.ActiveSheet.Cells(10, lColumn).Select())
-            Host.ClickButton("BEx Design Toolbox", psItems(i, 0))
-            Host.WaitForBackend()
-            lNew.Add(Items().Except(lBefore).SingleOrDefault())
+            lNew.Add(Insert(10, 2 * i + 1, psItems(i, 0)))
         Next
         Return lNew
     End Function
@@ -66,6 +70,7 @@ Public Class DesignItemTests
     Private Shared Function ChangeAndOk(ByVal iClass As String) As Func(Of Form, Boolean)
         Return Function(f)
                    If If(Host.Find(f, "tbxItemName"), Host.Find(f, "txbItemName")).Text = "" Then Return False
+                   If iClass = "BExItemFilter" Then CType(Host.Find(f, "cbxDisplayCharText"), CheckBox).Checked = True
                    Select Case iClass
                        Case "BExItemButton"
                            Host.Find(f, "tbxButtonText").Text = "Go"
@@ -78,19 +83,25 @@ Public Class DesignItemTests
                End Function
     End Function
 
+    ''' <summary>Changes the item in its properties dialog, opened by a click on its design shape; the host takes clicks again after OK.</summary>
+    Private Shared Sub ChangeInPropertiesDialog(ByVal iItem As Object)
+        Dim lClass As String = iItem.GetType().Name
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lClass & "Properties", ChangeAndOk(lClass))
+        ' A click on the item's design shape runs its macro with the shape as caller.
+        GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, ShapeName(iItem))
+        Host.RunMacro("DesignIconClicked")
+        Host.WaitForBackend()
+        Assert.True(lDone(), lClass)
+        Assert.True(Host.Usable(), lClass)
+    End Sub
+
     <Fact>
     Public Sub PropertiesDialogOfEachItemChangesIt()
         Dim lItems As List(Of Object) = InsertAll()
-        Dim lCaller As Reflection.FieldInfo = GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         Try
             For Each lItem As Object In lItems
                 Dim lClass As String = lItem.GetType().Name
-                Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lClass & "Properties", ChangeAndOk(lClass))
-                ' A click on the item's design shape runs its macro with the shape as caller.
-                lCaller.SetValue(Nothing, ShapeName(lItem))
-                Host.RunMacro("DesignIconClicked")
-                Host.WaitForBackend()
-                Assert.True(lDone(), lClass)
+                ChangeInPropertiesDialog(lItem)
                 Select Case lClass
                     Case "BExItemButton"
                         Assert.Equal("Go", Prop(lItem, "BUTTONTEXT"))
@@ -108,6 +119,35 @@ Public Class DesignItemTests
         Finally
             DesignModeOff()
         End Try
+    End Sub
+
+    Private Shared Function Column(ByVal iColumn As String, ByVal iFrom As Integer, ByVal iTo As Integer) As String
+        Return Host.OnHost(Function() String.Join(",", Enumerable.Range(iFrom, iTo - iFrom + 1).Select(Function(r) CStr(Host.App.ActiveSheet.Range(iColumn & r).Value))))
+    End Function
+
+    <Fact>
+    Public Sub NavigationPaneAndFilterListShowTheCharacteristicsAndAStructureOpensTheLocalFormula()
+        Host.OpenQuery("ZSALES_Q001")
+        Try
+            ChangeInPropertiesDialog(Insert(2, 5, "BExItemNavBlock"))
+            ChangeInPropertiesDialog(Insert(10, 5, "BExItemFilter"))
+        Finally
+            DesignModeOff()
+        End Try
+        Host.WaitForBackend()
+        Assert.Equal("Calendar Year,Country,Key Figures", Column("E", 2, 4))
+        Assert.Equal("Calendar Year,Country,Key Figures", Column("E", 10, 12))
+        ' A double-click on the structure in the navigation pane: a formula of two key figures gives a column.
+        Host.WhenFormOpens("BExHWindLocalFormula",
+            Sub(f)
+                Host.Find(f, "tbxName").Text = "Price"
+                Host.Find(f, "tbxText").Text = "'Revenue' / 'Quantity'"
+                CType(Host.Find(f, "btnOkay"), Button).PerformClick()
+            End Sub)
+        Assert.True(Host.DoubleClick("E4"))
+        Host.WaitForBackend()
+        Assert.True(Host.Usable())
+        Assert.Equal("Price,12.53,12.3,12,16.67,14.07", Column("D", 1, 6))
     End Sub
 
 End Class

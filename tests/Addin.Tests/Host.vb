@@ -147,6 +147,19 @@ Friend Module Host
                End Function
     End Function
 
+    ''' <summary>The host window takes clicks (under Mono a modal dialog that is only hidden leaves its owner disabled).</summary>
+    Friend Function Usable() As Boolean
+        Return OnHost(Function() psWindow.Enabled)
+    End Function
+
+    ''' <summary>Double-clicks the cell of the active sheet as the host window does; returns whether the add-in cancelled the cell edit.</summary>
+    Friend Function DoubleClick(ByVal iAddress As String) As Boolean
+        Return OnHost(Function()
+                          Dim lApp As Object = App
+                          Return CBool(lApp.GetType().GetMethod("DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lApp, {lApp.ActiveSheet.Range(iAddress)}))
+                      End Function)
+    End Function
+
     Friend Function Find(ByVal iParent As Control, ByVal iName As String) As Control
         Dim lFound() As Control = iParent.Controls.Find(iName, True)
         If lFound.Length = 0 Then Return Nothing

@@ -44,6 +44,7 @@ Public Class SettingsTests
             End Sub)
         Host.ClickButton("BEx Analysis Toolbox", "BExStatus")
         Assert.True(lDone())
+        Assert.True(Host.Usable())
         Try
             Assert.Equal(3, BExUserSettings.MaximumHistoryEntries)
             Assert.Equal(Not lGui, BExUserSettings.LogOnWithGUIAttached)
