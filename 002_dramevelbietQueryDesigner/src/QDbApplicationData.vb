@@ -446,10 +446,11 @@ Friend Class QDbApplicationData
         Init()
         If iAsApplication Then
           ' Both calls block until the window closes: Application.Exit ends the message loop,
-          ' and Hide in EndApplication ends the modal dialog.
+          ' and the dialog result set in EndApplication ends the modal dialog.
           System.Windows.Forms.Application.Run(mMainWindow)
         Else
           mMainWindow.ShowDialog()
+          mMainWindow.mIsExiting = False
         End If
 
         QDbMessageManager.CheckAbort()
@@ -806,11 +807,12 @@ Friend Class QDbApplicationData
 
       RemoveExceptionHandler()
 
+      MainWindow.mIsExiting = True
       If mStartedAsApplication Then
-        MainWindow.mIsExiting = True
         System.Windows.Forms.Application.Exit()
       Else
-        MainWindow.Hide()
+        ' Set once the window's closing that ran Quit is cancelled: under Mono that cancel resets the dialog result.
+        MainWindow.BeginInvoke(New System.Windows.Forms.MethodInvoker(Sub() MainWindow.DialogResult = System.Windows.Forms.DialogResult.OK))
       End If
 
       lRes = True

@@ -10,7 +10,7 @@ Partial Friend Class QDfMain
     Inherits dramevel.bi.et.QueryDesigner.QDfForm
 
 #Region "Members"
-    ''' <summary>Set by the Quit and Exit commands before their Application.Exit, which closes the window.</summary>
+    ''' <summary>Set by the Quit and Exit commands before their Application.Exit or dialog result, which closes the window.</summary>
     Friend mIsExiting As Boolean
 #End Region
 
@@ -419,8 +419,8 @@ Partial Friend Class QDfMain
         Dim OnToolbarClicked As Boolean
         QDiBarItem.OnToolbarClicked(OnToolbarClicked)
         Me.SaveCurrentUIState()
-        ' Mono raises Closing also on Application.Exit: then the window closes. Any other closing
-        ' is cancelled here and goes through the Quit command. The UI layout is saved before.
+        ' Mono raises Closing also on Application.Exit and on the dialog result that ends the modal
+        ' window: then the window closes. Any other closing is cancelled here and goes through the Quit command. The UI layout is saved before.
         If mIsExiting Then Exit Sub
         e.Cancel = True 'disable close, process async
         Dim lCommand As QDbCommandBase = Me.CommandManager.CommandGet("Quit")

@@ -1,9 +1,11 @@
-''' <summary>The query designer started from the add-in's Tools menu on the active query; the user closes it.</summary>
+''' <summary>The query designer started from the add-in's Tools menu on the active query; the user ends it.</summary>
 Public Class ToolsTests
 
-    <Fact>
-    Public Sub ToolsMenuStartsTheQueryDesignerOnTheActiveQuery()
-        Host.OpenQuery("ZSALES_Q001")
+    ''' <summary>
+    ''' On its own thread: when the designer shows the query, keeps its title and runs iEnd on it, then closes the message
+    ''' boxes until it has closed. Returns the title, the text of a message box (Nothing when none) and whether it closed.
+    ''' </summary>
+    Private Shared Function WhenDesignerOpens(ByVal iEnd As Action(Of Form)) As Func(Of Tuple(Of String, String, Boolean))
         Dim lTitle As String = Nothing
         Dim lError As String = Nothing
         Dim lClosed As Boolean = False
@@ -16,25 +18,55 @@ Public Class ToolsTests
                     Dim lDesigner As Form = lForms.FirstOrDefault(Function(f) f.Name = "QDfMain" AndAlso f.Text.Contains("Sales by Country"))
                     If lDesigner Is Nothing Then Continue Do
                     lTitle = lDesigner.Text
-                    lDesigner.BeginInvoke(Sub() lDesigner.Close())
-                    Do While Now < lUntil AndAlso System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Contains(lDesigner)
+                    lDesigner.BeginInvoke(Sub() iEnd(lDesigner))
+                    Do While Now < lUntil AndAlso lDesigner.Visible
                         Threading.Thread.Sleep(200)
                         For Each f As Form In New ArrayList(System.Windows.Forms.Application.OpenForms).Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm").ToList()
                             lError = String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text))
                             f.BeginInvoke(Sub() f.Close())
                         Next
                     Loop
-                    lClosed = Not System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Contains(lDesigner)
+                    lClosed = Not lDesigner.Visible
                     Exit Do
                 Loop
             End Sub)
         lThread.IsBackground = True
         lThread.Start()
+        Return Function()
+                   lThread.Join()
+                   Return Tuple.Create(lTitle, lError, lClosed)
+               End Function
+    End Function
+
+    <Fact>
+    Public Sub ToolsMenuStartsTheQueryDesignerOnTheActiveQuery()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lEnded As Func(Of Tuple(Of String, String, Boolean)) = WhenDesignerOpens(Sub(d) d.Close())
         Host.RunMacro("MenuToolsQueryDesigner")
-        lThread.Join()
-        Assert.Equal("BEx Query Designer - Query: Sales by Country", lTitle)
-        Assert.Null(lError)
-        Assert.True(lClosed)
+        Dim lResult As Tuple(Of String, String, Boolean) = lEnded()
+        Assert.Equal("BEx Query Designer - Query: Sales by Country", lResult.Item1)
+        Assert.Null(lResult.Item2)
+        Assert.True(lResult.Item3)
+        Assert.True(Host.Usable())
+    End Sub
+
+    <Fact>
+    Public Sub ExitAndUseTheQueryOpensItInTheWorkbook()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lBook As Object = Host.OnHost(Function() Host.App.ActiveWorkbook)
+        ' The menu's Exit and use the query, run as the window's closing runs its Quit command.
+        Dim lEnded As Func(Of Tuple(Of String, String, Boolean)) = WhenDesignerOpens(
+            Sub(d)
+                Dim lManager As Object = d.GetType().GetMethod("CommandManager").Invoke(d, Nothing)
+                Dim lCommand As Object = lManager.GetType().GetMethod("CommandGet", {GetType(String)}).Invoke(lManager, {"Exit"})
+                lManager.GetType().GetMethod("DoExecuteCommand").Invoke(lManager, {lCommand})
+            End Sub)
+        Host.RunMacro("MenuToolsQueryDesigner")
+        Assert.True(lEnded().Item3)
+        Host.WaitForBackend()
+        Assert.True(Host.Usable())
+        ' The workbook of the query is closed and the query opens anew.
+        Assert.True(Host.WaitUntil(Function() Host.App.ActiveWorkbook IsNot lBook AndAlso QueryTests.SheetHolds(745.75)))
     End Sub
 
 End Class
