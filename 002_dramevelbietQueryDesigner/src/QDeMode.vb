@@ -15,7 +15,9 @@ Friend Enum QDeMode
 
     WithRoot = FlatWithRoot - Flat
 
+    '' this node and its own subs; reusable ones are referenced
     Save = Flat
-    Reusable = FlatWithRoot
+    '' only this node; all it uses is referenced (a structure member's copy)
+    Reusable = [Single]
 
 End Enum
