@@ -157,6 +157,7 @@ Partial Friend Class QDbMessage
         Me.mClass = iClass
         Me.mNumber = iNumber
         Me.mModelObject = iModelObject
+        If iModelObject IsNot Nothing Then AddHandler iModelObject.KeyChanged, AddressOf ModelObjectKeyChanged
         Me.AreaType = iAreaType
         Me.mMsgV1 = iMsgV1
         Me.mMsgV2 = iMsgV2
@@ -785,6 +786,16 @@ Partial Friend Class QDbMessage
             Log.Debug.Fail(QDgGlobal.DisplayClassAndMethod() & "- Key cannot be changed", "")
         End Set
     End Property
+    ''' <summary>
+    ''' The key holds the model object's key, which changes when the server's UID replaces an element's virtual one on
+    ''' save: the collections holding this message are told its new key, as they are for any entry whose key changes.
+    ''' </summary>
+    Private Sub ModelObjectKeyChanged(ByVal iSender As IQDCollectionEntry, ByVal iEventArgs As QDaKeyChangedEventArgs)
+        Dim lSuffix As String = If(Me.Property Is Nothing, "", Me.Property.Name)
+        Dim lKey As String = Key
+        Dim lHead As String = lKey.Substring(0, lKey.Length - Len(iEventArgs.NewKey) - lSuffix.Length)
+        OnKeyChanged(New QDaKeyChangedEventArgs(lHead & iEventArgs.OldKey & lSuffix, lKey))
+    End Sub
     Protected Overrides ReadOnly Property Deps() As QDcCollectionBase
         Get
             Return Nothing
