@@ -913,8 +913,9 @@ Friend Class QDgGlobal
 		lResult = ""
 		If Not iValue Is Nothing Then
 			' A string starting with a NUL character is treated as empty, and Nothing also
-			' gives "".
-			If iValue.StartsWith(Chr(0)) Then
+			' gives "". The comparison is ordinal: a culture's comparison ignores NUL, so every
+			' string started with it and read as empty (Mono; each flag loaded from the server read False).
+			If iValue.StartsWith(Chr(0), StringComparison.Ordinal) Then
 				lResult = ""
 			Else
 				lResult = iValue
