@@ -319,7 +319,10 @@ namespace DataWarehouseServer
             return true;
         }
 
-        /// <summary>InfoAreas (A:id), their InfoProviders (P:id) and the objects on each InfoProvider.</summary>
+        /// <summary>
+        /// InfoAreas (A:id), their InfoProviders (P:id) and the objects on each InfoProvider. Asked for InfoProviders
+        /// (IPRO), an InfoProvider is the object itself, picked where it stands, not a folder holding it.
+        /// </summary>
         private static void InfoAreaNodes(string objType, string expand, List<Row> nodes)
         {
             string area = expand.StartsWith("A:") ? expand.Substring(2) : expand == "" ? "" : null;
@@ -328,7 +331,12 @@ namespace DataWarehouseServer
                 foreach (XElement a in Seed.Elements("infoarea").Where(a => ((string)a.Attribute("PARENT") ?? "") == area))
                     nodes.Add(FolderNode("A:" + (string)a.Attribute("ID"), expand, (string)a.Attribute("TEXT"), "AREA"));
                 foreach (XElement p in Seed.Elements("infoprovider").Where(p => (string)p.Attribute("AREA") == area && area != ""))
-                    nodes.Add(FolderNode("P:" + (string)p.Attribute("ID"), expand, (string)p.Attribute("TEXT"), "IPRO"));
+                {
+                    string id = (string)p.Attribute("ID");
+                    Row provider = objType == "IPRO" ? FindObject(objType, id) : null;
+                    nodes.Add(provider != null ? ObjectNode("P:" + id, expand, "", objType, id, provider)
+                                               : FolderNode("P:" + id, expand, (string)p.Attribute("TEXT"), "IPRO"));
+                }
             }
             else if (expand.StartsWith("P:"))
             {
