@@ -7,6 +7,23 @@ namespace DataWarehouseServer
 {
     public static class UrlFunctions
     {
+        [System.Runtime.CompilerServices.ModuleInitializer]
+        internal static void Register()
+        {
+            Functions.Register("RSZ_X_DOCU_URL_GET", DocuUrlGet);
+        }
+
+        /// <summary>
+        /// RSZ_X_DOCU_URL_GET: the documents address of an object from urls.xml (action DOCU), with the object type
+        /// (I_TLOGO) and name (I_OBJNM) as parameters; without that action E_URL stays empty.
+        /// </summary>
+        public static void DocuUrlGet(Session session, RfcCall call)
+        {
+            Row url = Data.Rows("urls").FirstOrDefault(u => u.Text("ACTION") == "DOCU");
+            call.Set("E_URL", url == null ? "" : url.Text("PATH") + "?TLOGO=" + Uri.EscapeDataString(call.Text("I_TLOGO"))
+                                                 + "&OBJNM=" + Uri.EscapeDataString(call.Text("I_OBJNM")));
+        }
+
         /// <summary>
         /// RSWAD_URL_GET: the address for I_ACTION from urls.xml (PATH), with the object type, technical name,
         /// 3.x service and suffix and the additional query string as parameters. An unknown action gives E_SUBRC 4
