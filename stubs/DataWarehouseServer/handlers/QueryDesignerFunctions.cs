@@ -581,8 +581,9 @@ namespace DataWarehouseServer
         private static bool NameOk(string name) { return Regex.IsMatch(name ?? "", "^[A-Za-z][A-Za-z0-9_]{0,29}$"); }
 
         /// <summary>
-        /// Checks a sent component: every element it refers to exists (sent or stored), the InfoProvider exists and
-        /// holds the InfoObjects that are selected, the formulas use known operators, constant values exist. Adds messages.
+        /// Checks a sent component: every element it refers to exists (sent or stored), a structure holds members, the
+        /// InfoProvider exists and holds the InfoObjects that are selected, the formulas use known operators, constant
+        /// values exist. Adds messages.
         /// </summary>
         private static void Check(Session session, Dictionary<string, List<Row>> tables)
         {
@@ -591,6 +592,8 @@ namespace DataWarehouseServer
             Func<string, bool> exists = u => sent.Contains(u) || Element(u) != null || Cube.MasterData.Elements("VARIABLE").Any(v => A(v, "VARUNIID") == u);
             foreach (Row x in T("ELTXREF"))
                 if (!exists(x.Text("TELTUID"))) Message(session, "104", x.Text("SELTUID"), x.Text("TELTUID"));
+            foreach (Row d in T("ELTDIR").Where(d => d.Text("DEFTP") == "STR"))
+                if (!T("ELTXREF").Any(x => x.Text("SELTUID") == d.Text("ELTUID"))) Message(session, "112", d.Text("TXTLG"));
             foreach (Row c in T("CALC"))
             {
                 if (c.Text("OPERA") != "" && c.Text("OPERA") != "T" && !OperatorNames.Contains(c.Text("OPERA"))) Message(session, "106", c.Text("ELTUID"), c.Text("OPERA"));
