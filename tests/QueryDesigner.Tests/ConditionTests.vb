@@ -12,7 +12,9 @@ Public Class ConditionTests
         Assert.Equal("Revenue", CType(QDgGlobal.Elements(lLine.StructureMember1.Value), QDbElement).Text.Value)
 
         SaveAndOpen("ZQD_COND")
-        lLine = Designer.App().Query.Conditions.Using.OfType(Of QDbCondition)().Single().ConditionLines.Cast(Of QDbConditionLine)().Single()
+        Dim lSaved As QDbCondition = Designer.App().Query.Conditions.Using.OfType(Of QDbCondition)().Single()
+        Assert.True(lSaved.Active.Value)
+        lLine = lSaved.ConditionLines.Cast(Of QDbConditionLine)().Single()
         Assert.Equal("GT", lLine.Operator.Value)
         Assert.Equal("100", lLine.Low.Value.Name)
     End Sub
@@ -29,6 +31,42 @@ Public Class ConditionTests
         Assert.Equal("100", lValue.LowValue.Value.Name)
     End Sub
 
+    <Fact>
+    Public Sub ExceptionWithAWarningOnItsPropertiesPageIsSavedAndCheckedAgain()
+        Designer.SaveOnServer("ZQD_EXC_SAVE", "DE")
+        Designer.App().SyncLoadQuery("ZQD_EXC_SAVE")
+        Dim lTree As QDuHeaderTree = AreaTree(QDeAreaType.Exception)
+        lTree.trvTree.SelectedNode = lTree.Root
+        Designer.Execute("NewException")
+        Dim lException As QDbException = Designer.App().Query.Exceptions.Using.OfType(Of QDbException)().Single()
+        ' a presentation on characteristic cells chosen while that presentation is off: warning 30 on the property
+        lException.PresentationOnTuple.Value = QDpExceptionPresentationOnTuple.Row
+        Designer.WaitForCheck()
+        Designer.Execute("Check")
+        Designer.WaitForCheck()
+        Designer.SelectNode(Designer.Nodes(lTree.Root).Single(Function(n) n.ModelObject Is lException))
+        Designer.Execute("ViewProperties")
+        Designer.WaitForCheck()
+        Dim lField As Reflection.FieldInfo = GetType(QDpPropertyBase).GetField("MessageChangedEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim lPage As QDpPropertyMulti = CType(lField.GetValue(lException.PresentationOnTuple), [Delegate]).GetInvocationList().Select(Function(d) d.Target).OfType(Of QDpPropertyMulti)().Single()
+        Dim lMessage As QDbMessage = lPage.Messages.Cast(Of QDbMessage)().Single()
+
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+        Designer.Execute("SaveQuery")
+        ' the check after the save must not meet a message kept under the element's virtual UID (it ended the designer)
+        QDbMessageManager.CheckAbort()
+        Assert.False(lException.IsNew)
+        Assert.True(lPage.Messages.Contains(lMessage.Key))
+        Designer.Execute("Check")
+        Designer.WaitForCheck()
+        Assert.Contains(lPage.Messages.Cast(Of QDbMessage)(), Function(m) m.Number = 30)
+    End Sub
+
+    Private Shared Function AreaTree(ByVal iArea As QDeAreaType) As QDuHeaderTree
+        If Not Designer.Trees().Any(Function(t) t.DisplayContext.AreaType = iArea) Then Designer.Execute(If(iArea = QDeAreaType.Condition, "ViewConditions", "ViewExceptions"))
+        Return Designer.Trees().First(Function(t) t.DisplayContext.AreaType = iArea)
+    End Function
+
     ''' <summary>
     ''' Opens ZSALES_Q001, runs the new-command with the area's root selected, and in the new element's editor adds a line
     ''' (the given pick, operator Greater than, value 100), OK; returns the new element.
@@ -36,8 +74,7 @@ Public Class ConditionTests
     Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iPick As Func(Of Boolean)) As QDbElement
         Designer.App().SyncLoadQuery("ZSALES_Q001")
         Dim lArea As QDeAreaType = If(iCommand = "NewCondition", QDeAreaType.Condition, QDeAreaType.Exception)
-        If Not Designer.Trees().Any(Function(t) t.DisplayContext.AreaType = lArea) Then Designer.Execute(If(lArea = QDeAreaType.Condition, "ViewConditions", "ViewExceptions"))
-        Dim lTree As QDuHeaderTree = Designer.Trees().First(Function(t) t.DisplayContext.AreaType = lArea)
+        Dim lTree As QDuHeaderTree = AreaTree(lArea)
         lTree.trvTree.SelectedNode = lTree.Root
         Designer.Execute(iCommand)
         Dim lElement As QDbElement = CType(If(lArea = QDeAreaType.Condition, Designer.App().Query.Conditions, Designer.App().Query.Exceptions).Using(0), QDbElement)

@@ -205,6 +205,30 @@ Friend Class Designer
                End Function
     End Function
 
+    ''' <summary>Step of the open dialog: shows its view with this id (FO: the InfoAreas).</summary>
+    Public Shared Function View(ByVal iViewID As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lSelector As Object = Find("mViewSelector")
+                   If lSelector Is Nothing Then Return False
+                   For i As Integer = 0 To lSelector.GroupViewItems.Count - 1
+                       If CStr(lSelector.GroupViewItems(i).Tag) = iViewID Then lSelector.SelectedItem = i : Return True
+                   Next
+                   Return False
+               End Function
+    End Function
+
+    ''' <summary>Step of the open dialog: selects the entry with this text once its list shows it.</summary>
+    Public Shared Function SelectEntry(ByVal iText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
+                   Dim lItem As ListViewItem = If(lList Is Nothing, Nothing, lList.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = iText))
+                   If lItem Is Nothing Then Return False
+                   lList.SelectedItems.Clear()
+                   lItem.Selected = True
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>Step: a message box is open; it is closed and its text kept in Message.</summary>
     Public Shared Function CloseMessage() As Func(Of Boolean)
         Return Function()

@@ -56,4 +56,28 @@ Public Class JobTests
         Assert.Equal("Saved by the designer", Designer.App().Query.Text.Value)
         Assert.DoesNotContain(QDbMessageManager.MessageList.Cast(Of QDbMessage)(), Function(m) m.Number = 30)
     End Sub
+
+    <Fact>
+    Public Sub DocumentsOfTheQueryShowTheServersDocumentsAddress()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Designer.Execute("DocumentQuery")
+        Assert.Equal("http://" & Environment.MachineName.ToLowerInvariant() & ":8000/bw/docu?TLOGO=ELEM&OBJNM=ZSALES_Q001", Designer.App().MainWindow.DocumentUrl)
+    End Sub
+
+    <Fact>
+    Public Sub SavingAQueryWithAnEmptyStructureAsksWhetherToSaveItNevertheless()
+        Designer.NewQuery("ZSALES_C1")
+        Try
+            Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query.Sheet.Columns)
+            Designer.Execute("NewStructure")
+            Designer.Message = ""
+            Dim lDriver As New Designer(Designer.CloseMessage())
+            Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+            Designer.Execute("SaveQuery")
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.Contains("is not correct", Designer.Message)
+        Finally
+            Designer.DiscardQuery()
+        End Try
+    End Sub
 End Class

@@ -104,6 +104,21 @@ Public Class LayoutTests
         Assert.Equal({"0COUNTRY"}, Texts(lQuery.Sheet.Columns))
     End Sub
 
+    <Fact>
+    Public Sub KeyFigureCopiedInItsStructureIsPastedAsANewMember()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lStructure As QDbElement = Designer.App().Query.Sheet.Columns.Using.Cast(Of QDbElement)().Single()
+        Dim lRevenue As QDbElement = CType(Node(Tree(QDeAreaType.Column), "Revenue").ModelObject, QDbElement)
+
+        Designer.SelectNode(Node(Tree(QDeAreaType.Column), "Revenue"))
+        Run("Copy")
+        Designer.SelectNode(Node(Tree(QDeAreaType.Column), "Quantity"))
+        Run("Paste")
+
+        Assert.Equal({"Revenue", "Quantity", "Revenue"}, Texts(lStructure))
+        Assert.NotSame(lRevenue, lStructure.Using(2))
+    End Sub
+
     ''' <summary>Runs the command as its menu item does, which only an enabled command offers.</summary>
     Private Shared Sub Run(ByVal iCommand As String)
         Assert.True(QDbApplicationData.Commands().Item(iCommand).Enabled, iCommand & " is disabled")

@@ -107,6 +107,19 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub NewQueryTakesTheInfoProviderPickedInTheInfoAreas()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.View("FO"),
+                                    Designer.SelectEntry("Sales and Distribution"), Designer.Click("btnOK"), Designer.SelectEntry("Sales Europe"),
+                                    Designer.Click("btnOK"), Designer.SelectEntry("Sales Cube"), Designer.Click("btnOK"))
+        Designer.Execute("NewQuery")
+        Settle()
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Assert.True(Designer.App().Query.IsNew)
+        Assert.Equal("ZSALES_C1", Designer.App().Query.InfoProvider.Name.Value)
+    End Sub
+
+    <Fact>
     Public Sub OpeningAQueryMissingOnTheServerShowsTheServersMessageText()
         Designer.App().SyncLoadQuery("ZQD_NOT_THERE")
         Settle()
