@@ -37,6 +37,23 @@ Friend Class QDpStructureMember
         Return MyBase.ValuesAllowed()
     End Function
 
+    Private mMember As QDbElement
+
+    ''' <summary>
+    ''' The member's current UID: a new member's virtual UID is replaced by the server's on save, and its holders look
+    ''' the member up by this value afterwards.
+    ''' </summary>
+    Protected Overrides Property pValue() As Object
+        Get
+            If mMember IsNot Nothing Then Return mMember.Uid
+            Return MyBase.pValue
+        End Get
+        Set(ByVal Value As Object)
+            MyBase.pValue = Value
+            mMember = TryCast(QDgGlobal.Elements(If(TryCast(Value, String), "")), QDbElement)
+        End Set
+    End Property
+
 End Class
 
 ''' <summary>
