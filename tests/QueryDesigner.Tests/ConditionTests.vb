@@ -62,17 +62,37 @@ Public Class ConditionTests
         Assert.Contains(lPage.Messages.Cast(Of QDbMessage)(), Function(m) m.Number = 30)
     End Sub
 
+    <Fact>
+    Public Sub ConditionOnAPastedMemberIsSavedAndCheckedAgain()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        SaveAndOpen("ZQD_COND_SAVE")
+        Dim lColumns As QDbViewNode = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.Column).Root
+        Designer.SelectNode(Designer.Nodes(lColumns).First(Function(n) n.Text = "Revenue"))
+        Designer.Execute("Copy")
+        Designer.Execute("Paste")
+        Designer.WaitForCheck()
+        Dim lCopy As QDbElement = Designer.App().Query.Sheet.Columns.Using.Cast(Of QDbElement)().Single().Using.Cast(Of QDbElement)().Single(Function(e) e.IsNew)
+        Dim lLine As QDbConditionLine = CType(NewWithLine("NewCondition", Pick("oStructure1", lCopy.Uid), False), QDbCondition).ConditionLines.Cast(Of QDbConditionLine)().Single()
+
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+        Designer.Execute("SaveQuery")
+        Assert.False(lCopy.IsNew)
+        ' the line still finds its member under the server's UID, so the query is checked and saved again
+        Assert.Same(lCopy, lLine.StrMem1Element)
+        Assert.True(Designer.App().Query.Check())
+    End Sub
+
     Private Shared Function AreaTree(ByVal iArea As QDeAreaType) As QDuHeaderTree
         If Not Designer.Trees().Any(Function(t) t.DisplayContext.AreaType = iArea) Then Designer.Execute(If(iArea = QDeAreaType.Condition, "ViewConditions", "ViewExceptions"))
         Return Designer.Trees().First(Function(t) t.DisplayContext.AreaType = iArea)
     End Function
 
     ''' <summary>
-    ''' Opens ZSALES_Q001, runs the new-command with the area's root selected, and in the new element's editor adds a line
-    ''' (the given pick, operator Greater than, value 100), OK; returns the new element.
+    ''' Opens ZSALES_Q001 (unless iOpen is False), runs the new-command with the area's root selected, and in the new
+    ''' element's editor adds a line (the given pick, operator Greater than, value 100), OK; returns the new element.
     ''' </summary>
-    Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iPick As Func(Of Boolean)) As QDbElement
-        Designer.App().SyncLoadQuery("ZSALES_Q001")
+    Private Shared Function NewWithLine(ByVal iCommand As String, ByVal iPick As Func(Of Boolean), Optional ByVal iOpen As Boolean = True) As QDbElement
+        If iOpen Then Designer.App().SyncLoadQuery("ZSALES_Q001")
         Dim lArea As QDeAreaType = If(iCommand = "NewCondition", QDeAreaType.Condition, QDeAreaType.Exception)
         Dim lTree As QDuHeaderTree = AreaTree(lArea)
         lTree.trvTree.SelectedNode = lTree.Root
