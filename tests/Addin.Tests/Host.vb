@@ -118,7 +118,8 @@ Friend Module Host
                 Do While Now < lUntil
                     Thread.Sleep(100)
                     For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
-                        If lForm.Name = iName AndAlso lForm.Visible AndAlso (iReady Is Nothing OrElse CBool(lForm.Invoke(Function() iReady(lForm)))) Then
+                        ' Mono gives a form its thread only after its Load: until then Invoke runs here, beside the Load.
+                        If lForm.Name = iName AndAlso lForm.Visible AndAlso lForm.InvokeRequired AndAlso (iReady Is Nothing OrElse CBool(lForm.Invoke(Function() iReady(lForm)))) Then
                             lForm.Invoke(Sub() iAction(lForm))
                             Return
                         End If

@@ -36,7 +36,7 @@ Public Class VariableTests
                         Next
                         CType(Host.Find(s, "btnOK"), Button).PerformClick()
                     End Sub,
-                    Function(s) s.Controls.Find("mTableView", True).Cast(Of ListView)().Any(Function(v) v.Items.Count > 0))
+                    Function(s) s.Controls.Find("mTableView", True).Cast(Of ListView)().Any(Function(v) v.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text = "France")))
                 CType(Host.Find(f, "cmdValueHelp"), Button).PerformClick()
                 lAfterHelp = f.DialogResult
             End Sub)
