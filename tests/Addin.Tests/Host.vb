@@ -139,7 +139,7 @@ Friend Module Host
                 Do While Now < lUntil AndAlso lSeen Is Nothing
                     Thread.Sleep(100)
                     For Each lForm As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
-                        If lForm IsNot psWindow AndAlso lForm.Visible Then
+                        If lForm IsNot psWindow AndAlso lForm.Visible AndAlso lForm.InvokeRequired Then
                             lSeen = lForm.GetType().Name
                             lForm.Invoke(Sub() lForm.Close())
                             Exit For

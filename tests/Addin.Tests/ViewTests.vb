@@ -14,7 +14,7 @@ Public Class ViewTests
                     If lForm Is Nothing OrElse Not lForm.Visible Then
                         lForm = Nothing
                         For Each f As Form In New ArrayList(System.Windows.Forms.Application.OpenForms)
-                            If f.Name = iName AndAlso f.Visible Then lForm = f
+                            If f.Name = iName AndAlso f.Visible AndAlso f.InvokeRequired Then lForm = f
                         Next
                         If lForm Is Nothing Then Continue Do
                     End If
