@@ -155,6 +155,12 @@ Public NotInheritable Class BExVarScreen
     ''' ending at 152, so the input at 8 + 152 = 160 leaves an 8 pixel gap.
     ''' </summary>
     Private Const cLocDiffBetweenDescAndDD As Integer = 152
+    ''' <summary>
+    ''' The designer layout as the form scaled it to its font on loading (the footer's location,
+    ''' the form's, panel's and group box's sizes), the baseline InitSizes goes back to.
+    ''' </summary>
+    Private pBaseFooter As Point
+    Private pBaseSize, pBaseMiddle, pBaseGroup As Size
 
 
 #End Region
@@ -242,6 +248,11 @@ Public NotInheritable Class BExVarScreen
             ' Setting DialogResult during Load ends ShowDialog before the form appears.
             Me.DialogResult = DialogResult.OK
         Else
+
+            pBaseFooter = pnlFooter.Location
+            pBaseSize = Me.Size
+            pBaseMiddle = pnlAreaMiddle.Size
+            pBaseGroup = grpVariables.Size
 
             ' Controls are built before the variants are loaded. If loading selects a variant,
             ' its SelectedValueChanged rebuilds the controls from that variant.
@@ -769,14 +780,14 @@ Public NotInheritable Class BExVarScreen
         pnlAreaMiddle.Controls.Clear()
         pLocX = 8
         pLocY = cInitialLocationY
-        ' Footer position and panel sizes match the designer layout, the baseline from which
-        ' ResizeScreen grows by 30 per row.
-        pnlFooter.Location = New Point(8, 64)
-        Me.Size = New Size(464, 136)
-        pnlAreaMiddle.Size = New Size(448, cVariableDescHeight)
+        ' Footer position and panel sizes match the designer layout as loaded, the baseline
+        ' from which ResizeScreen grows by 30 per row.
+        pnlFooter.Location = pBaseFooter
+        Me.Size = pBaseSize
+        pnlAreaMiddle.Size = pBaseMiddle
 
         'reset the group size and add it to the panel
-        grpVariables.Size = New Size(438, cVariableDescHeight)
+        grpVariables.Size = pBaseGroup
         pnlAreaMiddle.Controls.Add(Me.grpVariables)
     End Sub
 

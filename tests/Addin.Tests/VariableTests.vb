@@ -46,9 +46,11 @@ Public Class VariableTests
     End Sub
 
     <Fact>
-    Public Sub VariantSavedAsKeepsTheValuesOnTheScreen()
+    Public Sub VariantSavedAsKeepsTheValuesAndTheLayoutOfTheScreen()
+        Dim lOpened, lRebuilt As Size
         OpenWithScreen(
             Sub(f)
+                lOpened = f.ClientSize
                 Host.Find(f, "cbxValueHelp").Text = "FR"
                 Host.WhenFormOpens("BExSaveAsVariant",
                     Sub(d)
@@ -56,8 +58,11 @@ Public Class VariableTests
                         CType(Host.Find(d, "cmdOk"), Button).PerformClick()
                     End Sub)
                 CType(Host.Find(f, "cmdSaveAs"), Button).PerformClick()
+                lRebuilt = f.ClientSize
             End Sub)
         Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(135.25)))
+        ' the screen rebuilt after the Save As has the size it opened with, as scaled to its font (its Check and variant buttons were cut off)
+        Assert.Equal(lOpened, lRebuilt)
         Dim lVariant As DataWarehouseServer.Row = CType(DataWarehouseServer.Store.Get("VARIANT", "TESTUSER|ZSALES_Q002|FRANCE_ONLY"), DataWarehouseServer.Row)
         Assert.Equal("FR", CType(lVariant("VALUES"), Dictionary(Of String, List(Of DataWarehouseServer.Selection)))("ZCOUNTRY").Single().Low)
     End Sub
