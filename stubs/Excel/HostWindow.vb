@@ -24,6 +24,8 @@ Namespace Excel
         Private ReadOnly pBalloon As New ToolStripStatusLabel
         Private pRefreshPending As Boolean
         Private pFilling As Boolean
+        ''' <summary>A mouse button is down on the grid: a click on the current cell starts no edit (the grid of Mono does), so the second click of a double-click reaches the grid.</summary>
+        Private pClicking As Boolean
         Private pObjectList As New List(Of Object)
         Private ReadOnly pThread As System.Threading.Thread
         ''' <summary>Runs the event sub of a form control on a sheet (the macro workbook's part, set by the host program).</summary>
@@ -57,6 +59,9 @@ Namespace Excel
             AddHandler pGrid.CellDoubleClick, AddressOf GridDoubleClick
             AddHandler pGrid.CellMouseClick, AddressOf GridMouseClick
             AddHandler pGrid.KeyDown, AddressOf GridKeyDown
+            AddHandler pGrid.MouseDown, Sub(s, e) pClicking = True
+            AddHandler pGrid.MouseUp, Sub(s, e) pClicking = False
+            AddHandler pGrid.CellBeginEdit, Sub(s, e) e.Cancel = pClicking
             AddHandler pObjects.DoubleClick, AddressOf ObjectDoubleClick
             Dim lBars As CommandBars = DirectCast(pApp.CommandBars, CommandBars)
             AddHandler lBars.Changed, AddressOf ModelChanged
@@ -359,7 +364,8 @@ Namespace Excel
         Private Sub GridDoubleClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs)
             If e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse pApp.ActiveSheet Is Nothing Then Return
             Try
-                If pApp.DoubleClick(New Range(pApp.ActiveSheet, New Rectangle(e.ColumnIndex + 1, e.RowIndex + 1, 1, 1))) Then pGrid.EndEdit()
+                pClicking = False
+                If Not pApp.DoubleClick(New Range(pApp.ActiveSheet, New Rectangle(e.ColumnIndex + 1, e.RowIndex + 1, 1, 1))) Then pGrid.BeginEdit(True)
             Catch ex As Exception
                 HostProgram.Report(ex)
             End Try

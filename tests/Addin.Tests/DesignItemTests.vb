@@ -176,6 +176,14 @@ Public Class DesignItemTests
         Host.WaitForBackend()
         Assert.True(Host.Usable())
         Assert.Equal("Price,12.53,12.3,12,16.67,14.07", Column("D", 1, 6))
+        ' The structure's cell, selected now, opens the dialog again (a click on the selected cell starts no cell edit).
+        Dim lAgain As Boolean
+        Host.WhenFormOpens("BExHWindLocalFormula", Sub(f)
+                                                        lAgain = True
+                                                        CType(Host.Find(f, "btnCancel"), Button).PerformClick()
+                                                    End Sub)
+        Assert.True(Host.DoubleClick("E4"))
+        Assert.True(lAgain)
     End Sub
 
 End Class

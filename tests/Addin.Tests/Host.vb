@@ -159,11 +159,25 @@ Friend Module Host
         Return OnHost(Function() psWindow.Enabled)
     End Function
 
-    ''' <summary>Double-clicks the cell of the active sheet as the host window does; returns whether the add-in cancelled the cell edit.</summary>
+    ''' <summary>A user's double-click on the cell of the active sheet: the pointer over it in the host's grid, each click to the control under the pointer (a cell's edit box takes it); returns whether the add-in cancelled the cell edit.</summary>
     Friend Function DoubleClick(ByVal iAddress As String) As Boolean
         Return OnHost(Function()
-                          Dim lApp As Object = App
-                          Return CBool(lApp.GetType().GetMethod("DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lApp, {lApp.ActiveSheet.Range(iAddress)}))
+                          Dim lGrid As DataGridView = CType(Find(psWindow, "SheetGrid"), DataGridView)
+                          Dim lCell As Object = App.ActiveSheet.Range(iAddress)
+                          Dim lBounds As Rectangle = lGrid.GetCellDisplayRectangle(CInt(lCell.Column) - 1, CInt(lCell.Row) - 1, False)
+                          Dim lScreen As Point = lGrid.PointToScreen(New Point(lBounds.X + lBounds.Width \ 2, lBounds.Y + lBounds.Height \ 2))
+                          Cursor.Position = lScreen
+                          For lClicks As Integer = 1 To 2
+                              Dim lTarget As Control = lGrid
+                              Do While lTarget.GetChildAtPoint(lTarget.PointToClient(lScreen)) IsNot Nothing
+                                  lTarget = lTarget.GetChildAtPoint(lTarget.PointToClient(lScreen))
+                              Loop
+                              Dim lArgs As New MouseEventArgs(MouseButtons.Left, lClicks, lTarget.PointToClient(lScreen).X, lTarget.PointToClient(lScreen).Y, 0)
+                              For Each lEvent As String In If(lClicks = 1, {"OnMouseDown", "OnMouseUp"}, {"OnMouseDown", "OnDoubleClick", "OnMouseUp"})
+                                  GetType(Control).GetMethod(lEvent, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lTarget, {If(lEvent = "OnDoubleClick", EventArgs.Empty, lArgs)})
+                              Next
+                          Next
+                          Return Not lGrid.IsCurrentCellInEditMode
                       End Function)
     End Function
 
