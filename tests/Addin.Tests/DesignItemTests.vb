@@ -184,6 +184,12 @@ Public Class DesignItemTests
                                                     End Sub)
         Assert.True(Host.DoubleClick("E4"))
         Assert.True(lAgain)
+        ' The workbook is saved with the formula (the request of its data provider, kept in the workbook, holds the formula's steps).
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Save()
+                        Return True
+                    End Function)
+        Assert.True(Host.Usable())
     End Sub
 
 End Class
