@@ -83,8 +83,8 @@ Option Strict On
         PostedValue
         DimensionTable
         MasterdataTable
-        Display
-        Fact
+        Display = DimensionTable
+        Fact = PostedValue
         Master = MasterdataTable
         PostedData = PostedValue
         PostedValues = PostedValue

@@ -192,4 +192,34 @@ Public Class DesignItemTests
         Assert.True(Host.Usable())
     End Sub
 
+    <Fact>
+    Public Sub DropdownListsThePostedValuesOfItsCharacteristicAndFiltersTheGrid()
+        Host.OpenQuery("ZSALES_Q001")
+        Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
+        Dim lItem As Object = Insert(2, 6, "BExItemDropDown")
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemDropDownBoxProperties",
+            Function(f)
+                CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
+                Return CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedIndex >= 0
+            End Function,
+            Function(f)
+                Dim lBox As ComboBox = CType(Host.Find(f, "cbxDimension"), ComboBox)
+                lBox.SelectedIndex = lBox.FindStringExact("Country")
+                Return lBox.SelectedIndex >= 0
+            End Function, ViewTests.Click("cmdOkay"))
+        ClickDesignShape(lItem)
+        Assert.True(lDone())
+        DesignModeOff()
+        Host.WaitForBackend()
+        ' The country without facts (GB) is not listed; France chosen filters the grid.
+        Dim lControl As Object = Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name))
+        Assert.Equal("Germany,France,Italy,United States,", Host.OnHost(Function() String.Join(",", CType(lControl.Object.List, String()))))
+        Host.OnHost(Function()
+                        lControl.Object.ListIndex = 1
+                        Return GetType(Excel.HostProgram).GetMethod("RunControlEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Host.App.ActiveSheet, lControl})
+                    End Function)
+        Host.WaitForBackend()
+        Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
+    End Sub
+
 End Class

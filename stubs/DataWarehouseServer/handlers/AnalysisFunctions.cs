@@ -1,5 +1,5 @@
 // Stand-in for the remote data-warehouse server (not the real server): the analysis commands of RSR_NET_INTERFACE
-// (pages, data providers, navigation, variables, variants, views) and RSR_NET_RESULTSET_GET. A page is kept per
+// (pages, data providers, navigation, variables, variants, views, a characteristic's values) and RSR_NET_RESULTSET_GET. A page is kept per
 // session and workbook name; its data providers run the queries the query designer stored (see QueryDesignerFunctions)
 // or those of data/facts.xml (see AnalysisCube.cs). Saved views go to the Store as kind VIEW (as the open/save
 // services list them), variants as kind VARIANT; values typed into an input-ready query become facts of the cube.
@@ -71,6 +71,20 @@ namespace DataWarehouseServer
                 call.Set("E_SUBRC", 0);
             });
             Functions.Register("RSR_NET_RESULTSET_GET", ResultSetGet);
+            NetInterface.Register("GET_MEMBERS", "*", Members);
+        }
+
+        /// <summary>GET_MEMBERS: the values of a characteristic (DIMENSION) for an item's list; READ_MODE M all of its master data, else those posted in the InfoCube.</summary>
+        private static XElement Members(Session session, NetRequest r)
+        {
+            string iobj = r["DIMENSION"];
+            Cube cube = Cube.Find(r["INFOCUBE"]);
+            var posted = new HashSet<string>();
+            if (cube != null && cube.Fields.ContainsKey(iobj)) lock (cube.Facts) posted.UnionWith(cube.Facts.Select(f => cube.Value(f, iobj)));
+            return new XElement("MEMBERS", (Cube.InfoObject(iobj)?.Elements("VALUE") ?? Enumerable.Empty<XElement>())
+                .Where(v => r["READ_MODE"] == "M" || posted.Contains((string)v.Attribute("KEY")))
+                .Select(v => new XElement("item", new XElement("CHAVL_INT", (string)v.Attribute("KEY")), new XElement("CHAVL_EXT", (string)v.Attribute("KEY")),
+                    new XElement("TXTSH", (string)v.Attribute("TEXT")), new XElement("TXTMD", (string)v.Attribute("TEXT")), new XElement("TXTLG", (string)v.Attribute("TEXT")))));
         }
 
         private static bool Has(SelectorRequest r, string name) { return r[name] != "" || r.Indexes(name).Any(); }
