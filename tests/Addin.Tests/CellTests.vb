@@ -128,15 +128,20 @@ Public Class CellTests
         Assert.Equal("Country,France,Germany,Italy,United States,Overall Result", Column("A", 6))
     End Sub
 
-    <Fact>
-    Public Sub LocalFormulaFromTheContextMenuAddsAComputedColumn()
-        Host.OpenQuery("ZSALES_Q001")
+    ''' <summary>When the local formula dialog opens: the formula Price = Revenue / Quantity, OK.</summary>
+    Friend Shared Sub EnterPriceFormula()
         Host.WhenFormOpens("BExHWindLocalFormula",
             Sub(f)
                 Host.Find(f, "tbxName").Text = "Price"
                 Host.Find(f, "tbxText").Text = "'Revenue' / 'Quantity'"
                 CType(Host.Find(f, "btnOkay"), Button).PerformClick()
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LocalFormulaFromTheContextMenuAddsAComputedColumn()
+        Host.OpenQuery("ZSALES_Q001")
+        EnterPriceFormula()
         ChooseInContextMenu("B1", "Add local formula")
         Host.WaitForBackend()
         Assert.Equal("Price", Host.OnHost(Function() Host.App.ActiveSheet.Range("D1").Value))

@@ -166,12 +166,7 @@ Public Class DesignItemTests
         Assert.Equal("Calendar Year,Country,Key Figures", Column("E", 2, 4))
         Assert.Equal("Calendar Year,Country,Key Figures", Column("E", 10, 12))
         ' A double-click on the structure in the navigation pane: a formula of two key figures gives a column.
-        Host.WhenFormOpens("BExHWindLocalFormula",
-            Sub(f)
-                Host.Find(f, "tbxName").Text = "Price"
-                Host.Find(f, "tbxText").Text = "'Revenue' / 'Quantity'"
-                CType(Host.Find(f, "btnOkay"), Button).PerformClick()
-            End Sub)
+        CellTests.EnterPriceFormula()
         Assert.True(Host.DoubleClick("E4"))
         Host.WaitForBackend()
         Assert.True(Host.Usable())
