@@ -316,14 +316,15 @@ Namespace Excel
             Cancel = lCancel
         End Sub
 
-        Private Shared ReadOnly psCallLine As New Regex("call\s+\w+\.(Raise\w+)\s*\((.*)\)", RegexOptions.IgnoreCase)
-        Private Shared ReadOnly psAssignLine As New Regex("^\s*(\w+)\s*=\s*""(.*)""\s*$")
+        Private Shared ReadOnly psCallLine As New Regex("call\s+(\w+)\.(Raise\w+)\s*\((.*)\)", RegexOptions.IgnoreCase)
+        Private Shared ReadOnly psAssignLine As New Regex("^\s*(?:set\s+)?(\w+)\s*=\s*(.*?)\s*$", RegexOptions.IgnoreCase)
+        Private Shared ReadOnly psTerm As New Regex("^\s*(?:""(.*)""|(Parent\.Name)|Application\.Run\(""(.*)""\)|(\w+)\.Value|(\w+))\s*$", RegexOptions.IgnoreCase)
 
         ''' <summary>
         ''' Follows the event sub that the add-in wrote into the sheet's module for a control
-        ''' ("Name_Click" or "Name_LostFocus"): its "call BEx1.RaiseX(...)" line is made on the add-in's object,
-        ''' with Parent.Name as the workbook name, string variables from their assignments and Name.Value
-        ''' as the control's value.
+        ''' ("Name_Click" or "Name_LostFocus"): "[set] x = term" keeps the term's value under x, and
+        ''' "call x.RaiseX(terms)" is made on x's object. A term is a string, Parent.Name (the workbook's name),
+        ''' Application.Run("macro"), Name.Value (the value of the sheet's control of that name) or a variable.
         ''' </summary>
         Private Shared Sub RunControlEvent(ByVal iSheet As Worksheet, ByVal iControl As OLEObject)
             Dim lModule As VBComponent = iSheet.Book.Project.Find(iSheet.CodeName)
@@ -332,26 +333,24 @@ Namespace Excel
             Dim lStart As Integer = lLines.FindIndex(Function(l) Regex.IsMatch(l, "sub\s+" & Regex.Escape(iControl.Name) & "_(Click|LostFocus)\s*\(", RegexOptions.IgnoreCase))
             If lStart < 0 Then Return
             Dim lVariables As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+            Dim lValue As Func(Of String, Object) =
+                Function(t)
+                    Dim m As Match = psTerm.Match(t)
+                    If m.Groups(2).Success Then Return iSheet.Book.Name
+                    If m.Groups(3).Success Then Return psApp.Run(m.Groups(3).Value)
+                    If m.Groups(4).Success Then Return iSheet.OLEObjects(m.Groups(4).Value).Object.Value
+                    Return If(m.Groups(5).Success, lVariables(m.Groups(5).Value), m.Groups(1).Value)
+                End Function
             For i As Integer = lStart + 1 To lLines.Count - 1
                 If lLines(i).Trim().StartsWith("End sub", StringComparison.OrdinalIgnoreCase) Then Exit For
-                Dim ma As Match = psAssignLine.Match(lLines(i))
-                If ma.Success Then lVariables(ma.Groups(1).Value) = ma.Groups(2).Value
                 Dim mc As Match = psCallLine.Match(lLines(i))
-                If Not mc.Success Then Continue For
-                Dim lArgs As New List(Of Object)
-                For Each lArg As String In mc.Groups(2).Value.Split(","c)
-                    Dim t As String = lArg.Trim()
-                    If t.Equals("Parent.Name", StringComparison.OrdinalIgnoreCase) Then
-                        lArgs.Add(iSheet.Book.Name)
-                    ElseIf t.EndsWith(".Value", StringComparison.OrdinalIgnoreCase) Then
-                        lArgs.Add(iControl.Object.Value)
-                    ElseIf lVariables.ContainsKey(t) Then
-                        lArgs.Add(lVariables(t))
-                    Else
-                        lArgs.Add(t.Trim(""""c))
-                    End If
-                Next
-                Guard(Sub() CallByName(BExOf(iSheet.Book.Name), mc.Groups(1).Value, CallType.Method, lArgs.ToArray()))
+                Dim ma As Match = psAssignLine.Match(lLines(i))
+                If mc.Success Then
+                    Dim lArgs As Object() = mc.Groups(3).Value.Split(","c).Select(lValue).ToArray()
+                    Guard(Sub() CallByName(lVariables(mc.Groups(1).Value), mc.Groups(2).Value, CallType.Method, lArgs))
+                ElseIf ma.Success Then
+                    lVariables(ma.Groups(1).Value) = lValue(ma.Groups(2).Value)
+                End If
             Next
         End Sub
     End Class
