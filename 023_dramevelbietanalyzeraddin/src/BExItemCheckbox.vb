@@ -476,6 +476,21 @@ Partial Public Class BExItemCheckbox
         End If
     End Sub
 
+    ''' <summary>
+    ''' Keeps the value of a box of this item in pCheckedBoxes while it is ticked, for Submit. The
+    ''' value is the key that RenderData put into the box's name, after the item's name or "K1_".
+    ''' </summary>
+    Private Sub OnCheckBoxClick(ByVal iCheckBoxName As String, ByVal iValue As Boolean) Handles oBExApplication.CheckBoxClick
+        Dim lDimension As BExDimension = If(Me.DataProvider Is Nothing, Nothing, Me.DataProvider.Request.Dimensions(pDimension))
+        If lDimension Is Nothing Then Exit Sub
+        Dim lPrefix As String = If(lDimension.IsStructure, "K1_", Me.Name & "_")
+        If Not iCheckBoxName.StartsWith(lPrefix) Then Exit Sub
+        Dim lValue As String = iCheckBoxName.Substring(lPrefix.Length).Replace("WZX", " ").Replace("FWDSLA", "/").Replace("BCKSLA", "\")
+        If lValue = "HASH" Then lValue = "#"
+        Me.pCheckedBoxes.Remove(lValue)
+        If iValue Then Me.pCheckedBoxes.Add(lValue)
+    End Sub
+
 #End Region
 
     ''' <summary>

@@ -187,12 +187,12 @@ Public Class DesignItemTests
         Assert.True(Host.Usable())
     End Sub
 
-    <Fact>
-    Public Sub DropdownListsThePostedValuesOfItsCharacteristicAndFiltersTheGrid()
+    ''' <summary>Inserts the item at F2 into the query's workbook, gives it DATA_PROVIDER_1 and Country in its properties dialog and leaves design mode.</summary>
+    Private Shared Function InsertOnCountry(ByVal iTag As String) As Object
         Host.OpenQuery("ZSALES_Q001")
         Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
-        Dim lItem As Object = Insert(2, 6, "BExItemDropDown")
-        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemDropDownBoxProperties",
+        Dim lItem As Object = Insert(2, 6, iTag)
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lItem.GetType().Name & "Properties",
             Function(f)
                 CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
                 Return CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedIndex >= 0
@@ -206,15 +206,36 @@ Public Class DesignItemTests
         Assert.True(lDone())
         DesignModeOff()
         Host.WaitForBackend()
+        Return lItem
+    End Function
+
+    ''' <summary>The user sets the property of the sheet's control; the host runs the event sub that the add-in wrote for it.</summary>
+    Private Shared Sub UseControl(ByVal iControl As Object, ByVal iProperty As String, ByVal iValue As Object)
+        Host.OnHost(Function()
+                        CallByName(iControl.Object, iProperty, CallType.Let, iValue)
+                        Return GetType(Excel.HostProgram).GetMethod("RunControlEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Host.App.ActiveSheet, iControl})
+                    End Function)
+        Host.WaitForBackend()
+    End Sub
+
+    <Fact>
+    Public Sub DropdownListsThePostedValuesOfItsCharacteristicAndFiltersTheGrid()
+        Dim lItem As Object = InsertOnCountry("BExItemDropDown")
         ' The country without facts (GB) is not listed; France chosen filters the grid.
         Dim lControl As Object = Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name))
         Assert.Equal("Germany,France,Italy,United States,", Host.OnHost(Function() String.Join(",", CType(lControl.Object.List, String()))))
-        Host.OnHost(Function()
-                        lControl.Object.ListIndex = 1
-                        Return GetType(Excel.HostProgram).GetMethod("RunControlEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {Host.App.ActiveSheet, lControl})
-                    End Function)
-        Host.WaitForBackend()
+        UseControl(lControl, "ListIndex", 1)
         Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
+    End Sub
+
+    <Fact>
+    Public Sub CheckboxGroupFiltersTheGridToTheTickedValuesOnSubmit()
+        Dim lItem As Object = InsertOnCountry("BExItemCheckBox")
+        For Each lName As String In {"_FR", "_IT", "_Submit"}
+            Dim lControl As Object = Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name & lName))
+            UseControl(lControl, "Value", True)
+        Next
+        Assert.Equal("Country,France,Italy,Overall Result", Column("A", 1, 4))
     End Sub
 
 End Class
