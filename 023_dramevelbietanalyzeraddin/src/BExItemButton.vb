@@ -365,6 +365,21 @@ Public Class BExItemButton
 
         End If
     End Sub
+    ''' <summary>
+    ''' A click on this button sends its commands, those of its properties and then those of its
+    ''' command range, as one command of its workbook, and renders the workbook again.
+    ''' </summary>
+    Private Sub OnButtonClick(ByVal iButtonName As String) Handles oBExApplication.ButtonClick
+        If iButtonName <> Name Then Exit Sub
+        Dim lParameter As New api.BExParameter
+        lParameter.Add("WORKBOOK_NAME", Application.Name)
+        Dim lCommands As New ArrayList(pCommandAttributes)
+        lCommands.AddRange(If(CommandRange, New NameIndexValue() {}))
+        For Each lCommand As NameIndexValue In lCommands
+            lParameter.Add(lCommand.Name, CInt(Val(lCommand.Index)), lCommand.Value)
+        Next
+        BExThreads.Process(lParameter)
+    End Sub
     Private Sub SwitchToDesignMode()
         MyBase.SwitchToDesignMode()
         Dim lButton As Object

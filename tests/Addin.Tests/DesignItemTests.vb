@@ -238,4 +238,28 @@ Public Class DesignItemTests
         Assert.Equal("Country,France,Italy,Overall Result", Column("A", 1, 4))
     End Sub
 
+    <Fact>
+    Public Sub ButtonSendsItsCommandsAndThoseOfItsCommandRangeToTheDataProvider()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lItem As Object = Insert(2, 6, "BExItemButton")
+        Host.OnHost(Function()
+                        For Each lCell As String() In {({"H1", "FILTER_VALUE"}), ({"I1", "0"}), ({"J1", "FR"})}
+                            Host.App.ActiveSheet.Range(lCell(0)).Value = lCell(1)
+                        Next
+                        Return True
+                    End Function)
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemButtonProperties",
+            Function(f)
+                Dim lTable As DataTable = CType(CType(Host.Find(f, "pNamedValueGrid"), DataGrid).DataSource, DataTable)
+                lTable.Rows.Add("CMD", 0, "SET_FILTER") : lTable.Rows.Add("DATA_PROVIDER", 0, "DATA_PROVIDER_1") : lTable.Rows.Add("FILTER_IOBJNM", 0, "0COUNTRY")
+                Return True
+            End Function, ViewTests.TypeText("tbxCommandRange", "H1:J1"), ViewTests.Click("cmdOkay"))
+        ClickDesignShape(lItem)
+        Assert.True(lDone())
+        DesignModeOff()
+        Host.WaitForBackend()
+        UseControl(Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name)), "Value", True)
+        Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
+    End Sub
+
 End Class
