@@ -56,7 +56,12 @@ namespace Syncfusion.Windows.Forms.Tools
         {
             public readonly TabControl Tabs = new TabControl { Dock = DockStyle.Fill };
             public Splitter Splitter;
-            public Host() { Controls.Add(Tabs); }
+            public Host()
+            {
+                Controls.Add(Tabs);
+                // Mono sizes a tab page only after showing it: a docked control loads at its panel's size, not the page's default.
+                Tabs.Resize += (s, e) => { foreach (TabPage p in Tabs.TabPages) p.Bounds = Tabs.DisplayRectangle; };
+            }
         }
         class Entry { public Host Host; public TabPage Page; public bool Visible = true, CloseButton = true, Enabled = true; }
         readonly Dictionary<Control, Entry> entries = new Dictionary<Control, Entry>();
@@ -98,6 +103,8 @@ namespace Syncfusion.Windows.Forms.Tools
             {
                 Control parent = target != null && entries.TryGetValue(target, out var p) ? p.Host : HostForm ?? c.Parent;
                 host = new Host { Dock = style == DockingStyle.Top ? DockStyle.Top : style == DockingStyle.Bottom ? DockStyle.Bottom : style == DockingStyle.Right ? DockStyle.Right : style == DockingStyle.Left ? DockStyle.Left : DockStyle.Fill };
+                // DockToFill: the first panel docked to the host form takes the room the others leave.
+                if (DockToFill && parent == HostForm && !FillHost(parent)) host.Dock = DockStyle.Fill;
                 if (host.Dock == DockStyle.Left || host.Dock == DockStyle.Right) host.Width = size; else host.Height = size;
                 host.Tabs.ImageList = images;
                 host.Tabs.MouseUp += (s, e) => { if (e.Button == MouseButtons.Right) ShowMenu(host, e.Location); };
@@ -111,7 +118,7 @@ namespace Syncfusion.Windows.Forms.Tools
                     host.Splitter.BringToFront();
                 }
                 if (parent is Host ph) ph.Tabs.BringToFront();
-                else foreach (Control f in parent.Controls) if (f.Dock == DockStyle.Fill && !(f is Host)) f.BringToFront();
+                else foreach (Control f in new ArrayList(parent.Controls)) if (f.Dock == DockStyle.Fill) f.BringToFront();
             }
             var page = new TabPage(c.Text) { Tag = c };
             c.Dock = DockStyle.Fill;
@@ -123,6 +130,7 @@ namespace Syncfusion.Windows.Forms.Tools
         }
 
         Control Owner(TabPage p) => p.Tag as Control;
+        static bool FillHost(Control parent) { foreach (Control f in parent.Controls) if (f is Host && f.Dock == DockStyle.Fill) return true; return false; }
         void Unlink(Control c)
         {
             if (!entries.TryGetValue(c, out var e)) return;
