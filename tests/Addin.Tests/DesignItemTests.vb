@@ -231,11 +231,13 @@ Public Class DesignItemTests
     <Fact>
     Public Sub CheckboxGroupFiltersTheGridToTheTickedValuesOnSubmit()
         Dim lItem As Object = InsertOnCountry("BExItemCheckBox")
+        Dim lControl As Func(Of String, Object) = Function(n) Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name & n))
         For Each lName As String In {"_FR", "_IT", "_Submit"}
-            Dim lControl As Object = Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name & lName))
-            UseControl(lControl, "Value", True)
+            UseControl(lControl(lName), "Value", True)
         Next
         Assert.Equal("Country,France,Italy,Overall Result", Column("A", 1, 4))
+        ' The data provider's filter from the server ticks the submitted boxes again.
+        Assert.True(Host.OnHost(Function() CBool(lControl("_FR").Object.Value)))
     End Sub
 
 End Class

@@ -582,6 +582,8 @@ namespace DataWarehouseServer
                 new XElement("ELTUID2", "0000000000000000000000000"), new XElement("NUM_SCALE", "0"), new XElement("NUM_PREC", kf.Decimals),
                 new XElement("EMPHASIS", ""), new XElement("PLEVEL", ""), new XElement("CUMUL", ""), new XElement("LAGGR", "00"),
                 new XElement("NSUBR", ""), new XElement("FLAT_S_TYP", "K"), new XElement("FLAT_S_DIR", "A")));
+            // The filters on the characteristics (CONTYPE 3), their selections as factors, as 015 BExFilters reads them.
+            var filters = s.Filters.Where(f => dp.Cube.Fields.ContainsKey(f.Key)).ToList();
             var properties = new Dictionary<string, string>(s.Properties)
             {
                 ["QUERY"] = dp.Query, ["INFOCUBE"] = dp.Cube.Name, ["DESCRIPTION"] = dp.Text,
@@ -590,10 +592,15 @@ namespace DataWarehouseServer
                 new XElement("NAME", dp.Name),
                 new XElement("REQUEST",
                     new XElement("DIM", dims), new XElement("MEM", members),
-                    new XElement("CON", dp.Formulas.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Eltuid), new XElement("DESCRIPTION", f.Text), new XElement("IOBJNM", Cube.Structure)))),
+                    new XElement("CON", dp.Formulas.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Eltuid), new XElement("DESCRIPTION", f.Text), new XElement("IOBJNM", Cube.Structure))),
+                        filters.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Key), new XElement("CONTYPE", 3), new XElement("IOBJNM", f.Key)))),
                     new XElement("FAC", dp.Formulas.SelectMany(f => f.Steps.Select(step => new XElement("RRX_FAC", new XElement("ELTUID", f.Eltuid), new XElement("IOBJNM", Cube.Structure),
                         new XElement("ATTRINM", step.Value[0]), new XElement("FACTOR", step.Key), new XElement("LOW", step.Value[2]), new XElement("HIGH", step.Value[4]),
-                        new XElement("LOWEXT", step.Value[1]), new XElement("HIGHEXT", step.Value[3]))))), new XElement("ATR"),
+                        new XElement("LOWEXT", step.Value[1]), new XElement("HIGHEXT", step.Value[3])))),
+                        filters.SelectMany(f => f.Value.Select((v, i) => new XElement("RRX_FAC", new XElement("ELTUID", f.Key), new XElement("IOBJNM", f.Key), new XElement("TERM", 1),
+                            new XElement("FACTOR", i.ToString("D4")), new XElement("SIGN", v.Sign), new XElement("OPT", v.Opt), new XElement("LOW", v.Low), new XElement("HIGH", v.High),
+                            new XElement("LOWEXT", v.Low), new XElement("HIGHEXT", v.High), new XElement("LOWTXTLG", Cube.ValueText(f.Key, v.Low)),
+                            new XElement("HIGHTXTLG", v.High == "" ? "" : Cube.ValueText(f.Key, v.High)))))), new XElement("ATR"),
                     new XElement("CEL", cells), new XElement("DRILL"),
                     new XElement("PRPTIES", properties.Select(p => new XElement("RRX_PROPERTIES", new XElement("ID", p.Key), new XElement("VALUE", p.Value)))),
                     new XElement("VAR"), new XElement("HANDLE", "0001"),
