@@ -384,11 +384,6 @@ Imports dramevel.bi.et.analyzer.common.table
         Dim cFilterDescription2 As BexFilterDescription
 
         Me.pDimension.Request.DataProvider.Application.ThrowServerStateNeeded()
-        ' No values leave the dimension without a filter (a SET_FILTER without rows names no dimension).
-        If iValues.Count = 0 Then
-            RemoveFilter()
-            Exit Sub
-        End If
         cParam.Add("CMD", "SET_FILTER")
 
 

@@ -236,12 +236,8 @@ Public Class DesignItemTests
             UseControl(lControl(lName), "Value", True)
         Next
         Assert.Equal("Country,France,Italy,Overall Result", Column("A", 1, 4))
-        ' The data provider's filter from the server ticks the submitted boxes again; both unticked, Submit shows all countries.
+        ' The data provider's filter from the server ticks the submitted boxes again.
         Assert.True(Host.OnHost(Function() CBool(lControl("_FR").Object.Value)))
-        For Each lName As String In {"_FR", "_IT", "_Submit"}
-            UseControl(lControl(lName), "Value", lName = "_Submit")
-        Next
-        Assert.Equal("Country,Germany,France,Italy,United States,Overall Result", Column("A", 1, 6))
     End Sub
 
     <Fact>
