@@ -236,8 +236,10 @@ Public Class DesignItemTests
             UseControl(lControl(lName), "Value", True)
         Next
         Assert.Equal("Country,France,Italy,Overall Result", Column("A", 1, 4))
-        ' The data provider's filter from the server ticks the submitted boxes again.
+        ' The data provider's filter from the server ticks the submitted boxes again; Clear removes it.
         Assert.True(Host.OnHost(Function() CBool(lControl("_FR").Object.Value)))
+        UseControl(lControl("_Clear"), "Value", True)
+        Assert.Equal("Country,Germany,France,Italy,United States,Overall Result", Column("A", 1, 6))
     End Sub
 
     <Fact>
