@@ -75,6 +75,15 @@ Public Class DialogTests
         Throw New MissingMemberException(iObject.GetType().Name, iName)
     End Function
 
+    ''' <summary>Lets the selector's last fetch thread end (it shows its nodes through Invoke, which fails on a closed dialog).</summary>
+    Private Shared Sub AwaitFetch()
+        Dim lThread As Threading.Thread = CType(GetType(SelUIDialog).Assembly.GetType("dramevel.bi.et.selector.BExSelectorDialog.SelUIThreadController").GetField("pThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), Threading.Thread)
+        While lThread IsNot Nothing AndAlso lThread.IsAlive
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+    End Sub
+
     Private Shared Sub Click(ByVal iForm As Form, ByVal iBarItem As String)
         Dim lItem As Object = Member(iForm, iBarItem)
         lItem.GetType().GetMethod("PerformClick").Invoke(lItem, Nothing)
@@ -264,6 +273,8 @@ Public Class DialogTests
                                               CType(Member(s, "btnOK"), Button).PerformClick()
                                           End Sub)
                       Click(f, "tbiSelSave")
+                      ' The saved favourite reloads the favourites view on a fetch thread.
+                      AwaitFetch()
                       Button(f, "btnCancel").PerformClick()
                   End Sub)
             lDialog.ShowSelector()
