@@ -1383,6 +1383,7 @@ Public Class BExItemNavBlock
 
     Protected Overrides Sub OnDispose()
         Call ClearShapes()
+        MyBase.OnDispose()
     End Sub
 #End Region
 

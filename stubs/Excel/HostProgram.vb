@@ -144,7 +144,10 @@ Namespace Excel
                 Case "formatranges"
                     FormatRanges(Book(a(0)).Sheets(a(1)).Range(a(2)), DirectCast(a(3), Array))
                 Case "getshape"
-                    For Each s As Worksheet In Book(a(1)).SheetList
+                    ' A shape of a workbook that is not open is not found either (a freed shape of a closed workbook).
+                    Dim lBook As Workbook = DirectCast(psApp.Workbooks, Workbooks).Find(CStr(a(1)))
+                    If lBook Is Nothing Then Return Nothing
+                    For Each s As Worksheet In lBook.SheetList
                         Dim lShape As Shape = New Shapes(s).Find(CStr(a(0)))
                         If lShape IsNot Nothing Then Return lShape
                     Next

@@ -19,7 +19,7 @@ Public Class DesignItemTests
     End Function
 
     ''' <summary>Inserts the item of the toolbox button at the cell; returns the new item.</summary>
-    Private Shared Function Insert(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal iTag As String) As Object
+    Friend Shared Function Insert(ByVal iRow As Integer, ByVal iColumn As Integer, ByVal iTag As String) As Object
         Dim lBefore As List(Of Object) = Items()
         Host.OnHost(Function() Host.App.ActiveSheet.Cells(iRow, iColumn).Select())
         Host.ClickButton("BEx Design Toolbox", iTag)
@@ -48,7 +48,7 @@ Public Class DesignItemTests
         Host.RunMacro("DesignIconClicked")
     End Sub
 
-    Private Shared Sub DesignModeOff()
+    Friend Shared Sub DesignModeOff()
         If Host.OnHost(Function() CInt(Host.App.CommandBars("BEx Design Toolbox").Controls("BExDesignMode").State)) <> 0 Then
             Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
         End If
@@ -90,7 +90,7 @@ Public Class DesignItemTests
     End Function
 
     ''' <summary>Changes the item in its properties dialog, opened by a click on its design shape; the host takes clicks again after OK.</summary>
-    Private Shared Sub ChangeInPropertiesDialog(ByVal iItem As Object)
+    Friend Shared Sub ChangeInPropertiesDialog(ByVal iItem As Object)
         Dim lClass As String = iItem.GetType().Name
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lClass & "Properties", ChangeAndOk(lClass))
         ClickDesignShape(iItem)
@@ -147,6 +147,22 @@ Public Class DesignItemTests
         DesignModeOff()
         Host.WaitForBackend()
         Assert.Equal("Germany", Host.OnHost(Function() Host.App.ActiveSheet.Cells(4, 2).Value))
+    End Sub
+
+    <Fact>
+    Public Sub DesignModeSwitchesInANewWorkbookOnceOneWithANavigationPaneIsClosed()
+        Host.OpenQuery("ZSALES_Q001")
+        Insert(2, 5, "BExItemNavBlock")
+        DesignModeOff()
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
+        ' The closed workbook's navigation pane no longer answers the switch (it ended the host).
+        Host.OpenQuery("ZSALES_Q001")
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        DesignModeOff()
+        Assert.Equal(0, Host.OnHost(Function() CInt(Host.App.CommandBars("BEx Design Toolbox").Controls("BExDesignMode").State)))
     End Sub
 
     Private Shared Function Column(ByVal iColumn As String, ByVal iFrom As Integer, ByVal iTo As Integer) As String

@@ -1,6 +1,6 @@
 Imports dramevel.bi.et.Communication
 
-''' <summary>Design mode in a workbook saved to the server and in its copy opened again beside it (a class of its own: the
+''' <summary>Design mode and items in a workbook saved to the server and in its copy opened again beside it (a class of its own: the
 ''' add-in takes the first open workbook without custom document properties for the one renamed by Save As).</summary>
 Public Class SavedWorkbookDesignTests
 
@@ -25,6 +25,22 @@ Public Class SavedWorkbookDesignTests
         DesignModeOnAndOff()
         ' Back in analysis mode the copy is refreshed from the server.
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
+    End Sub
+
+    <Fact>
+    Public Sub QueryOpensOnceAWorkbookWithANavigationPaneIsSavedAsAndClosed()
+        Host.OpenQuery("ZSALES_Q001")
+        DesignItemTests.ChangeInPropertiesDialog(DesignItemTests.Insert(2, 5, "BExItemNavBlock"))
+        DesignItemTests.DesignModeOff()
+        ' Closed, the navigation pane frees its icons, which name the workbook's new name; the next query's grid takes one.
+        WorkbookTests.SaveNewAndClose("Navigation Book")
+        Host.OpenQuery("ZSALES_Q001")
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(745.75)))
+        ' The query's workbook is left closed: none unsaved stays open for the other test's Save As.
+        Host.OnHost(Function()
+                        Host.App.ActiveWorkbook.Close(False)
+                        Return True
+                    End Function)
     End Sub
 
 End Class
