@@ -15,7 +15,8 @@ Public Class UserSettingsTests
         lToolbar.Position = 2
         lSettings.ToolBarDescription = New ToolbarDescription() {lToolbar}
         Dim lQuery As New QueryDescription
-        lQuery.QueryType = QueryType.View
+        ' An opened query is kept as Adaptor, a member the writer writes as its number.
+        lQuery.QueryType = QueryType.Adaptor
         lQuery.CompId = "ZSALES_Q001"
         lSettings.QueryDescription = New QueryDescription() {lQuery}
 
@@ -27,7 +28,7 @@ Public Class UserSettingsTests
         Assert.Equal(9, lRead.MaximumHistoryEntries)
         Assert.True(lRead.ToolBarDescription(0).Visibility)
         Assert.Equal("Analysis", lRead.ToolBarDescription(0).ToolbarName)
-        Assert.Equal(QueryType.View, lRead.QueryDescription(0).QueryType)
+        Assert.Equal(QueryType.Adaptor, lRead.QueryDescription(0).QueryType)
         Assert.Equal("ZSALES_Q001", lRead.QueryDescription(0).CompId)
     End Sub
 

@@ -601,8 +601,8 @@ namespace BExLocalFormularParser {
         }
         
         /// <summary>
-        /// Matching is exact and case-sensitive: "query" or " Query" with spaces throws. Adding a
-        /// QueryType member requires a new case here, or files that contain it will fail to load.
+        /// Matching is exact and case-sensitive: "query" or " Query" with spaces throws. A member
+        /// without a case here is read from the number the writer writes for it.
         /// </summary>
         private QueryType Read5_QueryType(string s) {
             switch (s) {
@@ -615,6 +615,8 @@ namespace BExLocalFormularParser {
                 case "Workbook":
                     return QueryType.Workbook;
                 default:
+                    long lValue;
+                    if (long.TryParse(s, out lValue)) return (QueryType)lValue;
                     throw this.CreateUnknownConstantException(s, typeof(QueryType));
             }
         }
