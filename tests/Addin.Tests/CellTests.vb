@@ -106,6 +106,17 @@ Public Class CellTests
     End Sub
 
     <Fact>
+    Public Sub SelectFilterValueFromTheContextMenuFiltersOnTheValuePickedInTheSelector()
+        Host.OpenQuery("ZSALES_Q001")
+        PickWhenAsked("France")
+        ChooseInContextMenu("A2", "Select Filter Value...")
+        Host.WaitForBackend()
+        ' The selector's INVOKE_SELECTOR that the data provider sends on is no command the server refuses (it closed the connection).
+        Assert.True(dramevel.bi.et.Communication.CommunicationFactory.Connected)
+        Assert.Equal("Country,France,Overall Result,", Column("A", 4))
+    End Sub
+
+    <Fact>
     Public Sub FilterAndDrillDownFromTheContextMenuThenRemoveDrilldownKeepsTheFilter()
         Host.OpenQuery("ZSALES_Q001")
         ChooseInContextMenu("A3", "Calendar Year", "Filter and Drill Down")

@@ -46,7 +46,7 @@ namespace DataWarehouseServer
             "", "INIT", "GET_TEMPLATE", "SET_DATA_PROVIDER", "RESET_DATA_PROVIDER", "PAGE_FREE", "SET_NAV_STATE", "SWITCH_AXES", "EXCHANGE",
             "EXPAND", "COLLAPSE", "SET_FILTER", "REMOVE_FILTER", "SORT", "SET_PRESENTATION", "SET_SUPPRESSION", "SET_HIERARCHY",
             "SET_HIERARCHY_STATE", "SET_DRILL_STATE", "DRILL_TO_LEVEL", "BACK", "RESET", "SET_PROPERTIES", "SAVE", "VALUE_CHECK",
-            "SET_REFERENCE_VIEW", "SET_PROVIDE_RESULT_OFFLINE", "PROCESS_VARIABLES", "CHECK_FORMULA", "SET_FORMULA",
+            "SET_REFERENCE_VIEW", "SET_PROVIDE_RESULT_OFFLINE", "PROCESS_VARIABLES", "CHECK_FORMULA", "SET_FORMULA", "INVOKE_SELECTOR",
         };
 
         [System.Runtime.CompilerServices.ModuleInitializer]
@@ -118,6 +118,8 @@ namespace DataWarehouseServer
                 case "SET_DATA_PROVIDER":
                 case "RESET_DATA_PROVIDER":
                     SetDataProvider(page, r);
+                    return null;
+                case "INVOKE_SELECTOR": // the selector runs on the client; the SET_FILTER or REMOVE_FILTER of its result follows
                     return null;
                 case "PAGE_FREE":
                     lock (msPages) msPages.Remove(session.Handle + "/" + r["WORKBOOK_NAME"]);
