@@ -80,4 +80,23 @@ Public Class JobTests
             Designer.DiscardQuery()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AQueryWithAnEmptyStructureIsSavedWhenTheUserSavesItNevertheless()
+        Designer.NewQuery("ZSALES_C1")
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query.Sheet.Columns)
+        Designer.Execute("NewStructure")
+        Dim lDriver As New Designer(Function()
+                                        Dim lYes As Button = If(Designer.TopForm() Is Nothing, Nothing, Designer.All(Designer.TopForm()).OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Yes"))
+                                        If lYes IsNot Nothing Then lYes.BeginInvoke(New MethodInvoker(AddressOf lYes.PerformClick))
+                                        Return lYes IsNot Nothing
+                                    End Function,
+                                    Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", "ZQD_EMPTY"), Designer.TypeText("edtDescription", "Empty structure"), Designer.Click("btnOK"))
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+        Designer.Execute("SaveQuery")
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Designer.NewQuery("ZSALES_C1")
+        Designer.App().SyncLoadQuery("ZQD_EMPTY")
+        Assert.Equal("ZQD_EMPTY", Designer.App().Query.Name.Value)
+    End Sub
 End Class

@@ -592,8 +592,6 @@ namespace DataWarehouseServer
             Func<string, bool> exists = u => sent.Contains(u) || Element(u) != null || Cube.MasterData.Elements("VARIABLE").Any(v => A(v, "VARUNIID") == u);
             foreach (Row x in T("ELTXREF"))
                 if (!exists(x.Text("TELTUID"))) Message(session, "104", x.Text("SELTUID"), x.Text("TELTUID"));
-            foreach (Row d in T("ELTDIR").Where(d => d.Text("DEFTP") == "STR"))
-                if (!T("ELTXREF").Any(x => x.Text("SELTUID") == d.Text("ELTUID"))) Message(session, "112", d.Text("TXTLG"));
             foreach (Row c in T("CALC"))
             {
                 if (c.Text("OPERA") != "" && c.Text("OPERA") != "T" && !OperatorNames.Contains(c.Text("OPERA"))) Message(session, "106", c.Text("ELTUID"), c.Text("OPERA"));
@@ -623,7 +621,11 @@ namespace DataWarehouseServer
         public static void QueryCheck(Session session, RfcCall call)
         {
             Begin(session);
-            Check(session, SentTables(call));
+            var tables = SentTables(call);
+            Check(session, tables);
+            // A structure without members is reported by the check alone: the designer asks to save such a query nevertheless.
+            foreach (Row d in (tables["ELTDIR"] ?? new List<Row>()).Where(d => d.Text("DEFTP") == "STR"))
+                if (!(tables["ELTXREF"] ?? new List<Row>()).Any(x => x.Text("SELTUID") == d.Text("ELTUID"))) Message(session, "112", d.Text("TXTLG"));
             Subrc(session, call);
         }
 
