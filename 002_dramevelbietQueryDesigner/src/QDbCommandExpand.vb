@@ -15,6 +15,7 @@ Class QDbCommandExpand
     Private mViewNode As QDbViewNode
     Private mGetDataThread As Threading.Thread
     Private mOutputDataThread As Threading.Thread
+    Private mTree As QDuHeaderTree
 #End Region
 
 #Region " Init "
@@ -124,6 +125,7 @@ Class QDbCommandExpand
         Dim lViewNode As QDbViewNode
         Dim lModelObject As Object
         lViewNode = Me.View
+        mTree = lViewNode.Tree
 
         ' start new thread for data request only in case of query model
         lModelObject = lViewNode.ModelObject
@@ -185,10 +187,14 @@ Class QDbCommandExpand
         ' With no view node there is no output step, and so no postprocessing.
         If lViewNode IsNot Nothing Then
             ' On a worker thread, BeginInvoke queues OutputInvoke on the tree's UI thread
-            ' without blocking the worker. On the UI thread it is called directly.
-            If lViewNode.TreeView.InvokeRequired Then
+            ' without blocking the worker. On the UI thread it is called directly. The node
+            ' can be out of its tree when the worker ends (the UI thread redisplays its parent,
+            ' which takes the children out until they are added again); the tree it was
+            ' expanded in then takes the call.
+            Dim lTree As Control = If(lViewNode.TreeView, CType(mTree, Control))
+            If lTree.InvokeRequired Then
                 Dim d As New QDgGlobal.DelegateForMethodCall(AddressOf OutputInvoke)
-                lViewNode.TreeView.BeginInvoke(d)
+                lTree.BeginInvoke(d)
             Else
                 Me.OutputInvoke()
             End If

@@ -99,4 +99,41 @@ Public Class JobTests
         Designer.App().SyncLoadQuery("ZQD_EMPTY")
         Assert.Equal("ZQD_EMPTY", Designer.App().Query.Name.Value)
     End Sub
+
+    ''' <summary>
+    ''' The values of Country load on the expand's worker thread (held at the connection) while the UI thread redisplays
+    ''' Country, as a load of its variables asks: the redisplay takes Country's folders out of the tree until it adds them
+    ''' again, and the load ends in that moment.
+    ''' </summary>
+    <Fact>
+    Public Sub ValuesLoadingWhileTheirCharacteristicIsRedisplayedAreShown()
+        Designer.NewQuery("ZSALES_C1")
+        Designer.WaitForCheck()
+        Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
+        Dim lCountry As QDbViewNode = Designer.Nodes(lTree.Root).First(Function(n) n.Text = "Country")
+        Dim lFolder As QDbViewNode = Designer.Nodes(lCountry).First(Function(n) n.Text = "Values")
+        Dim lValues As QDcValue = CType(lFolder.ModelObject, QDcValue)
+        Dim lOut As Boolean
+        AddHandler lCountry.Nodes.CollectionChanged, Sub()
+                                                         If lOut OrElse lFolder.Parent IsNot Nothing Then Exit Sub
+                                                         lOut = True
+                                                         Threading.Monitor.Exit(QDgGlobal.ConnectionSync)
+                                                         Dim lEnd As DateTime = DateTime.Now.AddSeconds(5)
+                                                         While Not lValues.Loaded AndAlso DateTime.Now < lEnd
+                                                             Threading.Thread.Sleep(20)
+                                                         End While
+                                                         Threading.Thread.Sleep(300)
+                                                     End Sub
+        Threading.Monitor.Enter(QDgGlobal.ConnectionSync)
+        Try
+            lFolder.Expanded = True
+            CType(lCountry.ModelObject, QDbCharacteristic).OnRedisplayNecessary(QDaChangeDetailEventArgs.TextAndUsing)
+            QDbViewManager.Redisplay()
+        Finally
+            If Not lOut Then Threading.Monitor.Exit(QDgGlobal.ConnectionSync)
+        End Try
+        Assert.True(lOut)
+        Designer.Expand(lFolder, Function(n) TypeOf n.ModelObject Is QDbValue)
+        Assert.Contains(Designer.Nodes(lFolder), Function(n) TypeOf n.ModelObject Is QDbValue)
+    End Sub
 End Class
