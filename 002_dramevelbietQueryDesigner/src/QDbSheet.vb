@@ -211,7 +211,7 @@ Private WithEvents mSecondStructure As QDbStructure
 ''' (see <a href="QDbSheet.Aggregated">Aggregated</a>, <a href="QDbSheet.Rows">Rows</a> and <a href="QDbSheet.Columns">Columns</a>). <br></br>
 ''' </summary>
     '''-------------------------------------------------------------------------------------------
-Private Sub ElementAddHandler(ByVal iSender As QDbElement, _
+Private Sub ElementAddHandler(ByVal iSender As Object, _
 ByVal iEventArgs As QDaElementEventArgs)
 
 ' Raised by a registered filter's FilterState. An element the sheet already holds
@@ -240,7 +240,7 @@ End If
 ''' if it's part of either area.</summary>
 ''' <remarks>Sheet removes element of filter from sheet.</remarks>
     '''-------------------------------------------------------------------------------------------
-    Private Sub ElementRemoveHandler(ByVal iSender As QDbElement, _
+    Private Sub ElementRemoveHandler(ByVal iSender As Object, _
     ByVal iEventArgs As QDaElementEventArgs)
 
         ' Removal is tried in all three areas because the element may sit in any of them. Flat

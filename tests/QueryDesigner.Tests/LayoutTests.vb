@@ -119,6 +119,21 @@ Public Class LayoutTests
         Assert.NotSame(lRevenue, lStructure.Using(2))
     End Sub
 
+    <Fact>
+    Public Sub CalendarYearMovedIntoTheRowsOfAStoredQueryIsSavedAndOpensAgain()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Drag(Node(Tree(QDeAreaType.Aggregated), "Calendar Year"))
+        DropOn(Tree(QDeAreaType.Row).Root)
+        Assert.Equal({"0COUNTRY", "0CALYEAR"}, Texts(Designer.App().Query.Sheet.Rows))
+
+        Designer.App().CurrentCommandManager.CalculateContext(Designer.App().Query)
+        Designer.Execute("SaveQuery")
+        Designer.NewQuery("ZSALES_C1")
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+
+        Assert.Equal({"0COUNTRY", "0CALYEAR"}, Texts(Designer.App().Query.Sheet.Rows))
+    End Sub
+
     ''' <summary>Runs the command as its menu item does, which only an enabled command offers.</summary>
     Private Shared Sub Run(ByVal iCommand As String)
         Assert.True(QDbApplicationData.Commands().Item(iCommand).Enabled, iCommand & " is disabled")
