@@ -24,16 +24,16 @@ Public Class QueryTests
     End Sub
 
     <Fact>
-    Public Sub QueryStoredByTheDesignerRunsWithItsLayoutAndFixedFilter()
+    Public Sub QueryStoredByTheDesignerRunsWithItsLayoutFixedFilterAndReusableRestrictedKeyFigure()
         Host.OpenQuery("ZSALES_Q001")
         ' as the designer stores it: the query's sheet has Country (fixed to DE and FR) in the rows, Calendar Year and the
-        ' key figure structure (Revenue) in the columns
+        ' key figure structure (Revenue, then a member using the reusable Quantity of France) in the columns
         Dim lTables As New Hashtable
         Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
-        For Each lElement As String() In {({"1", "REP"}), ({"2", "SHT"}), ({"3", "SEL"}), ({"4", "SEL"}), ({"5", "STR"}), ({"6", "SEL"})}
-            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = "Sales DE FR"})
+        For Each lElement As String() In {({"1", "REP"}), ({"2", "SHT"}), ({"3", "SEL"}), ({"4", "SEL"}), ({"5", "STR"}), ({"6", "SEL"}), ({"7", "SEL"}), ({"8", "SEL"})}
+            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = If(lElement(0) = "7", "Quantity France", If(lElement(0) = "8", "", "Sales DE FR"))})
         Next
-        For Each lRef As String() In {({"1", "2", "SHT"}), ({"2", "3", "ROW"}), ({"2", "4", "COL"}), ({"2", "5", "COL"}), ({"5", "6", "NIL"})}
+        For Each lRef As String() In {({"1", "2", "SHT"}), ({"2", "3", "ROW"}), ({"2", "4", "COL"}), ({"2", "5", "COL"}), ({"5", "6", "NIL"}), ({"5", "8", "NIL"})}
             lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!" & lRef(0), .TELTUID = "!" & lRef(1), .LAYTP = lRef(2), .POSN = CStr(lXRef.Count)})
         Next
         lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!3", .IOBJNM = "0COUNTRY", .SOTP = "3"})
@@ -43,6 +43,9 @@ Public Class QueryTests
             lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!3", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = lLow, .LOWFLAG = "1", .SOTP = "1"})
         Next
         lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!6", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZREVENUE", .LOWFLAG = "1"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!7", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZQUANTITY", .LOWFLAG = "1"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!7", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = "FR", .LOWFLAG = "1"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!8", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "!7", .LOWFLAG = "2"})
         Dim lCompDir As New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QDEFR"}}
         Dim lCompIc As New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}
         For Each lTable As Object() In {({IRZX0.QueryTableName.RszEltDir, lDir}), ({IRZX0.QueryTableName.RszEltXRef, lXRef}), ({IRZX0.QueryTableName.RszSelect, lSelect}),
@@ -55,8 +58,9 @@ Public Class QueryTests
         Assert.Equal(0, lSubrc)
 
         Host.OpenQuery("ZSALES_QDEFR")
-        ' Revenue of 2025 (DE 120.50 + FR 95.25) and of both years, without the United States
+        ' Revenue of 2025 (DE 120.50 + FR 95.25) and of both years, without the United States; the quantity of France (8 + 3)
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(215.75) AndAlso QueryTests.SheetHolds(335.75) AndAlso Not QueryTests.SheetHolds("United States")))
+        Assert.True(Host.OnHost(Function() QueryTests.SheetHolds("Quantity France") AndAlso QueryTests.SheetHolds(11.0)))
     End Sub
 
     <Fact>

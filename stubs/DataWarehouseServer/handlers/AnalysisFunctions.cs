@@ -456,18 +456,27 @@ namespace DataWarehouseServer
         private static void AddKeyFigure(AnalysisDataProvider dp, Cube cube, string uid)
         {
             var e = Element(uid);
-            Row kfRange = Rows(e, "RANGE").FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
+            List<Row> ranges = Rows(e, "RANGE");
+            string text = Rows(e, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "";
+            Row kfRange = ranges.FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
+            // a member that uses a reusable restricted key figure (LOWFLAG 2, its uid as LOW) takes its key figure, restriction and text
+            var used = kfRange != null && kfRange.Text("LOWFLAG") == "2" ? Element(kfRange.Text("LOW")) : null;
+            if (used != null)
+            {
+                ranges = ranges.Concat(Rows(used, "RANGE")).ToList();
+                kfRange = Rows(used, "RANGE").FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
+                if (text == "") text = Rows(used, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "";
+            }
             XElement names = (Data.Document("querydesigner") ?? new XElement("QUERYDESIGNER")).Elements("CUBE").Where(c => (string)c.Attribute("INFOCUBE") == cube.Name).Elements("KEYFIGURE")
                 .FirstOrDefault(k => kfRange != null && (string)k.Attribute("IOBJNM") == kfRange.Text("LOW"));
             KeyFigure basic = kfRange == null ? null : cube.KeyFigures.FirstOrDefault(k => k.Field == kfRange.Text("LOW") || (names != null && k.Field == (string)names.Attribute("FIELD")));
             if (basic == null) return;
             var filter = new Dictionary<string, List<Selection>>();
-            foreach (Row r in Rows(e, "RANGE").Where(r => cube.Fields.ContainsKey(r.Text("IOBJNM")) && ParseInt(r.Text("LOWFLAG")) <= 1))
+            foreach (Row r in ranges.Where(r => cube.Fields.ContainsKey(r.Text("IOBJNM")) && ParseInt(r.Text("LOWFLAG")) <= 1))
             {
                 if (!filter.ContainsKey(r.Text("IOBJNM"))) filter[r.Text("IOBJNM")] = new List<Selection>();
                 filter[r.Text("IOBJNM")].Add(Range(r));
             }
-            string text = Rows(e, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "";
             bool own = filter.Count == 0 && !dp.KeyFigures.Any(k => k.Eltuid == basic.Eltuid);
             dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
                 Filter = filter.Count > 0 ? filter : null });
