@@ -29,7 +29,7 @@ Public Class JobTests
     <Fact>
     Public Sub CheckOfAQueryRestrictedOnAnUnknownValueShowsTheServersMessage()
         Designer.App()
-        Assert.Equal(4, Designer.SaveOnServer("ZQD_CHECK_TEST", "XX"))
+        Assert.Equal(0, Designer.SaveOnServer("ZQD_CHECK_TEST", "XX"))
 
         Designer.App().SyncLoadQuery("ZQD_CHECK_TEST")
         Assert.Equal("ZQD_CHECK_TEST", Designer.App().Query.Name.Value)
@@ -55,6 +55,17 @@ Public Class JobTests
         Assert.Equal("ZQD_SAVEAS", Designer.App().Query.Name.Value)
         Assert.Equal("Saved by the designer", Designer.App().Query.Text.Value)
         Assert.DoesNotContain(QDbMessageManager.MessageList.Cast(Of QDbMessage)(), Function(m) m.Number = 30)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAsOfAQueryTheServerWarnsAboutIsSavedAndOpenedUnderTheNewName()
+        Designer.SaveOnServer("ZQD_WARN_SRC", "XX")
+        Designer.App().SyncLoadQuery("ZQD_WARN_SRC")
+        Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", "ZQD_WARNED"), Designer.Click("btnOK"))
+        Designer.Execute("SaveAsQuery")
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Assert.Equal("ZQD_WARNED", Designer.App().Query.Name.Value)
+        Assert.False(Designer.App().Query.IsNew)
     End Sub
 
     <Fact>

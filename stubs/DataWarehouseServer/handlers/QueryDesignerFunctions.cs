@@ -798,7 +798,8 @@ namespace DataWarehouseServer
             string root = call.Text("I_COMPUID");
             if (map.ContainsKey(root)) root = map[root];
             call.Set("E_GENUNIID", Info(root).Text("GENUNIID"));
-            Subrc(session, call);
+            // Stored: warnings of the check stay readable, but the designer takes 4 for a save that failed.
+            call.Set("E_SUBRC", 0);
         }
 
         /// <summary>The stored components that use an element (directly or through others), without the element itself.</summary>
