@@ -1420,7 +1420,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
         'check type against characteristic 
         Dim vReturn As Boolean = True
         Dim cVarCharacteristic As QDmCharacteristic = QDmMetaBase.MetaCharacteristic
-        Dim vCharacteristic As QDbCharacteristic = QDgGlobal.InfoObjects(CharacteristicReference.Value)
+        Dim vCharacteristic As QDbCharacteristic = QDgGlobal.InfoObjects(CharacteristicReference.ValueResolved)
 
         ' A reference that does not resolve in the loaded InfoObjects fails for every variable
         ' type. Variable types not listed below pass.

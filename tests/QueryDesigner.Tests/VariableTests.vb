@@ -14,7 +14,10 @@ Public Class VariableTests
         Designer.Expand(lFolder, Function(n) TypeOf n.ModelObject Is QDbVariable)
         Designer.SelectNode(lFolder)
         Designer.Execute("NewVariable")
-        Designer.SelectNode(Designer.Nodes(lCountry).First(Function(n) n.Text = "New Variable"))
+        Dim lNew As QDbViewNode = Designer.Nodes(lCountry).First(Function(n) n.Text = "New Variable")
+        ' Its reference is Country by default, as its editor shows it: no error 18 for it.
+        Assert.True(CType(lNew.ModelObject, QDbVariable).CheckReferenceCharacteristic())
+        Designer.SelectNode(lNew)
 
         Dim lDriver As New Designer(Designer.Shown("QDfEditVariable"),
                                     Function()
