@@ -74,7 +74,14 @@ Friend Class QDpStructureMemberAll
     End Sub
 
     Public Overrides Function ValuesAllowed() As QDcValue
-        QDmMetaBase.MetaStructureAll.Structure = [Structure]
+        Dim lStructure As QDbStructure = [Structure]
+        Dim lException As QDbException = TryCast(pOwner, QDbException)
+        ' An exception's StructureMember1 is defined on the query's first structure, StructureMember2 on its second.
+        If lStructure Is Nothing AndAlso lException IsNot Nothing AndAlso lException.Parent(QDeElementType.Query) IsNot Nothing Then
+            Dim lSheet As QDbSheet = CType(lException.Parent(QDeElementType.Query), QDbQuery).Sheet
+            lStructure = If(Name = "StructureMember2", lSheet.SecondStructure, lSheet.FirstStructure)
+        End If
+        QDmMetaBase.MetaStructureAll.Structure = lStructure
         Dim lValues As QDcValue = New QDcValue(pCharacteristic, QDgGlobal.DisplayClassAndMethod)
         pCharacteristic.GetValues(False)
         lValues.AddRange(pCharacteristic.Values, True)

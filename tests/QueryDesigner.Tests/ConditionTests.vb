@@ -23,6 +23,9 @@ Public Class ConditionTests
     Public Sub ExceptionWithAnAlertLevelIsSavedWithTheQueryAndOpensAgain()
         Dim lException As QDbException = CType(NewWithLine("NewException", Pick("oLevel", "Bad 1")), QDbException)
         Assert.Single(lException.ExceptionValues.Cast(Of QDbExceptionValue)())
+        ' its Definition offers the members of the query's structure to define it on
+        Dim lMember As QDbElement = CType(Designer.App().Query.Sheet.FirstStructure.Using(0), QDbElement)
+        Assert.True(lException.StructureMember1.ValuesAllowed().Contains(lMember.Uid))
 
         SaveAndOpen("ZQD_EXC")
         Dim lValue As QDbExceptionValue = Designer.App().Query.Exceptions.Using.OfType(Of QDbException)().Single().ExceptionValues.Cast(Of QDbExceptionValue)().Single()
