@@ -155,8 +155,12 @@ Friend Module Host
                End Function
     End Function
 
-    ''' <summary>The host window takes clicks (under Mono a modal dialog that is only hidden leaves its owner disabled).</summary>
+    ''' <summary>The host window takes clicks within 10 s (under Mono a modal dialog that is only hidden leaves its owner disabled for good).</summary>
     Friend Function Usable() As Boolean
+        Dim lUntil As Date = Now.AddSeconds(10)
+        Do Until OnHost(Function() psWindow.Enabled) OrElse Now > lUntil
+            Thread.Sleep(100)
+        Loop
         Return OnHost(Function() psWindow.Enabled)
     End Function
 
