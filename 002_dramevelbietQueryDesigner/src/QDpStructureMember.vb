@@ -77,9 +77,9 @@ Friend Class QDpStructureMemberAll
         Dim lStructure As QDbStructure = [Structure]
         Dim lException As QDbException = TryCast(pOwner, QDbException)
         ' An exception's StructureMember1 is defined on the query's first structure, StructureMember2 on its second.
-        If lStructure Is Nothing AndAlso lException IsNot Nothing AndAlso lException.Parent(QDeElementType.Query) IsNot Nothing Then
-            Dim lSheet As QDbSheet = CType(lException.Parent(QDeElementType.Query), QDbQuery).Sheet
-            lStructure = If(Name = "StructureMember2", lSheet.SecondStructure, lSheet.FirstStructure)
+        Dim lQuery As QDbQuery = If(lException Is Nothing, Nothing, CType(lException.Parent(QDeElementType.Query), QDbQuery))
+        If lStructure Is Nothing AndAlso lQuery IsNot Nothing Then
+            lStructure = If(Name = "StructureMember2", lQuery.Sheet.SecondStructure, lQuery.Sheet.FirstStructure)
         End If
         QDmMetaBase.MetaStructureAll.Structure = lStructure
         Dim lValues As QDcValue = New QDcValue(pCharacteristic, QDgGlobal.DisplayClassAndMethod)

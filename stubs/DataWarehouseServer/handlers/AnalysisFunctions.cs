@@ -463,8 +463,9 @@ namespace DataWarehouseServer
             var used = kfRange != null && kfRange.Text("LOWFLAG") == "2" ? Element(kfRange.Text("LOW")) : null;
             if (used != null)
             {
-                ranges = ranges.Concat(Rows(used, "RANGE")).ToList();
-                kfRange = Rows(used, "RANGE").FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
+                List<Row> usedRanges = Rows(used, "RANGE");
+                ranges = ranges.Concat(usedRanges).ToList();
+                kfRange = usedRanges.FirstOrDefault(r => r.Text("IOBJNM") == Cube.Structure);
                 if (text == "") text = Rows(used, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "";
             }
             XElement names = (Data.Document("querydesigner") ?? new XElement("QUERYDESIGNER")).Elements("CUBE").Where(c => (string)c.Attribute("INFOCUBE") == cube.Name).Elements("KEYFIGURE")

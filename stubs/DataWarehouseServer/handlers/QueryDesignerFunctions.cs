@@ -581,17 +581,19 @@ namespace DataWarehouseServer
         private static bool NameOk(string name) { return Regex.IsMatch(name ?? "", "^[A-Za-z][A-Za-z0-9_]{0,29}$"); }
 
         /// <summary>
-        /// Checks a sent component: every element it refers to exists (sent or stored), a structure holds members, the
-        /// InfoProvider exists and holds the InfoObjects that are selected, the formulas use known operators, constant
-        /// values exist. Adds messages.
+        /// Checks a sent component: every element it refers to exists (sent or stored), a structure holds members (only
+        /// with structures set: the designer asks to save such a query nevertheless), the InfoProvider exists and holds
+        /// the InfoObjects that are selected, the formulas use known operators, constant values exist. Adds messages.
         /// </summary>
-        private static void Check(Session session, Dictionary<string, List<Row>> tables)
+        private static void Check(Session session, Dictionary<string, List<Row>> tables, bool structures = false)
         {
             Func<string, List<Row>> T = t => tables.TryGetValue(t, out List<Row> r) ? r ?? new List<Row>() : new List<Row>();
             var sent = new HashSet<string>(msOwner.SelectMany(o => T(o.Key).Select(r => r.Text(o.Value))).Where(u => u != ""));
             Func<string, bool> exists = u => sent.Contains(u) || Element(u) != null || Cube.MasterData.Elements("VARIABLE").Any(v => A(v, "VARUNIID") == u);
             foreach (Row x in T("ELTXREF"))
                 if (!exists(x.Text("TELTUID"))) Message(session, "104", x.Text("SELTUID"), x.Text("TELTUID"));
+            foreach (Row d in T("ELTDIR").Where(d => structures && d.Text("DEFTP") == "STR"))
+                if (!T("ELTXREF").Any(x => x.Text("SELTUID") == d.Text("ELTUID"))) Message(session, "112", d.Text("TXTLG"));
             foreach (Row c in T("CALC"))
             {
                 if (c.Text("OPERA") != "" && c.Text("OPERA") != "T" && !OperatorNames.Contains(c.Text("OPERA"))) Message(session, "106", c.Text("ELTUID"), c.Text("OPERA"));
@@ -621,11 +623,7 @@ namespace DataWarehouseServer
         public static void QueryCheck(Session session, RfcCall call)
         {
             Begin(session);
-            var tables = SentTables(call);
-            Check(session, tables);
-            // A structure without members is reported by the check alone: the designer asks to save such a query nevertheless.
-            foreach (Row d in (tables["ELTDIR"] ?? new List<Row>()).Where(d => d.Text("DEFTP") == "STR"))
-                if (!(tables["ELTXREF"] ?? new List<Row>()).Any(x => x.Text("SELTUID") == d.Text("ELTUID"))) Message(session, "112", d.Text("TXTLG"));
+            Check(session, SentTables(call), true);
             Subrc(session, call);
         }
 
