@@ -391,6 +391,10 @@ Partial Friend Class OSDialogCtrl
     Private Sub mListView_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles mListView.AfterLabelEdit
         Dim lMsg As String
         Dim peMsgList As BExMessages = Nothing
+        ' Under Mono the button-up of the right click that opened the context menu reaches the
+        ' list after the menu's new folder was selected, and clears the selection; the edited
+        ' item is selected again, as the code below renames the selected node.
+        Me.mListView.Items(e.Item).Selected = True
         ' e.Label is Nothing when the user cancels the edit. In VB that compares equal to "", so
         ' cancel and an empty name both end here.
         If e.Label = "" Then Exit Sub

@@ -155,6 +155,20 @@ Public Class DialogDriver
                End Function
     End Function
 
+    ''' <summary>Step: the user renames the list entry (label edit of the list).</summary>
+    Public Shared Function EditEntry(ByVal iText As String, ByVal iNewText As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lList As ListView = TryCast(Find("mListView"), ListView)
+                   If lList Is Nothing Then Return False
+                   Dim lItem As ListViewItem = lList.Items.Cast(Of ListViewItem)().FirstOrDefault(Function(i) i.Text = iText)
+                   If lItem Is Nothing Then Return False
+                   Dim lArgs As New LabelEditEventArgs(lItem.Index, iNewText)
+                   GetType(ListView).GetMethod("OnAfterLabelEdit", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lList, New Object() {lArgs})
+                   If Not lArgs.CancelEdit Then lItem.Text = iNewText
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>Step: the list no longer shows the entry.</summary>
     Public Shared Function ListLacks(ByVal iText As String) As Func(Of Boolean)
         Return Function()

@@ -133,6 +133,25 @@ Public Class SaveTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FolderCreatedInTheListTakesTheTypedName()
+        Using New OpenSaveServer
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("OSDialogForm"), DialogDriver.View("FA"), DialogDriver.ClickItem("btnNewFolder"),
+                                            Function()
+                                                ' Under Mono the button-up of the right click that opened the context menu
+                                                ' clears the list's selection while the new folder is in label edit.
+                                                Dim lList As ListView = CType(DialogDriver.Find("mListView"), ListView)
+                                                If Not lList.Items.Cast(Of ListViewItem)().Any(Function(i) i.Text = "New Folder" AndAlso i.Selected) Then Return False
+                                                lList.SelectedItems.Clear()
+                                                Return True
+                                            End Function,
+                                            DialogDriver.EditEntry("New Folder", "Typed Folder"), DialogDriver.Click("btnCancel"))
+            OpenSaveServer.Services.SaveObjectAsNew(BExObjectType.eWorkbook, "", "Typed Workbook")
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.Equal(1, Favorites().RemoveAll(Function(r) r.Text("TEXT") = "Typed Folder" AndAlso r.Text("FOLDER") = "X"))
+        End Using
+    End Sub
+
     Private Shared Function Favorites() As List(Of Row)
         Return CType(Store.Get("OS_FOLDERS", "FA:TESTUSER"), List(Of Row))
     End Function
