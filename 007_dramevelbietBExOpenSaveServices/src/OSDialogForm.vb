@@ -1310,9 +1310,11 @@ Partial Friend Class OSDialogForm
             Next
 
             mPathTreeView.Nodes.Add(rootNode)
+            ' Expanded root by root: Mono's TreeView.ExpandAll selects the last root once the tree
+            ' needs a scroll bar, and AfterSelect then went to that view's root.
+            rootNode.ExpandAll()
         Next
 
-        mPathTreeView.ExpandAll()
         mPathTreeView.EndUpdate()
 
         'Select current folder. The above code lacks that because it knows which folder is the current one
