@@ -64,6 +64,40 @@ Public Class QueryTests
     End Sub
 
     <Fact>
+    Public Sub SecondStructureOfSelectionsGivesTheLinesOfItsAxis()
+        Host.OpenQuery("ZSALES_Q001")
+        ' as the designer stores it: the sheet has a structure "Years" in the rows (Year 2026, Year 2025, each restricting Calendar
+        ' Year) and the key figure structure (Revenue, Quantity) in the columns
+        Dim lTables As New Hashtable
+        Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
+        For Each lElement As String() In {({"1", "REP", "Years"}), ({"2", "SHT", ""}), ({"3", "STR", "Years"}), ({"4", "SEL", "Year 2026"}), ({"5", "SEL", "Year 2025"}),
+                                          ({"6", "STR", "Key Figures"}), ({"7", "SEL", "Revenue"}), ({"8", "SEL", "Quantity"})}
+            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = lElement(2)})
+        Next
+        For Each lRef As String() In {({"1", "2", "SHT"}), ({"2", "3", "ROW"}), ({"2", "6", "COL"}), ({"3", "4", "NIL"}), ({"3", "5", "NIL"}), ({"6", "7", "NIL"}), ({"6", "8", "NIL"})}
+            lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!" & lRef(0), .TELTUID = "!" & lRef(1), .LAYTP = lRef(2), .POSN = CStr(lXRef.Count)})
+        Next
+        For Each lSel As String() In {({"4", "0CALYEAR", "2026"}), ({"5", "0CALYEAR", "2025"}), ({"7", "1KYFNM", "ZREVENUE"}), ({"8", "1KYFNM", "ZQUANTITY"})}
+            lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!" & lSel(0), .IOBJNM = lSel(1)})
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lSel(0), .IOBJNM = lSel(1), .SIGN = "I", .OPT = "EQ", .LOW = lSel(2), .LOWFLAG = "1"})
+        Next
+        Dim lCompDir As New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QYEARS"}}
+        Dim lCompIc As New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}
+        For Each lTable As Object() In {({IRZX0.QueryTableName.RszEltDir, lDir}), ({IRZX0.QueryTableName.RszEltXRef, lXRef}), ({IRZX0.QueryTableName.RszSelect, lSelect}),
+                                        ({IRZX0.QueryTableName.RszRange, lRange}), ({IRZX0.QueryTableName.RszCompDir, lCompDir}), ({IRZX0.QueryTableName.RszCompIc, lCompIc}),
+                                        ({IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable})}
+            lTables.Add(lTable(0), lTable(1))
+        Next
+        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
+        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
+        Assert.Equal(0, lSubrc)
+
+        Host.OpenQuery("ZSALES_QYEARS")
+        ' a line a year, Year 2026 with its revenue (80 + 40 + 60 + 150) and quantity (6 + 3 + 5 + 9); no key figures in the rows repeating the totals
+        Assert.True(Host.OnHost(Function() SheetHolds("Year 2026") AndAlso SheetHolds(330.0) AndAlso SheetHolds(23.0) AndAlso Not SheetHolds(745.75)))
+    End Sub
+
+    <Fact>
     Public Sub RefreshMacroPausesAndThenRendersTheGridAgain()
         Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() SheetHolds(745.75)))

@@ -9,6 +9,7 @@ using System.Xml.Linq;
 
 namespace DataWarehouseServer
 {
+    /// <summary>A key figure of the structure; a member of a structure of selections has no Field, only its Eltuid, Text and Filter.</summary>
     public class KeyFigure
     {
         public string Eltuid, Field, Text;
@@ -18,6 +19,13 @@ namespace DataWarehouseServer
         /// <summary>A local formula's steps by id (operator, operand type 1, operand 1, type 2, operand 2) and its top step; none for a key figure of the facts.</summary>
         public Dictionary<string, string[]> Steps;
         public string Top;
+    }
+
+    /// <summary>A structure of a query the designer stored whose members restrict characteristics, not key figures.</summary>
+    public class SelectionStructure
+    {
+        public string Text;
+        public readonly List<KeyFigure> Members = new List<KeyFigure>();
     }
 
     /// <summary>A cube: its characteristics (InfoObject to fact field), key figures, queries and facts.</summary>
@@ -223,18 +231,21 @@ namespace DataWarehouseServer
             public string Iobjnm, Key, NodeIobjnm = "";
             public int Level;
             public bool Result;
-            public KeyFigure KeyFigure;
+            public KeyFigure KeyFigure, Selection;
         }
 
         public readonly List<GridCell> Cells = new List<GridCell>();
         public int MaxX, MaxY;
 
         private readonly List<KeyFigure> mKeyFigures;
+        private readonly IDictionary<string, SelectionStructure> mStructures;
 
-        /// <summary>The grid of the state on the facts that pass its filters and the others given (variables, the query's fixed filter), with the key figures (the query's and local formulas).</summary>
-        public ResultSet(Cube cube, NavState state, IEnumerable<IDictionary<string, List<Selection>>> filters, string decimalSeparator, IEnumerable<KeyFigure> keyFigures)
+        /// <summary>The grid of the state on the facts that pass its filters and the others given (variables, the query's fixed filter), with the key figures (the query's and local formulas) and the query's structures of selections by name.</summary>
+        public ResultSet(Cube cube, NavState state, IEnumerable<IDictionary<string, List<Selection>>> filters, string decimalSeparator, IEnumerable<KeyFigure> keyFigures,
+            IDictionary<string, SelectionStructure> structures)
         {
             mKeyFigures = keyFigures.ToList();
+            mStructures = structures;
             List<XElement> facts = cube.Facts.Where(f => Selected(cube, f, state.Filters) && filters.All(x => Selected(cube, f, x))).ToList();
             List<List<Member>> rowTuples = Tuples(cube, state, state.Rows, facts);
             List<List<Member>> colTuples = Tuples(cube, state, state.Columns, facts);
@@ -257,7 +268,7 @@ namespace DataWarehouseServer
             MaxY = headerRows + rowTuples.Count;
 
             for (int j = 0; j < headerCols; j++)
-                Add(new GridCell { X = j + 1, Y = headerRows, Type = GridCell.Header, Text = Cube.InfoObjectText(state.Rows[j]), Iobjnm = state.Rows[j] });
+                Add(new GridCell { X = j + 1, Y = headerRows, Type = GridCell.Header, Text = mStructures.ContainsKey(state.Rows[j]) ? mStructures[state.Rows[j]].Text : Cube.InfoObjectText(state.Rows[j]), Iobjnm = state.Rows[j] });
             for (int c = 0; c < colTuples.Count; c++)
                 for (int i = 0; i < colTuples[c].Count; i++)
                     Add(HeaderCell(colTuples[c][i], headerCols + c + 1, i + 1, GridCell.ColumnKey, state));
@@ -282,9 +293,9 @@ namespace DataWarehouseServer
         private static GridCell HeaderCell(Member m, int x, int y, int type, NavState state)
         {
             var cell = new GridCell { X = x, Y = y, Iobjnm = m.Iobjnm, TLevel = m.Level == 0 ? "" : m.Level.ToString(), NodeIobjnm = m.NodeIobjnm };
-            if (m.KeyFigure != null)
+            if (m.KeyFigure != null || m.Selection != null)
             {
-                cell.Type = GridCell.StructureMember; cell.Text = m.KeyFigure.Text; cell.Value = m.KeyFigure.Eltuid;
+                cell.Type = GridCell.StructureMember; cell.Text = (m.KeyFigure ?? m.Selection).Text; cell.Value = (m.KeyFigure ?? m.Selection).Eltuid;
             }
             else if (m.Result)
             {
@@ -331,7 +342,7 @@ namespace DataWarehouseServer
             return children.SelectMany(c => Leaves(h, (string)c.Attribute("KEY"))).ToList();
         }
 
-        /// <summary>The tuples of an axis: combinations of the values present in the facts, each group closed by its result (split by the key figures when the structure follows); an empty axis has one empty tuple (the totals).</summary>
+        /// <summary>The tuples of an axis: combinations of the values present in the facts and the members of the structures, each group closed by its result (split by the members of a structure that follows); an empty axis has one empty tuple (the totals).</summary>
         private List<List<Member>> Tuples(Cube cube, NavState state, List<string> axis, List<XElement> facts)
         {
             var tuples = new List<List<Member>> { new List<Member>() };
@@ -340,10 +351,11 @@ namespace DataWarehouseServer
                 var next = new List<List<Member>>();
                 foreach (List<Member> t in tuples)
                 {
-                    if (t.Any(m => m.Result) && iobj != Cube.Structure) { next.Add(t.Concat(new[] { new Member { Iobjnm = iobj, Result = true } }).ToList()); continue; }
+                    bool structure = iobj == Cube.Structure || mStructures.ContainsKey(iobj);
+                    if (t.Any(m => m.Result) && !structure) { next.Add(t.Concat(new[] { new Member { Iobjnm = iobj, Result = true } }).ToList()); continue; }
                     foreach (Member m in Members(cube, state, iobj, facts.Where(f => Matches(cube, f, t)).ToList()))
                         next.Add(t.Concat(new[] { m }).ToList());
-                    if (iobj != Cube.Structure && !state.NoResults.Contains(iobj) && t.All(m => m.KeyFigure == null) && t.Count == 0 && state.HierarchyIobj != iobj)
+                    if (!structure && !state.NoResults.Contains(iobj) && t.All(m => m.KeyFigure == null) && t.Count == 0 && state.HierarchyIobj != iobj)
                         next.Add(t.Concat(new[] { new Member { Iobjnm = iobj, Result = true } }).ToList());
                 }
                 tuples = next;
@@ -355,6 +367,8 @@ namespace DataWarehouseServer
         {
             if (iobj == Cube.Structure)
                 return mKeyFigures.Select(k => new Member { Iobjnm = iobj, KeyFigure = k });
+            if (mStructures.ContainsKey(iobj))
+                return mStructures[iobj].Members.Select(k => new Member { Iobjnm = iobj, Selection = k });
             var keys = facts.Select(f => cube.Value(f, iobj)).Distinct().ToList();
             if (state.HierarchyIobj == iobj && Cube.Hierarchy(iobj) != null)
                 return HierarchyMembers(Cube.Hierarchy(iobj), "", 1, state, keys);
@@ -385,6 +399,7 @@ namespace DataWarehouseServer
             foreach (Member m in tuple)
             {
                 if (m.KeyFigure != null || m.Result) continue;
+                if (m.Selection != null) { if (!Selected(cube, fact, m.Selection.Filter)) return false; continue; }
                 string v = cube.Value(fact, m.Iobjnm);
                 if (v == m.Key) continue;
                 XElement h = Cube.Hierarchy(m.Iobjnm);

@@ -22,6 +22,8 @@ namespace DataWarehouseServer
         /// <summary>The query's key figures and fixed filter.</summary>
         public List<KeyFigure> KeyFigures;
         public readonly Dictionary<string, List<Selection>> Fixed = new Dictionary<string, List<Selection>>();
+        /// <summary>The query's structures of selections by element id, the name they have on the axes.</summary>
+        public readonly Dictionary<string, SelectionStructure> Structures = new Dictionary<string, SelectionStructure>();
         /// <summary>The flags SET_PROVIDE_RESULT_OFFLINE and SET_REFERENCE_VIEW set.</summary>
         public string ResultOffline = "", ReferenceView = "";
     }
@@ -400,7 +402,8 @@ namespace DataWarehouseServer
 
         /// <summary>
         /// The stored query: its sheet (or the query itself in the older layout) puts characteristics on ROW, COL and AGG and
-        /// the key figure structure on ROW or COL; the constant values of the characteristics' ranges on the sheet and in
+        /// its structures on ROW or COL: the key figure structure, or one whose members restrict characteristics alone, named by its
+        /// element id; the constant values of the characteristics' ranges on the sheet and in
         /// its filter (SOB) restrict the data, fixed in the selection space (SOTP 0, 1, 3), else as the start filter.
         /// </summary>
         private static bool DesignerQuery(AnalysisDataProvider dp, string name, string genUniId)
@@ -416,6 +419,7 @@ namespace DataWarehouseServer
             var start = new Dictionary<string, List<Selection>>();
             dp.KeyFigures = new List<KeyFigure>();
             dp.Fixed.Clear();
+            dp.Structures.Clear();
             foreach (Row x in Refs(query).Concat(Refs(query).Where(x => x.Text("LAYTP") == "SHT").SelectMany(x => Refs(Element(x.Text("TELTUID"))))))
             {
                 var e = Element(x.Text("TELTUID"));
@@ -423,8 +427,19 @@ namespace DataWarehouseServer
                 if (!axes.ContainsKey(x.Text("LAYTP"))) continue;
                 if (Rows(e, "ELTDIR").Any(d => d.Text("DEFTP") == "STR"))
                 {
-                    axes[x.Text("LAYTP")].Add(Cube.Structure);
-                    foreach (Row m in Refs(e)) AddKeyFigure(dp, cube, m.Text("TELTUID"));
+                    List<string> members = Refs(e).Select(m => m.Text("TELTUID")).ToList();
+                    List<Row> ranges = members.SelectMany(m => Rows(Element(m), "RANGE")).ToList();
+                    if (ranges.Any(r => r.Text("IOBJNM") == Cube.Structure) || !ranges.Any(r => cube.Fields.ContainsKey(r.Text("IOBJNM"))))
+                    {
+                        axes[x.Text("LAYTP")].Add(Cube.Structure);
+                        foreach (string m in members) AddKeyFigure(dp, cube, m);
+                        continue;
+                    }
+                    // a structure whose members restrict characteristics alone: its selections (not its formulas) are the lines of its axis
+                    var structure = dp.Structures[x.Text("TELTUID")] = new SelectionStructure { Text = Rows(e, "ELTDIR")[0].Text("TXTLG") };
+                    axes[x.Text("LAYTP")].Add(x.Text("TELTUID"));
+                    foreach (string m in members.Where(m => Rows(Element(m), "ELTDIR").Any(d => d.Text("DEFTP") == "SEL")))
+                        structure.Members.Add(new KeyFigure { Eltuid = m, Text = Rows(Element(m), "ELTDIR")[0].Text("TXTLG"), Filter = Filter(cube, Rows(Element(m), "RANGE")) });
                     continue;
                 }
                 string iobj = Rows(e, "SELECT").Select(r => r.Text("IOBJNM")).FirstOrDefault(i => cube.Fields.ContainsKey(i));
@@ -472,15 +487,22 @@ namespace DataWarehouseServer
                 .FirstOrDefault(k => kfRange != null && (string)k.Attribute("IOBJNM") == kfRange.Text("LOW"));
             KeyFigure basic = kfRange == null ? null : cube.KeyFigures.FirstOrDefault(k => k.Field == kfRange.Text("LOW") || (names != null && k.Field == (string)names.Attribute("FIELD")));
             if (basic == null) return;
+            var filter = Filter(cube, ranges);
+            bool own = filter.Count == 0 && !dp.KeyFigures.Any(k => k.Eltuid == basic.Eltuid);
+            dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
+                Filter = filter.Count > 0 ? filter : null });
+        }
+
+        /// <summary>The constant values of an element's ranges on the cube's characteristics.</summary>
+        private static Dictionary<string, List<Selection>> Filter(Cube cube, List<Row> ranges)
+        {
             var filter = new Dictionary<string, List<Selection>>();
             foreach (Row r in ranges.Where(r => cube.Fields.ContainsKey(r.Text("IOBJNM")) && ParseInt(r.Text("LOWFLAG")) <= 1))
             {
                 if (!filter.ContainsKey(r.Text("IOBJNM"))) filter[r.Text("IOBJNM")] = new List<Selection>();
                 filter[r.Text("IOBJNM")].Add(Range(r));
             }
-            bool own = filter.Count == 0 && !dp.KeyFigures.Any(k => k.Eltuid == basic.Eltuid);
-            dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
-                Filter = filter.Count > 0 ? filter : null });
+            return filter;
         }
 
         /// <summary>A query's technical name from its key in the Store (a view names its query by key).</summary>
@@ -565,24 +587,24 @@ namespace DataWarehouseServer
             NavState s = dp.State;
             var dims = new List<XElement>();
             var members = new List<XElement>();
-            var all = dp.Cube.Fields.Keys.Concat(new[] { Cube.Structure });
+            var all = dp.Cube.Fields.Keys.Concat(new[] { Cube.Structure }).Concat(dp.Structures.Keys);
             foreach (string iobj in all)
             {
-                bool structure = iobj == Cube.Structure;
+                bool structure = iobj == Cube.Structure || dp.Structures.ContainsKey(iobj);
                 string axis = s.AxisOf(iobj);
                 List<string> list = axis == "X" ? s.Columns : axis == "Y" ? s.Rows : s.Free;
                 if (!list.Contains(iobj)) { s.Free.Add(iobj); list = s.Free; }
                 string presentation;
                 s.Presentation.TryGetValue(iobj, out presentation);
                 dims.Add(new XElement("RRX_XLS_DIM",
-                    new XElement("IOBJNM", iobj), new XElement("IOBJTXT", Cube.InfoObjectText(iobj)),
+                    new XElement("IOBJNM", iobj), new XElement("IOBJTXT", dp.Structures.ContainsKey(iobj) ? dp.Structures[iobj].Text : Cube.InfoObjectText(iobj)),
                     new XElement("SUMABLE", structure ? "" : "X"), new XElement("IS_STRUCTURE", structure ? "X" : ""),
                     new XElement("AXIS", axis), new XElement("POSIT", list.IndexOf(iobj) + 1),
                     new XElement("NOSUMS", s.NoResults.Contains(iobj) ? "U" : ""), new XElement("IOBJPRSNT", presentation ?? "1"),
                     new XElement("STRT_LVL", 0), new XElement("HRY_ACTIVE", s.HierarchyIobj == iobj ? "X" : ""),
                     new XElement("HIENM", s.HierarchyIobj == iobj ? (string)Cube.Hierarchy(iobj).Attribute("HIENM") : ""),
                     new XElement("S_TYP", s.SortIobj == iobj && s.SortType != "" ? s.SortType : "K"), new XElement("S_DIR", s.SortIobj == iobj ? s.SortDir : "A"),
-                    new XElement("CONTAINS_KYF", structure ? "X" : ""), new XElement("ACTIVE_SELECTION", s.Filters.ContainsKey(iobj) ? "X" : ""),
+                    new XElement("CONTAINS_KYF", iobj == Cube.Structure ? "X" : ""), new XElement("ACTIVE_SELECTION", s.Filters.ContainsKey(iobj) ? "X" : ""),
                     new XElement("MAXTLEVEL", 0), new XElement("MINTLEVEL", 0), new XElement("HIESID", 0)));
             }
             int posit = 0;
@@ -590,6 +612,9 @@ namespace DataWarehouseServer
                 members.Add(new XElement("RSR_XLS_S_MEM", new XElement("IOBJNM", Cube.Structure), new XElement("CHAVL", kf.Eltuid),
                     new XElement("CHAVLTXT", kf.Text), new XElement("POSIT", posit++), new XElement("HIDDEN", ""), new XElement("MEM_TYPE", kf.Steps == null ? "S" : "C"),
                     new XElement("DRILLSTATE", "")));
+            foreach (var st in dp.Structures)
+                members.AddRange(st.Value.Members.Select((m, i) => new XElement("RSR_XLS_S_MEM", new XElement("IOBJNM", st.Key), new XElement("CHAVL", m.Eltuid),
+                    new XElement("CHAVLTXT", m.Text), new XElement("POSIT", i), new XElement("HIDDEN", ""), new XElement("MEM_TYPE", "S"), new XElement("DRILLSTATE", ""))));
             var cells = dp.KeyFigures.Concat(dp.Formulas).Select(kf => new XElement("RRX_CEL", new XElement("ELTUID1", kf.Eltuid),
                 new XElement("ELTUID2", "0000000000000000000000000"), new XElement("NUM_SCALE", "0"), new XElement("NUM_PREC", kf.Decimals),
                 new XElement("EMPHASIS", ""), new XElement("PLEVEL", ""), new XElement("CUMUL", ""), new XElement("LAGGR", "00"),
@@ -617,8 +642,8 @@ namespace DataWarehouseServer
                     new XElement("PRPTIES", properties.Select(p => new XElement("RRX_PROPERTIES", new XElement("ID", p.Key), new XElement("VALUE", p.Value)))),
                     new XElement("VAR"), new XElement("HANDLE", "0001"),
                     new XElement("STATE", new XElement("TEMP_QUERY", 0),
-                        new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => i != Cube.Structure)), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => i != Cube.Structure)),
-                        new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => i == Cube.Structure)), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => i == Cube.Structure)),
+                        new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => dp.Cube.Fields.ContainsKey(i))), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => dp.Cube.Fields.ContainsKey(i))),
+                        new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => !dp.Cube.Fields.ContainsKey(i))), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => !dp.Cube.Fields.ContainsKey(i))),
                         new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""))),
                 new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)), new XElement("PROFF", dp.ResultOffline), new XElement("RQV", dp.ReferenceView),
                 new XElement("QUERY", dp.Query), new XElement("INFOCUBE", dp.Cube.Name), new XElement("INFOCUBETEXT", dp.Cube.Text));
@@ -794,7 +819,7 @@ namespace DataWarehouseServer
 
         private static ResultSet Result(AnalysisPage page, AnalysisDataProvider dp)
         {
-            return new ResultSet(dp.Cube, dp.State, VariableFilters(page).Concat(new[] { dp.Fixed }), page.DecimalSeparator, dp.KeyFigures.Concat(dp.Formulas));
+            return new ResultSet(dp.Cube, dp.State, VariableFilters(page).Concat(new[] { dp.Fixed }), page.DecimalSeparator, dp.KeyFigures.Concat(dp.Formulas), dp.Structures);
         }
 
         // ---- input-ready queries (VALUE_CHECK) ----
