@@ -436,10 +436,16 @@ namespace DataWarehouseServer
                         continue;
                     }
                     // a structure whose members restrict characteristics alone: its selections (not its formulas) are the lines of its axis
-                    var structure = dp.Structures[x.Text("TELTUID")] = new SelectionStructure { Text = Rows(e, "ELTDIR")[0].Text("TXTLG") };
+                    string title = Rows(e, "ELTDIR")[0].Text("TXTLG"); // empty for the designer's default text
+                    var structure = dp.Structures[x.Text("TELTUID")] = new SelectionStructure { Text = title != "" ? title : "Structure" };
                     axes[x.Text("LAYTP")].Add(x.Text("TELTUID"));
                     foreach (string m in members.Where(m => Rows(Element(m), "ELTDIR").Any(d => d.Text("DEFTP") == "SEL")))
-                        structure.Members.Add(new KeyFigure { Eltuid = m, Text = Rows(Element(m), "ELTDIR")[0].Text("TXTLG"), Filter = Filter(cube, Rows(Element(m), "RANGE")) });
+                    {
+                        Dictionary<string, List<Selection>> filter = Filter(cube, Rows(Element(m), "RANGE"));
+                        string text = Rows(Element(m), "ELTDIR")[0].Text("TXTLG"); // empty for the designer's default text: the text of its first value
+                        if (text == "" && filter.Count > 0) text = Cube.ValueText(filter.First().Key, filter.First().Value[0].Low);
+                        structure.Members.Add(new KeyFigure { Eltuid = m, Text = text, Filter = filter });
+                    }
                     continue;
                 }
                 string iobj = Rows(e, "SELECT").Select(r => r.Text("IOBJNM")).FirstOrDefault(i => cube.Fields.ContainsKey(i));
