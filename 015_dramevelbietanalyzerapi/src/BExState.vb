@@ -325,12 +325,12 @@ Public NotInheritable Class BExState
         Display
         Change
         NoInput
-        BEX_PLG_IPUT_ON
         Constant
         Distribution
         Manual
         RunTimePlanning
         Input = Change
+        BEX_PLG_IPUT_ON = Change
         None = NoInput
     End Enum
 

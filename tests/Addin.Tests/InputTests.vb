@@ -1,4 +1,4 @@
-''' <summary>An input-ready query (ZSALES_Q003): a new line typed below the grid reaches the server with the refresh.</summary>
+''' <summary>An input-ready query (ZSALES_Q003): a new line typed below the grid and a changed data cell reach the server with the refresh.</summary>
 Public Class InputTests
 
     <Fact>
@@ -16,6 +16,18 @@ Public Class InputTests
         Host.RunMacro("MenuRefresh")
         Host.WaitForBackend()
         Assert.True(Host.OnHost(Function() QueryTests.SheetHolds(110.0) AndAlso QueryTests.SheetHolds(795.75)))
+    End Sub
+
+    <Fact>
+    Public Sub ChangedDataCellIsKeptAndChangesTheTotal()
+        Host.OpenQuery("ZSALES_Q003")
+        ' Germany's quantity 16 -> 20, typed into the cell as the host's window enters it; the quantity total is 53
+        Host.OnHost(Function() Host.App.GetType().GetMethod("EnterValue", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("C2"), "20"}))
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() Object.Equals(Host.App.ActiveSheet.Range("C2").Value, 20.0) AndAlso QueryTests.SheetHolds(57.0)))
     End Sub
 
 End Class

@@ -619,7 +619,8 @@ namespace DataWarehouseServer
                     new XElement("STATE", new XElement("TEMP_QUERY", 0),
                         new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => i != Cube.Structure)), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => i != Cube.Structure)),
                         new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => i == Cube.Structure)), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => i == Cube.Structure)),
-                        new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""))),
+                        new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""),
+                        new XElement("INPUTMODE", (string)dp.QueryDef.Attribute("INPUT") == "X" ? "1" : ""))),
                 new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)), new XElement("PROFF", dp.ResultOffline), new XElement("RQV", dp.ReferenceView),
                 new XElement("QUERY", dp.Query), new XElement("INFOCUBE", dp.Cube.Name), new XElement("INFOCUBETEXT", dp.Cube.Text));
         }
