@@ -569,6 +569,9 @@ Public NotInheritable Class BExDragAndDropProcessor
 
         Else
             If Not pHooked Then
+                ' Without the window library (user32) no window is subclassed: no drag and drop in the sheet;
+                ' the failure is traced.
+                Try
                 'Hook the Application
                 For Each excelHandle In pApplication.SubWindowHandleList
 
@@ -596,6 +599,9 @@ Public NotInheritable Class BExDragAndDropProcessor
                 BExConnect.SetStatusBar("You entered BExAnalyzer's Drag and Drop Mode")
 
                 pHooked = True
+                Catch ex As TypeLoadException
+                    Trace.WriteLine("BExDragAndDropProcessor.Hook: " + ex.Message)
+                End Try
 
             End If
         End If

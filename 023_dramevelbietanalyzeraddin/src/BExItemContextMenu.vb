@@ -848,6 +848,8 @@ Partial Public Class BExItemContextMenu
         ' a position in pMenuDefList. This holds only while the IDs of the items CreateMenu added
         ' rise by one in pMenuDefList order, submenu entries included. A dismissed menu gives 0
         ' minus that first ID, a negative index, so no command is returned.
+        ' Without the window library (user32) no menu pops up and no command is chosen; the failure is traced.
+        Try
         Dim lIndex As Integer = TrackPopupMenu(hMenu.ToInt32, lFlag, iPosX, iPosY, 0, hWndExcel, 0) - GetMenuItemID(hMenu.ToInt32, 0)
         If lIndex >= 0 Then
             If pMenuDefList.Count >= lIndex Then
@@ -855,6 +857,9 @@ Partial Public Class BExItemContextMenu
             End If
         End If
 
+        Catch ex As TypeLoadException
+            Trace.WriteLine("BExItemContextMenu.GetCmd: " + ex.Message)
+        End Try
         Return Nothing
     End Function
 

@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, clicks.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -157,6 +157,16 @@ Public Class CellTests
         Host.WaitForBackend()
         Assert.Equal("Price", Host.OnHost(Function() Host.App.ActiveSheet.Range("D1").Value))
         Assert.Equal(12.53, Host.OnHost(Function() Host.App.ActiveSheet.Range("D2").Value))
+    End Sub
+
+    <Fact>
+    Public Sub ClickAndRightClickIntoTheGridLeaveTheHostRunning()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lDialog As Func(Of String) = Host.CloseNextDialog()
+        ' With drag and drop allowed a click into the grid hooks the sheet's windows; a right-click pops the menu up. Both need user32.
+        Host.OnHost(Function() Host.App.ActiveSheet.Range("B3").Select())
+        Host.OnHost(Function() Host.App.GetType().GetMethod("RightClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("B3")}))
+        Assert.Null(lDialog())
     End Sub
 
 End Class
