@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, clicks.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, clicks and Back.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -167,6 +167,29 @@ Public Class CellTests
         Host.OnHost(Function() Host.App.ActiveSheet.Range("B3").Select())
         Host.OnHost(Function() Host.App.GetType().GetMethod("RightClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("B3")}))
         Assert.Null(lDialog())
+    End Sub
+
+    <Fact>
+    Public Sub BackUndoesTheQueryPropertiesOkAndThenTheNavigationBeforeIt()
+        Host.OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A3", "&Keep Filter Value")
+        Host.WaitForBackend()
+        ' The query properties of a data cell: Calendar Year from the free characteristics into the rows, OK (each property is a command of its own).
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
+            Function(f)
+                CType(Host.Find(f, "lbxSlicer"), ListBox).SelectedIndex = 0
+                Return True
+            End Function, ViewTests.Click("btnMoveSlicerToRow"), ViewTests.Click("btnOk"))
+        Host.DoubleClick("B2")
+        Assert.True(lDone())
+        Host.WaitForBackend()
+        Assert.Equal("Calendar Year", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
+        ChooseInContextMenu("A2", "Back")
+        Host.WaitForBackend()
+        Assert.Equal("Country,France,Overall Result,", Column("A", 4))
+        ChooseInContextMenu("A2", "Back")
+        Host.WaitForBackend()
+        Assert.Equal("Country,Germany,France,Italy", Column("A", 4))
     End Sub
 
 End Class

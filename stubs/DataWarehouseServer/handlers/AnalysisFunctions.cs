@@ -18,6 +18,8 @@ namespace DataWarehouseServer
         public XElement QueryDef;
         public NavState State;
         public readonly Stack<NavState> History = new Stack<NavState>();
+        /// <summary>A step back is kept since the page was last fetched (GET_TEMPLATE): the commands of one user action (a dialog's OK sends each property as one) make one step.</summary>
+        public bool Stepped;
         public readonly List<KeyFigure> Formulas = new List<KeyFigure>();
         /// <summary>The query's key figures and fixed filter.</summary>
         public List<KeyFigure> KeyFigures;
@@ -114,6 +116,7 @@ namespace DataWarehouseServer
                     return null;
                 case "GET_TEMPLATE":
                     if (r["DECIMAL_SEPARATOR"] != "") page.DecimalSeparator = r["DECIMAL_SEPARATOR"];
+                    foreach (AnalysisDataProvider d in page.DataProviders.Values) d.Stepped = false;
                     return PageXml(page);
                 case "SET_DATA_PROVIDER":
                 case "RESET_DATA_PROVIDER":
@@ -149,7 +152,8 @@ namespace DataWarehouseServer
                 if (dp.History.Count > 0) dp.State = dp.History.Pop();
                 return null;
             }
-            dp.History.Push(dp.State.Copy());
+            if (!dp.Stepped) dp.History.Push(dp.State.Copy());
+            dp.Stepped = true;
             Navigate(dp, cmd, r);
             return null;
         }
