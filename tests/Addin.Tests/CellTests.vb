@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, clicks and Back.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -157,6 +157,39 @@ Public Class CellTests
         Host.WaitForBackend()
         Assert.Equal("Price", Host.OnHost(Function() Host.App.ActiveSheet.Range("D1").Value))
         Assert.Equal(12.53, Host.OnHost(Function() Host.App.ActiveSheet.Range("D2").Value))
+    End Sub
+
+    <Fact>
+    Public Sub ClickAndRightClickIntoTheGridLeaveTheHostRunning()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lDialog As Func(Of String) = Host.CloseNextDialog()
+        ' With drag and drop allowed a click into the grid hooks the sheet's windows; a right-click pops the menu up. Both need user32.
+        Host.OnHost(Function() Host.App.ActiveSheet.Range("B3").Select())
+        Host.OnHost(Function() Host.App.GetType().GetMethod("RightClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("B3")}))
+        Assert.Null(lDialog())
+    End Sub
+
+    <Fact>
+    Public Sub BackUndoesTheQueryPropertiesOkAndThenTheNavigationBeforeIt()
+        Host.OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A3", "&Keep Filter Value")
+        Host.WaitForBackend()
+        ' The query properties of a data cell: Calendar Year from the free characteristics into the rows, OK (each property is a command of its own).
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
+            Function(f)
+                CType(Host.Find(f, "lbxSlicer"), ListBox).SelectedIndex = 0
+                Return True
+            End Function, ViewTests.Click("btnMoveSlicerToRow"), ViewTests.Click("btnOk"))
+        Host.DoubleClick("B2")
+        Assert.True(lDone())
+        Host.WaitForBackend()
+        Assert.Equal("Calendar Year", Host.OnHost(Function() Host.App.ActiveSheet.Range("B1").Value))
+        ChooseInContextMenu("A2", "Back")
+        Host.WaitForBackend()
+        Assert.Equal("Country,France,Overall Result,", Column("A", 4))
+        ChooseInContextMenu("A2", "Back")
+        Host.WaitForBackend()
+        Assert.Equal("Country,Germany,France,Italy", Column("A", 4))
     End Sub
 
 End Class

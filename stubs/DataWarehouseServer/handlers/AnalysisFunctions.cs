@@ -18,6 +18,8 @@ namespace DataWarehouseServer
         public XElement QueryDef;
         public NavState State;
         public readonly Stack<NavState> History = new Stack<NavState>();
+        /// <summary>A step back is kept since the page was last fetched (GET_TEMPLATE): the commands of one user action (a dialog's OK sends each property as one) make one step.</summary>
+        public bool Stepped;
         public readonly List<KeyFigure> Formulas = new List<KeyFigure>();
         /// <summary>The query's key figures and fixed filter.</summary>
         public List<KeyFigure> KeyFigures;
@@ -116,6 +118,7 @@ namespace DataWarehouseServer
                     return null;
                 case "GET_TEMPLATE":
                     if (r["DECIMAL_SEPARATOR"] != "") page.DecimalSeparator = r["DECIMAL_SEPARATOR"];
+                    foreach (AnalysisDataProvider d in page.DataProviders.Values) d.Stepped = false;
                     return PageXml(page);
                 case "SET_DATA_PROVIDER":
                 case "RESET_DATA_PROVIDER":
@@ -151,7 +154,8 @@ namespace DataWarehouseServer
                 if (dp.History.Count > 0) dp.State = dp.History.Pop();
                 return null;
             }
-            dp.History.Push(dp.State.Copy());
+            if (!dp.Stepped) dp.History.Push(dp.State.Copy());
+            dp.Stepped = true;
             Navigate(dp, cmd, r);
             return null;
         }
@@ -650,7 +654,8 @@ namespace DataWarehouseServer
                     new XElement("STATE", new XElement("TEMP_QUERY", 0),
                         new XElement("N_CHARS_ON_ROWS", s.Rows.Count(i => dp.Cube.Fields.ContainsKey(i))), new XElement("N_CHARS_ON_COLS", s.Columns.Count(i => dp.Cube.Fields.ContainsKey(i))),
                         new XElement("N_STRUC_ON_ROWS", s.Rows.Count(i => !dp.Cube.Fields.ContainsKey(i))), new XElement("N_STRUC_ON_COLS", s.Columns.Count(i => !dp.Cube.Fields.ContainsKey(i))),
-                        new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""))),
+                        new XElement("STRUC1_IOBJNM", Cube.Structure), new XElement("NEW_ROWS", (string)dp.QueryDef.Attribute("INPUT") ?? ""),
+                        new XElement("INPUTMODE", (string)dp.QueryDef.Attribute("INPUT") == "X" ? "1" : ""))),
                 new XElement("RESULT", new XElement("MAX_X", 0), new XElement("MAX_Y", 0)), new XElement("PROFF", dp.ResultOffline), new XElement("RQV", dp.ReferenceView),
                 new XElement("QUERY", dp.Query), new XElement("INFOCUBE", dp.Cube.Name), new XElement("INFOCUBETEXT", dp.Cube.Text));
         }
