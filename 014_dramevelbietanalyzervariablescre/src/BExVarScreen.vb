@@ -776,7 +776,11 @@ Public NotInheritable Class BExVarScreen
     ''' <remarks></remarks>
     Private Sub InitSizes()
         ' Clearing the panel also removes grpVariables, so it is added back below. The row
-        ' controls are then created anew by BuildScreenControls.
+        ' controls are then created anew by BuildScreenControls; the old ones are disposed, as
+        ' an error mark left blinking on a removed selector box ends the screen under Mono.
+        For Each ctrl As Control In New ArrayList(pnlAreaMiddle.Controls)
+            If ctrl IsNot grpVariables Then ctrl.Dispose()
+        Next
         pnlAreaMiddle.Controls.Clear()
         pLocX = 8
         pLocY = cInitialLocationY
@@ -1114,6 +1118,9 @@ Public NotInheritable Class BExVarScreen
 
         'Sets a value to the selector.Loads the selector with the previous values  selected by the user.
         Dim value As BExValue
+        ' Selections is read once, as each read commits the box's (still empty) text and so
+        ' empties the collection of the values added before.
+        Dim selections As ISelFullSelectedValues = pSelDropDown.Selections
         For Each value In iVariable.VariableValues
             ' Each value is created from selContext but added to pSelDropDown.Selections,
             ' which is the collection SetVariableContainer reads.
@@ -1152,7 +1159,7 @@ Public NotInheritable Class BExVarScreen
             ' Values go into pSelDropDown, the field, not a parameter. So this method must run
             ' right after RenderDropdown creates a dropdown, or the values land in another
             ' variable's control.
-            pSelDropDown.Selections.Add(selectedValue)
+            selections.Add(selectedValue)
         Next
 
         'Set the selector context.

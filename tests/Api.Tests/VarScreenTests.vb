@@ -15,6 +15,8 @@ Public Class VarScreenTests
         Implements IBExDisplay
 
         Public Values As String()
+        Public Check As Boolean
+        Public Failure As Exception
         Public ErrorWindows As Integer
         Public Result As DialogResult
 
@@ -35,6 +37,18 @@ Public Class VarScreenTests
                 For Each lValue As String In Values
                     Dim lBox As SelUICtrlDDBox = Find(Of SelUICtrlDDBox)(lScreen, Nothing)
                     Find(Of ComboBox)(lBox, "cbxValueHelp").Text = lValue
+                    If Check Then
+                        Find(Of Button)(lScreen, "cmdCheck").PerformClick()
+                        Dim lUntil As Date = Date.Now.AddSeconds(1)
+                        Try
+                            While Date.Now < lUntil
+                                System.Windows.Forms.Application.DoEvents()
+                            End While
+                        Catch ex As Exception
+                            Failure = ex
+                            Return False
+                        End Try
+                    End If
                     Find(Of Button)(lScreen, "cmdOk").PerformClick()
                     System.Windows.Forms.Application.DoEvents()
                 Next
@@ -55,6 +69,41 @@ Public Class VarScreenTests
         Next
         Return Nothing
     End Function
+
+    ''' <summary>ZSALES_Q001 opened with the optional several-values variable ZCOUNTRYLIST given to it for the test.</summary>
+    Private Shared Function OpenWithCountryList(ByVal iDisplay As ScreenDisplay) As BExApplication
+        Dim lCube As DataWarehouseServer.Cube = Nothing
+        Dim lQuery As XElement = DataWarehouseServer.Cube.FindQuery("ZSALES_Q001", lCube)
+        lQuery.SetAttributeValue("VARIABLES", "ZCOUNTRYLIST")
+        Try
+            Return AnalysisServer.OpenQuery("ZSALES_Q001", "ZSALES_C1", iDisplay)
+        Finally
+            lQuery.SetAttributeValue("VARIABLES", Nothing)
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub SeveralValuesKeepAllOfThemThroughCheck()
+        Using New AnalysisServer
+            Dim lDisplay As New ScreenDisplay With {.Values = New String() {"DE;FR"}, .Check = True}
+            Dim lApp As BExApplication = OpenWithCountryList(lDisplay)
+            Assert.Equal(DialogResult.OK, lDisplay.Result)
+            lApp.FrontendUpdate()
+            ' the check's answer, shown again, kept only the last value (France: 135.25)
+            Assert.Equal("Overall Result|335.75|27", AnalysisServer.GridText(lApp).Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongValueMarkedBeforeCheckLeavesTheScreenRunning()
+        Using New AnalysisServer
+            Dim lDisplay As New ScreenDisplay With {.Values = New String() {"Germany; France;"}, .Check = True}
+            OpenWithCountryList(lDisplay)
+            ' the mark's blinking on the box the check took away threw in the screen's message loop
+            Assert.Null(lDisplay.Failure)
+            Assert.Equal(DialogResult.OK, lDisplay.Result)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub MandatoryVariableLeftEmptyIsRefused()
