@@ -591,12 +591,13 @@ Partial Public Class SelUICtrlDDBox
 		Me.Cursor = Cursors.WaitCursor
 
 		Try
-			' The current values preselect the dialog. tContext is the same object as pContext, so
+			' The current values preselect the dialog (handed to it before the context, which
+			' takes the dialog's selections). tContext is the same object as pContext, so
 			' its Selections and StartMode stay changed after the dialog closes. On cancel the
 			' current pValues are returned unchanged.
 			Dim dialog As New SelUIDialog
 			If Not pValues Is Nothing AndAlso pValues.Count > 0 Then
-				tContext.Selections = pValues
+				dialog.Selections = pValues
 			End If
 			tContext.SelectionObject.StartMode = SELTStartMode.GUI
 			dialog.SelectorContext = tContext

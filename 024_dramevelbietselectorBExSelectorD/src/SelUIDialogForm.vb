@@ -801,12 +801,14 @@ Partial Friend Class SelUIDialogForm
 
         If mExpanded Then
             ' Expanded: 290 + 300 = 590 px of panels, and the form width becomes 590 + 8 =
-            ' 598. Collapsed: 350 + 0 = 350, giving a form width of 358.
+            ' 598. Collapsed: 350 (at the designer's font) + 0, giving a form width of 358.
             pnlAreaTopLeft.Width = 290
             pnlAreaTopRight.Width = 300
             Me.MinimumSize = New Size(595, 350)
         Else
-            pnlAreaTopLeft.Width = 350
+            ' 350 as the form scaled its controls to its font on loading (the OK button is 72
+            ' wide in the designer): unscaled, its scaled buttons started left of its edge.
+            pnlAreaTopLeft.Width = CInt(350 * btnOK.Width / 72)
             pnlAreaTopRight.Width = 0
             Me.MinimumSize = New Size(350, 350)
         End If

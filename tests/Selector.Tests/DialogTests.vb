@@ -179,6 +179,34 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub ValueHelpOfABoxOpensWithItsButtonsInViewAndItsValuesInTheSelection()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
+            Using lForm As New Form, lBox As New SelUICtrlDDBox
+                lForm.Controls.Add(lBox)
+                lForm.Show()
+                lBox.IsEditable = True
+                lBox.SelectorContext = lContext
+                lBox.Controls.Find("cbxValueHelp", True)(0).Text = "DE;FR"
+                Assert.Equal(2, lBox.Selections.Count)
+                Dim lOkLeft As Integer = -1
+                Dim lSelected As Integer
+                WhenShown(Sub(f)
+                              Dim lOk As Button = Button(f, "btnOK")
+                              lOkLeft = f.PointToClient(lOk.PointToScreen(Point.Empty)).X
+                              lSelected = CType(Member(Member(f, "Controller"), "Selection"), IEnumerable).Cast(Of Object)().Count()
+                              lOk.PerformClick()
+                          End Sub)
+                Button(lForm, "cmdValueHelp").PerformClick()
+                ' OK started left of the collapsed dialog's edge (its width unscaled to the font)
+                Assert.InRange(lOkLeft, 0, Integer.MaxValue)
+                ' the box's values were dropped by the dialog taking its context
+                Assert.Equal(2, lSelected)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SelectionOfSingleValuesRangeExclusionAndVariableInTheDialog()
         Using New SelectorServer
             Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.QueryDefinition, "0COUNTRY")
