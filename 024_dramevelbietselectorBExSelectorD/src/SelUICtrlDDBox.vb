@@ -576,6 +576,13 @@ Partial Public Class SelUICtrlDDBox
 			Me.errProvider.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
 			Me.errProvider.SetIconPadding(Me, -30)
 			Me.errProvider.SetError(Me, tErrorText)
+			' Mono puts the mark's window behind the box it overlaps here (padding -30) and so
+			' hides it: the window is brought in front.
+			If Not Parent Is Nothing Then
+				For Each tControl As Control In New ArrayList(Parent.Controls)
+					If tControl.GetType().Name = "ErrorWindow" Then tControl.BringToFront()
+				Next
+			End If
 			pValidationRequired = False
 
 		Else

@@ -179,6 +179,24 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub WrongValueInABoxShowsItsMark()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
+            Using lForm As New Form, lBox As New SelUICtrlDDBox
+                lForm.Controls.Add(lBox)
+                lForm.Show()
+                lBox.IsEditable = True
+                lBox.SelectorContext = lContext
+                lBox.Controls.Find("cbxValueHelp", True)(0).Text = "Germany"
+                Assert.Equal(0, lBox.Selections.Count)
+                Dim lMark As Control = lForm.Controls.Cast(Of Control)().Single(Function(c) c IsNot lBox)
+                ' the mark lay behind the box it overlaps
+                Assert.Same(lMark, lForm.GetChildAtPoint(New Point(lMark.Left + 8, lMark.Top + 8)))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ValueHelpOfABoxOpensWithItsButtonsInViewAndItsValuesInTheSelection()
         Using New SelectorServer
             Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
