@@ -1154,8 +1154,10 @@ Public NotInheritable Class BExVarScreen
                 selectedValue.NodeIObjName = value.GetValue.HighInt
             End If
             selectedValue.InfoObjectName = iVariable.ObjectName
-            selectedValue.ValueSign = value.GetValue.Sign
-            selectedValue.ValueOperator = value.GetValue.Operator
+            ' A single or several-values variable's value has no sign or operator: it gets those
+            ' of a typed value (the selector's OK cannot convert none when it keeps its history).
+            selectedValue.ValueSign = If(value.GetValue.Sign, SELConvert.ToAbap(SELTSignType.Unknown))
+            selectedValue.ValueOperator = If(value.GetValue.Operator, SELConvert.ToAbap(SELTOperatorType.None))
             ' Values go into pSelDropDown, the field, not a parameter. So this method must run
             ' right after RenderDropdown creates a dropdown, or the values land in another
             ' variable's control.

@@ -16,6 +16,7 @@ Public Class VarScreenTests
 
         Public Values As String()
         Public Check As Boolean
+        Public ValueHelp As Boolean
         Public Failure As Exception
         Public ErrorWindows As Integer
         Public Result As DialogResult
@@ -44,6 +45,25 @@ Public Class VarScreenTests
                             While Date.Now < lUntil
                                 System.Windows.Forms.Application.DoEvents()
                             End While
+                        Catch ex As Exception
+                            Failure = ex
+                            Return False
+                        End Try
+                    End If
+                    If ValueHelp Then
+                        Dim lOk As New Timer With {.Interval = 500}
+                        AddHandler lOk.Tick, Sub()
+                                                 For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                                     If lForm.GetType().Name = "SelUIDialogForm" AndAlso lForm.Visible Then
+                                                         lOk.Stop()
+                                                         Find(Of Button)(lForm, "btnToggleMoreLess").PerformClick()
+                                                         Find(Of Button)(lForm, "btnOK").PerformClick()
+                                                     End If
+                                                 Next
+                                             End Sub
+                        lOk.Start()
+                        Try
+                            Find(Of Button)(Find(Of SelUICtrlDDBox)(lScreen, Nothing), "cmdValueHelp").PerformClick()
                         Catch ex As Exception
                             Failure = ex
                             Return False
@@ -90,6 +110,18 @@ Public Class VarScreenTests
             Assert.Equal(DialogResult.OK, lDisplay.Result)
             lApp.FrontendUpdate()
             ' the check's answer, shown again, kept only the last value (France: 135.25)
+            Assert.Equal("Overall Result|335.75|27", AnalysisServer.GridText(lApp).Last())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ValueHelpOnTheCheckedValuesTakesThemBack()
+        Using New AnalysisServer
+            Dim lDisplay As New ScreenDisplay With {.Values = New String() {"DE;FR"}, .Check = True, .ValueHelp = True}
+            Dim lApp As BExApplication = OpenWithCountryList(lDisplay)
+            ' the selector's OK could not keep values without sign and operator in its history
+            Assert.Null(lDisplay.Failure)
+            lApp.FrontendUpdate()
             Assert.Equal("Overall Result|335.75|27", AnalysisServer.GridText(lApp).Last())
         End Using
     End Sub
