@@ -576,6 +576,13 @@ Partial Public Class SelUICtrlDDBox
 			Me.errProvider.SetIconAlignment(Me, ErrorIconAlignment.MiddleLeft)
 			Me.errProvider.SetIconPadding(Me, -30)
 			Me.errProvider.SetError(Me, tErrorText)
+			' Mono puts the mark's window behind the box it overlaps here (padding -30) and so
+			' hides it: the window is brought in front.
+			If Not Parent Is Nothing Then
+				For Each tControl As Control In New ArrayList(Parent.Controls)
+					If tControl.GetType().Name = "ErrorWindow" Then tControl.BringToFront()
+				Next
+			End If
 			pValidationRequired = False
 
 		Else
@@ -591,12 +598,13 @@ Partial Public Class SelUICtrlDDBox
 		Me.Cursor = Cursors.WaitCursor
 
 		Try
-			' The current values preselect the dialog. tContext is the same object as pContext, so
+			' The current values preselect the dialog (handed to it before the context, which
+			' takes the dialog's selections). tContext is the same object as pContext, so
 			' its Selections and StartMode stay changed after the dialog closes. On cancel the
 			' current pValues are returned unchanged.
 			Dim dialog As New SelUIDialog
 			If Not pValues Is Nothing AndAlso pValues.Count > 0 Then
-				tContext.Selections = pValues
+				dialog.Selections = pValues
 			End If
 			tContext.SelectionObject.StartMode = SELTStartMode.GUI
 			dialog.SelectorContext = tContext
