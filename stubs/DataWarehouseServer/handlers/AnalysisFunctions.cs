@@ -646,6 +646,7 @@ namespace DataWarehouseServer
                         new XElement("LOWEXT", step.Value[1]), new XElement("HIGHEXT", step.Value[3])))),
                         filters.SelectMany(f => f.Value.Select((v, i) => new XElement("RRX_FAC", new XElement("ELTUID", f.Key), new XElement("IOBJNM", f.Key), new XElement("TERM", 1),
                             new XElement("FACTOR", i.ToString("D4")), new XElement("SIGN", v.Sign), new XElement("OPT", v.Opt), new XElement("LOW", v.Low), new XElement("HIGH", v.High),
+                            new XElement("LOWFLAG", 1), new XElement("HIGHFLAG", v.High == "" ? 0 : v.Opt == "EQ" ? 4 : 1),
                             new XElement("LOWEXT", v.Low), new XElement("HIGHEXT", v.High), new XElement("LOWTXTLG", Cube.ValueText(f.Key, v.Low)),
                             new XElement("HIGHTXTLG", v.High == "" ? "" : Cube.ValueText(f.Key, v.High)))))), new XElement("ATR"),
                     new XElement("CEL", cells), new XElement("DRILL"),
