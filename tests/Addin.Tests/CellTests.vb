@@ -53,7 +53,7 @@ Public Class CellTests
     ''' Right-click on the cell without the popup: builds the grid's context menu as the right-click does and runs the
     ''' entry with the text as ShowContextMenu runs the entry that TrackPopupMenu (user32) would return.
     ''' </summary>
-    Private Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String, Optional ByVal iCaption As String = Nothing)
+    Friend Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String, Optional ByVal iCaption As String = Nothing)
         Host.OnHost(Function()
                         Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
                         Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()

@@ -504,8 +504,8 @@ namespace DataWarehouseServer
 
         /// <summary>
         /// INIT: data providers of the client's page that the server does not know yet, held by reference (query and
-        /// InfoCube) or with their request state (query and InfoCube among its properties, the characteristics' axes),
-        /// as a workbook opened again holds them.
+        /// InfoCube) or with their request state (query and InfoCube among its properties, the characteristics' axes and
+        /// filters), with their flags, as a workbook opened again holds them.
         /// </summary>
         private static void InitFromPageDefinition(AnalysisPage page, string xml)
         {
@@ -526,6 +526,11 @@ namespace DataWarehouseServer
                     string iobj = (string)dim.Element("IOBJNM") ?? "";
                     if (dp.Cube.Fields.ContainsKey(iobj) || iobj == Cube.Structure) dp.State.Move(iobj, (string)dim.Element("AXIS"), 0);
                 }
+                foreach (XElement con in d.Elements("REQUEST").Elements("CON").Elements("RRX_CON").Where(c => (string)c.Element("CONTYPE") == "3" && dp.Cube.Fields.ContainsKey((string)c.Element("IOBJNM") ?? "")))
+                    dp.State.Filters[(string)con.Element("IOBJNM")] = d.Elements("REQUEST").Elements("FAC").Elements("RRX_FAC").Where(f => (string)f.Element("ELTUID") == (string)con.Element("ELTUID"))
+                        .Select(f => new Selection { Sign = (string)f.Element("SIGN") ?? "I", Opt = (string)f.Element("OPT") ?? "EQ", Low = (string)f.Element("LOW") ?? "", High = (string)f.Element("HIGH") ?? "" }).ToList();
+                dp.ReferenceView = (string)d.Element("RQV") ?? "";
+                dp.ResultOffline = (string)d.Element("PROFF") ?? "";
             }
         }
 
