@@ -10,7 +10,7 @@ Namespace Excel
     Friend NotInheritable Class WorkbookFile
 
         Friend Shared Sub Save(ByVal iBook As Workbook, ByVal iFile As String)
-            Dim x As New XElement("workbook")
+            Dim x As New XElement("workbook", New XAttribute("active", iBook.ActiveSheetIndex))
             For Each s As Worksheet In iBook.SheetList
                 Dim xs As New XElement("sheet", New XAttribute("name", s.Name), New XAttribute("code", If(s.CodeName, "")),
                                        New XAttribute("visible", CInt(s.Visible)))
@@ -119,6 +119,7 @@ Namespace Excel
                 Next
                 b.SheetList.Add(s)
             Next
+            b.ActiveSheetIndex = CInt(If(x.@active, "0"))
             For Each xn As XElement In x.Elements("name")
                 b.NameList.Add(New Name(b, xn.@name) With {.Value = xn.@ref, .Visible = CBool(xn.@visible)})
             Next
