@@ -23,6 +23,8 @@ Namespace Excel
         Private ReadOnly pStatusText As New ToolStripStatusLabel With {.Spring = True, .TextAlign = ContentAlignment.MiddleLeft}
         Private ReadOnly pBalloon As New ToolStripStatusLabel
         Private pRefreshPending As Boolean
+        ''' <summary>The command bars changed since they were last built (a status text or a cell leaves them as they are).</summary>
+        Private pBarsChanged As Boolean = True
         Private pFilling As Boolean
         ''' <summary>A mouse button is down on the grid: a click on the current cell starts no edit (the grid of Mono does), so the second click of a double-click reaches the grid.</summary>
         Private pClicking As Boolean
@@ -64,7 +66,10 @@ Namespace Excel
             AddHandler pGrid.CellBeginEdit, Sub(s, e) e.Cancel = pClicking
             AddHandler pObjects.DoubleClick, AddressOf ObjectDoubleClick
             Dim lBars As CommandBars = DirectCast(pApp.CommandBars, CommandBars)
-            AddHandler lBars.Changed, AddressOf ModelChanged
+            AddHandler lBars.Changed, Sub()
+                                          pBarsChanged = True
+                                          ModelChanged()
+                                      End Sub
             AddHandler lBars.PopupRequested, AddressOf ShowBarPopup
         End Sub
 
@@ -136,7 +141,7 @@ Namespace Excel
                 If pApp.ActiveWorkbook IsNot Nothing Then Text = CStr(pApp.ActiveWorkbook.WindowList(0).Caption) & " - Microsoft Excel"
                 pStatusText.Text = If(TypeOf pApp.StatusBar Is String, CStr(pApp.StatusBar), "Ready")
                 Cursor = If(pApp.Cursor = 2, Cursors.WaitCursor, Cursors.Default)
-                BuildBars()
+                If pBarsChanged Then BuildBars()
                 BuildTabs()
                 BuildObjects()
                 Dim lSheet As Worksheet = pApp.ActiveSheet
@@ -158,9 +163,16 @@ Namespace Excel
 
         Private Sub BuildBars()
             Dim lBars As CommandBars = DirectCast(pApp.CommandBars, CommandBars)
+            pBarsChanged = False
+            For Each lOld As ToolStripItem In pMenu.Items.Cast(Of ToolStripItem)().ToArray()
+                DisposeItem(lOld)
+            Next
             pMenu.Items.Clear()
             For Each c As CommandBarControl In lBars(1).Controls
                 If c.Visible Then pMenu.Items.Add(MenuItemOf(c))
+            Next
+            For Each lOld As Control In pBars.Controls.Cast(Of Control)().ToArray()
+                lOld.Dispose()
             Next
             pBars.Controls.Clear()
             For Each b As CommandBar In lBars
@@ -180,6 +192,18 @@ Namespace Excel
                 Next
                 pBars.Controls.Add(t)
             Next
+        End Sub
+
+        ''' <summary>Disposes a menu item with its drop-down and the items on it (the item alone leaves the drop-down's window behind).</summary>
+        Private Shared Sub DisposeItem(ByVal iItem As ToolStripItem)
+            Dim lMenu As ToolStripMenuItem = TryCast(iItem, ToolStripMenuItem)
+            If lMenu IsNot Nothing AndAlso lMenu.HasDropDownItems Then
+                For Each lSub As ToolStripItem In lMenu.DropDownItems.Cast(Of ToolStripItem)().ToArray()
+                    DisposeItem(lSub)
+                Next
+                lMenu.DropDown.Dispose()
+            End If
+            iItem.Dispose()
         End Sub
 
         Private Shared Function ButtonText(ByVal c As CommandBarControl) As String
