@@ -89,11 +89,17 @@ Namespace Excel
             Return r
         End Function
 
-        Public Function Cells(Optional ByVal RowIndex As Object = Nothing, Optional ByVal ColumnIndex As Object = Nothing) As Range
-            Dim lAll As New Range(Me, New Rectangle(1, 1, Ref.cMaxColumns, Ref.cMaxRows))
-            If RowIndex Is Nothing Then Return lAll
-            Return lAll.Item(RowIndex, ColumnIndex)
-        End Function
+        ''' <summary>All cells or one; a value assigned to a cell goes to its Value (the range's default member).</summary>
+        Public Property Cells(Optional ByVal RowIndex As Object = Nothing, Optional ByVal ColumnIndex As Object = Nothing) As Object
+            Get
+                Dim lAll As New Range(Me, New Rectangle(1, 1, Ref.cMaxColumns, Ref.cMaxRows))
+                If RowIndex Is Nothing Then Return lAll
+                Return lAll.Item(RowIndex, ColumnIndex)
+            End Get
+            Set(ByVal value As Object)
+                Cells(RowIndex, ColumnIndex).Value = value
+            End Set
+        End Property
 
         Public Function Columns(Optional ByVal Index As Object = Nothing) As Range
             Return Cells().Columns(Index)

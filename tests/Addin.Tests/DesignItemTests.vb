@@ -259,6 +259,27 @@ Public Class DesignItemTests
     End Sub
 
     <Fact>
+    Public Sub TextItemShowsTheTextsOfItsQuery()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lItem As Object = Insert(2, 6, "BExItemText")
+        ' the data provider given, its query's description and last changer ticked among the constants
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemTextElementProperties",
+            Function(f)
+                CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
+                Dim lList As CheckedListBox = CType(Host.Find(f, "chklstDisplayElements"), CheckedListBox)
+                For i As Integer = 0 To lList.Items.Count - 1
+                    If {"REPTXTLG", "MODUSER"}.Contains(CStr(CallByName(lList.Items(i), "Key", CallType.Get))) Then lList.SetItemChecked(i, True)
+                Next
+                Return lList.CheckedItems.Count = 2
+            End Function, ViewTests.Click("cmdOkay"))
+        ClickDesignShape(lItem)
+        Assert.True(lDone())
+        DesignModeOff()
+        Host.WaitForBackend()
+        Assert.Equal("Sales by Country,TESTUSER", Column("F", 2, 3))
+    End Sub
+
+    <Fact>
     Public Sub ButtonSendsItsCommandsAndThoseOfItsCommandRangeToTheDataProvider()
         Host.OpenQuery("ZSALES_Q001")
         Dim lItem As Object = Insert(2, 6, "BExItemButton")

@@ -64,6 +64,54 @@ Public Class QueryTests
     End Sub
 
     <Fact>
+    Public Sub ConditionSwitchedInTheListChangesTheLinesAndAnExceptionMarksItsCells()
+        Host.OpenQuery("ZSALES_Q001")
+        ' as the designer stores it: Country in the rows, Revenue in the columns, the active condition Revenue > 150 and
+        ' the exception Revenue > 300 at Bad 1
+        Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
+        For Each lElement As String() In {({"1", "REP"}), ({"2", "SEL"}), ({"3", "STR"}), ({"4", "SEL"}), ({"5", "CON"}), ({"6", "EXC"})}
+            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = If(lElement(0) = "5", "Over 150", "Sales over")})
+        Next
+        For Each lRef As String() In {({"1", "2", "ROW"}), ({"1", "3", "COL"}), ({"3", "4", "NIL"}), ({"1", "5", "CON"}), ({"1", "6", "EXC"})}
+            lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!" & lRef(0), .TELTUID = "!" & lRef(1), .LAYTP = lRef(2), .POSN = CStr(lXRef.Count)})
+        Next
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!2", .IOBJNM = "0COUNTRY"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!4", .IOBJNM = "1KYFNM"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!5", .IOBJNM = "1CONDITION", .CONTYPE = "1", .ACTIVE = "X"})
+        lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!6", .IOBJNM = "1EXCEPTION", .CONTYPE = "2", .ACTIVE = "X"})
+        lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!4", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZREVENUE", .LOWFLAG = "1"})
+        For Each lLine As String() In {({"5", "1CONDITION", "GT", "150", ""}), ({"6", "1EXCEPTION", "GT", "300", "07"})}
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0001", .FACTOR = "0001", .FACIOBJNM = "1STRUC", .OPT = "EQ", .LOW = "!4", .LOWFLAG = "2"})
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0001", .FACIOBJNM = "1VALUE", .SIGN = "I", .OPT = lLine(2), .LOW = lLine(3), .LOWFLAG = "1", .ALERTLEVEL = lLine(4)})
+        Next
+        Dim lTables As New Hashtable From {{IRZX0.QueryTableName.RszEltDir, lDir}, {IRZX0.QueryTableName.RszEltXRef, lXRef}, {IRZX0.QueryTableName.RszSelect, lSelect},
+            {IRZX0.QueryTableName.RszRange, lRange}, {IRZX0.QueryTableName.RszCompDir, New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QCOND"}}},
+            {IRZX0.QueryTableName.RszCompIc, New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}}, {IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable}}
+        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
+        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
+        Assert.Equal(0, lSubrc)
+
+        Host.OpenQuery("ZSALES_QCOND")
+        Dim lList As Object = DesignItemTests.Insert(2, 6, "BExItemConditionList")
+        Try
+            DesignItemTests.ChangeInPropertiesDialog(lList)
+        Finally
+            DesignItemTests.DesignModeOff()
+        End Try
+        Host.WaitForBackend()
+        Dim lLines As Func(Of String) = Function() Host.OnHost(Function() String.Join(",", Enumerable.Range(2, 5).Select(Function(r) CStr(Host.App.ActiveSheet.Cells(r, 1).Value))))
+        Assert.Equal("Germany,United States,Overall Result,,", lLines())
+        Assert.Equal("Over 150", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Range("F2").Value)))
+        Assert.Equal("SAPBEXexcBad7", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Range("B3").Style)))
+        ' a click on the condition's icon in the list switches it off: every country's line
+        Dim lIcons As IDictionary = CType(lList.GetType().GetField("pToggleIconList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lList), IDictionary)
+        GetType(Excel.HostProgram).GetField("Caller", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, lIcons.Values.Cast(Of Object)().Single().Name)
+        Host.RunMacro("DesignIconClicked")
+        Host.WaitForBackend()
+        Assert.Equal("Germany,France,Italy,United States,Overall Result", lLines())
+    End Sub
+
+    <Fact>
     Public Sub RefreshMacroPausesAndThenRendersTheGridAgain()
         Host.OpenQuery("ZSALES_Q001")
         Assert.True(Host.OnHost(Function() SheetHolds(745.75)))

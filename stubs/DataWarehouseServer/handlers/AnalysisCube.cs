@@ -18,6 +18,42 @@ namespace DataWarehouseServer
         /// <summary>A local formula's steps by id (operator, operand type 1, operand 1, type 2, operand 2) and its top step; none for a key figure of the facts.</summary>
         public Dictionary<string, string[]> Steps;
         public string Top;
+        /// <summary>The uid of the structure member it stands for (a query the designer stored), else null.</summary>
+        public string Uid;
+    }
+
+    /// <summary>A condition or an exception of a query the designer stored, active "X" or "", with its lines.</summary>
+    public class Condition
+    {
+        public string Eltuid, Text, Active;
+        public bool Exception;
+        public readonly List<ConditionLine> Lines = new List<ConditionLine>();
+    }
+
+    /// <summary>A line of a condition or exception: the key figure (none: an exception's every one), operator, values and an exception's alert level.</summary>
+    public class ConditionLine
+    {
+        public KeyFigure KeyFigure;
+        public string Opt, Low, High, AlertLevel;
+
+        public bool Meets(double v)
+        {
+            double low, high;
+            double.TryParse(Low, NumberStyles.Float, CultureInfo.InvariantCulture, out low);
+            double.TryParse(High, NumberStyles.Float, CultureInfo.InvariantCulture, out high);
+            switch (Opt)
+            {
+                case "EQ": return v == low;
+                case "NE": return v != low;
+                case "LT": return v < low;
+                case "LE": return v <= low;
+                case "GT": return v > low;
+                case "GE": return v >= low;
+                case "BT": return v >= low && v <= high;
+                case "NB": return v < low || v > high;
+                default: return true; // top and bottom N and the like are not evaluated
+            }
+        }
     }
 
     /// <summary>A cube: its characteristics (InfoObject to fact field), key figures, queries and facts.</summary>
@@ -210,7 +246,7 @@ namespace DataWarehouseServer
         public const int Blank = 0, Header = 1, ColumnKey = 2, RowKey = 4, StructureMember = 6, Data = 9;
         public int X, Y, Type;
         public bool Result;
-        public string Text = "", Iobjnm = "", Value = "", Eltuid1 = "", TLevel = "", NodeIobjnm = "";
+        public string Text = "", Iobjnm = "", Value = "", Eltuid1 = "", TLevel = "", NodeIobjnm = "", AlertLevel = "";
         public int Row, Column;
     }
 
@@ -231,8 +267,13 @@ namespace DataWarehouseServer
 
         private readonly List<KeyFigure> mKeyFigures;
 
-        /// <summary>The grid of the state on the facts that pass its filters and the others given (variables, the query's fixed filter), with the key figures (the query's and local formulas).</summary>
-        public ResultSet(Cube cube, NavState state, IEnumerable<IDictionary<string, List<Selection>>> filters, string decimalSeparator, IEnumerable<KeyFigure> keyFigures)
+        /// <summary>
+        /// The grid of the state on the facts that pass its filters and the others given (variables, the query's fixed filter), with the key figures
+        /// (the query's and local formulas); an active condition keeps the lines of characteristic values one of its lines holds for, an active
+        /// exception gives a data cell the alert level of its first line that holds.
+        /// </summary>
+        public ResultSet(Cube cube, NavState state, IEnumerable<IDictionary<string, List<Selection>>> filters, string decimalSeparator, IEnumerable<KeyFigure> keyFigures,
+            IEnumerable<Condition> conditions)
         {
             mKeyFigures = keyFigures.ToList();
             List<XElement> facts = cube.Facts.Where(f => Selected(cube, f, state.Filters) && filters.All(x => Selected(cube, f, x))).ToList();
@@ -250,6 +291,11 @@ namespace DataWarehouseServer
                     rowTuples = sorted.Concat(rowTuples.Where(t => t.Any(m => m.Result))).ToList();
                 }
             }
+
+            foreach (Condition c in conditions.Where(c => !c.Exception && c.Active == "X" && c.Lines.Any(l => l.KeyFigure != null)))
+                rowTuples = rowTuples.Where(t => t.Any(m => m.Result) || t.All(m => m.KeyFigure != null)
+                    || c.Lines.Any(l => l.KeyFigure != null && l.Meets(Aggregate(cube, facts, t, new List<Member>(), l.KeyFigure)))).ToList();
+            List<ConditionLine> alerts = conditions.Where(c => c.Exception && c.Active == "X").SelectMany(c => c.Lines).ToList();
 
             int headerRows = Math.Max(1, state.Columns.Count);
             int headerCols = state.Rows.Count;
@@ -272,7 +318,8 @@ namespace DataWarehouseServer
                     double value = Aggregate(cube, facts, rowTuples[r], colTuples[c], kf);
                     string text = value.ToString("N" + kf.Decimals, CultureInfo.InvariantCulture).Replace(",", "");
                     if (decimalSeparator == ",") text = text.Replace(".", ",");
-                    Add(new GridCell { X = headerCols + c + 1, Y = headerRows + r + 1, Type = GridCell.Data, Text = text, Eltuid1 = kf.Eltuid, Row = r + 1, Column = c + 1 });
+                    Add(new GridCell { X = headerCols + c + 1, Y = headerRows + r + 1, Type = GridCell.Data, Text = text, Eltuid1 = kf.Eltuid, Row = r + 1, Column = c + 1,
+                        AlertLevel = alerts.Where(l => (l.KeyFigure == null || l.KeyFigure == kf) && l.Meets(value)).Select(l => l.AlertLevel).FirstOrDefault() ?? "" });
                 }
             }
         }

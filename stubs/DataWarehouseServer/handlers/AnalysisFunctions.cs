@@ -24,6 +24,8 @@ namespace DataWarehouseServer
         public readonly Dictionary<string, List<Selection>> Fixed = new Dictionary<string, List<Selection>>();
         /// <summary>The flags SET_PROVIDE_RESULT_OFFLINE and SET_REFERENCE_VIEW set.</summary>
         public string ResultOffline = "", ReferenceView = "";
+        /// <summary>The conditions and exceptions of a query the designer stored, with their state.</summary>
+        public readonly List<Condition> Conditions = new List<Condition>();
     }
 
     public class AnalysisPage
@@ -47,6 +49,7 @@ namespace DataWarehouseServer
             "EXPAND", "COLLAPSE", "SET_FILTER", "REMOVE_FILTER", "SORT", "SET_PRESENTATION", "SET_SUPPRESSION", "SET_HIERARCHY",
             "SET_HIERARCHY_STATE", "SET_DRILL_STATE", "DRILL_TO_LEVEL", "BACK", "RESET", "SET_PROPERTIES", "SAVE", "VALUE_CHECK",
             "SET_REFERENCE_VIEW", "SET_PROVIDE_RESULT_OFFLINE", "PROCESS_VARIABLES", "CHECK_FORMULA", "SET_FORMULA", "INVOKE_SELECTOR",
+            "SET_CONDITION_STATE", "SET_EXCEPTION_STATE",
         };
 
         [System.Runtime.CompilerServices.ModuleInitializer]
@@ -142,6 +145,12 @@ namespace DataWarehouseServer
             {
                 if (cmd == "SET_REFERENCE_VIEW") dp.ReferenceView = r["RQV"];
                 else dp.ResultOffline = r["PROFF"];
+                return null;
+            }
+            if (cmd == "SET_CONDITION_STATE" || cmd == "SET_EXCEPTION_STATE")
+            {
+                Condition c = dp.Conditions.FirstOrDefault(x => x.Eltuid == r[cmd == "SET_CONDITION_STATE" ? "CONDITION_ID" : "EXCEPTION_ID"]);
+                if (c != null) c.Active = r["ACTIVE"];
                 return null;
             }
             if (cmd == "BACK")
@@ -444,7 +453,32 @@ namespace DataWarehouseServer
                 new XAttribute("FREE", string.Join(" ", axes["AGG"])));
             dp.State = NavState.FromQuery(dp.QueryDef);
             foreach (var f in start) dp.State.Filters[f.Key] = f.Value;
+            ReadConditions(dp, query);
             return true;
+        }
+
+        /// <summary>
+        /// The query's conditions (CON) and exceptions (EXC) with their state (SELECT ACTIVE): a value line (1VALUE) of a condition
+        /// takes the key figure of the structure member (1STRUC) of its term, those of an exception the member it is defined on (none: all).
+        /// </summary>
+        private static void ReadConditions(AnalysisDataProvider dp, Dictionary<string, List<Row>> query)
+        {
+            dp.Conditions.Clear();
+            foreach (Row x in Refs(query).Where(x => x.Text("LAYTP") == "CON" || x.Text("LAYTP") == "EXC"))
+            {
+                var e = Element(x.Text("TELTUID"));
+                var c = new Condition { Eltuid = x.Text("TELTUID"), Exception = x.Text("LAYTP") == "EXC", Text = Rows(e, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "",
+                    Active = Rows(e, "SELECT").Select(s => s.Text("ACTIVE")).FirstOrDefault() ?? "" };
+                List<Row> ranges = Rows(e, "RANGE");
+                foreach (Row v in ranges.Where(r => r.Text("FACIOBJNM") == "1VALUE"))
+                {
+                    string member = ranges.Where(r => r.Text("FACIOBJNM") == "1STRUC" && r.Text("LOW") != "" && (c.Exception || r.Text("TERM") == v.Text("TERM")))
+                        .Select(r => r.Text("LOW")).FirstOrDefault();
+                    c.Lines.Add(new ConditionLine { KeyFigure = dp.KeyFigures.FirstOrDefault(k => k.Uid == member), Opt = v.Text("OPT"), Low = v.Text("LOW"), High = v.Text("HIGH"),
+                        AlertLevel = v.Text("ALERTLEVEL") });
+                }
+                dp.Conditions.Add(c);
+            }
         }
 
         private static Selection Range(Row r)
@@ -479,7 +513,7 @@ namespace DataWarehouseServer
                 filter[r.Text("IOBJNM")].Add(Range(r));
             }
             bool own = filter.Count == 0 && !dp.KeyFigures.Any(k => k.Eltuid == basic.Eltuid);
-            dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
+            dp.KeyFigures.Add(new KeyFigure { Eltuid = own ? basic.Eltuid : uid, Uid = uid, Field = basic.Field, Text = text != "" ? text : basic.Text, Decimals = basic.Decimals,
                 Filter = filter.Count > 0 ? filter : null });
         }
 
@@ -605,7 +639,9 @@ namespace DataWarehouseServer
                 new XElement("REQUEST",
                     new XElement("DIM", dims), new XElement("MEM", members),
                     new XElement("CON", dp.Formulas.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Eltuid), new XElement("DESCRIPTION", f.Text), new XElement("IOBJNM", Cube.Structure))),
-                        filters.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Key), new XElement("CONTYPE", 3), new XElement("IOBJNM", f.Key)))),
+                        filters.Select(f => new XElement("RRX_CON", new XElement("ELTUID", f.Key), new XElement("CONTYPE", 3), new XElement("IOBJNM", f.Key))),
+                        dp.Conditions.Select(c => new XElement("RRX_CON", new XElement("ELTUID", c.Eltuid), new XElement("DESCRIPTION", c.Text), new XElement("ACTIVE", c.Active),
+                            new XElement("CONTYPE", c.Exception ? 2 : 1), new XElement("IOBJNM", "")))),
                     new XElement("FAC", dp.Formulas.SelectMany(f => f.Steps.Select(step => new XElement("RRX_FAC", new XElement("ELTUID", f.Eltuid), new XElement("IOBJNM", Cube.Structure),
                         new XElement("ATTRINM", step.Value[0]), new XElement("FACTOR", step.Key), new XElement("LOW", step.Value[2]), new XElement("HIGH", step.Value[4]),
                         new XElement("LOWEXT", step.Value[1]), new XElement("HIGHEXT", step.Value[3])))),
@@ -794,7 +830,7 @@ namespace DataWarehouseServer
 
         private static ResultSet Result(AnalysisPage page, AnalysisDataProvider dp)
         {
-            return new ResultSet(dp.Cube, dp.State, VariableFilters(page).Concat(new[] { dp.Fixed }), page.DecimalSeparator, dp.KeyFigures.Concat(dp.Formulas));
+            return new ResultSet(dp.Cube, dp.State, VariableFilters(page).Concat(new[] { dp.Fixed }), page.DecimalSeparator, dp.KeyFigures.Concat(dp.Formulas), dp.Conditions);
         }
 
         // ---- input-ready queries (VALUE_CHECK) ----
@@ -883,6 +919,33 @@ namespace DataWarehouseServer
 
         // ---- RSR_NET_RESULTSET_GET ----
 
+        /// <summary>
+        /// The text elements of a data provider (RRX_TXT_SYMBOLS) as the Text item lists them: the query's own (type C: description,
+        /// technical name, InfoProvider, author, last changed by and at from its object in the open dialogs, current user, last refreshed,
+        /// key date), the filters in force (F, by characteristic) and the variables' values (V); one the data lack is left out.
+        /// </summary>
+        private static IEnumerable<Row> TextElements(Session session, AnalysisPage page, AnalysisDataProvider dp)
+        {
+            Row obj = OpenSaveFunctions.Objects("QU").Select(o => o.Value).FirstOrDefault(o => o.Text("TECHNAME") == dp.Query) ?? new Row();
+            DateTime changed;
+            bool dated = DateTime.TryParseExact(obj.Text("LAST_CHANGED"), "yyyyMMddHHmmss", CultureInfo.InvariantCulture, DateTimeStyles.AssumeUniversal, out changed);
+            Func<string, IEnumerable<Selection>, string> values = (iobj, sels) => string.Join(", ", sels.Select(s => (s.Sign == "E" ? "!" : "") + Cube.ValueText(iobj, s.Low)
+                + (s.Opt == "BT" ? " - " + Cube.ValueText(iobj, s.High) : "")));
+            var texts = new List<string[]>
+            {
+                new[] { "C", "REPTXTLG", "Query Description", dp.Text }, new[] { "C", "REPTNAME", "Query Technical Name", dp.Query },
+                new[] { "C", "INFOCUBE", "InfoProvider", dp.Cube.Name }, new[] { "C", "AUTHOR", "Author", obj.Text("AUTHOR") },
+                new[] { "C", "MODUSER", "Last Changed By", obj.Text("LAST_CHANGED_BY") }, new[] { "C", "MODTIME", "Changed At", dated ? changed.ToString("g") : "" },
+                new[] { "C", "SYUSER", "Current User", session.User }, new[] { "C", "SYUZEIT", "Last Refreshed", DateTime.Now.ToString("g") },
+                new[] { "C", "SRDATE", "Key Date", DateTime.Today.ToString("d") },
+            };
+            texts.AddRange(dp.Fixed.Concat(dp.State.Filters).Where(f => dp.Cube.Fields.ContainsKey(f.Key)).GroupBy(f => f.Key)
+                .Select(g => new[] { "F", g.Key, Cube.InfoObjectText(g.Key), values(g.Key, g.SelectMany(f => f.Value)) }));
+            texts.AddRange(VariableDefinitions(page).Where(v => page.Variables[(string)v.Attribute("VNAM")].Count > 0).Select(v => new[] { "V", (string)v.Attribute("VNAM"),
+                (string)v.Attribute("TEXT"), values((string)v.Attribute("IOBJNM"), page.Variables[(string)v.Attribute("VNAM")]) }));
+            return texts.Where(t => t[3] != "").Select(t => new Row { ["SYM_TYPE"] = t[0], ["SYM_NAME"] = t[1], ["SYM_CAPTION"] = t[2], ["SYM_VALUE"] = t[3] });
+        }
+
         private static void ResultSetGet(Session session, RfcCall call)
         {
             AnalysisPage page = Page(session, call.Text("I_APPLICATION"));
@@ -899,10 +962,15 @@ namespace DataWarehouseServer
                     ["CHAVL_EXT"] = c.Value, ["IOBJNM"] = c.Iobjnm, ["ELTUID1"] = c.Eltuid1, ["ELTUID2"] = c.Type == GridCell.Data ? "0000000000000000000000000" : "",
                     ["ROW"] = c.Row, ["COLUMN"] = c.Column, ["NODE_IOBJNM"] = c.NodeIobjnm, ["INPUT"] = "",
                 });
-            call.Table("E_T_RANGES").Clear();
+            List<Row> ranges = call.Table("E_T_RANGES"), texts = call.Table("E_T_TXT_ELEMENTS");
+            ranges.Clear();
+            // an exception's alert level: the cell's format NN01 .. NN09
+            foreach (GridCell c in result == null ? new List<GridCell>() : result.Cells.Where(c => c.AlertLevel != ""))
+                ranges.Add(new Row { ["X1"] = c.X, ["Y1"] = c.Y, ["X2"] = c.X, ["Y2"] = c.Y, ["CONTENT"] = "NN" + c.AlertLevel.PadLeft(2, '0') });
             call.Table("E_T_SYMBOLS").Clear();
             call.Table("E_T_TEXT").Clear();
-            call.Table("E_T_TXT_ELEMENTS").Clear();
+            texts.Clear();
+            if (dp.Cube != null) texts.AddRange(TextElements(session, page, dp));
             call.Set("E_MAX_X", result == null ? 0 : result.MaxX);
             call.Set("E_MAX_Y", result == null ? 0 : result.MaxY);
             call.Set("E_EDITABLE", 0);
