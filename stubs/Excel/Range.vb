@@ -629,6 +629,8 @@ Namespace Excel
             If s.StartsWith("=") Then s = s.Substring(1)
             oBook = Nothing
             oSheet = Nothing
+            ' a union of areas names the sheet in each (Sheet1!A1,Sheet1!B2)
+            If s.IndexOf("!"c) > 0 Then s = s.Replace("," & s.Substring(0, s.IndexOf("!"c) + 1), ",")
             Dim lBang As Integer = s.LastIndexOf("!"c)
             If lBang >= 0 Then
                 Dim lSheet As String = s.Substring(0, lBang).Trim("'"c)

@@ -262,10 +262,11 @@ Public Class DesignItemTests
     Public Sub TextItemShowsTheTextsOfItsQuery()
         Host.OpenQuery("ZSALES_Q001")
         Dim lItem As Object = Insert(2, 6, "BExItemText")
-        ' the data provider given, its query's description and last changer ticked among the constants
+        ' the data provider given, its query's description and last changer ticked among the constants, shown with their captions
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemTextElementProperties",
             Function(f)
                 CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
+                CType(Host.Find(f, "cbxDisplayCaption"), CheckBox).Checked = True
                 Dim lList As CheckedListBox = CType(Host.Find(f, "chklstDisplayElements"), CheckedListBox)
                 For i As Integer = 0 To lList.Items.Count - 1
                     If {"REPTXTLG", "MODUSER"}.Contains(CStr(CallByName(lList.Items(i), "Key", CallType.Get))) Then lList.SetItemChecked(i, True)
@@ -276,7 +277,8 @@ Public Class DesignItemTests
         Assert.True(lDone())
         DesignModeOff()
         Host.WaitForBackend()
-        Assert.Equal("Sales by Country,TESTUSER", Column("F", 2, 3))
+        Assert.Equal("Query Description,Last Changed By", Column("F", 2, 3))
+        Assert.Equal("Sales by Country,TESTUSER", Column("G", 2, 3))
     End Sub
 
     <Fact>

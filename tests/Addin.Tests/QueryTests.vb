@@ -70,9 +70,9 @@ Public Class QueryTests
         ' the exception Revenue > 300 at Bad 1
         Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
         For Each lElement As String() In {({"1", "REP"}), ({"2", "SEL"}), ({"3", "STR"}), ({"4", "SEL"}), ({"5", "CON"}), ({"6", "EXC"})}
-            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = If(lElement(0) = "5", "Over 150", "Sales over")})
+            lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = If(lElement(0) > "4", "SEL", lElement(1)), .SUBDEFTP = lElement(1), .TXTLG = If(lElement(0) = "5", "Over 150", "Sales over")})
         Next
-        For Each lRef As String() In {({"1", "2", "ROW"}), ({"1", "3", "COL"}), ({"3", "4", "NIL"}), ({"1", "5", "CON"}), ({"1", "6", "EXC"})}
+        For Each lRef As String() In {({"1", "2", "ROW"}), ({"1", "3", "COL"}), ({"3", "4", "NIL"}), ({"1", "5", "NIL"}), ({"1", "6", "NIL"})}
             lXRef.Add(New RSZ_X_ELTXREF With {.SELTUID = "!" & lRef(0), .TELTUID = "!" & lRef(1), .LAYTP = lRef(2), .POSN = CStr(lXRef.Count)})
         Next
         lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!2", .IOBJNM = "0COUNTRY"})
@@ -81,8 +81,8 @@ Public Class QueryTests
         lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!6", .IOBJNM = "1EXCEPTION", .CONTYPE = "2", .ACTIVE = "X"})
         lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!4", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZREVENUE", .LOWFLAG = "1"})
         For Each lLine As String() In {({"5", "1CONDITION", "GT", "150", ""}), ({"6", "1EXCEPTION", "GT", "300", "07"})}
-            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0001", .FACTOR = "0001", .FACIOBJNM = "1STRUC", .OPT = "EQ", .LOW = "!4", .LOWFLAG = "2"})
-            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0001", .FACIOBJNM = "1VALUE", .SIGN = "I", .OPT = lLine(2), .LOW = lLine(3), .LOWFLAG = "1", .ALERTLEVEL = lLine(4)})
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0000", .FACTOR = "0001", .FACIOBJNM = "1STRUC", .OPT = "EQ", .LOW = "!4", .LOWFLAG = "2"})
+            lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0000", .FACIOBJNM = "1VALUE", .SIGN = "I", .OPT = lLine(2), .LOW = lLine(3), .LOWFLAG = "1", .ALERTLEVEL = lLine(4)})
         Next
         Dim lTables As New Hashtable From {{IRZX0.QueryTableName.RszEltDir, lDir}, {IRZX0.QueryTableName.RszEltXRef, lXRef}, {IRZX0.QueryTableName.RszSelect, lSelect},
             {IRZX0.QueryTableName.RszRange, lRange}, {IRZX0.QueryTableName.RszCompDir, New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QCOND"}}},

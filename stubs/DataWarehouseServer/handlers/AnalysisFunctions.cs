@@ -458,16 +458,18 @@ namespace DataWarehouseServer
         }
 
         /// <summary>
-        /// The query's conditions (CON) and exceptions (EXC) with their state (SELECT ACTIVE): a value line (1VALUE) of a condition
-        /// takes the key figure of the structure member (1STRUC) of its term, those of an exception the member it is defined on (none: all).
+        /// The query's conditions and exceptions (selections of subtype CON and EXC) with their state (SELECT ACTIVE): a value line (1VALUE)
+        /// of a condition takes the key figure of the structure member (1STRUC) of its term, those of an exception the member it is defined on (none: all).
         /// </summary>
         private static void ReadConditions(AnalysisDataProvider dp, Dictionary<string, List<Row>> query)
         {
             dp.Conditions.Clear();
-            foreach (Row x in Refs(query).Where(x => x.Text("LAYTP") == "CON" || x.Text("LAYTP") == "EXC"))
+            foreach (Row x in Refs(query))
             {
                 var e = Element(x.Text("TELTUID"));
-                var c = new Condition { Eltuid = x.Text("TELTUID"), Exception = x.Text("LAYTP") == "EXC", Text = Rows(e, "ELTDIR").Select(d => d.Text("TXTLG")).FirstOrDefault() ?? "",
+                string kind = Rows(e, "ELTDIR").Select(d => d.Text("SUBDEFTP")).FirstOrDefault();
+                if (kind != "CON" && kind != "EXC") continue;
+                var c = new Condition { Eltuid = x.Text("TELTUID"), Exception = kind == "EXC", Text = Rows(e, "ELTDIR")[0].Text("TXTLG"),
                     Active = Rows(e, "SELECT").Select(s => s.Text("ACTIVE")).FirstOrDefault() ?? "" };
                 List<Row> ranges = Rows(e, "RANGE");
                 foreach (Row v in ranges.Where(r => r.Text("FACIOBJNM") == "1VALUE"))
