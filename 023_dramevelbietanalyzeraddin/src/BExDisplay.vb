@@ -33,7 +33,8 @@ Friend NotInheritable Class BExDisplay
 
 				iVariableContainer.ParentType = pExcelApplication.ParentType
 				iVariableContainer.ParentName = pExcelApplication.ParentName
-				Dim lVarScreen As Global.System.Windows.Forms.Form = New dramevel.bi.et.analyzer.variablescreen.BExVarScreen(iVariableContainer)
+				' Disposed once read: a closed modal form keeps its windows (under Mono they added up with each opening).
+				Using lVarScreen As Global.System.Windows.Forms.Form = New dramevel.bi.et.analyzer.variablescreen.BExVarScreen(iVariableContainer)
 
 				lInvoker.SetForm(lVarScreen)
 				BExConnect.ShowForm(lInvoker)
@@ -48,6 +49,7 @@ Friend NotInheritable Class BExDisplay
 					' Any result other than Abort or Cancel counts as confirmed.
 					Return True
 				End If
+				End Using
 
 			End If
 		Catch ex As BExConnectionLostException
