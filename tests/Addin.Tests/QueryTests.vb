@@ -23,12 +23,21 @@ Public Class QueryTests
         Assert.True(Host.OnHost(Function() SheetHolds("Germany")))
     End Sub
 
+    ''' <summary>Stores the query's elements on ZSALES_C1 as the designer saves a new query.</summary>
+    Private Shared Sub Store(ByVal iQuery As String, ByVal iDir As RSZ_X_ELTDIRTable, ByVal iXRef As RSZ_X_ELTXREFTable, ByVal iSelect As RSZ_X_SELECTTable, ByVal iRange As RSZ_X_RANGETable)
+        Dim lTables As New Hashtable From {{IRZX0.QueryTableName.RszEltDir, iDir}, {IRZX0.QueryTableName.RszEltXRef, iXRef}, {IRZX0.QueryTableName.RszSelect, iSelect},
+            {IRZX0.QueryTableName.RszRange, iRange}, {IRZX0.QueryTableName.RszCompDir, New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = iQuery}}},
+            {IRZX0.QueryTableName.RszCompIc, New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}}, {IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable}}
+        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
+        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
+        Assert.Equal(0, lSubrc)
+    End Sub
+
     <Fact>
     Public Sub QueryStoredByTheDesignerRunsWithItsLayoutFixedFilterAndReusableRestrictedKeyFigure()
         Host.OpenQuery("ZSALES_Q001")
         ' as the designer stores it: the query's sheet has Country (fixed to DE and FR) in the rows, Calendar Year and the
         ' key figure structure (Revenue, then a member using the reusable Quantity of France) in the columns
-        Dim lTables As New Hashtable
         Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
         For Each lElement As String() In {({"1", "REP"}), ({"2", "SHT"}), ({"3", "SEL"}), ({"4", "SEL"}), ({"5", "STR"}), ({"6", "SEL"}), ({"7", "SEL"}), ({"8", "SEL"})}
             lDir.Add(New RSZ_X_ELTDIR With {.ELTUID = "!" & lElement(0), .DEFTP = lElement(1), .TXTLG = If(lElement(0) = "7", "Quantity France", If(lElement(0) = "8", "", "Sales DE FR"))})
@@ -46,16 +55,7 @@ Public Class QueryTests
         lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!7", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "ZQUANTITY", .LOWFLAG = "1"})
         lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!7", .IOBJNM = "0COUNTRY", .SIGN = "I", .OPT = "EQ", .LOW = "FR", .LOWFLAG = "1"})
         lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!8", .IOBJNM = "1KYFNM", .SIGN = "I", .OPT = "EQ", .LOW = "!7", .LOWFLAG = "2"})
-        Dim lCompDir As New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QDEFR"}}
-        Dim lCompIc As New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}
-        For Each lTable As Object() In {({IRZX0.QueryTableName.RszEltDir, lDir}), ({IRZX0.QueryTableName.RszEltXRef, lXRef}), ({IRZX0.QueryTableName.RszSelect, lSelect}),
-                                        ({IRZX0.QueryTableName.RszRange, lRange}), ({IRZX0.QueryTableName.RszCompDir, lCompDir}), ({IRZX0.QueryTableName.RszCompIc, lCompIc}),
-                                        ({IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable})}
-            lTables.Add(lTable(0), lTable(1))
-        Next
-        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
-        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
-        Assert.Equal(0, lSubrc)
+        Store("ZSALES_QDEFR", lDir, lXRef, lSelect, lRange)
 
         Host.OpenQuery("ZSALES_QDEFR")
         ' Revenue of 2025 (DE 120.50 + FR 95.25) and of both years, without the United States; the quantity of France (8 + 3)
@@ -68,7 +68,6 @@ Public Class QueryTests
         Host.OpenQuery("ZSALES_Q001")
         ' as the designer stores it: the sheet has a structure "Years" in the rows (Year 2026, Year 2025, each restricting Calendar
         ' Year) and the key figure structure (Revenue, Quantity) in the columns
-        Dim lTables As New Hashtable
         Dim lDir As New RSZ_X_ELTDIRTable, lXRef As New RSZ_X_ELTXREFTable, lSelect As New RSZ_X_SELECTTable, lRange As New RSZ_X_RANGETable
         For Each lElement As String() In {({"1", "REP", "Years"}), ({"2", "SHT", ""}), ({"3", "STR", "Years"}), ({"4", "SEL", "Year 2026"}), ({"5", "SEL", "Year 2025"}),
                                           ({"6", "STR", "Key Figures"}), ({"7", "SEL", "Revenue"}), ({"8", "SEL", "Quantity"})}
@@ -81,16 +80,7 @@ Public Class QueryTests
             lSelect.Add(New RSZ_X_SELECT With {.ELTUID = "!" & lSel(0), .IOBJNM = lSel(1)})
             lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lSel(0), .IOBJNM = lSel(1), .SIGN = "I", .OPT = "EQ", .LOW = lSel(2), .LOWFLAG = "1"})
         Next
-        Dim lCompDir As New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QYEARS"}}
-        Dim lCompIc As New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}
-        For Each lTable As Object() In {({IRZX0.QueryTableName.RszEltDir, lDir}), ({IRZX0.QueryTableName.RszEltXRef, lXRef}), ({IRZX0.QueryTableName.RszSelect, lSelect}),
-                                        ({IRZX0.QueryTableName.RszRange, lRange}), ({IRZX0.QueryTableName.RszCompDir, lCompDir}), ({IRZX0.QueryTableName.RszCompIc, lCompIc}),
-                                        ({IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable})}
-            lTables.Add(lTable(0), lTable(1))
-        Next
-        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
-        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
-        Assert.Equal(0, lSubrc)
+        Store("ZSALES_QYEARS", lDir, lXRef, lSelect, lRange)
 
         Host.OpenQuery("ZSALES_QYEARS")
         ' a line a year, Year 2026 with its revenue (80 + 40 + 60 + 150) and quantity (6 + 3 + 5 + 9); no key figures in the rows repeating the totals
@@ -118,12 +108,7 @@ Public Class QueryTests
             lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0000", .FACTOR = "0001", .FACIOBJNM = "1STRUC", .OPT = "EQ", .LOW = "!4", .LOWFLAG = "2"})
             lRange.Add(New RSZ_X_RANGE With {.ELTUID = "!" & lLine(0), .IOBJNM = lLine(1), .TERM = "0000", .FACIOBJNM = "1VALUE", .SIGN = "I", .OPT = lLine(2), .LOW = lLine(3), .LOWFLAG = "1", .ALERTLEVEL = lLine(4)})
         Next
-        Dim lTables As New Hashtable From {{IRZX0.QueryTableName.RszEltDir, lDir}, {IRZX0.QueryTableName.RszEltXRef, lXRef}, {IRZX0.QueryTableName.RszSelect, lSelect},
-            {IRZX0.QueryTableName.RszRange, lRange}, {IRZX0.QueryTableName.RszCompDir, New RSZ_X_COMPDIRTable From {New RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QCOND"}}},
-            {IRZX0.QueryTableName.RszCompIc, New RSZ_X_COMPICTable From {New RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}}, {IRZX0.QueryTableName.RszUidServer, New RSZ_X_UID_SERVERTable}}
-        Dim lGenUniId As String = Nothing, lSubrc As Integer = -1
-        CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, lGenUniId, lSubrc)
-        Assert.Equal(0, lSubrc)
+        Store("ZSALES_QCOND", lDir, lXRef, lSelect, lRange)
 
         Host.OpenQuery("ZSALES_QCOND")
         Dim lList As Object = DesignItemTests.Insert(2, 6, "BExItemConditionList")
