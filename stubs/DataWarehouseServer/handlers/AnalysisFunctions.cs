@@ -452,10 +452,12 @@ namespace DataWarehouseServer
                     string title = Rows(e, "ELTDIR")[0].Text("TXTLG"); // empty for the designer's default text
                     var structure = dp.Structures[x.Text("TELTUID")] = new SelectionStructure { Text = title != "" ? title : "Structure" };
                     axes[x.Text("LAYTP")].Add(x.Text("TELTUID"));
-                    foreach (string m in members.Where(m => Rows(Element(m), "ELTDIR").Any(d => d.Text("DEFTP") == "SEL")))
+                    foreach (string m in members)
                     {
-                        Dictionary<string, List<Selection>> filter = Filter(cube, Rows(Element(m), "RANGE"));
-                        string text = Rows(Element(m), "ELTDIR")[0].Text("TXTLG"); // empty for the designer's default text: the text of its first value
+                        var me = Element(m);
+                        if (!Rows(me, "ELTDIR").Any(d => d.Text("DEFTP") == "SEL")) continue;
+                        Dictionary<string, List<Selection>> filter = Filter(cube, Rows(me, "RANGE"));
+                        string text = Rows(me, "ELTDIR")[0].Text("TXTLG"); // empty for the designer's default text: the text of its first value
                         if (text == "" && filter.Count > 0) text = Cube.ValueText(filter.First().Key, filter.First().Value[0].Low);
                         structure.Members.Add(new KeyFigure { Eltuid = m, Text = text, Filter = filter });
                     }
