@@ -802,8 +802,9 @@ Partial Friend Class SelUIDialogForm
         If mExpanded Then
             ' Expanded: 290 + 300 = 590 px of panels, and the form width becomes 590 + 8 =
             ' 598. Collapsed: 350 (at the designer's font) + 0, giving a form width of 358.
-            pnlAreaTopLeft.Width = 290
-            pnlAreaTopRight.Width = 300
+            ' Both scaled as the form scaled its controls (see below).
+            pnlAreaTopLeft.Width = CInt(290 * btnOK.Width / 72)
+            pnlAreaTopRight.Width = CInt(300 * btnOK.Width / 72)
             Me.MinimumSize = New Size(595, 350)
         Else
             ' 350 as the form scaled its controls to its font on loading (the OK button is 72
@@ -818,6 +819,16 @@ Partial Friend Class SelUIDialogForm
         pnlAreaTop.Width = pnlAreaTopRight.Left + pnlAreaTopRight.Width
         HCascadePanelRealignFromTop(True)
         Me.Width = pnlAreaTop.Width + 8
+        If mExpanded Then
+            ' Under Mono the Selection panel's anchored children, shrunk to 0 px with the collapsed
+            ' panel, keep that as their distance to its right edge: they end 4 px before it again,
+            ' and Change Order 4 px into the toolbar beside it, as in the designer.
+            Dim lSelWidth As Int32 = pnlAreaMiddleRight.Width - pnlAreaSelHeader.Left - CInt(4 * btnOK.Width / 72)
+            pnlAreaSelHeader.Width = lSelWidth
+            mSelectionView.Width = lSelWidth
+            pnlAreaSelFooter.Width = lSelWidth
+            lblChangeOrder.Width = tbMoveDown.Left - lblChangeOrder.Left + CInt(4 * btnOK.Width / 72)
+        End If
 
         pnlAreaTop.Anchor = lAnchIni
         pnlAreaTopLeft.Anchor = lAnchIniTopLeft

@@ -209,17 +209,41 @@ Public Class DialogTests
                 Assert.Equal(2, lBox.Selections.Count)
                 Dim lOkLeft As Integer = -1
                 Dim lSelected As Integer
-                WhenShown(Sub(f)
-                              Dim lOk As Button = Button(f, "btnOK")
-                              lOkLeft = f.PointToClient(lOk.PointToScreen(Point.Empty)).X
-                              lSelected = CType(Member(Member(f, "Controller"), "Selection"), IEnumerable).Cast(Of Object)().Count()
-                              lOk.PerformClick()
-                          End Sub)
+                Dim lFailure As New List(Of Exception)
+                Dim lCut As New List(Of String)
+                Steps(lFailure,
+                      Sub(f)
+                          lOkLeft = f.PointToClient(Button(f, "btnOK").PointToScreen(Point.Empty)).X
+                          lSelected = CType(Member(Member(f, "Controller"), "Selection"), IEnumerable).Cast(Of Object)().Count()
+                          Button(f, "btnToggleMoreLess").PerformClick()
+                      End Sub,
+                      Sub(f)
+                          Dim lTool As Control = CType(f.GetType().GetMethod("GetCurrentToolControl", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing), Control)
+                          If Not lTool.Controls.Find("grpSearch", True)(0).Visible Then lTool.GetType().GetMethod("OnToggleSearchDisplay", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lTool, Nothing)
+                      End Sub,
+                      Sub(f)
+                          ' each across in view within every panel around it, up to the form
+                          For Each lName As String In New String() {"mValueHelp1", "tbSelection", "lblChangeOrder", "tbMoveDown"}
+                              Dim lControl As Control = f.Controls.Find(lName, True)(0)
+                              Dim lLeft As Integer = lControl.PointToScreen(Point.Empty).X
+                              Dim lParent As Control = lControl.Parent
+                              While lParent IsNot Nothing
+                                  Dim lParentLeft As Integer = lParent.PointToScreen(Point.Empty).X
+                                  If lLeft < lParentLeft OrElse lLeft + lControl.Width > lParentLeft + lParent.ClientSize.Width Then lCut.Add(lName & " in " & lParent.Name)
+                                  lParent = lParent.Parent
+                              End While
+                          Next
+                          Button(f, "btnOK").PerformClick()
+                      End Sub)
                 Button(lForm, "cmdValueHelp").PerformClick()
+                Assert.Empty(lFailure)
                 ' OK started left of the collapsed dialog's edge (its width unscaled to the font)
                 Assert.InRange(lOkLeft, 0, Integer.MaxValue)
                 ' the box's values were dropped by the dialog taking its context
                 Assert.Equal(2, lSelected)
+                ' More >>: the pattern field of a search row was cut (the expanded widths unscaled), the Selection
+                ' panel's toolbars and Change Order (its parts kept the collapsed panel's 0 px)
+                Assert.Empty(lCut)
             End Using
         End Using
     End Sub
