@@ -178,16 +178,22 @@ Public Class DialogTests
         End Using
     End Sub
 
+    ''' <summary>An editable box of countries on the shown form, this text typed into it.</summary>
+    Private Shared Function TypedBox(ByVal iForm As Form, ByVal iText As String) As SelUICtrlDDBox
+        Dim lBox As New SelUICtrlDDBox
+        iForm.Controls.Add(lBox)
+        iForm.Show()
+        lBox.IsEditable = True
+        lBox.SelectorContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
+        lBox.Controls.Find("cbxValueHelp", True)(0).Text = iText
+        Return lBox
+    End Function
+
     <Fact>
     Public Sub WrongValueInABoxShowsItsMark()
         Using New SelectorServer
-            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
-            Using lForm As New Form, lBox As New SelUICtrlDDBox
-                lForm.Controls.Add(lBox)
-                lForm.Show()
-                lBox.IsEditable = True
-                lBox.SelectorContext = lContext
-                lBox.Controls.Find("cbxValueHelp", True)(0).Text = "Germany"
+            Using lForm As New Form
+                Dim lBox As SelUICtrlDDBox = TypedBox(lForm, "Germany")
                 Assert.Equal(0, lBox.Selections.Count)
                 Dim lMark As Control = lForm.Controls.Cast(Of Control)().Single(Function(c) c IsNot lBox)
                 ' the mark lay behind the box it overlaps
@@ -199,13 +205,8 @@ Public Class DialogTests
     <Fact>
     Public Sub ValueHelpOfABoxOpensWithItsButtonsInViewAndItsValuesInTheSelection()
         Using New SelectorServer
-            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
-            Using lForm As New Form, lBox As New SelUICtrlDDBox
-                lForm.Controls.Add(lBox)
-                lForm.Show()
-                lBox.IsEditable = True
-                lBox.SelectorContext = lContext
-                lBox.Controls.Find("cbxValueHelp", True)(0).Text = "DE;FR"
+            Using lForm As New Form
+                Dim lBox As SelUICtrlDDBox = TypedBox(lForm, "DE;FR")
                 Assert.Equal(2, lBox.Selections.Count)
                 Dim lOkLeft As Integer = -1
                 Dim lSelected As Integer
