@@ -823,11 +823,12 @@ Partial Friend Class SelUIDialogForm
             ' Under Mono the Selection panel's anchored children, shrunk to 0 px with the collapsed
             ' panel, keep that as their distance to its right edge: they end 4 px before it again,
             ' and Change Order 4 px into the toolbar beside it, as in the designer.
-            Dim lSelWidth As Int32 = pnlAreaMiddleRight.Width - pnlAreaSelHeader.Left - CInt(4 * btnOK.Width / 72)
+            Dim lMargin As Int32 = CInt(4 * btnOK.Width / 72)
+            Dim lSelWidth As Int32 = pnlAreaMiddleRight.Width - pnlAreaSelHeader.Left - lMargin
             pnlAreaSelHeader.Width = lSelWidth
             mSelectionView.Width = lSelWidth
             pnlAreaSelFooter.Width = lSelWidth
-            lblChangeOrder.Width = tbMoveDown.Left - lblChangeOrder.Left + CInt(4 * btnOK.Width / 72)
+            lblChangeOrder.Width = tbMoveDown.Left - lblChangeOrder.Left + lMargin
         End If
 
         pnlAreaTop.Anchor = lAnchIni
