@@ -4,9 +4,13 @@ Imports dramevel.bi.et.BExDiff
 Public Class Controls2Tests
 
     Private Shared Function DiffPage(ByVal iMismatchOnly As Boolean) As String
+        Return DiffPage("SELECT 0MATERIAL" & vbCrLf & "FILTER 0PLANT = 1000" & vbCrLf & "ROWS 0CALMONTH", _
+                        "SELECT 0MATERIAL" & vbCrLf & "FILTER 0PLANT = 2000" & vbCrLf & "ROWS 0CALMONTH", iMismatchOnly)
+    End Function
+
+    Private Shared Function DiffPage(ByVal iText1 As String, ByVal iText2 As String, ByVal iMismatchOnly As Boolean) As String
         Dim lDiff As New BExDiffCollapsed
-        lDiff.MatchLineStrings("SELECT 0MATERIAL" & vbCrLf & "FILTER 0PLANT = 1000" & vbCrLf & "ROWS 0CALMONTH", _
-                               "SELECT 0MATERIAL" & vbCrLf & "FILTER 0PLANT = 2000" & vbCrLf & "ROWS 0CALMONTH")
+        Assert.Equal(1, lDiff.MatchLineStrings(iText1, iText2))
         Dim lOut As New StringWriter
         lDiff.Mismatches2HTMLBelow(lOut, iMismatchOnly)
         Return lOut.ToString
@@ -25,6 +29,18 @@ Public Class Controls2Tests
         Dim lPage As String = DiffPage(False)
         Assert.Equal(1, lPage.Split(New String() {"ROWS&nbsp;0CALMONTH"}, StringSplitOptions.None).Length - 1)
         Assert.Contains("class=""match"" >SELECT&nbsp;0MATERIAL", lPage)
+    End Sub
+
+    <Fact>
+    Public Sub DiffShowsOnlyTheChangedLineAtEitherEnd()
+        Dim lPage As String = DiffPage("X 0PLANT" & vbCrLf & "ROWS 0CALMONTH", "Y 0PLANT" & vbCrLf & "ROWS 0CALMONTH", True)
+        Assert.Contains("class=""mismatch1"" >X&nbsp;0PLANT", lPage)
+        Assert.Contains("class=""mismatch2"" >Y&nbsp;0PLANT", lPage)
+        Assert.DoesNotContain("0CALMONTH", lPage)
+
+        lPage = DiffPage("SELECT 0MATERIAL" & vbCrLf & "ROWS 0CALMONTH", "SELECT 0MATERIAL" & vbCrLf & "ROWS 0CALMONTH" & vbCrLf & "COLS 0PLANT", True)
+        Assert.Contains("class=""mismatch2"" >COLS&nbsp;0PLANT", lPage)
+        Assert.DoesNotContain("0CALMONTH", lPage)
     End Sub
 
 End Class

@@ -43,8 +43,9 @@ namespace dramevel.bi.et.BExDiff{
 			// looking at termination condition
 			// a mismatch or a match which has zero chars to match is sufficient.
 			if(i==mC1.Length) {
-        head.tail=new Match(new Section(0,i),new Section(0,i));
-        head.mid=new Match(false,new Section(0,0),new Section(0,mC2.Length-i-1));
+        head.tail=new Match(new Section(1,i-1),new Section(mC2.Length-i+1,mC2.Length-1));
+        head.mid=new Match(false,new Section(0,0),new Section(0,mC2.Length-i));
+        return 1;
 			}
 			else {
         i--;
@@ -62,11 +63,11 @@ namespace dramevel.bi.et.BExDiff{
 
 			// looking at initial termination condition
 			// a mismatch or a match which has zero chars to match is sufficient.
-			for(i=1;i<=ca.End && mC2.Substring(0,cb.Length).StartsWith(mC1.Substring(0,i));i++) {}
+			for(i=1;i<=ca.Length && mC2.Substring(0,cb.Length).StartsWith(mC1.Substring(0,i));i++) {}
 			i--;
-			if(i==ca.End) {
+			if(i==ca.Length) {
 				head.mid=new Match(new Section(0,i-1),new Section(0,i-1));
-        head.after=new Node(new Match(false,new Section(i,i),new Section(i,cb.End)));
+        head.after=new Node(new Match(false,new Section(i,ca.End),new Section(i,cb.End)));
         return 1;
 			}
 			//
@@ -321,6 +322,7 @@ namespace dramevel.bi.et.BExDiff{
 			// fill localhead with copy of shrunk matches.
 			//
 			MMLineHead=CopyShrunkMatches(head,mCS1,mCS2);
+			lbhead=MMLineHead;
 			ArrayList matches=new ArrayList();
 			CollateMismatches(MMLineHead,matches);
 			Match a;
