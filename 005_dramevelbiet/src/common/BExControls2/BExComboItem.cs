@@ -164,6 +164,7 @@ namespace dramevel.bi.et.common.BExControls2
 			set
 			{
 				oCollection[key] = value;
+				oBox.Items[oCollection.IndexOfKey(key)] = value;
 			}
 		}
 
@@ -197,6 +198,7 @@ namespace dramevel.bi.et.common.BExControls2
 			set
 			{
 				oCollection[index] = value;
+				oBox.Items[index] = value;
 			}
 		}
 
