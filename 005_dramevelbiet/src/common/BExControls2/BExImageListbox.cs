@@ -17,6 +17,7 @@ namespace dramevel.bi.et.common.BExControls2
 		public BExImageListBox()
 		{
 			this.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList;
+			this.DrawMode = System.Windows.Forms.DrawMode.OwnerDrawVariable;
 			// Called directly rather than from a timer, so the draw and measure handlers are
 			// attached once at construction; calling this method again would attach them a second
 			// time.
