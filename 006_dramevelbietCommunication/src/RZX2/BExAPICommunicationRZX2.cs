@@ -3,13 +3,13 @@ namespace dramevel.bi.et.Communication.RZX2 {
     using SAP.Connector;
 
     /// <summary>
-    /// Wire layout of RSZW_EPAR_OOBJGET. Its three one-character fields sit at Offset 0, 2 and 4
-    /// (Offset2 0, 4 and 8). The declared record Length of 100 (Length2 200) is far larger than
+    /// Wire layout of RSZW_EPAR_OOBJGET. Its three one-character fields sit at Offset 0, 1 and 2
+    /// (Offset2 0, 2 and 4). The declared record Length of 3 (Length2 6) covers exactly
     /// those fields. Any new field must take an offset that matches the remote definition, not
     /// simply the next free byte.
     /// </summary>
     [System.Serializable()]
-    [SAP.Connector.RfcStructureAttribute(AbapName="RSZW_EPAR_OOBJGET", Length=100, Length2=200)]
+    [SAP.Connector.RfcStructureAttribute(AbapName="RSZW_EPAR_OOBJGET", Length=3, Length2=6)]
     public class RSZW_EPAR_OOBJGET : SAP.Connector.SAPStructure {
 
         private string _CHANGE_AUTH;
@@ -21,7 +21,7 @@ namespace dramevel.bi.et.Communication.RZX2 {
         /// <summary>
         /// In every attribute here, Length2 and Offset2 are exactly twice Length and Offset. Each
         /// character occupies two bytes in the second layout. A field of Length 1 therefore spans 2
-        /// bytes: Offset2 0 here, 4 for DISPL_AUTH and 8 for DELETE_AUTH.
+        /// bytes: Offset2 0 here, 2 for DISPL_AUTH and 4 for DELETE_AUTH.
         /// </summary>
         [SAP.Connector.RfcFieldAttribute(AbapName="CHANGE_AUTH", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=1, Length2=2, Offset=0, Offset2=0)]
         [System.Xml.Serialization.XmlElementAttribute("CHANGE_AUTH", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
@@ -35,10 +35,10 @@ namespace dramevel.bi.et.Communication.RZX2 {
         }
 
         /// <summary>
-        /// DISPL_AUTH starts at Offset 2, not 1. The byte after CHANGE_AUTH is left unmapped in
-        /// this record. RSZW_EPAR_TMPLGET, by contrast, packs the same two fields at 0 and 1.
+        /// DISPL_AUTH starts at Offset 1, directly after CHANGE_AUTH. RSZW_EPAR_TMPLGET likewise
+        /// packs the same two fields at 0 and 1.
         /// </summary>
-        [SAP.Connector.RfcFieldAttribute(AbapName="DISPL_AUTH", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=1, Length2=2, Offset=2, Offset2=4)]
+        [SAP.Connector.RfcFieldAttribute(AbapName="DISPL_AUTH", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=1, Length2=2, Offset=1, Offset2=2)]
         [System.Xml.Serialization.XmlElementAttribute("DISPL_AUTH", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
         public string DISPL_AUTH {
             get {
@@ -49,7 +49,7 @@ namespace dramevel.bi.et.Communication.RZX2 {
             }
         }
 
-        [SAP.Connector.RfcFieldAttribute(AbapName="DELETE_AUTH", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=1, Length2=2, Offset=4, Offset2=8)]
+        [SAP.Connector.RfcFieldAttribute(AbapName="DELETE_AUTH", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=1, Length2=2, Offset=2, Offset2=4)]
         [System.Xml.Serialization.XmlElementAttribute("DELETE_AUTH", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
         public string DELETE_AUTH {
             get {
