@@ -267,10 +267,10 @@ namespace dramevel.bi.et.Communication.RZX2 {
         }
         
         /// <summary>
-        /// TXTLG is the last field: 188 + 60 = 248 and 352 + 120 = 472, which match the declared
-        /// lengths.
+        /// TXTLG is the last field: 186 + 60 = 246, padded to 248 for the integer alignment, and
+        /// 352 + 120 = 472, which match the declared lengths.
         /// </summary>
-        [RfcField(AbapName="TXTLG", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=60, Length2=120, Offset=188, Offset2=352)]
+        [RfcField(AbapName="TXTLG", RfcType=RFCTYPE.RFCTYPE_CHAR, Length=60, Length2=120, Offset=186, Offset2=352)]
         [XmlElementAttribute("TXTLG", Form=System.Xml.Schema.XmlSchemaForm.Unqualified)]
         public string TXTLG {
             get {
