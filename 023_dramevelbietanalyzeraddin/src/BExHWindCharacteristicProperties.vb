@@ -162,7 +162,7 @@ Public Class BExHWindCharacteristicProperties
         SetData()
     End Sub
 
-    Private Sub Button2_Click(ByVal iSender As System.Object, _
+    Private Sub btnOk_Click(ByVal iSender As System.Object, _
                               ByVal iEventArgs As System.EventArgs) _
                               Handles btnOk.Click
         ' The form is hidden before SubmitDialogue is handed to BExThreads.Process. SubmitDialogue

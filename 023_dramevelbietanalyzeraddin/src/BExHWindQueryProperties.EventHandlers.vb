@@ -762,7 +762,7 @@ DimensionMenuItem)
     ''' The dialog is hidden before Submit is handed to BExThreads.Process, so it no longer shows
     ''' while the query is submitted.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOk.Click
+    Private Sub btnOk_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOk.Click
         Me.Hide()
         BExThreads.Process(New BExThreads.SubmitDialogue(AddressOf Submit))
     End Sub
