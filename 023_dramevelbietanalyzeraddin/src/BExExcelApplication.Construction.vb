@@ -246,8 +246,8 @@ Partial Public Class BExExcelApplication
         Unprotect(False)
 
         Try
-            Dim lString2 As String
-            lString2 = _
+            Dim lScriptText As String
+            lScriptText = _
             CType( _
             Workbook.Sheets(cRepositorySheet).Scripts.Item(cRepositoryScript).ScriptText, _
             String)
@@ -255,7 +255,7 @@ Partial Public Class BExExcelApplication
             ' An empty script means the workbook holds no saved settings. Those are rebuilt
             ' from the hidden sheets, written back, and given default description,
             ' drag-and-drop and mode values.
-            If lString2 = "" Then
+            If lScriptText = "" Then
                 Try
                     Dim lDeSerPage As BExDeSer_Page
                     lDeSerPage = BExUpgradeService.GetDeserPageFromHiddenSheets(Workbook)
@@ -272,7 +272,7 @@ Partial Public Class BExExcelApplication
                 Properties.ApplicationMode = BExApplicationProperties.BExApplicationMode.Maximal
             Else
                 ' 0.85 SP6 patch
-                CreateFromDeSer(DeSerializeApplication(lString2))
+                CreateFromDeSer(DeSerializeApplication(lScriptText))
 
                 ' if the workbook description is set, show it as the window caption
                 If Description <> "" Then

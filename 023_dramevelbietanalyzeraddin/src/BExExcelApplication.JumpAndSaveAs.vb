@@ -221,20 +221,20 @@ Partial Public Class BExExcelApplication
             BExConnect.ExcelApplication.ScreenUpdating = False
 
 
-            Dim x As Object = Workbook
+            Dim lWorkbook As Object = Workbook
 
             Dim iLoop As Integer
-            For iLoop = 1 To x.windows.count
+            For iLoop = 1 To lWorkbook.windows.count
                 Trace.WriteLine("BExExcelApplication - DoworkbookSaving ---- Windows visible is set to false ")
-                x.windows(iLoop).Visible = False
+                lWorkbook.windows(iLoop).Visible = False
             Next
 
             AddHeuristicName(iWorkbookId & ".xls")
             Workbook.SaveAs(Filename:=cFileName)
 
-            For iLoop = 1 To x.windows.count
+            For iLoop = 1 To lWorkbook.windows.count
                 Trace.WriteLine("BExExcelApplication - DoworkbookSaving ---- Windows visible is set to true ")
-                x.windows(iLoop).Visible = True
+                lWorkbook.windows(iLoop).Visible = True
             Next
 
             BExConnect.ExcelApplication.ScreenUpdating = True
