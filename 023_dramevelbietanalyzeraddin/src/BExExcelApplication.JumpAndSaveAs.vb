@@ -151,10 +151,10 @@ Partial Public Class BExExcelApplication
             If Not pWindowList.Contains(lHandle) Then
                 lProcedureTuple.Handle = lHandle
                 lProcedureTuple.CurrentProcedure = AddressOf WindowProcedureDesignMode
-                ' -4 is GWL_WNDPROC. The old window procedure is kept in the tuple so it can be
+                ' The old window procedure is kept in the tuple so it can be
                 ' restored later. Storing the delegate in pWindowList keeps it referenced for as
                 ' long as the native window may call it.
-                lProcedureTuple.OriginalProcedure = BExWinAPI.SetWindowLong(lHandle, -4, lProcedureTuple.CurrentProcedure)
+                lProcedureTuple.OriginalProcedure = BExWinAPI.SetWindowLong(lHandle, BExWinAPI.cGWL_WNDPROC, lProcedureTuple.CurrentProcedure)
                 pWindowList.Add(lHandle, lProcedureTuple)
             End If
         Next

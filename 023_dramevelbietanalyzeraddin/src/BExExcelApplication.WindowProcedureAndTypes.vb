@@ -13,10 +13,10 @@ Partial Public Class BExExcelApplication
     Private Function WindowProcedureDesignMode(ByVal iWindowHandle As Integer, ByVal iMessage As Integer, ByVal iwParam As Integer, ByVal ilParam As Integer) As Integer
         If pSelectedItem IsNot Nothing Then
             Select Case iMessage
-                Case 515 'WM_LBUTTONDBLCLK
+                Case BExWinAPI.cWM_LBUTTONDBLCLK
                     pSelectedItem.DesignShape.Control.rotation = 0
                     pSelectedItem.PropertiesDialog()
-                Case 516 'WM_RBUTTONDOWN
+                Case BExWinAPI.cWM_RBUTTONDOWN
                     'Get item
                     With Cursor.Position
                         Dim lRange As Object = Nothing
@@ -81,7 +81,7 @@ Partial Public Class BExExcelApplication
             ' is still handled, and falling off the end of the function returns 0, so it is
             ' swallowed too.
             Select Case iMessage
-                Case 516 'WM_RBUTTONDOWN
+                Case BExWinAPI.cWM_RBUTTONDOWN
                     'Get item
                     With Cursor.Position
                         Dim lRange As Object = Nothing
