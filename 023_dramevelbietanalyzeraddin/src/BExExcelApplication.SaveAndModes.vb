@@ -292,7 +292,7 @@ Partial Public Class BExExcelApplication
     Public Sub Unprotect(Optional ByVal iOnlyDrawingObjects As Boolean = False)
         Try
 
-            For Each sheet As Object In CType(Workbook, Object).Sheets
+            For Each sheet As Object In Workbook.Sheets
                 ' Each sheet has its own Try, so a sheet that fails to unprotect does not stop the
                 ' rest.
                 Try

@@ -206,7 +206,7 @@ Public Class BExItemConditionList
                     ' Column one holds the condition text and column two its state text, with
                     ' the toggle icon placed over that state cell.
                     Worksheet.Cells(lLocation.Y + lIndex - 1, lLocation.X) = lCond.Text
-                    cell = CType(Worksheet.Cells(lLocation.Y + lIndex - 1, lLocation.X + 1), Object)
+                    cell = Worksheet.Cells(lLocation.Y + lIndex - 1, lLocation.X + 1)
                     cell.IndentLevel = 2
                     BExConnect.AssignStyle(Application.Workbook.name, Worksheet.name, CType(cell.Address, String), "SAPBEXstdItem")
                     If lCond.Active = BExCondition.BExConditionState.ACTIVE Then
@@ -288,7 +288,7 @@ Public Class BExItemConditionList
     End Sub
 
     Sub Sheet_BeforeRightClick(ByVal iSheetName As String, ByVal iRangeAddress As String, ByRef eCancel As Boolean) Handles oBExApplication.SheetBeforeRightClick
-        If IsSubSet(Me.Range, CType(Me.Range(iSheetName, iRangeAddress), Object)) Then
+        If IsSubSet(Me.Range, Me.Range(iSheetName, iRangeAddress)) Then
             ' Excel's own menu is cancelled for any right-click inside the item, even when
             ' busy and no menu is shown.
             eCancel = True
@@ -301,9 +301,9 @@ Public Class BExItemConditionList
             Dim y As Integer = Cursor.Position.Y
             Dim lContextMenu As New BExItemConditionListContextMenu(Me)
             If BExMenu.DesignMode = False Then
-                lContextMenu.ShowContextMenu(CType(Me.Range(iSheetName, iRangeAddress).Areas, Object), x, y)
+                lContextMenu.ShowContextMenu(Me.Range(iSheetName, iRangeAddress).Areas, x, y)
             Else
-                lContextMenu.ShowDesignContextMenu(CType(Me.Range(iSheetName, iRangeAddress).Areas, Object), x, y)
+                lContextMenu.ShowDesignContextMenu(Me.Range(iSheetName, iRangeAddress).Areas, x, y)
             End If
         End If
     End Sub

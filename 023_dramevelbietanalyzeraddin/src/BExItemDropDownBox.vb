@@ -529,7 +529,7 @@ Imports dramevel.bi.et.Communication
             lContextMenu = New BexItemDropDownBoxContextMenu(Me)
 
             If BExMenu.DesignMode Then
-                lContextMenu.ShowDesignContextMenu(CType(lTestRange.Areas, Object), _
+                lContextMenu.ShowDesignContextMenu(lTestRange.Areas, _
                     lLeft, lTop)
             End If
             ' Excel's own context menu is suppressed for every click inside the item's range,

@@ -283,7 +283,7 @@ Partial Public Class BExItemGrid
         If MyBase.DataProvider Is Nothing = False Then
             ' Assigning the WithEvents field attaches the DoNewLinesExist handler to this
             ' provider's change log.
-            CType(Me, BExItemGrid).pChangeLog = DataProvider.ChangeLog
+            Me.pChangeLog = DataProvider.ChangeLog
         End If
     End Sub
 
