@@ -279,7 +279,7 @@ Partial Public Class BExExcelApplication
                     ' Entries with index 0 are skipped, so their window procedures are not
                     ' restored.
                     iWindowListEntry = pWindowList(iRuntimeIdx)
-                    Dim iRes As Integer = BExWinAPI.SetWindowLongFromPointer(iWindowListEntry.Handle, BExWinAPI.cGWL_WNDPROC, iWindowListEntry.OriginalProcedure)
+                    BExWinAPI.SetWindowLongFromPointer(iWindowListEntry.Handle, BExWinAPI.cGWL_WNDPROC, iWindowListEntry.OriginalProcedure)
                     System.Diagnostics.Trace.WriteLine("BExExcelAppliction.UnHookDesignMode: Unhooking Handle " & iWindowListEntry.Handle.ToString("X") & "Application: " & WorkbookName & " in Thread: " & Thread.CurrentThread.Name)
                 End If
             Next

@@ -75,7 +75,7 @@ Friend NotInheritable Class BExStatusBar
     ''' </summary>
     Friend Shared Sub Hook()
         Try
-            Dim loldWindowProc As Integer = BExWinAPI.SetWindowLong(psStatsBarHandle, cGWL_WNDPROC, psDelegate)
+            BExWinAPI.SetWindowLong(psStatsBarHandle, cGWL_WNDPROC, psDelegate)
         Catch ex As TypeLoadException
             Trace.WriteLine("BExStatusBar.Hook: " + ex.Message)
         End Try
@@ -83,7 +83,7 @@ Friend NotInheritable Class BExStatusBar
 
     Friend Shared Sub UnHook()
         Try
-            Dim lretValue As Integer = BExWinAPI.SetWindowLongFromPointer(psStatsBarHandle, cGWL_WNDPROC, psOldWindowProc)
+            BExWinAPI.SetWindowLongFromPointer(psStatsBarHandle, cGWL_WNDPROC, psOldWindowProc)
         Catch ex As TypeLoadException
             Trace.WriteLine("BExStatusBar.UnHook: " + ex.Message)
         End Try
