@@ -188,7 +188,7 @@ Partial Friend Class QDfSave
         Dim iDefinitionUid As String = ""
         Dim iVariantUid As String = ""
 
-        Dim iExists As Boolean
+        Dim iComponentNotFound As Boolean
         Dim dummy1, dummy3, dummy4 As String
         dummy1 = ""
         dummy3 = ""
@@ -208,7 +208,7 @@ Partial Friend Class QDfSave
 
             Try
                 CommunicationFactory.RZX0.rszxComponentExist(iName, iVariantUid, True, False, False, _
-                                                                        iDefinitionUid, iVariantUid, iExists, _
+                                                                        iDefinitionUid, iVariantUid, iComponentNotFound, _
                                                                         dummy1, dummy3, dummy4, iReturnCode)
             Catch ex As Global.SAP.Connector.RfcException
                 cRfcException = ex
@@ -236,7 +236,7 @@ Partial Friend Class QDfSave
 
             If sCheckName Then
 
-                If iExists Then
+                If iComponentNotFound Then
                     sCheckName = True
                 Else
                     If iWithMessage Then
@@ -263,7 +263,7 @@ Partial Friend Class QDfSave
         Dim iDefinitionUid As String = ""
         Dim iVariantUid As String = ""
 
-        Dim iExists As Boolean
+        Dim iComponentNotFound As Boolean
         Dim dummy1, dummy3, dummy4 As String
         dummy1 = ""
         dummy3 = ""
@@ -281,7 +281,7 @@ Partial Friend Class QDfSave
 
             Try
                 CommunicationFactory.RZX0.rszxComponentExist(iName, iVariantUid, True, False, False, _
-                                                                        iDefinitionUid, iVariantUid, iExists, _
+                                                                        iDefinitionUid, iVariantUid, iComponentNotFound, _
                                                                         dummy1, dummy3, dummy4, iReturnCode)
             Catch ex As Global.SAP.Connector.RfcException
                 cRfcException = ex
@@ -304,7 +304,7 @@ Partial Friend Class QDfSave
 
                 If sCheckName2 Then
 
-                    If iExists Then
+                    If iComponentNotFound Then
                         sCheckName2 = True
                     Else
                         eErrorList.Add(New QDbMessage(Nothing, QDeAreaType.PropertySelector, QDeMessageType.Error, 21, iName, "", "", ""), False)

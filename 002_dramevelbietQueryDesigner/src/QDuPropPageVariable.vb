@@ -922,7 +922,7 @@ Friend Class QDuPropPageVariable
     ''' </summary>
     Private Sub ReplaceSourceValidatingHandler(ByVal iSender As Object, ByVal iE As QDaEventArgs) Handles oTextReplaceSource.Changed
         Dim lTechStatus As String
-        Dim lQuery As Boolean
+        Dim lComponentNotFound As Boolean
         Dim lSelectedQuery As QDbQuery
         Dim lVariableChanged As Boolean
         Dim lSelectedVariable As QDbVariable
@@ -930,7 +930,7 @@ Friend Class QDuPropPageVariable
         Dim lGenUniID As String
         Dim lType As String
         Dim lInfocube As String
-        Dim lExistingType As String
+        Dim lLongText As String
         Dim myError As Integer
         Dim lCurrentVariable As QDbVariable
         Dim lExistingComp As String
@@ -939,10 +939,10 @@ Friend Class QDuPropPageVariable
 
         lCompID = ""
         lGenUniID = ""
-        lQuery = False
+        lComponentNotFound = False
         lInfocube = ""
         lType = ""
-        lExistingType = ""
+        lLongText = ""
         lTechStatus = ""
         lTechInfoKey = ""
         lExistingComp = ""
@@ -974,10 +974,10 @@ Friend Class QDuPropPageVariable
                                     True, _
                                     lCompID, _
                                     lGenUniID, _
-                                    lQuery, _
+                                    lComponentNotFound, _
                                     lType, _
                                     lInfocube, _
-                                    lExistingType, _
+                                    lLongText, _
                                     myError)
                         Catch ex As SAP.Connector.RfcException
                             lRfcException = ex
@@ -987,9 +987,9 @@ Friend Class QDuPropPageVariable
                         ' GetServerError. The query fields are written only when it returns True.
                         If QDbMessageManager.GetServerError(myError, lRfcException, 1, "") Then
                             ' The reference is stored only when the server reports the name as a
-                            ' query type and lQuery comes back False. Every other outcome raises
+                            ' query type and lComponentNotFound comes back False. Every other outcome raises
                             ' the R9E error and leaves the query fields unchanged.
-                            If Not lQuery Then
+                            If Not lComponentNotFound Then
                                 If lType = QDgEnum.ToAbap(QDeElementType.Query) Then
                                     lVariableChanged = True
                                     lCurrentVariable.QueryCompId = lReplacementName
