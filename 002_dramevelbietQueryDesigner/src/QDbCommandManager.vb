@@ -190,7 +190,7 @@ Friend Class QDbCommandManager
                 If Not lCommand.IsSharedCommand OrElse lCommand.IsCustomCommandContext Then
                     'Will be executed after already earlier generated command - save it as old one...
                     mOldCommandContext = mCommandContext
-                    mCommandContext = CType(lCommand.CurrentCommandContext, QDbCommandContext)
+                    mCommandContext = lCommand.CurrentCommandContext
                 End If
 
                 ' A command on a message entry is redirected to the view the message refers to in
@@ -213,7 +213,7 @@ Friend Class QDbCommandManager
                     If lCommand.IsSharedCommand Then
                         ' Shared commands are global templates, so a clone carries the context and
                         ' the template stays unchanged.
-                        lExecuteCommand = CType(lCommand.Clone(CType(mCommandContext, QDbCommandContext)), QDbCommandBase)
+                        lExecuteCommand = lCommand.Clone(mCommandContext)
                     Else
                         lExecuteCommand = lCommand
                     End If
@@ -953,7 +953,7 @@ Friend Class QDbCommandManager
         ' Command states are updated before ContextChanged is raised, so listeners see the new
         ' states.
         UpdateAllCommandStates(mCommandContext)
-        OnContextChanged(CType(mCommandContext, QDbCommandContext))
+        OnContextChanged(mCommandContext)
     End Sub
 
     Public Sub CalculateContext(ByVal iElement As QDbElement)

@@ -1029,10 +1029,10 @@ Friend MustInherit Class QDbFormula
             Case "Copy" : ToCommandAllowed(Not IsInverse, cResult)
             Case "Paste" : ToCommandAllowed(True, cResult)
             Case "RemoveModelObject"
-                If CType(iCommand, QDbCommandBase).Name = "RemoveModelObject" Then
+                If iCommand.Name = "RemoveModelObject" Then
 
                     ' formal inversion of elements is only done by the exceptions area in the inverse formula
-                    ToCommandAllowed((CType(iCommandContext, QDbCommandContext).AreaType <> QDeAreaType.FormulaOperands), cResult)
+                    ToCommandAllowed((iCommandContext.AreaType <> QDeAreaType.FormulaOperands), cResult)
 
                 End If
             Case "ViewProperties" : ToCommandAllowed(True, cResult)

@@ -815,7 +815,7 @@ Friend Class QDuHeaderTree
                 lDropTargetNode = Root
             End If
             If Not lDropTargetNode Is Nothing Then
-                lEventArgs = New QDaDragDropEventArgs(CType(lDropTargetNode, QDbViewNode))
+                lEventArgs = New QDaDragDropEventArgs(lDropTargetNode)
                 lEventArgs.KeyState = e.KeyState
                 OnItemDragOver(lEventArgs)
                 lEffect = lEventArgs.DragDropEffect

@@ -234,7 +234,7 @@ Public Class BExApplication
             Case BExStatisticHandleType.Item
                 lRSSTA_S_EVENTINPUT.Handletp = "ITEM"
         End Select
-        lRSSTA_S_EVENTINPUT.Handleid = CType(iHandleId, Integer).ToString
+        lRSSTA_S_EVENTINPUT.Handleid = iHandleId.ToString
         ' Entries stay queued until Render sends them with StatisticStepClose.
         ptStatisticInfo.Add(lRSSTA_S_EVENTINPUT)
     End Sub
