@@ -118,7 +118,6 @@ Partial Friend Class QDfMessageBox
     Dim lGraph As Graphics
         Dim oImg As Image
     Dim lDialogResult As System.Windows.Forms.DialogResult
-    Dim tmp As System.Drawing.Size
 
     lMsgBox.Text = iCaption
     ' Buttons are added in a fixed order, and that order is what the default button index refers
@@ -128,12 +127,11 @@ Partial Friend Class QDfMessageBox
     ' Reading Handle creates the window, so the measurement uses the form's own device context.
     lGraph = Graphics.FromHwnd(lMsgBox.Handle)
     ' Text longer than mcMaxWidth pixels is wrapped, and the height grows to match.
-    tmp = lGraph.MeasureString(iText, lMsgBox.Font, mcMaxWidth).ToSize
+    lTextBox = lGraph.MeasureString(iText, lMsgBox.Font, mcMaxWidth).ToSize
     ' ToSize truncates the measured SizeF, so a width of 212.6 becomes 212; adding 1 gives 213 and
     ' keeps the last pixel of text from being clipped.
-    tmp.Height = tmp.Height + 1
-    tmp.Width = tmp.Width + 1
-    lTextBox = tmp
+    lTextBox.Height = lTextBox.Height + 1
+    lTextBox.Width = lTextBox.Width + 1
     oImg = lMsgBox.GetImage(iIcon)
     lImageBox = oImg.Size
 
