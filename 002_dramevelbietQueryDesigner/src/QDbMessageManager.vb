@@ -1056,11 +1056,11 @@ Partial Friend Class QDbMessageManager
             ' RfcException the error code is shown, or the error group when the code is empty.
             If Not iException Is Nothing Then
                 If TypeOf iException Is SAP.Connector.RfcException Then
-                    Dim nwe As SAP.Connector.RfcException = CType(iException, SAP.Connector.RfcException)
-                    If nwe.ErrorCode = "" Then
-                        eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, nwe.ErrorGroup.ToString, iException.Message)
+                    Dim lRfcException As SAP.Connector.RfcException = CType(iException, SAP.Connector.RfcException)
+                    If lRfcException.ErrorCode = "" Then
+                        eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, lRfcException.ErrorGroup.ToString, iException.Message)
                     Else
-                        eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, nwe.ErrorCode.ToString, iException.Message)
+                        eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, lRfcException.ErrorCode.ToString, iException.Message)
                     End If
                 Else
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, iException.Source, iException.Message)

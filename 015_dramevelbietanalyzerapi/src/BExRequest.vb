@@ -519,12 +519,12 @@ Public Class BExReciever
         lDocument.LoadXml(lResultXml)
         lNodeList = lDocument.GetElementsByTagName("PAGE")
         If lNodeList.Count > 0 Then
-            Dim a As XmlReader = New XmlTextReader( _
+            Dim lReader As XmlReader = New XmlTextReader( _
                 New StringReader(lNodeList.Item(0).OuterXml))
-            Dim x As XmlSerializer = New XmlSerializer( _
+            Dim lSerializer As XmlSerializer = New XmlSerializer( _
                 lRriContext.GetType)
             lRriContext = CType( _
-                x.Deserialize(a), BExDeSer_RriContext)
+                lSerializer.Deserialize(lReader), BExDeSer_RriContext)
             pRequest.DataProvider.Application.Jump(Me, lRriContext)
         End If
     End Sub

@@ -426,8 +426,8 @@ Partial Friend Class SelUIDialogForm
         If mSaveSelDialog Is Nothing Then
             mSaveSelDialog = New SelUIFormSaveSelection
         End If
-        Dim tlt As SelUIKeyTextValueList = mController.GetFavoritesList
-        Dim saveSelResult As SelUISaveSelectionResult = mSaveSelDialog.Run(tlt)
+        Dim lFavorites As SelUIKeyTextValueList = mController.GetFavoritesList
+        Dim saveSelResult As SelUISaveSelectionResult = mSaveSelDialog.Run(lFavorites)
         ' Nothing is saved when Run returns Nothing or a result with no Value.
         If Not saveSelResult Is Nothing Then
             If saveSelResult.Value Is Nothing Then
