@@ -179,15 +179,15 @@ Public Class BExCheckFrontend
 
         ' Placeholder for the return code, which is not checked afterwards.
         Dim l_rc As Integer = -99
-        Dim tmp As RSFECrfc
-        tmp = New RSFECrfc
+        Dim adapter As RSFECrfc
+        adapter = New RSFECrfc
 
-        tmp.SAPConnection = sapConnection
+        adapter.SAPConnection = sapConnection
 
         ' Only RFC errors are logged here. Any other exception reaches the handler in
         ' CheckFrontend, which returns True.
         Try
-            tmp.RSFEC_DATA_WRITE(l_rc, i_t_data)
+            adapter.RSFEC_DATA_WRITE(l_rc, i_t_data)
         Catch ex As SAP.Connector.RfcException
             Trace.WriteLine("RSFEC_DATA_WRITE: " + ex.Message)
         End Try
@@ -231,18 +231,18 @@ Public Class BExCheckFrontend
         End Try
 
         ' Build check_file itab
-        Dim tmp As dramevel.bi.et.Communication.RSFEC.RSFEC
-        tmp = New dramevel.bi.et.Communication.RSFEC.RSFEC
+        Dim row As dramevel.bi.et.Communication.RSFEC.RSFEC
+        row = New dramevel.bi.et.Communication.RSFEC.RSFEC
 
-        tmp.CHECKDATE = strCheckDate
-        tmp.HOSTNAME = strHostName
-        tmp.TYPE = CHECK_TYPE_FILE
-        tmp.FILENAME = strFileName
-        tmp.FILEVERSION = strFileVersion
-        tmp.FILESIZE = strFileSize
-        tmp.FILEDATE = strFileDate
-        tmp.FILEPATH = strFilePath
-        i_t_data.Add(tmp)
+        row.CHECKDATE = strCheckDate
+        row.HOSTNAME = strHostName
+        row.TYPE = CHECK_TYPE_FILE
+        row.FILENAME = strFileName
+        row.FILEVERSION = strFileVersion
+        row.FILESIZE = strFileSize
+        row.FILEDATE = strFileDate
+        row.FILEPATH = strFilePath
+        i_t_data.Add(row)
 
     End Function
 
@@ -282,15 +282,15 @@ Public Class BExCheckFrontend
         If strKey Is Nothing Or strFilePath Is Nothing Then
 
             ' Build check_file itab
-            Dim tmp As dramevel.bi.et.Communication.RSFEC.RSFEC
-            tmp = New dramevel.bi.et.Communication.RSFEC.RSFEC
+            Dim row As dramevel.bi.et.Communication.RSFEC.RSFEC
+            row = New dramevel.bi.et.Communication.RSFEC.RSFEC
 
-            tmp.CHECKDATE = strCheckDate
-            tmp.HOSTNAME = strHostName
-            tmp.TYPE = CHECK_TYPE_FILE
-            tmp.FILENAME = strFileName
-            tmp.FILEVERSION = CHECK_ERROR_FILE_NOT_REGISTERED
-            i_t_data.Add(tmp)
+            row.CHECKDATE = strCheckDate
+            row.HOSTNAME = strHostName
+            row.TYPE = CHECK_TYPE_FILE
+            row.FILENAME = strFileName
+            row.FILEVERSION = CHECK_ERROR_FILE_NOT_REGISTERED
+            i_t_data.Add(row)
             Exit Function
         End If
 
@@ -589,16 +589,16 @@ Public Class BExCheckFrontend
         strVersion = Environment.OSVersion.Version.Major.ToString + "." + Environment.OSVersion.Version.Minor.ToString + "  " + Environment.OSVersion.Version.Build.ToString
 
         ' Build check_file itab
-        Dim tmp As dramevel.bi.et.Communication.RSFEC.RSFEC
-        tmp = New dramevel.bi.et.Communication.RSFEC.RSFEC
+        Dim row As dramevel.bi.et.Communication.RSFEC.RSFEC
+        row = New dramevel.bi.et.Communication.RSFEC.RSFEC
 
-        tmp.CHECKDATE = strCheckDate
-        tmp.HOSTNAME = strHostName
-        tmp.TYPE = CHECK_TYPE_OPERATING_SYSTEM
+        row.CHECKDATE = strCheckDate
+        row.HOSTNAME = strHostName
+        row.TYPE = CHECK_TYPE_OPERATING_SYSTEM
         ' The FILEPATH column carries the OS summary, for example "Windows XP   5.1  2600   ".
-        tmp.FILEPATH = strOS + "   " + strVersion + "   " + strDrives
+        row.FILEPATH = strOS + "   " + strVersion + "   " + strDrives
 
-        i_t_data.Add(tmp)
+        i_t_data.Add(row)
     End Function
 
     '*****************************

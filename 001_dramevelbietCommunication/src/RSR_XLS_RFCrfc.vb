@@ -72,28 +72,28 @@ Friend Class RSR_XLS_RFCrfc
            Dim tmpInputTable As New RSR_XLS_RFC.RSR_XLS_RAWTable()
            Dim tmpOutputRaw As New RSR_XLS_RFC.RSR_XLS_RAWTable()
            Dim tmpBufferTable As New RSR_XLS_RFC.RSRWBSTORETable()
-           Dim tmpEnpt As System.Int32
+           Dim rowIndex As System.Int32
            Dim bwms_workbook_entry As RSR_XLS_RFC.RSRWBSTORE
            Dim bwms_out_line As System.Int32
-           Dim zeile As System.Int32
+           Dim byteIndex As System.Int32
            Dim bwms_gen_rfc_raw2 As RSR_XLS_RFC.BExGeneratedRSR_XLS_RFC_2
 
            If Not eRaw Is Nothing AndAlso Not eRaw.Length = 0 Then
                ' Splits eRaw into rows of 2886 bytes and zero-pads the last row. Example: 6000
                ' bytes give rows starting at 0, 2886 and 5772, and the last row holds 228 bytes.
                ' 2886 bytes give exactly one row.
-               While eRaw.Length > (((tmpEnpt - 1) * 2886) + zeile)
+               While eRaw.Length > (((rowIndex - 1) * 2886) + byteIndex)
                    bwms_workbook_entry = New RSR_XLS_RFC.RSRWBSTORE()
                    ' A VB upper bound of 2885 gives 2886 elements.
                    bwms_workbook_entry.Clustd = New Byte(2885) {}
-                   zeile = 0
-                   While (zeile <= 2885)
-                       If eRaw.Length <= ((2886 * tmpEnpt) + zeile) Then Exit While
-                       bwms_workbook_entry.Clustd(zeile) = eRaw(2886 * tmpEnpt + zeile)
-                       zeile = (zeile + 1)
+                   byteIndex = 0
+                   While (byteIndex <= 2885)
+                       If eRaw.Length <= ((2886 * rowIndex) + byteIndex) Then Exit While
+                       bwms_workbook_entry.Clustd(byteIndex) = eRaw(2886 * rowIndex + byteIndex)
+                       byteIndex = (byteIndex + 1)
                    End While
                    tmpBufferTable.Add(bwms_workbook_entry)
-                   tmpEnpt = (tmpEnpt + 1)
+                   rowIndex = (rowIndex + 1)
                End While
            End If
 

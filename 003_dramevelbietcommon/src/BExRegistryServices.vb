@@ -395,16 +395,16 @@ Public Class BExRegistryServices
     ''' </summary>
     Private Shared Function GetClsID(ByVal iCompName As String) As String
         Dim retval As String
-        Dim cimkenev1, cimkenev2 As String
-        cimkenev1 = iCompName
-        cimkenev2 = "clsid"
-        retval = RegistryGetHKCR(cimkenev1, cimkenev2, "")
+        Dim lKeyName, lSubKeyName As String
+        lKeyName = iCompName
+        lSubKeyName = "clsid"
+        retval = RegistryGetHKCR(lKeyName, lSubKeyName, "")
         ' In Visual Basic, a Nothing string compares equal to "". A missing default value
         ' therefore also triggers the ".1" retry.
         If retval = "" Then
-            cimkenev1 = iCompName & ".1"
-            cimkenev2 = "clsid"
-            retval = RegistryGetHKCR(cimkenev1, cimkenev2, "")
+            lKeyName = iCompName & ".1"
+            lSubKeyName = "clsid"
+            retval = RegistryGetHKCR(lKeyName, lSubKeyName, "")
         End If
         Return retval
     End Function
@@ -414,13 +414,13 @@ Public Class BExRegistryServices
         sID = GetClsID(iClassName)
         ' Len is used as a Boolean here, so any non-empty CLSID counts.
         If Len(sID) Then
-            Dim cimkenev1, cimkenev2 As String
+            Dim lKeyName, lSubKeyName As String
             Dim retval As String
-            cimkenev1 = "clsid"
+            lKeyName = "clsid"
             ' Only in-process servers are found. A component registered solely under another
             ' server key reports False.
-            cimkenev2 = sID & "\" & "InProcServer32"
-            retval = RegistryGetHKCR(cimkenev1, cimkenev2, "")
+            lSubKeyName = sID & "\" & "InProcServer32"
+            retval = RegistryGetHKCR(lKeyName, lSubKeyName, "")
             If Len(retval) Then
                 ' The version is read only when the caller passes a non-Nothing eVersion, for
                 ' example "". The default Nothing skips the file access.
