@@ -30,7 +30,7 @@ Public Class SUNIrfc
         Set(ByVal Value As BExSAPConnection)
             pConnection = Value
             If Value Is Nothing Then
-                psFUGR.Connection = CType(Nothing, SAP.Connector.Connection)
+                psFUGR.Connection = Nothing
             Else
                 psFUGR.Connection = pConnection.Connection
             End If

@@ -83,7 +83,6 @@ Public Class BExFileServices
     ''' given a filename with wildcards, this function will return the first match filename
     ''' </remarks>
     Public Shared Function GetLongFilename(ByVal sShortName As String) As String
-        Dim ret As String
         Dim sFnOut As String
 
         ' Appending a separator lets the loop also handle the last component. The search starts at
@@ -104,8 +103,7 @@ Public Class BExFileServices
             iDirSep = InStr(iDirSep + 1, sShortName, cDirSep)
         Loop
         ' The result never ends with a separator, so GetTempPathFN adds one back.
-        ret = Left$(sShortName, 2) & sFnOut
-        Return ret
+        Return Left$(sShortName, 2) & sFnOut
     End Function
 
     ''' <summary>
