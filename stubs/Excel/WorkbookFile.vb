@@ -82,7 +82,7 @@ Namespace Excel
             End If
             b.Project.Components.Clear()
             For Each xc As XElement In x.Elements("module")
-                Dim c As New VBComponent(CStr(xc.@name), CInt(xc.@type))
+                Dim c As New VBComponent(xc.@name, CInt(xc.@type))
                 c.CodeModule.LineList.AddRange(From l In xc.Elements("line") Select l.Value)
                 b.Project.Components.Add(c)
             Next

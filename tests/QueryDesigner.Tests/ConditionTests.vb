@@ -24,7 +24,7 @@ Public Class ConditionTests
         Dim lException As QDbException = CType(NewWithLine("NewException", Pick("oLevel", "Bad 1")), QDbException)
         Assert.Single(lException.ExceptionValues.Cast(Of QDbExceptionValue)())
         ' its Definition offers the members of the query's structure to define it on
-        Dim lMember As QDbElement = CType(Designer.App().Query.Sheet.FirstStructure.Using(0), QDbElement)
+        Dim lMember As QDbElement = Designer.App().Query.Sheet.FirstStructure.Using(0)
         Assert.True(lException.StructureMember1.ValuesAllowed().Contains(lMember.Uid))
 
         SaveAndOpen("ZQD_EXC")
@@ -100,7 +100,7 @@ Public Class ConditionTests
         Dim lTree As QDuHeaderTree = AreaTree(lArea)
         lTree.trvTree.SelectedNode = lTree.Root
         Designer.Execute(iCommand)
-        Dim lElement As QDbElement = CType(If(lArea = QDeAreaType.Condition, Designer.App().Query.Conditions, Designer.App().Query.Exceptions).Using(0), QDbElement)
+        Dim lElement As QDbElement = If(lArea = QDeAreaType.Condition, Designer.App().Query.Conditions, Designer.App().Query.Exceptions).Using(0)
 
         Designer.App().CurrentCommandManager.CalculateContext(lElement)
         Dim lDriver As New Designer(Designer.Shown("QDfEditVariable"), Designer.Click("oNew"), iPick, Pick("oOperator", "GT"), Enter("oValueFrom", "100"),
