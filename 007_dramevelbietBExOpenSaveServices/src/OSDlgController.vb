@@ -982,7 +982,7 @@ Friend NotInheritable Class OSDlgController
         If piNodesTable.Count = 0 Then Return False
         ' Treatment first node: if there is an _ and then a NodeID the folder as a selectable leaf node exists.
         Dim node As OSNodeData = piNodesTable.Item(1)	' first folder entry
-        With CType(node, OSNodeData)	' avoid multiple indexing ops
+        With node	' avoid multiple indexing ops
             ' A folder entry in first position cannot be the inserted leaf.
             If .IsFolder Then Return False
             If (.ObjType = piNodeData.ObjType) AndAlso _

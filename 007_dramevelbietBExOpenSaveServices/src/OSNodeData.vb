@@ -17,7 +17,7 @@ Friend Class OSNodeData
     Public Function IsEqual(ByVal pOther As OSNodeData) As Boolean
         Dim loOther As OSNodeData
         ' pOther must not be Nothing, because its fields are read without a check.
-        loOther = CType(pOther, OSNodeData)
+        loOther = pOther
         ' Every field is compared, including LastChanged when LastChangedIsInitial is true.
         ' String fields use VB operators, so Nothing equals "".
         If Me.NodeID <> loOther.NodeID Then

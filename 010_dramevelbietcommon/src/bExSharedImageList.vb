@@ -1541,13 +1541,13 @@ Public NotInheritable Class BExSharedImageList
         ' Enum.GetValues returns the values boxed as BExImage; each is converted to Integer to
         ' match the CInt keys of the sorted lists.
         For Each k1 In System.Enum.GetValues(ImageType)
-            If Not psOrderedSmallImageList.Contains(CInt(k1)) Then
+            If Not psOrderedSmallImageList.Contains(k1) Then
                 Throw New Exception(CType(k1, BExImage).ToString() & " is not contained in the image list!")
             End If
         Next
 
         For Each k1 In System.Enum.GetValues(ImageType)
-            If Not psOrderedSmallImageList.Contains(CInt(k1)) Then
+            If Not psOrderedSmallImageList.Contains(k1) Then
                 Throw New Exception(CType(k1, BExImage).ToString & " is not contained in the image list!")
             End If
         Next

@@ -48,7 +48,7 @@ Namespace BExControls
                     CType(lKidCtl, IBExBCHighlightControl).HighLight(IBExBCHighlightControl.BExBCHighLightStyle.None)
                 End If
 
-                If HighLightChildren(CType(lKidCtl, Control), iName, iFirst) Then
+                If HighLightChildren(lKidCtl, iName, iFirst) Then
                     lResult = True
                     If iFirst Then Return True
                 End If

@@ -707,7 +707,7 @@ Public Class BExBCHistoryTextBox
 
         lKey = Key
         BeginUpdate()
-        If smDebug Then DebugOut("Attaching " & CType(mMyBaseMode, EnumMode).ToString)
+        If smDebug Then DebugOut("Attaching " & mMyBaseMode.ToString)
         If Not mMyBaseDatasource Is Nothing Then
             DataSource = MyBaseDatasource
         Else
@@ -1238,9 +1238,9 @@ Public Class BExBCHistoryTextBox
                         If smDebug Then DebugOut("DropDownStyle: Reset Filter ")
                     End If
                 End If
-                If smDebug Then DebugOut(" CHange DD 1" & CType(MyBaseDropDownStyle, ComboBoxStyle).ToString & " ->" & CType(Value, ComboBoxStyle).ToString & " : " & MyBaseText)
+                If smDebug Then DebugOut(" CHange DD 1" & MyBaseDropDownStyle.ToString & " ->" & Value.ToString & " : " & MyBaseText)
                 MyBaseDropDownStyle = Value
-                If smDebug Then DebugOut(" CHange DD 2" & CType(MyBaseDropDownStyle, ComboBoxStyle).ToString & " ->" & CType(Value, ComboBoxStyle).ToString & " : " & MyBaseText)
+                If smDebug Then DebugOut(" CHange DD 2" & MyBaseDropDownStyle.ToString & " ->" & Value.ToString & " : " & MyBaseText)
                 ' Switching to Simple has no list to rebuild, so the captured key is written
                 ' straight into the text fields and the method returns early.
                 If Value = ComboBoxStyle.Simple Then
@@ -1263,7 +1263,7 @@ Public Class BExBCHistoryTextBox
                         If Not lkeyobj Is Nothing Then MyBaseSelectedItem = lkeyobj
                     End If
                 End If
-                If smDebug Then DebugOut(" CHange DD 3" & CType(MyBaseDropDownStyle, ComboBoxStyle).ToString & " ->" & CType(Value, ComboBoxStyle).ToString & " : " & MyBaseText)
+                If smDebug Then DebugOut(" CHange DD 3" & MyBaseDropDownStyle.ToString & " ->" & Value.ToString & " : " & MyBaseText)
                 mAlteringDDStyle = False
             End If
         End Set

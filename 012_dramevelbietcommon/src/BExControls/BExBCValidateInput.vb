@@ -30,7 +30,7 @@ Namespace BExControls
 
                 ' Recursion runs for every child, so the descendants of a validating control are
                 ' checked too.
-                lResult = lResult And ValidateInputChildren(CType(lKidCtl, System.Windows.Forms.Control), iFirst)
+                lResult = lResult And ValidateInputChildren(lKidCtl, iFirst)
                 If iFirst And Not lResult Then Return False
             Next
 

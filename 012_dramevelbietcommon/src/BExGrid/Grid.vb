@@ -251,12 +251,12 @@ Partial Public Class Grid
 
     Public Sub AddRow(ByVal iKey As String, Optional ByVal iRowNo As Integer = -1) Implements IBExGrid.AddRow
         If iRowNo = -1 Then
-            Dim iRow As DataRow = CType(C1FlexGrid1.NewRow, DataRow)
+            Dim iRow As DataRow = C1FlexGrid1.NewRow
             C1FlexGrid1.Rows.Add(iRow)
             ' The key is set after the row joins the table; the other columns stay DBNull.
             iRow("UserData") = iKey
         Else
-            Dim iRow As DataRow = CType(C1FlexGrid1.NewRow, DataRow)
+            Dim iRow As DataRow = C1FlexGrid1.NewRow
             C1FlexGrid1.Rows.InsertAt(iRow, iRowNo)
             iRow("UserData") = iKey
         End If
