@@ -50,7 +50,7 @@ Namespace Excel
         Public Sub New()
             pCommandBars.Add("Worksheet Menu Bar", 6)
             Dim lFile As String = IO.Path.Combine(Path, "BExAddin.dll")
-            If IO.File.Exists(lFile) Then pAddIns.Add(New AddIn With {.Name = "BExAnalyzer.xla", .Path = Path, .Installed = True})
+            If IO.File.Exists(lFile) Then pAddIns.Add(New AddIn With {.Name = HostProgram.cMacroBook, .Path = Path, .Installed = True})
         End Sub
 
         Public ReadOnly Property Application() As Application

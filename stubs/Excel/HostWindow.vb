@@ -400,7 +400,7 @@ Namespace Excel
             If e.KeyCode <> Keys.F4 OrElse pApp.ActiveSheet Is Nothing Then Return
             e.Handled = True
             Try
-                pApp.Run("BExAnalyzer.xla!F4ValueHelp")
+                pApp.Run(HostProgram.cMacroBook & "!F4ValueHelp")
             Catch ex As Exception
                 HostProgram.Report(ex)
             End Try
