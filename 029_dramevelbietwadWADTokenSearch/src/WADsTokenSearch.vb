@@ -306,7 +306,7 @@ Public Class WADsTokenSearch
         Dim aDlg As New WADdlgBestMatch
         aDlg.Init(iQuest, iResultArray, iREsultWeights, iThreshhold)
 
-        Dim iDlgResult As DialogResult = WADDialogStarter.ShowDialog(CType(aDlg, Form), iPArentForm, Nothing, Nothing)
+        Dim iDlgResult As DialogResult = WADDialogStarter.ShowDialog(aDlg, iPArentForm, Nothing, Nothing)
 
         If iDlgResult = DialogResult.OK Then
             Return aDlg.ResultXParam

@@ -351,7 +351,7 @@ Namespace BExControls.BExBCTwoColumnDD
         ''' </summary>
         Public Property DataSource() As IList
             Get
-                If mHistory IsNot Nothing Then Return CType(mHistory, IList)
+                If mHistory IsNot Nothing Then Return mHistory
                 Return oDataSource
             End Get
             Set(ByVal vData As IList)
@@ -360,7 +360,7 @@ Namespace BExControls.BExBCTwoColumnDD
                 If smDebug Then DebugOut("Set oDAtasource ", vData)
                 If mHistory IsNot Nothing Then
                     mHistory.StaticSet = vData
-                    oDataSource = CType(mHistory, IList)
+                    oDataSource = mHistory
                 End If
                 setProperDataSource()
             End Set
@@ -381,8 +381,8 @@ Namespace BExControls.BExBCTwoColumnDD
             lValue = oDataSourceSetByMe
             oDataSourceSetByMe = True
             MyBaseDatasource = Nothing
-            MyBaseDatasource = CType(mHistory, IList)
-            oDataSource = CType(mHistory, IList)
+            MyBaseDatasource = mHistory
+            oDataSource = mHistory
             oDataSourceSetByMe = lValue
             If Not iOn Then
                 mHistory.HistoryActive = False
