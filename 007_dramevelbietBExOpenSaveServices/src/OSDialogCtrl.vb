@@ -804,8 +804,7 @@ Partial Friend Class OSDialogCtrl
 
     Private Function SelectedListItem() As ListViewItem
         If Me.mListView.SelectedItems.Count = 0 Then Return Nothing
-        Dim lLvItem As ListViewItem = Me.mListView.SelectedItems(0)
-        Return lLvItem
+        Return Me.mListView.SelectedItems(0)
     End Function
 
     Private Sub PerformSorting()

@@ -345,8 +345,7 @@ Public Class WADsTokenSearch
             Return 0
         ElseIf sptPar.Count > 0 Then
             Dim aWeight As Double = CDbl(MatchWeight(CStr(sptPar(0))))
-            Dim aWeightInt As Integer = CInt(aWeight)
-            Return aWeightInt
+            Return CInt(aWeight)
 
         Else
             Return 0

@@ -46,8 +46,7 @@ Public Class BExBlockingView
         Else
             lAppInfo = iAppInfo
         End If
-        Dim lVersionText As String = String.Format(mVersionText, lVersionString.Substring(0, 1), lVersionString.Substring(1, 1), lAppInfo)
-        Return lVersionText
+        Return String.Format(mVersionText, lVersionString.Substring(0, 1), lVersionString.Substring(1, 1), lAppInfo)
     End Function
 
     ''' <summary>

@@ -383,8 +383,7 @@ Public Class BExBrowserInplace
         Dim r As New System.Text.RegularExpressions.Regex("(?<dir>[^:]+):(?<file>.+)")
         Dim m As Match = r.Match(url)
         If m.Success Then
-            Dim dir As String = m.Groups.Item("file").Value
-            Return dir
+            Return m.Groups.Item("file").Value
         Else
             Return Nothing
         End If

@@ -211,8 +211,7 @@ Public Class BExHTMLBrowser2
     Private Shared psFileCount As Integer = 0
     Private Function NextFileName() As String
         psFileCount = psFileCount + 1
-        Dim result As String = "xxxtemp" & psFileCount & ".html"
-        Return result
+        Return "xxxtemp" & psFileCount & ".html"
     End Function
     Private Sub AxVBBrowse1_BeforeNavigate(ByVal sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_BeforeNavigate2Event) Handles AxVBBrowse1.BeforeNavigate2
         Dim ppostData As Object = e.postData

@@ -575,8 +575,7 @@ Namespace BExHTMLBrowser
             '   Filenames will never contain a colon character...
             Dim aMatch As Match = aFilePrefixPattern.Match(url)
             If aMatch.Success Then
-                Dim aFilename As String = aMatch.Groups("file").Value
-                Return aFilename
+                Return aMatch.Groups("file").Value
             End If
             Return Nothing
         End Function

@@ -420,8 +420,7 @@ Namespace BExHTMLBrowser
             Dim r As System.Text.RegularExpressions.Regex = New System.Text.RegularExpressions.Regex("(?<dir>[^:]+):(?<file>.+)")
             m = r.Match(url)
             If m.Success Then
-                Dim pURL As String = m.Groups("file").Value
-                Return pURL
+                Return m.Groups("file").Value
             Else
                 Return Nothing
             End If
