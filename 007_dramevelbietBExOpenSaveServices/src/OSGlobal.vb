@@ -462,9 +462,7 @@ Friend Class OSGlobal
     ''' with &amp;1.
     ''' </summary>
     Private Shared Function TextPoolInt(ByVal iReportName As String, ByVal iKey As String, ByVal iDefault As String, ByVal ParamArray iArguments() As String) As String
-        Dim lValue As String
-        lValue = Communication.BExTextPool.BWTextReport(iReportName, iKey, iDefault, iArguments)
-        Return lValue
+        Return Communication.BExTextPool.BWTextReport(iReportName, iKey, iDefault, iArguments)
     End Function
 
     ''' <summary>

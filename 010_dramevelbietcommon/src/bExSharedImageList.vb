@@ -1648,14 +1648,12 @@ Public NotInheritable Class BExSharedImageList
     ''' </summary>
     Public Shared ReadOnly Property ImageStream(ByVal iImage As BExImage) As System.IO.Stream
         Get
-            Dim CurrentStream As System.IO.Stream
             Dim Assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
 
             ' Every call opens a new stream on the embedded resource; the caller owns it and
             ' should close it. FileName yields Nothing for a value that FillImageList never added,
             ' and GetManifestResourceStream rejects a Nothing name with an ArgumentNullException.
-            CurrentStream = Assembly.GetManifestResourceStream(FileName(iImage))
-            Return CurrentStream
+            Return Assembly.GetManifestResourceStream(FileName(iImage))
         End Get
     End Property
 

@@ -67,11 +67,9 @@ Public Class BExBCHistTextBox
 
     Private Function SectionID() As String
         ' a suitable id to group the entries in their section
-        Dim iSectionID As String
         ' History is kept per value key and per user. Value key "Query" and user "U1" give the
         ' section "EDIT_HISTORY:Query:U1".
-        iSectionID = "EDIT_HISTORY:" & RegKeyValueKey & ":" & oUserID
-        Return iSectionID
+        Return "EDIT_HISTORY:" & RegKeyValueKey & ":" & oUserID
     End Function
 
     'Substitute-----------------------------------------------------------------------

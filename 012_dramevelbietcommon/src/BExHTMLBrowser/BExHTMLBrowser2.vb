@@ -423,9 +423,7 @@ Public Class BExHTMLBrowser2
         Dim mt As System.Text.RegularExpressions.Match
         mt = re.Match(url)
         If mt.Success Then
-            Dim result As String
-            result = mt.Groups("file").Value
-            Return result
+            Return mt.Groups("file").Value
         Else
             Return Nothing
         End If
