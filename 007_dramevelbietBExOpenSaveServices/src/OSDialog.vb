@@ -149,11 +149,8 @@ Friend Class OSDialog
         End If
 
         'RunDialog
-        Dim createResult As OSCreateFolderRefResult
         mDataProv.ClearServerMessageHandler()
-        createResult = CreateReferenceDialog.RunDialog(piParentForm, mDataProv, piObjType, piObjKey, piObjText, folderView, piDlgTitle)
-
-        Return createResult
+        Return CreateReferenceDialog.RunDialog(piParentForm, mDataProv, piObjType, piObjKey, piObjText, folderView, piDlgTitle)
     End Function
 
 
