@@ -113,7 +113,7 @@ Public Class BExCheckFrontend
                 Dim key As Microsoft.Win32.RegistryKey
                 ' The key is created first because OpenSubKey returns Nothing for a missing
                 ' key. Write errors are swallowed so the check still runs.
-                Registry.CurrentUser.CreateSubKey(strKeyName)
+                Registry.CurrentUser.CreateSubKey(strKeyName).Close()
                 key = Registry.CurrentUser.OpenSubKey(strKeyName, True)
                 key.SetValue(strSubKeyName, strCheckDate)
                 key.Close()
@@ -125,7 +125,7 @@ Public Class BExCheckFrontend
                 Dim key As Microsoft.Win32.RegistryKey
                 ' Writing to HKLM can fail without the needed rights. The HKCU copy above is
                 ' then the only stored date.
-                Registry.LocalMachine.CreateSubKey(strKeyName)
+                Registry.LocalMachine.CreateSubKey(strKeyName).Close()
                 key = Registry.LocalMachine.OpenSubKey(strKeyName, True)
                 ' OpenSubKey returns Nothing when the key could not be created.
                 If Not key Is Nothing Then
@@ -227,6 +227,8 @@ Public Class BExCheckFrontend
             End If
 
         Catch ex As System.IO.FileNotFoundException
+            strFileVersion = CHECK_ERROR_FILE_NOT_FOUND
+        Catch ex As System.ArgumentException
             strFileVersion = CHECK_ERROR_FILE_NOT_FOUND
         End Try
 
