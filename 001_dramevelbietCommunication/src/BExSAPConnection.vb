@@ -1100,9 +1100,9 @@ Public Class BExSAPConnection
             lParm.Add(BExSAPConnection.C_DEBUG_LEVEL, CType(iDebugLevel, Integer).ToString)
 
             CommunicationFactory.RSR_XLS_RFC.RSR_NET_INTERFACE(lParm.ToString, lStatus, Nothing, lRet, Nothing)
-            Trace.WriteLine("BExSAPConnection.SetDebugLevel (RSR_XLS_NET_INTERFACE)): " & ((DateTime.Now.Ticks - lStarted) / 1000000.0).ToString())
+            Trace.WriteLine("BExSAPConnection.SetDebugLevel (RSR_XLS_NET_INTERFACE)): " & ((DateTime.Now.Ticks - lStarted) / 10000000.0).ToString())
 
-            Me.mSystemInfo.CURRENT_DEBUG_SETTING = iDebugLevel.ToString
+            Me.mSystemInfo.CURRENT_DEBUG_SETTING = CType(iDebugLevel, Integer).ToString
         End If
 
 
