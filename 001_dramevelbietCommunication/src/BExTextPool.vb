@@ -334,6 +334,9 @@ Public Class BExTextPool
         ' snapshot never see the table half rebuilt.
         SyncLock mCache.SyncRoot
             cTextXmlReader = GetServerTexts()
+            If cTextXmlReader Is Nothing Then
+                Return
+            End If
             mCache.Clear()
             cRaiseEvent = CacheAddEntries(cTextXmlReader, False)
             mCacheLoaded = True
@@ -357,6 +360,7 @@ Public Class BExTextPool
             cCachedText.Text = lText30.CAPTION
             mCache.Add(cCachedText.Key, cCachedText)
         Next
+        mCacheLoaded = True
         ' Raised even for an empty table.
         RaiseEvent TextCacheCreated()
         CacheFileWriteThreaded()
