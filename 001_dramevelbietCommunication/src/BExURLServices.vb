@@ -303,7 +303,7 @@ Public Class BExURLServices
             ' An empty answer is replaced by a fixed fallback. The fallback is cached like a real
             ' answer and stays for the rest of the process.
             If lUrl = "" Then
-                lUrl = "http:\\www.docs.example"
+                lUrl = "http://www.docs.example"
             End If
             ' Only this exact text is removed, and the change is applied before caching, so every
             ' later call gets the stripped URL.
