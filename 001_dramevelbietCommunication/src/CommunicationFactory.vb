@@ -289,8 +289,8 @@ Public Class CommunicationFactory
                     Optional ByRef eBackEndError As Boolean = False, _
                     Optional ByVal iDebugLevel As BExSAPConnection.BExDebugLevel = _
                     BExSAPConnection.BExDebugLevel.useDefault) As BExSAPConnection
-        ' Always passes handle 1 as parent window.
-        Return CommunicationFactory.LogOn(New IntPtr(1), iWithGUI, iKeepStatInfo, eBackEndError, iDebugLevel)
+        ' Passes the given handle as parent window; the default is 1.
+        Return CommunicationFactory.LogOn(New IntPtr(iWHND), iWithGUI, iKeepStatInfo, eBackEndError, iDebugLevel)
 
     End Function
 
@@ -604,9 +604,9 @@ Public Class CommunicationFactory
             iConnection.Open()
             CommunicationFactory.msConnected = True
 
-            ' Assigned directly instead of through SetCommunicationMethod, so a successful
-            ' logon never clears the cached interface objects.
-            CommunicationFactory.psCommunicationMethod = CommunicationFactory.BExCommunicationMethod.RFC
+            ' Set through SetCommunicationMethod, so a change of method drops the cached
+            ' interface objects.
+            SetCommunicationMethod(CommunicationFactory.BExCommunicationMethod.RFC)
             iConnection.ObtainSystemInformationandCheckVersion(, iKeepStatisticInfo, iDebugLevel)
             ' Set only after system information was read successfully.
             psKeepStatisticInfo = iKeepStatisticInfo
@@ -645,17 +645,18 @@ Public Class CommunicationFactory
                                                             = BExSAPConnection.BExDebugLevel.useDefault) As BExSAPConnection
         Dim lStartTime As DateTime
         Dim lStart As Long
+        Dim lPreviousConn As BExSAPConnection = psConnection
         Try
             BExTrace.WriteLine( _
                 TraceLevel.Info, "$ Logon using iConnection " & iConnection.Connection.ConnectionString _
                 )
             iConnection.SetCOMConnection(iComConnection)
 
-            ' Unlike LogOnOpen, the earlier main connection is not put back when a later step
-            ' fails. psConnection then still refers to iConnection.
+            ' As in LogOnOpen, the earlier main connection is put back when a later step
+            ' fails.
             psConnection = iConnection
             CommunicationFactory.msConnected = iConnection.Connection.IsOpen
-            CommunicationFactory.psCommunicationMethod = CommunicationFactory.BExCommunicationMethod.RFC
+            SetCommunicationMethod(CommunicationFactory.BExCommunicationMethod.RFC)
             lStartTime = DateTime.Now
             lStart = lStartTime.Ticks
             iConnection.ObtainSystemInformationandCheckVersion(, iKeepStatisticInfo, iDebugLevel)
@@ -672,6 +673,7 @@ Public Class CommunicationFactory
                 lEx _
                 )
             iConnection = Nothing
+            psConnection = lPreviousConn
             CommunicationFactory.msConnected = False
             LogOnOpenUsingCOMConnection = Nothing
             Exit Function
@@ -1260,10 +1262,12 @@ Public Class CommunicationFactory
                                   ByVal iMsgTitle As String, _
                                   ByRef eIsError As Boolean)
         Dim lMsg As String
+        Dim lDocuExists As Boolean
         '=== Implemented by additional Dialog
         If iSubrc <> CRfcError.RfcErrorCall Then
             DisplayR3Messages(iMsgTitle, eIsError)
         Else
+            lMsg = BExTextPool.BWMessage("BEX_RFC", "000", "The RFC call failed", lDocuExists)
             MsgBox(lMsg, MsgBoxStyle.Critical, iMsgTitle)
             eIsError = True
         End If
@@ -1481,9 +1485,8 @@ Public Class CommunicationFactory
             RSR_XLS_RFCrfc.Init()
         Catch ex As Exception
             Trace.WriteLine("CommunicationFactory.DoInitThreaded: " + ex.Message)
-            ' Rethrowing on the worker thread leaves the exception unhandled there, which ends
-            ' the process.
-            Throw ex
+            ' The exception is traced and the worker thread ends normally.
+            BExTrace.WriteException("$DoInit", ex)
         End Try
     End Sub
 #End Region
