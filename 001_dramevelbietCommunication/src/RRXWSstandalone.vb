@@ -202,8 +202,8 @@ End Sub
   Public Sub RRXWS_WEBPUBGETVH_CreateET(ByRef I_CONTEXTXML As String, ByRef I_OBJECTXML As String, ByRef I_PARAMMETADATA As Communication.RRXWS.RSZWMD_X_ITEMPARAM, ByRef I_PARAMXPATH As String, ByRef I_TMPLID As String, ByRef E_MESSAGES As String, ByRef E_RESULT As String, ByRef E_SUBRC As Integer, ByRef I_T_PARAMS As Communication.RRXWS.RSWEBPUB_T_PARAMETER, ByRef E_T_CHAVT As Communication.RRXWS.RSWEBPUB_T_ATR_F4, ByRef E_T_HTML As Communication.RRXWS.RRXW3THTML, ByRef E_T_MESSAGE As Communication.RRXWS.BICS_PROV_T_MESSAGE, ByRef E_MAX_MESSAGE_TYPE As String) Implements IRRXWS.RRXWS_WEBPUBGETVH_CreateET
     E_T_CHAVT = New Communication.RRXWS.RSWEBPUB_T_ATR_F4
     E_T_HTML = New Communication.RRXWS.RRXW3THTML
-    ' E_T_MESSAGE is not allocated here, unlike E_T_CHAVT and E_T_HTML. It reaches the call
-    ' exactly as the caller passed it.
+    ' E_T_MESSAGE is allocated here too, like E_T_CHAVT and E_T_HTML.
+    E_T_MESSAGE = New Communication.RRXWS.BICS_PROV_T_MESSAGE
     pFUGR.RRXWS_WEBPUBGETVH(I_CONTEXTXML, I_OBJECTXML, I_PARAMMETADATA, I_PARAMXPATH, I_TMPLID, E_MAX_MESSAGE_TYPE, E_MESSAGES, E_RESULT, E_SUBRC, E_T_CHAVT, E_T_HTML, E_T_MESSAGE, I_T_PARAMS)
   End Sub
 
@@ -227,8 +227,9 @@ End Sub
 
   'RRXWS_SAVE_VIEW_CreateET
   Public Sub RRXWS_SAVE_VIEW_CreateET(ByRef I_DESCRIPTION As String, ByRef I_OVERWRITE As String, ByRef I_VIEWID As String, ByRef I_VIEWIDGLOBAL As String, ByRef I_WBID As String, ByRef C_S_RETURN As Communication.RRXWS.BAPIRET2, ByRef E_SUBRC As Integer, ByRef I_T_ATR As Communication.RRXWS.RRX_ATRTable, ByRef I_T_CEL As Communication.RRXWS.RRX_CELTable, ByRef I_T_CON As Communication.RRXWS.RRX_CONTable, ByRef I_T_DIM As Communication.RRXWS.RRX_DIMTable, ByRef I_T_DRILL As Communication.RRXWS.RRX_DRILLTable, ByRef I_T_FAC As Communication.RRXWS.RRX_FACTable, ByRef I_T_HRY_TYPES As Communication.RRXWS.RRX_HRY_TYPESTable, ByRef I_T_MEM As Communication.RRXWS.RRX_MEMTable, ByRef I_T_PRPTYS As Communication.RRXWS.RRX_PROPERTIESTable, ByRef I_T_VAR As Communication.RRXWS.RRX_VARTable, ByRef E_T_MSG As Communication.RRXWS.W3HTMLTable) Implements IRRXWS.RRXWS_SAVE_VIEW_CreateET
-    ' Nothing is allocated in this form. The input tables, E_T_MSG and C_S_RETURN all go to the
+    ' Only E_T_MSG is allocated in this form. The input tables and C_S_RETURN go to the
     ' call as the caller passed them.
+    E_T_MSG = New Communication.RRXWS.W3HTMLTable
     pFUGR.RRXWS_SAVE_VIEW(I_DESCRIPTION, I_OVERWRITE, I_VIEWID, I_VIEWIDGLOBAL, I_WBID, C_S_RETURN, E_SUBRC, E_T_MSG, I_T_ATR, I_T_CEL, I_T_CON, I_T_DIM, I_T_DRILL, I_T_FAC, I_T_HRY_TYPES, I_T_MEM, I_T_PRPTYS, I_T_VAR)
   End Sub
 
