@@ -237,7 +237,7 @@ Friend Class RSR_XLS_RFCrfc
            SyncLock CommunicationFactory.SAPConnection.LockObject
                psFUGR.Rsr_Net_Resultset_Get(iApplicationName, iDataProviderName, eEditable, eMaxX, eMaxY, etDummy, etGrid, etMessage, etRanges, etSymbols, etText, etTextSymbols, Nothing)
            End SyncLock
-           CommunicationFactory.RaiseRFCEnded("Rsr_Net_Interface", Nothing)
+           CommunicationFactory.RaiseRFCEnded("Rsr_Net_Resultset_Get", Nothing)
 
            ' A nonzero value is the server's failure flag.
            If etDummy <> 0 Then
@@ -269,7 +269,7 @@ Friend Class RSR_XLS_RFCrfc
            SyncLock CommunicationFactory.SAPConnection.LockObject
                psFUGR.Rsr_Net_Resultset_Get_S(iApplicationName, iDataProviderName, eEditable, eMaxX, eMaxY, etDummy, etGridCha, etGridChavl, etGridData, etGridError, etGridFormat, etMessage, etRanges, etSymbols, etText, etTextSymbols, Nothing)
            End SyncLock
-           CommunicationFactory.RaiseRFCEnded("Rsr_Net_Interface", Nothing)
+           CommunicationFactory.RaiseRFCEnded("Rsr_Net_Resultset_Get", Nothing)
 
            If etDummy <> 0 Then
                Throw New RfcAbapException("X_MESSAGE")
