@@ -139,6 +139,8 @@ Public Class RZX0file
         Dim tIObjCmpLocal As New RZX0.RSZ_X_IOBJ_CMPTable()
         etCobPro = New RZX0.RSZ_X_COBPROTable()
         etIObjCmp = New RZX0.RSZ_X_IOBJ_CMPTable()
+        TableServices.TableFromFile(FileIsXML, DefaultPath, "E_T_COB_PRO", Nothing, tCobProLocal)
+        TableServices.TableFromFile(FileIsXML, DefaultPath, "E_T_IOBJ_CMP", Nothing, tIObjCmpLocal)
         Dim hIndexObject As Hashtable = TableServices.CreateHashIndex("IOBJNM", tCobProLocal)
         ' Hashtable.Item returns Nothing for an unknown key, and CType of Nothing is Nothing, so a
         ' missing name reaches the check below instead of throwing.
@@ -152,6 +154,7 @@ Public Class RZX0file
         End If
 
         eTextLong = r.TXTLG
+        eSubRc = 0
 
         '--- Recursively get the InfoObjects
         GetInfoObjects(iInfoObjectName, hIndexObject, tIObjCmpLocal, etCobPro, etIObjCmp)
