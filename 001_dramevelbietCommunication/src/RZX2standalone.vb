@@ -43,7 +43,7 @@ Public Class RZX2standalone
 
   Public Sub InitPrepare() Implements IRZX2.InitPrepare
 
-    Dim tempRSZW_BLOBDATATable As dramevel.bi.et.Communication.RZX2.RSZW_BLOBDATATable
+    Dim tempRSZW_BLOBDATATable As New dramevel.bi.et.Communication.RZX2.RSZW_BLOBDATATable()
     tempRSZW_BLOBDATATable.Clear()
 
   End Sub
