@@ -5,6 +5,9 @@ Partial Friend Class BExTreeAdv
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            If Not (oForm Is Nothing) Then
+                oForm.Dispose()
+            End If
         End If
         MyBase.Dispose(disposing)
     End Sub
@@ -21,7 +24,7 @@ Partial Friend Class BExTreeAdv
         Me.oLabel = New System.Windows.Forms.Label
         Me.oOk = New System.Windows.Forms.Button
         Me.oCancel = New System.Windows.Forms.Button
-        Me.SuspendLayout()
+        Me.oForm.SuspendLayout()
         '
         'oSearch
         '
