@@ -329,6 +329,7 @@ Friend NotInheritable Class QDbOptions
     Private Sub New()
         MyBase.New()
         mFormatter = New SoapFormatter
+        mFormatter.Binder = New DataBinder
         Load()
 
     End Sub
@@ -354,11 +355,26 @@ Friend NotInheritable Class QDbOptions
                 DefaultTexts = mData.DefaultTexts
                 TestLayout = mData.TestLayout
                 Layout = mData.Layout
+            Catch ex As Exception
+                LoadDefault()
             Finally
                 mStream.Close()
             End Try
         End If
     End Function
+
+    Private NotInheritable Class DataBinder
+        Inherits SerializationBinder
+        Public Overrides Function BindToType(ByVal assemblyName As String, ByVal typeName As String) As Type
+            Dim lType As Type = Type.GetType(typeName & ", " & assemblyName, False)
+            If lType Is GetType(Data) OrElse lType Is GetType(Color) OrElse _
+               lType Is GetType(QDeDefaultStyles) OrElse lType Is GetType(QDeLayout) OrElse _
+               lType Is GetType(String) Then
+                Return lType
+            End If
+            Throw New SerializationException(typeName)
+        End Function
+    End Class
 
     Public Sub LoadDefault()
         Themed = cThemed
