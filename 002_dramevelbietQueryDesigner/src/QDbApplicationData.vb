@@ -798,7 +798,7 @@ Friend Class QDbApplicationData
 
   ''' <summary>
   ''' Returns False when the user cancels in PreventDataLoss, and the window then stays open. The
-  ''' exception handlers are removed in both cases.
+  ''' exception handlers are removed only when the application ends.
   ''' </summary>
   Private Function EndApplication() As Boolean
     Dim lRes As Boolean
@@ -817,7 +817,6 @@ Friend Class QDbApplicationData
 
       lRes = True
     Else
-      RemoveExceptionHandler()
       lRes = False
     End If
 
@@ -825,7 +824,7 @@ Friend Class QDbApplicationData
   End Function
 
   ''' <summary>
-  ''' After Exit has run this does nothing, so the result set by Exit is not overwritten.
+  ''' After Exit has ended the application this does nothing, so the result set by Exit is not overwritten.
   ''' </summary>
   Public Sub Quit()
     If Not mExitCalled Then
@@ -838,8 +837,9 @@ Friend Class QDbApplicationData
     ' The current query is written into mLoadInfo unless it was deleted. The result is True only
     ' if the application ended and a query is set.
     If Not mLoadInfo.Deleted Then mLoadInfo.Init(Query)
-    mQueryDesignerResult = EndApplication() AndAlso mLoadInfo.IsQuerySet
-    mExitCalled = True
+    Dim lEnded As Boolean = EndApplication()
+    mQueryDesignerResult = lEnded AndAlso mLoadInfo.IsQuerySet
+    mExitCalled = lEnded
   End Sub
 
   ''' <summary>
