@@ -210,5 +210,6 @@ Friend MustInherit Class QDbAreaCell
             ' MyBase.Paste runs after the cell handling in every case.
             lBaseResult = MyBase.Paste(iPasteInfo, iRelativePosition, eUndoBuffer)
         End If
+        Return (lBaseResult)
     End Function
 End Class
