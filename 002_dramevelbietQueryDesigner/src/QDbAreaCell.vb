@@ -183,8 +183,9 @@ Friend MustInherit Class QDbAreaCell
     Public Overrides Function Paste(ByVal iPasteInfo As QDbPasteInfo, ByVal iRelativePosition As QDeRelativePositions, ByRef eUndoBuffer As QDbUndoRedoBuffer) As Boolean
         Dim lCallBase As Boolean = True
         Dim lBaseResult As Boolean
-        ' Nothing is pasted here unless the requested position is among the allowed ones.
-        If (PasteAllowed(iPasteInfo) And iRelativePosition) <> 0 Then ' otherwise get out 
+        ' Only a cell source is pasted here, and only at an allowed position.
+        If iPasteInfo.SourceAvailable AndAlso iPasteInfo.SourceIsCell AndAlso _
+            (PasteAllowed(iPasteInfo) And iRelativePosition) <> 0 Then ' otherwise get out 
             Dim lFormulaComp As IQDCell = CType(iPasteInfo.Source, IQDCell)
             Dim lCell As QDbElement = CType(lFormulaComp, QDbElement)
             If iPasteInfo.IsCut Then ' i.e. don't copy, take this one

@@ -856,7 +856,7 @@ Friend MustInherit Class QDbAreaCell
         Dim lTargetViewCellRoot As QDbViewCellRoot
         Dim lParentArea As QDbAreaCell
         '
-        If PasteAllowed(iPasteInfo) And iRelativePosition Then
+        If iPasteInfo.SourceAvailable AndAlso iPasteInfo.SourceIsCell AndAlso (PasteAllowed(iPasteInfo) And iRelativePosition) Then
             lCell = CType(iPasteInfo.Source, IQDCell)
             lElement = CType(lCell, QDbElement)
             '
