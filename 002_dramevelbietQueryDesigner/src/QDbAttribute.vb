@@ -666,15 +666,17 @@ Friend Class QDbCalculatedKeyfigure
     lAggregationCallLate = QDgEnum.ToAggregationType(Me.AggregationException.Value)
 
     Dim lToken As QDbFormulaToken = Nothing
-    For Each lToken In Tokens
-      If TypeOf lToken.ModelObject Is IQDCallLate Then
-        lCallLate = CType(lToken.ModelObject, IQDCallLate)
-        retAllowed = retAllowed AndAlso lCallLate.CallLateAllowed(QDgEnum.ToAggregationType(Me.AggregationException.Value))
-        If Not retAllowed Then
-          Exit For
+    If Tokens IsNot Nothing Then
+      For Each lToken In Tokens
+        If TypeOf lToken.ModelObject Is IQDCallLate Then
+          lCallLate = CType(lToken.ModelObject, IQDCallLate)
+          retAllowed = retAllowed AndAlso lCallLate.CallLateAllowed(QDgEnum.ToAggregationType(Me.AggregationException.Value))
+          If Not retAllowed Then
+            Exit For
+          End If
         End If
-      End If
-    Next lToken
+      Next lToken
+    End If
 
     Return retAllowed
   End Function
