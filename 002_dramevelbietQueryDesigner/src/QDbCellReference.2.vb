@@ -24,7 +24,7 @@ Friend Class QDbCellReference
     ''' Empty element
     ''' </summary>
     ''' <remarks></remarks>
-    Public Shared Shadows ReadOnly Empty As QDbCellSelection
+    Public Shared Shadows ReadOnly Empty As QDbCellReference
 
     '------------------------------------------------------------------------------
     ' Static
@@ -35,10 +35,9 @@ Friend Class QDbCellReference
     ''' </summary>
     ''' <remarks></remarks>
     Shared Sub New()
-        ' The reference-cell template is a QDbCellSelection, separate from QDbCellSelection.Empty
-        ' and carrying the reference text. EmptyInstance and PropertyParent hand out this object,
-        ' so type checks on it see a selection cell.
-        Empty = New QDbCellSelection
+        ' The reference-cell template is a QDbCellReference carrying the reference text.
+        ' EmptyInstance and PropertyParent hand out this object.
+        Empty = New QDbCellReference
         '... Initialize Property Values
         Empty.Name.Value = ""
         Empty.Text.Value = QDgGlobal.TextPool("241", "New cell reference") 'New cell reference
