@@ -128,8 +128,8 @@ Friend Class QDbCellSelection
         Me.pElementSubType = QDeElementType.Cell
 
         Me.pIconId = QDgConstants.IconId.StructureMemberSelection
-        ' A selection cell needs only the cell table.
-        Me.pRequiredTables = QueryTableName.d_RSZ_X_CEL
+        ' A selection cell needs the cell table in addition to the base tables.
+        Me.pRequiredTables = Me.pRequiredTables Or QueryTableName.d_RSZ_X_CEL
 
     End Sub
 
