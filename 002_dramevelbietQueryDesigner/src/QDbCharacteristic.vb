@@ -710,7 +710,7 @@ Friend Class QDbCharacteristic
           cResult = QDgGlobal.TextPool("172", "Characteristic")
         Case QDeDescriptionType.TaskBarDetails
           cResult = MyBase.Description(iDescriptionType)
-          If Not BaseCharacteristic Is Me Then
+          If Not IsBaseCharacteristic Then
             ' Referenced characteristics add the base's name and text to the task bar details.
             cResult = cResult & QDgGlobal.TextPool("075", "Based on:") & vbCrLf & BaseCharacteristic.Description(QDeDescriptionType.TaskBarNameAndText)
           End If
