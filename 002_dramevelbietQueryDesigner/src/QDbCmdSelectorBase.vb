@@ -499,7 +499,7 @@ Friend Class QDbCommandSelectHierarchyForVar
                     mSelectorLine.HierVersion = QDgGlobal.GetValue(mRange.Hierarchy.Version)
                     mSelectorLine.HierVersionFlag = QDgGlobal.GetValueFlag(mRange.Hierarchy.Version)
 
-                    If Me.pHierarchy.Version IsNot Nothing Then
+                    If mRange.Hierarchy.Version IsNot Nothing Then
                         mSelectorLine.HierVersionExt = mRange.Hierarchy.Version.Name
                         mSelectorLine.HierVersionText = mRange.Hierarchy.Version.Name
                     End If
