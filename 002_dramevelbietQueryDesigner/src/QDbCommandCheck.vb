@@ -49,6 +49,7 @@ Friend Class QDbCommandCheck
             CurrentCommandManager.DoViewCommand( _
                 QDeAreaType.Message, _
                 QDeViewOpenMode.Open)
+            Return True
         End If
     End Function
 
