@@ -60,6 +60,7 @@ Friend Class QDbCommandConstantSelection
                 End If
             End If
         Next currentView
+        Return True
     End Function
 
     ''' <summary>
