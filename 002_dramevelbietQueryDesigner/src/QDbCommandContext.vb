@@ -141,10 +141,15 @@ Class QDbCommandContext
     Public Function IsEqualTo(ByVal iCommandContext As QDbCommandContext) As Boolean
         If Not iCommandContext Is Nothing Then
             If Me.ViewsCount = iCommandContext.ViewsCount Then
-                ' The counts must match and the first views must be the very same instance;
-                ' other views are not compared. Any other path returns False, the Boolean
+                ' The counts must match and the views at each position must be the very same
+                ' instances. Any other path returns False, the Boolean
                 ' default.
-                Return Me.FirstView Is iCommandContext.FirstView
+                For i As Integer = 0 To Me.ViewsCount - 1
+                    If Not CType(Me.Views(i), IQDView) Is CType(iCommandContext.Views(i), IQDView) Then
+                        Return False
+                    End If
+                Next
+                Return True
             End If
         End If
     End Function
@@ -156,6 +161,9 @@ Class QDbCommandContext
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function Contains(ByVal iDisplayable As IQDDisplayable) As Boolean
+        If Views Is Nothing Then
+            Return False
+        End If
         For Each view As IQDView In Views
             ' A match is by model object identity, not by view, so any view of the same
             ' displayable counts.
@@ -166,6 +174,9 @@ Class QDbCommandContext
     End Function
 
     Public Function Contains(ByVal iView As IQDView) As Boolean
+        If Views Is Nothing Then
+            Return False
+        End If
         For Each view As IQDView In Views
             If view Is iView Then
                 ' The loop goes on after a match; the result stays True once set and is
