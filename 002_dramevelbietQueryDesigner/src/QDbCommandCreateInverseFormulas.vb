@@ -50,7 +50,9 @@ Friend Class QDbCommandCreateInverseFormulas
             'Call overloaded function so that we can see if we automatically created
             'inverse formula with new function .
             OriginalFormula.CreateInverseFormula(CurrentCommandContext.AreaType)
+            Return True
         End If
+        Return False
     End Function
 
     ''' <summary>
