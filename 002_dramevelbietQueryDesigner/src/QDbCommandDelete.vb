@@ -151,6 +151,7 @@ Friend Class QDbCommandDelete
                         element.Text.ValueResolvedPlain)
                     If Not whereUsedInitialized Then
                         QDbWhereUsedManager.InitWhereUsed(True)
+                        whereUsedInitialized = True
                     End If
                     QDbWhereUsedManager.AddDeleteInfo(element, whereUsed)
                     ' whereUsed is cleared after its entries are handed over, so the next
