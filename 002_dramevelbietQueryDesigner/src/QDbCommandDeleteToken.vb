@@ -99,6 +99,7 @@ Friend Class QDbCommandDeleteToken
                 Else
                     If formula.Tokens.Contains(currentToken) Then
                         formula.Tokens.Remove(currentToken)
+                        DeleteReference(currentToken, formula)
                         currentTokenIndex -= 1
                     End If
                     ' A regular token takes its attached empty token with it; the index then
