@@ -72,6 +72,7 @@ Class QDbCommandExpand
     Protected Function ExecuteSync() As Boolean
         Dim lViewNode As QDbViewNode
         Dim lModelObject As Object
+        Dim lLoadNodes As New List(Of QDbViewNode)
 
         ' With no views, nothing is expanded, but command states are still refreshed below.
         If ViewsCount > 0 Then
@@ -97,13 +98,17 @@ Class QDbCommandExpand
                 ' expand
                 lModelObject = lViewNode.ModelObject
                 If TypeOf lModelObject Is IQDLoadOnDemand Then
-                    ' GetValues reads Me.View, not lViewNode, and finishes through OutputData,
-                    ' so command states are updated and postprocessing runs once per call.
-                    GetValues()
+                    ' Loaded together after the loop and finished through OutputData, so
+                    ' command states are updated and postprocessing runs once per execution.
+                    lLoadNodes.Add(lViewNode)
                 End If
 
 
             Next
+        End If
+
+        If lLoadNodes.Count > 0 Then
+            GetValuesOf(lLoadNodes)
         End If
 
         If CurrentCommandManager IsNot Nothing Then
@@ -124,6 +129,7 @@ Class QDbCommandExpand
     Protected Function ExecuteAsync() As Boolean
         Dim lViewNode As QDbViewNode
         Dim lModelObject As Object
+        Dim lLoadNodes As New List(Of QDbViewNode)
         lViewNode = Me.View
         mTree = lViewNode.Tree
 
@@ -140,16 +146,19 @@ Class QDbCommandExpand
 
                 lModelObject = lViewNode.ModelObject
                 If TypeOf lModelObject Is IQDLoadOnDemand Then
-                    ' One thread is started per load-on-demand node, and the field keeps only
-                    ' the last one started.
-                    mGetDataThread = New Threading.Thread(AddressOf GetValues)
-                    mGetDataThread.Name = "GetValues"
-                    mGetDataThread.Start()
-                    ' Sleep(0) gives up the rest of the time slice so the new worker can begin
-                    ' before the loop goes on.
-                    Threading.Thread.Sleep(0)
+                    lLoadNodes.Add(lViewNode)
                 End If
             Next
+        End If
+
+        If lLoadNodes.Count > 0 Then
+            ' One thread loads all load-on-demand nodes in turn.
+            mGetDataThread = New Threading.Thread(New Threading.ParameterizedThreadStart(AddressOf GetValuesOf))
+            mGetDataThread.Name = "GetValues"
+            mGetDataThread.Start(lLoadNodes)
+            ' Sleep(0) gives up the rest of the time slice so the new worker can begin
+            ' before the method returns.
+            Threading.Thread.Sleep(0)
         End If
 
         Return True
@@ -180,6 +189,27 @@ Class QDbCommandExpand
         Me.OutputData()
 
     End Sub
+
+    Private Sub GetValuesOf(ByVal iViewNodes As Object)
+        Dim lChanged As Boolean = False
+        For Each lViewNode As QDbViewNode In CType(iViewNodes, List(Of QDbViewNode))
+            If LoadValues(lViewNode) Then
+                lChanged = True
+            End If
+        Next
+        pIsChanging = lChanged
+        Me.OutputData()
+    End Sub
+
+    Private Function LoadValues(ByVal iViewNode As QDbViewNode) As Boolean
+        Dim lChanged As Boolean = False
+        If TypeOf iViewNode.ModelObject Is IQDLoadOnDemand Then
+            Dim lModel As IQDLoadOnDemand = CType(iViewNode.ModelObject, IQDLoadOnDemand)
+            Dim lLoadedBefore As Boolean = lModel.Loaded
+            lChanged = lModel.GetValues(False) AndAlso Not lLoadedBefore
+        End If
+        Return lChanged
+    End Function
 
     Protected Sub OutputData()
         Dim lViewNode As QDbViewNode
