@@ -65,7 +65,7 @@ Class QDbCommandInverseFormulaDown
 
             ' The item at lIndex+1 must exist. UpdateVisibleState disables the command when
             ' any selected formula is already last.
-            If lIndex < lInverseFormula.Group.Count Then
+            If lIndex < lInverseFormula.Group.Count - 1 Then
 
                 ' move formula to new NewIndex in collection
                 lListIndex = lInverseFormula.GroupIndexOf(CType(lElement.Item(lIndex + 1), IQDFormulaInverse))
@@ -95,6 +95,7 @@ Class QDbCommandInverseFormulaDown
             End If
         End If
 
+        Return lDoIt
     End Function
 #End Region
 
