@@ -565,6 +565,7 @@ Friend Class QDbCommandPredefinedDefault : Inherits QDbCommandBase
 		DoDocking(lMain)
 		'Set the color scheme
 		lMain.InitDockingPostprocessing()
+		lReturnValue = True
 		Return lReturnValue
 	End Function
 
