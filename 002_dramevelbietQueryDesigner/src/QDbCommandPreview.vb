@@ -74,6 +74,7 @@ Friend Class QDbCommandPreview
         If lExecute AndAlso Not Me.CurrentQuery.IsNew AndAlso lDialogResult <> Windows.Forms.DialogResult.Cancel Then
             CallUrl()
         End If
+        Return lExecute
     End Function
 
 
