@@ -200,9 +200,10 @@ Friend Class QDbCommandRemoveModelObject
                         If Not lResult AndAlso Not lWhereUsedCollect Is Nothing Then
                             If Not lWhereUsedStarted Then
                                 QDbWhereUsedManager.InitWhereUsed(lDeleteStarted)
+                                lWhereUsedStarted = True
                             End If
                             QDbWhereUsedManager.AddDeleteInfo(lElement, lWhereUsedCollect)
-                            lDoDisplay = (lWhereUsedCollect.Count > 0)
+                            lDoDisplay = lDoDisplay OrElse (lWhereUsedCollect.Count > 0)
                             ' The collection is cleared so the next refused element does not
                             ' add these usages again.
                             lWhereUsedCollect.Clear()
