@@ -129,34 +129,38 @@ Friend Class QDbCommandSaveAsElement
                     Else
                         lSavedElement = lSaveAsElement
                     End If
-                    lSavedElement.InfoProvider = ApplicationData.InfoProvider
-                    ' The old name and text are kept to roll back the rename if the save
-                    ' fails.
-                    lNameBefore = lSavedElement.Name.Value
-                    lTextBefore = lSavedElement.Text.Value
-                    lSavedElement.Name.Value = lText
-                    lSavedElement.Name.Message = Nothing
-                    lSavedElement.Text.Value = lName
-                    QDgGlobal.DoEvents()
-                    If Not lCopyInfo Is Nothing Then
-                        'resolve reusable, filter elements
-                        lSaveAsElement.Exchange(lSavedElement, lCopyInfo)
-                    End If
-                    ' The overload defined below does the follow-up for queries, structures
-                    ' and filters.
-                    lSuccess1 = Me.Save(lSaveAsElement, lSavedElement)
-                    If lSuccess1 Then
-                        ' After a successful save, the context moves to the saved element.
-                        pCustomCommandContext = CalculateContext(lSavedElement)
+                    If lSavedElement Is Nothing Then
+                        lSuccess1 = False
                     Else
-                        ' On failure the exchange is reversed with the inverted copy info, and
-                        ' the old name and text are restored.
+                        lSavedElement.InfoProvider = ApplicationData.InfoProvider
+                        ' The old name and text are kept to roll back the rename if the save
+                        ' fails.
+                        lNameBefore = lSavedElement.Name.Value
+                        lTextBefore = lSavedElement.Text.Value
+                        lSavedElement.Name.Value = lText
+                        lSavedElement.Name.Message = Nothing
+                        lSavedElement.Text.Value = lName
+                        QDgGlobal.DoEvents()
                         If Not lCopyInfo Is Nothing Then
-                            'undo the exchange
-                            lSavedElement.Exchange(lSaveAsElement, lCopyInfo.Invert)
+                            'resolve reusable, filter elements
+                            lSaveAsElement.Exchange(lSavedElement, lCopyInfo)
                         End If
-                        lSavedElement.Name.Value = lNameBefore
-                        lSavedElement.Text.Value = lTextBefore
+                        ' The overload defined below does the follow-up for queries, structures
+                        ' and filters.
+                        lSuccess1 = Me.Save(lSaveAsElement, lSavedElement)
+                        If lSuccess1 Then
+                            ' After a successful save, the context moves to the saved element.
+                            pCustomCommandContext = CalculateContext(lSavedElement)
+                        Else
+                            ' On failure the exchange is reversed with the inverted copy info, and
+                            ' the old name and text are restored.
+                            If Not lCopyInfo Is Nothing Then
+                                'undo the exchange
+                                lSavedElement.Exchange(lSaveAsElement, lCopyInfo.Invert)
+                            End If
+                            lSavedElement.Name.Value = lNameBefore
+                            lSavedElement.Text.Value = lTextBefore
+                        End If
                     End If
                 End If
             End If
@@ -182,7 +186,7 @@ Friend Class QDbCommandSaveAsElement
     Protected Overridable Overloads Function Save(ByVal iOriginalElement As QDbElement, ByVal iSaveElement As QDbElement) As Boolean
         Dim lResult As Boolean
         ' A nested call while a save is running saves nothing and returns False. The flag is
-        ' cleared on every exit, including that nested case.
+        ' cleared only when the save that set it finishes.
         If Not QDbCommandSave.mIsSaving Then
             QDbCommandSave.mIsSaving = True
             lResult = MyBase.Save(iSaveElement, False)
@@ -230,8 +234,8 @@ Friend Class QDbCommandSaveAsElement
                 ' The success message is shown only after the save and its follow-up are done.
                 MessageSuccessfulSave(iSaveElement)
             End If
+            QDbCommandSave.mIsSaving = False
         End If
-        QDbCommandSave.mIsSaving = False
         Return lResult
     End Function
 
