@@ -174,8 +174,9 @@ Friend Class QDbCommandSaveElement
                 MessageBoxOptions.DefaultDesktopOnly)
         End If
         If result = DialogResult.Yes Then
-            ' This iterates a copy of the collection. Each pass overwrites retvValue, so only
-            ' the last element's outcome is returned.
+            ' This iterates a copy of the collection. The command returns True only if every
+            ' element was saved.
+            Dim allSaved As Boolean = True
             For Each element As QDbElement In modifiedReusables.ToArray()
                 If element.Reusable AndAlso Not element.IsNew Then
                     retvValue = Save(element, True)
@@ -196,7 +197,9 @@ Friend Class QDbCommandSaveElement
                         element.RequestAccessLevel(QDeAccess.Edit)
                     End If
                 End If
+                allSaved = allSaved AndAlso retvValue
             Next
+            retvValue = retvValue AndAlso allSaved
         End If
         Return retvValue
     End Function
