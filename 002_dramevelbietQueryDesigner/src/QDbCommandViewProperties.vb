@@ -14,7 +14,7 @@ Friend Class QDbCommandViewProperties
         MyBase.New(iCommand)
     End Sub
     Protected Overrides Function ExecuteCommand() As Boolean
-        MyBase.ExecuteCommand()
+        Return MyBase.ExecuteCommand()
 
     End Function
 
