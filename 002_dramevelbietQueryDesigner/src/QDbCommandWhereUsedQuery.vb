@@ -29,6 +29,7 @@ Friend Class QDbCommandWhereUsedQuery
             QDbWhereUsedManager.ExternalReferences.AddElementInfo(lQuery, True)
             QDbWhereUsedManager.Display(MainWindow)
             CurrentCommandManager.DoViewCommand(QDeAreaType.WhereUsedInfo, QDeViewOpenMode.Open)
+            Return True
         End If
     End Function
 
