@@ -157,6 +157,7 @@ Friend Class QDbCondition
                     SelectLine = SelectLine + 1
                 Next
         End Select
+        Return (RV)
 	End Function
 
 	Private Function ToTable(ByVal isSelect As Communication.RZX0.RSZ_X_SELECT, _
