@@ -363,6 +363,8 @@ Friend Class QDbCondition
                     "unknown characteristic assignment", "")
         End Select
 
+        Return lSuccess
+
     End Function
 
     '--------------------------------------------------- QDbCondition.ToTable -
