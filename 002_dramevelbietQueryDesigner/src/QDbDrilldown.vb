@@ -1082,7 +1082,7 @@ Friend Class QDbDrilldown
                         If lQuery IsNot Nothing Then
                             For Each lCondition As QDbCondition In lQuery.Conditions.Using
                                 If lCondition.Characteristics.Contains(Me.Characteristic) AndAlso Not iDeleteList.Contains(lCondition) Then
-                                    cWhereUsed.Add(Me.PropertyProvider, QDeWhereUsedType.UsingNodeInternal)
+                                    cWhereUsed.Add(lCondition, QDeWhereUsedType.UsingNodeInternal)
                                     lContinue = False
                                 End If
                             Next lCondition
@@ -1233,6 +1233,7 @@ Friend Class QDbDrilldown
                 If lRange.Hierarchy.IsHierarchy AndAlso Not lRange.Hierarchy.HierarchyIsVariable Then
                     If lHierarchyActive <> "" Then
                         lContinue = (lHierarchyActive = lRange.Hierarchy.Key)
+                        If Not lContinue Then Exit For
                     ElseIf lNameActive <> "" Then
                         lContinue = False
                         Exit For
@@ -1436,7 +1437,7 @@ Friend Class QDbDrilldown
             ' as 103.
             If QDgGlobal.TypeChecks.IsDrilldown(Me) Then
                 If Not Me.IsEmpty.IsDefault Then
-                    lVersion = Math.Max(102, 100)
+                    lVersion = Math.Max(lVersion, 102)
                 End If
                 If Not Me.F4QueryExec.IsDefault Then
                     lVersion = Math.Max(lVersion, 102)
