@@ -969,11 +969,13 @@ Partial Friend MustInherit Class QDbElement
                     "- Unknown Element-Type: " & iElementType.ToString)
         End Select
 
-        Trace.Assert(Not iElement Is Nothing, QDgGlobal.DisplayClassAndMethod() & _
+        Trace.Assert((Not iElement Is Nothing) OrElse (iElementType = QDeElementType.FlatMode), QDgGlobal.DisplayClassAndMethod() & _
                 "- Element not found")
 
         ' The directory uid is set on the new element whichever Create path was taken.
-        iElement.Uid = isEltDir.ELTUID
+        If Not iElement Is Nothing Then
+            iElement.Uid = isEltDir.ELTUID
+        End If
 
         Return iElement
 
@@ -1015,11 +1017,13 @@ Partial Friend MustInherit Class QDbElement
             ' Create new element according to isEltDir and initialize with values of isEltDir
 
             cElement = Create(isEltDir, iTables)
-            ' The loaded-table mask starts at zero, and each FromTable override adds its table's
-            ' flag. IsInconsistent afterwards reflects exactly the tables this load delivered.
-            cElement.pLoadedTables = CType(0, QueryTableName)
+            If Not cElement Is Nothing Then
+                ' The loaded-table mask starts at zero, and each FromTable override adds its table's
+                ' flag. IsInconsistent afterwards reflects exactly the tables this load delivered.
+                cElement.pLoadedTables = CType(0, QueryTableName)
 
-            iCreated.Add(cElement, False)
+                iCreated.Add(cElement, False)
+            End If
 
         Next
 
@@ -1305,9 +1309,11 @@ Partial Friend MustInherit Class QDbElement
             ' Only the directory pass calls BeginInit. Every other table is therefore read while
             ' the element is initializing, when ElementChanged is held back and UsingRefresh does
             ' nothing. The matching EndInit runs in the last loop.
-            Call ElementLookup(isEltDir.ELTUID, ceElement, iElements)
-            ceElement.BeginInit()
-            ceElement.FromTable(isEltDir, iElements)
+            If QDgEnum.ToElementType(isEltDir.DEFTP) <> QDeElementType.FlatMode Then
+                Call ElementLookup(isEltDir.ELTUID, ceElement, iElements)
+                ceElement.BeginInit()
+                ceElement.FromTable(isEltDir, iElements)
+            End If
         Next
 
         For Each isCompDir In itCompDir
@@ -1431,9 +1437,11 @@ Partial Friend MustInherit Class QDbElement
         ' afterwards, so neither filling from tables nor that refresh leaves the element marked
         ' changed. Clearing also resets the flags of its usings.
         For Each isEltDir In itEltDir
-            Call ElementLookup(isEltDir.ELTUID, ceElement, iElements)
-            ceElement.EndInit()
-            ceElement.Changed = False
+            If QDgEnum.ToElementType(isEltDir.DEFTP) <> QDeElementType.FlatMode Then
+                Call ElementLookup(isEltDir.ELTUID, ceElement, iElements)
+                ceElement.EndInit()
+                ceElement.Changed = False
+            End If
         Next
 
     End Sub
@@ -2722,6 +2730,8 @@ Partial Friend MustInherit Class QDbElement
             ' Me comes first, followed by its usings depth-first, and an element reached along
             ' several paths appears once.
             cElements.Add(Me, False)
+        Else
+            Exit Sub
         End If
 
         Dim iElement As QDbElement
@@ -2787,6 +2797,7 @@ Partial Friend MustInherit Class QDbElement
             ' index.
             Me.UsingAdd(iElementNew)
             Me.UsingIndexOf(iElementNew) = iIndex
+            UsingReplace = True
 
         End If
 

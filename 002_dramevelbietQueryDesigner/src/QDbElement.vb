@@ -2384,6 +2384,8 @@ Imports Syncfusion.Windows.Forms.Grid
     Protected Overridable Sub UsingDeep(ByVal cElements As QDcElement)
         If Not cElements.Contains(Me) Then
             cElements.Add(Me, False)
+        Else
+            Exit Sub
         End If
         For Each uElement As QDbElement In [Using].ToArray()
             If Not (TypeOf Me Is QDbQuery) OrElse Not (TypeOf uElement Is QDbAreaQueryVariable) Then
@@ -2434,6 +2436,7 @@ Imports Syncfusion.Windows.Forms.Grid
             UsingRemove(iElementOld)
             UsingAdd(iElementNew)
             UsingIndexOf(iElementNew) = uIndex
+            Return True
         End If
         Return False
     End Function
