@@ -204,6 +204,8 @@ Imports Syncfusion.Windows.Forms.Grid
         MyBase.OnRedisplayNecessary(iEventArgs)
         If Not Initializing Then
             RaiseEvent ElementChanged(Me, iEventArgs)
+        Else
+            mElementChangedDeferred = True
         End If
     End Sub
 
