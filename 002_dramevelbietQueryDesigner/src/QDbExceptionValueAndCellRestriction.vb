@@ -275,7 +275,8 @@ Class QDbExceptionCellRestriction
         MyBase.ElementsGet(cElements, iType)
         ' The base call collected the base-class low and high values. This adds the
         ' cell-restriction low, which lives in a different field.
-        If TypeOf LowCellRestriction.Value Is QDbElement Then
+        If TypeOf LowCellRestriction.Value Is QDbElement AndAlso _
+           QDgGlobal.TypeChecks.IsType(LowCellRestriction.Value, iType, True) Then
             Call cElements.Add(DirectCast(LowCellRestriction.Value, QDbElement), True)
         End If
 
@@ -286,7 +287,8 @@ Class QDbExceptionCellRestriction
             lSheet = DirectCast(lParent, QDbQuery)
             If Not Characteristic Is Nothing AndAlso Not Characteristic.Value Is Nothing Then
                 lDrilldown = lSheet.Sheet.FindDrilldown(Characteristic.Value)
-                If Not lDrilldown Is Nothing Then
+                If Not lDrilldown Is Nothing AndAlso _
+                   QDgGlobal.TypeChecks.IsType(lDrilldown, iType, True) Then
                     Call cElements.Add(lDrilldown, True)
                 End If
             End If
