@@ -514,7 +514,7 @@ Friend Class QDbException
             AndAlso restictionItem.Characteristic.Value <> "" Then
                 lCharacteristic = QDbCharacteristic.Create(restictionItem.Characteristic.Value)
                 drillDown = query.Sheet.FindDrilldown(lCharacteristic)
-                If drillDown IsNot Nothing AndAlso Not [Using].Contains(lCharacteristic) Then
+                If drillDown IsNot Nothing AndAlso Not [Using].Contains(drillDown) Then
                     UsingAdd(drillDown)
                 End If
             End If
@@ -1051,7 +1051,7 @@ Friend Class QDbException
         AndAlso mEditedExceptionCellRestriction.Characteristic.Value <> "" Then
             lCharacteristic = QDbCharacteristic.Create(mEditedExceptionCellRestriction.Characteristic.Value)
             lDrillDown = lQuery.Sheet.FindDrilldown(lCharacteristic)
-            If Not lDrillDown Is Nothing AndAlso Not [Using].Contains(lCharacteristic) Then
+            If Not lDrillDown Is Nothing AndAlso Not [Using].Contains(lDrillDown) Then
                 UsingAdd(lDrillDown)
             End If
         End If
