@@ -729,6 +729,8 @@ Friend Class QDbException ' aka calculated key figure
                     End If
                 ElseIf mDisplayOnDataCellsStructure2.Value = "ALL" Then
                     If ToTable(lRangeLine, iToTableInfo, lSecondStructure, lEnum, lFactor) Then
+                        lRangeLine.HIGH = "ALL"
+                        lRangeLine.HIGHFLAG = QDgEnum.ToAbap(QDeLowHighFlag.Constant)
                         itRange.Add(lRangeLine)
                     End If
                 ElseIf mDisplayOnDataCellsStructure2.Value = "SELECTED" Then   '$$ means All for not displayed structure
