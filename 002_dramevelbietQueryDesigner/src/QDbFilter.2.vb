@@ -514,9 +514,9 @@ Friend Class QDbFilter
 
         MyBase.OnIsDisposing(iEventArgs)
 
-        ' The parent must be a QDbFilter here; it drops this sub-filter and clears its provider
+        ' When the parent is a QDbFilter, it drops this sub-filter and clears its provider
         ' links.
-        If Me.Reusable AndAlso iEventArgs.RemoveModelObjectOnly Then
+        If Me.Reusable AndAlso iEventArgs.RemoveModelObjectOnly AndAlso TypeOf Me.Parent() Is QDbFilter Then
             sFilter = CType(Me.Parent(), QDbFilter)
             sFilter.RemoveFilter(Me)
         End If
