@@ -1242,7 +1242,6 @@ Friend Class QDbFilter
         ' drilldown that exists.
         If Not lQueryDrilldown Is Nothing Then
           lQueryDrilldown.ResolveProperties(lFilterDrilldown)
-        End If
 
         'copy all ranges into space selection lines
         For Each lFilterSelectionLine In lFilterDrilldown.SelectionLinesSpace
@@ -1262,6 +1261,7 @@ Friend Class QDbFilter
             End If
           End While
         Next lFilterSelectionLine
+        End If
 
         ' Refreshing pulls in the texts and attributes that came with the moved ranges.
         If Not lQueryDrilldown Is Nothing Then
