@@ -719,13 +719,12 @@ Partial Friend MustInherit Class QDbFormula
                     If Not lOperator.Hidden Then
                         lViewChild = CType(lOperator.ToDisplayViewGet(iDisplayContext, ""), QDbViewNode)
                         lToDisplayResult = lOperator.ToDisplayHeader(lViewChild, iDisplayContext)
-                        If lToDisplayResult = QDeToDisplayResult.Display Then
-                            cView.Add(lViewChild, -1)
-                        ElseIf lToDisplayResult = QDeToDisplayResult.Dispose Then
+                        If lToDisplayResult = QDeToDisplayResult.Dispose Then
                             lViewChild.Dispose()
+                        Else
+                            lViewChild.IconId = QDgConstants.IconId.Value
+                            lViewParent.Add(lViewChild, -1)
                         End If
-                        lViewChild.IconId = QDgConstants.IconId.Value
-                        lViewParent.Add(lViewChild, -1)
                     End If
                 Next lOperator
             Else
