@@ -963,8 +963,10 @@ Friend MustInherit Class QDbFormula
                                     lTreeNodeOperator.Dispose()
                                 End If
 
-                                lTreeNodeOperator.IconId = QDgConstants.IconId.Value
-                                lTreeNodeParent.Add(lTreeNodeOperator, -1)
+                                If lResult <> QDeToDisplayResult.Dispose Then
+                                    lTreeNodeOperator.IconId = QDgConstants.IconId.Value
+                                    lTreeNodeParent.Add(lTreeNodeOperator, -1)
+                                End If
                             End If
                         End If
                     Next
