@@ -395,7 +395,7 @@ Friend Class QDbFormulaLine
                      Not iIsFirstOperand AndAlso Not iPreviousOperator.Associative) OrElse _
                     (";==;>=;<=;<>;AND;OR;NOT;XOR".IndexOf(newOperator.Name) > 0)
             End If
-            If ret Then
+            If ret AndAlso Not newOperator.IsFunction Then
                 oToken = New QDbFormulaTokenBracketOpen
                 oToken.Tokens = eTokenList
                 eTokenList.Add(oToken)
