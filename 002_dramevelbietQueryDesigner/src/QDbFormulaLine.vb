@@ -610,6 +610,7 @@ Partial Friend Class QDbFormulaLine
             lTokenEmpty.Tokens = eTokenList
             eTokenList.Add(lTokenEmpty)
         End If
+        Return True
     End Function
 #End Region
 
