@@ -363,7 +363,7 @@ Friend Class QDbFormulaToken
                     If lTokensTemp.Count > 0 Then
                         lTokenNew = MeltTokens(lTokensTemp, True)
                         lTokensDst.Add(lTokenNew)
-                        lTokensTemp.Clear()
+                        lTokensTemp = New QDcFormulaToken(QDgGlobal.DisplayClassAndMethod)
                     End If
                     lTokenNew = New QDbFormulaToken(lTokenItem.ModelObject)
                     lTokenNew.Tokens = lTokensDst
