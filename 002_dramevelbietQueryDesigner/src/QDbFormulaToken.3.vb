@@ -60,7 +60,7 @@ Friend MustInherit Class QDbGroup
             If cDrilldown Is Nothing Then
                 'Try in related groups
                 For Each iGroup As QDbGroup In RelatedGroups()
-                    cDrilldown = iGroup.CreateDrilldown(iCharacteristic, iType)
+                    cDrilldown = iGroup.FindOwnDrilldown(iCharacteristic)
                     If cDrilldown IsNot Nothing Then
                         Exit For
                     End If
@@ -78,6 +78,18 @@ Friend MustInherit Class QDbGroup
         End If
 
         Return cDrilldown
+    End Function
+
+    Private Function FindOwnDrilldown(ByVal iCharacteristic As QDbCharacteristic) As QDbDrilldown
+        For Each iElement As QDbElement In [Using]
+            If TypeOf iElement Is QDbArea Then
+                Dim cFound As QDbDrilldown = CType(iElement, QDbArea).FindDrilldown(iCharacteristic)
+                If cFound IsNot Nothing Then
+                    Return cFound
+                End If
+            End If
+        Next
+        Return Nothing
     End Function
 
     ''' <summary>
@@ -417,7 +429,7 @@ Friend Class QDbFormulaToken
                         'Treat values found so far
                         cNewToken = MeltTokens(cTokens, True)
                         cTokensResult.Add(cNewToken)
-                        cTokens.Clear()
+                        cTokens = New QDcFormulaToken(QDgGlobal.DisplayClassAndMethod)
                     End If
                     cNewToken = New QDbFormulaToken(cToken.ModelObject)
                     cNewToken.Tokens = cTokensResult

@@ -332,7 +332,7 @@ Friend Class QDbFormulaToken
                     If FTokens.Count > 0 Then
                         aNewToken = MeltTokens(FTokens, True)
                         FTs.Add(aNewToken)
-                        FTokens.Clear()
+                        FTokens = New QDcFormulaToken(QDgGlobal.DisplayClassAndMethod)
                     End If
                     'also for values new FormulaToken is necessary, because the values
                     'state is changed back and forth, pointing to constants or variables or infoobjects (INT)
