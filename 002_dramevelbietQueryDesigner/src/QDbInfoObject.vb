@@ -42,7 +42,7 @@ Friend MustInherit Class QDbInfoObject
                 Case QDeInfoObjectType.Attribute
                     Debugger.Break()
                 Case Else
-                    dramevel.bi.et.common.appl.Log.Trace.Assert(True, "No iInfoObjectType")
+                    dramevel.bi.et.common.appl.Log.Trace.Assert(False, "No iInfoObjectType")
             End Select
 
             ' Name and type are set after the subclass Create, overriding whatever it set.
