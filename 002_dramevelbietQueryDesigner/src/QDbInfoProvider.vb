@@ -117,13 +117,16 @@ Friend Class QDbInfoProvider
         ' Redisplay stays blocked while loading so the tree is not redrawn for each collection
         ' change.
         QDbViewManager.RedisplayBlock()
-        Create = Create(iInfoProviderName)
-        ' Loads when asked to and either ForceLoad is set or this instance was never loaded
-        ' successfully; with iLoadOnDemand False the returned provider may still be empty.
-        If iLoadOnDemand AndAlso (msForceLoad OrElse Not Create.IsLoaded) Then
-            Create.Load()
-        End If
-        QDbViewManager.RedisplayUnblock()
+        Try
+            Create = Create(iInfoProviderName)
+            ' Loads when asked to and either ForceLoad is set or this instance was never loaded
+            ' successfully; with iLoadOnDemand False the returned provider may still be empty.
+            If iLoadOnDemand AndAlso (msForceLoad OrElse Not Create.IsLoaded) Then
+                Create.Load()
+            End If
+        Finally
+            QDbViewManager.RedisplayUnblock()
+        End Try
     End Function
     ''' <summary>
     ''' The server type code is mapped to the enum before the object is created.
@@ -392,8 +395,13 @@ Friend Class QDbInfoProvider
         If iReload OrElse Not mFilterAll.Loaded Then
             lElements = QDbFilter.Load(Me)
             If lElements IsNot Nothing Then
-                GetSelectionObjects = mStructuresKeyfigure.GetStructures(lElements, True, iReload)
-                GetSelectionObjects = GetSelectionObjects And mStructuresNormal.GetStructures(lElements, False, iReload)
+                If iReload Then
+                    mFilterAll.Clear()
+                End If
+                mFilterAll.AddRange(lElements, True)
+                mFilterAll.Loaded = True
+                GetSelectionObjects = True
+                lElements.Dispose()
             End If
         End If
     End Function
