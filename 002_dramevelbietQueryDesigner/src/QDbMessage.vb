@@ -681,7 +681,7 @@ Partial Friend Class QDbMessage
                         lResult = lView
                     End If
                 Case QDeAreaType.Filter, QDeAreaType.FilterSpace, QDeAreaType.FilterState
-                    If aType = Me.AreaType Then
+                    If aType = Me.AreaType AndAlso lSortValue < 75 Then
                         lSortValue = 75
                         lResult = lView
                     End If
