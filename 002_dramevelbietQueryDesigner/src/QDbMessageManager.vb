@@ -377,7 +377,7 @@ Partial Friend Class QDbMessageManager
                     iErrorList.Add(QDbElement, QDeAreaType.Nil, QDeMessageType.Error, 9, QDbElement.Text.ValueResolvedPlain, "", "", "")
                 End If
                 If f.IsCorrupt Then
-                    If TypeOf f Is QDbCalculatedKeyfigure Then TextBuffer = "Calculated Key Figure"
+                    If TypeOf f Is QDbCalculatedKeyfigure Then TextBuffer = "Calculated Key Figure" Else TextBuffer = "Formula"
                     iErrorList.Add(QDbElement, QDeAreaType.Nil, QDeMessageType.Error, 23, TextBuffer, QDbElement.Text.ValueResolvedPlain, "", "")
                 End If
             End If
@@ -432,7 +432,7 @@ Partial Friend Class QDbMessageManager
                     iErrorList.Add(m1, True)
                 End If
                 If Not c.CheckValues Then
-                    Dim m2 As New QDbMessage(c, CType(c, QDbSelection).Text, QDeAreaType.Exception, QDeMessageType.Error, 47, _
+                    Dim m2 As New QDbMessage(c, CType(c, QDbSelection).Text, QDeAreaType.Condition, QDeMessageType.Error, 47, _
                                              e(QDeDescriptionType.ObjectName), e.Text.ValueResolvedPlain, "", "")
                     CType(c, QDbSelection).Text.Message = m2
                     iErrorList.Add(m2, True)
@@ -491,8 +491,8 @@ Partial Friend Class QDbMessageManager
                     iErrorList.Add(e, QDeAreaType.Nil, QDeMessageType.Error, 985, e(QDeDescriptionType.ObjectName), e(QDeDescriptionType.Text), "", "")
                 End If
             End If
-            ' External cells skip both the duplicate test and the usage test.
-            If Cell.CellType <> QDeCellType.External Then
+            ' External cells, and cells with a missing coordinate, skip both the duplicate test and the usage test.
+            If Cell.CellType <> QDeCellType.External AndAlso Not Cell.Coordinate1 Is Nothing AndAlso Not Cell.Coordinate2 Is Nothing Then
                 t1 = Cell.Coordinate1
                 t2 = Cell.Coordinate2
                 key = t1.Uid & t2.Uid
@@ -679,18 +679,18 @@ Partial Friend Class QDbMessageManager
         End If
         If Not Variable.CheckOffsetStart Then
             M = New QDbMessage(Variable, Variable.OffsetStart, QDeAreaType.InfoProvider, QDeMessageType.Error, 34, QDgGlobal.TextPool("527", "Offset Start"), iElement(QDeDescriptionType.ObjectName), Variable.Name.Value, "")
-            Variable.TextLength.Message = M
+            Variable.OffsetStart.Message = M
             iErrorList.Add(M, True)
         End If
         If Not Variable.CheckOffsetLength Then
             M = New QDbMessage(Variable, Variable.OffsetLength, QDeAreaType.InfoProvider, QDeMessageType.Error, 34, QDgGlobal.TextPool("528", "Offset Length"), iElement(QDeDescriptionType.ObjectName), Variable.Name.Value, "")
-            Variable.TextLength.Message = M
+            Variable.OffsetLength.Message = M
             iErrorList.Add(M, True)
         End If
 
         If Not Variable.CheckDefaultValueText Then
             M = New QDbMessage(Variable, Variable.StandardValueText, QDeAreaType.InfoProvider, QDeMessageType.Warning, 36, Variable.StandardValueText.Value, iElement(QDeDescriptionType.ObjectName), Variable.Name.Value, "")
-            Variable.TextLength.Message = M
+            Variable.StandardValueText.Message = M
             iErrorList.Add(M, True)
         End If
 
@@ -699,7 +699,7 @@ Partial Friend Class QDbMessageManager
         If Not Variable.CheckPersonalizationVariableExists And Not Variable.PersonalizeFrom.Value = "" Then
             M = New QDbMessage(Variable, Variable.PersonalizeFrom, QDeAreaType.InfoProvider, QDeMessageType.Error, 55, _
                 Variable.PersonalizeFrom.Value, Variable.Name.Value, "", "")
-            Variable.TextLength.Message = M
+            Variable.PersonalizeFrom.Message = M
             iErrorList.Add(M, True)
         End If
     End Sub
@@ -1084,6 +1084,7 @@ Partial Friend Class QDbMessageManager
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, ex2.ErrorCode, ex2.Message)
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 993)
                     err = 20000
+                    GetMoreMessages = False
                 End Try
                 ' An empty result counts as failure code 4. For example, err 0 with no rows
                 ' becomes message 6.
