@@ -24,7 +24,7 @@ Friend Class QDbNamedObject
     Private Event RedisplayNecessary2 As IQDNamedObject.RedisplayNecessaryEventHandler Implements IQDNamedObject.RedisplayNecessary
 
     ''' <summary>
-    ''' Drops subscribers of these four events so the object no longer keeps their handlers
+    ''' Drops subscribers of these five events so the object no longer keeps their handlers
     ''' reachable.
     ''' </summary>
     Protected Sub RemoveEventHandlers()
@@ -32,6 +32,7 @@ Friend Class QDbNamedObject
         IsDisposingEvent = Nothing
         RedisplayNecessaryEvent = Nothing
         ViewsGetEvent = Nothing
+        RedisplayNecessary2Event = Nothing
     End Sub
     Protected _Instance As String
     Protected WithEvents pName As New QDpName(Me)
