@@ -228,7 +228,7 @@ Public Class QDbProtocolWriter
     Private Function ArgsToString(ByVal ParamArray iArguments() As Object) As String
         Dim lStringWriter As StringWriter
         lStringWriter = New StringWriter
-        lStringWriter.Write(iArguments)
+        lStringWriter.Write(String.Concat(iArguments))
         Return (lStringWriter.ToString)
     End Function
 
@@ -362,7 +362,7 @@ Public Class QDbProtocolWriter
         ' The entry type goes first so the label leads the text line. This overload adds no
         ' hierarchy prefix.
         WriteEntryType(iEntryType, ArgsToString(iArguments))
-        MyBase.WriteLine(iArguments)
+        MyBase.WriteLine(String.Concat(iArguments))
     End Sub
 
     Public Overloads Sub WriteLine(ByVal iEntryType As QDeProtocolEntryType, ByVal iFormat As String, ByVal ParamArray iArguments() As Object) Implements IQDProtocolOutput.WriteLine
@@ -386,7 +386,7 @@ Public Class QDbProtocolWriter
     Public Sub WriteException(ByVal e As Exception)
         ' Exceptions are written as Failed entries, so they set ContainsFailed and appear as a
         ' Failed element with text such as "System.IO.IOException: " followed by the message.
-        WriteLine(QDeProtocolEntryType.Failed, e.GetType.ToString & ": " & e.Message)
+        WriteLine(QDeProtocolEntryType.Failed, "{0}", e.GetType.ToString & ": " & e.Message)
     End Sub
 End Class 'QDbProtocolWriter
 
@@ -503,6 +503,8 @@ Friend Class QDbLateBinding
         If Not key Is Nothing Then
             lexe = CType(key.GetValue(""), String)
             If lexe <> "" Then
+                key.Close()
+                key = Nothing
                 Try
                     ' If the command key does not exist, OpenSubKey returns Nothing and the
                     ' function returns False.
@@ -514,6 +516,7 @@ Friend Class QDbLateBinding
         End If
         If Not key Is Nothing Then
             lpath = CType(key.GetValue(""), String)
+            key.Close()
             Return lpath.ToLower.Contains("iexplore.exe")
         End If
     End Function
