@@ -594,7 +594,7 @@ Friend Class QDbQuery
         MyBase.ToTable(isEltProp, iToTableInfo)
         isEltProp.KEYDATE = QDgGlobal.GetValue(Me.mKeyDate.Value, iToTableInfo)
         isEltProp.KEYDATEFLAG = QDgEnum.ToAbap(QDgGlobal.GetValueFlag(Me.mKeyDate.Value))
-        isEltProp.NOMULTTXT = QDgEnum.ToAbap(Not Me.mShowMultipleTexts.Value)
+        isEltProp.NOMULTTXT = QDgEnum.ToAbap(Me.mShowMultipleTexts.Value)
         isEltProp.SHOWFORMATS = QDgEnum.ToAbap(Me.mShowFormats.Value)
         isEltProp.NOSTYLES = QDgEnum.ToAbap(Not Me.mShowStyles.Value)
         isEltProp.BORURL = QDgEnum.ToAbap(Me.mShowBorURL.Value)
