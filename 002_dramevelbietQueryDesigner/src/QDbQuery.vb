@@ -1066,10 +1066,11 @@ Friend Class QDbQuery
                 aResult = QDbMessageManager.GetServerError(aReturncode, aRfcException)
             Else
                 Log.Trace.Fail(QDgGlobal.DisplayClassAndMethod & "- ToTables failed")
+                aResult = False
             End If
             QDgDebug.WriteTime()
-            Me.OnServerAccess(New QDaServerAccessEventArgs(False))
         End If
+        Me.OnServerAccess(New QDaServerAccessEventArgs(False))
         Check = aResult
 
     End Function
