@@ -153,8 +153,9 @@ Public Class QDbQueryDesigner
     End Property
 
     Public Shared Sub TestFormExecute()
-        Dim lDialog As New QDfTest
-        lDialog.ShowDialog()
+        Using lDialog As New QDfTest
+            lDialog.ShowDialog()
+        End Using
     End Sub
 
 #End Region ' NoInterface
