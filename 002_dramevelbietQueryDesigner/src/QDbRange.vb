@@ -383,6 +383,7 @@ Partial Friend Class QDbRange
                 End If
             End If
         End If
+        CalculateKey()
     End Sub
 
 #End Region
@@ -808,7 +809,7 @@ Partial Friend Class QDbRange
             End If
             ' The paste goes through the selection with this line's characteristic, so the new
             ' ranges land in the same selection line.
-            lSelection.Paste(SelectionLine.Characteristic, lIndex, iPasteInfo, eUndoBuffer)
+            Paste = lSelection.Paste(SelectionLine.Characteristic, lIndex, iPasteInfo, eUndoBuffer)
         End If
     End Function
 #End Region
