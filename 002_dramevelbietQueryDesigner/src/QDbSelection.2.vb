@@ -565,9 +565,9 @@ Friend MustInherit Class QDbSelection
                     iSelectCharacteristic = True
                 End If
 
-                ' This always inserts at position 0. The inner result is not returned, so the
-                ' function reports False when the source is available.
-                If iSelectCharacteristic Then Paste(iCharacteristic, 0, iPasteInfo, eUndoBuffer)
+                ' This always inserts at position 0. The inner result is returned to the
+                ' caller.
+                If iSelectCharacteristic Then Return Paste(iCharacteristic, 0, iPasteInfo, eUndoBuffer)
             End If
         Else
             Return MyBase.Paste(iPasteInfo, iRelativePosition, eUndoBuffer)

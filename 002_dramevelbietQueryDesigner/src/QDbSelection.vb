@@ -972,7 +972,7 @@ Friend MustInherit Class QDbSelection
                             iscorrect = True
                         End If
                         If iscorrect Then
-                            Me.Paste(myCharacteristic, 0, iPasteInfo, eUndoBuffer)
+                            If Me.Paste(myCharacteristic, 0, iPasteInfo, eUndoBuffer) Then Paste = True
                         End If
                     Next
 
