@@ -1113,7 +1113,7 @@ Friend MustInherit Class QDbSelection
 
                             'Move attributes to the new position:
                             For Each lElement In lAttrs
-                                Me.Using.IndexOf(lElement) = iPosition
+                                Me.UsingIndexOf(lElement) = iPosition
                                 iPosition += 1
                             Next
 
