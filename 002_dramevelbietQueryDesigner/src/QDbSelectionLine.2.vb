@@ -118,7 +118,7 @@ Partial Friend Class QDbSelectionLine
     isSelect.CONTYPE = "0"
     ' Bit flags, since negating a VB True gives 1: SortSpace > 0 adds 1 and SortState > 0 adds 2.
     ' For example, SortSpace 3 with SortState 0 gives 1, and both set gives 3.
-    Dim cSOTP As QDeFilterType = CType(-(SortSpace > 0) - 2 * -(SortState > 0), QDeFilterType)
+    Dim cSOTP As QDeFilterType = CType(-(SortSpace > 0) + 2 * -(SortState > 0), QDeFilterType)
     isSelect.SOTP = QDgEnum.ToAbap(cSOTP)
     isSelect.CONSTSEL = QDgEnum.ToAbap(LocalConstantSelection)
     Return True
@@ -244,7 +244,7 @@ Partial Friend Class QDbSelectionLine
     clonedObject.mSelectionLines = Nothing
     ' The clone gets its own empty range collection and no parent list, so it shares no ranges
     ' with the source and sits in no selection until attached.
-    clonedObject.mRanges = New QDcRange(Me, "QDbSelectionLine-Ranges", False)
+    clonedObject.mRanges = New QDcRange(clonedObject, "QDbSelectionLine-Ranges", False)
     Return clonedObject
   End Function
   Public Overrides ReadOnly Property _Debug() As String
