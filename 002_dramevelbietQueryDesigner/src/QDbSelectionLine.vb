@@ -376,7 +376,7 @@ Partial Friend Class QDbSelectionLine
         ' The clone starts detached and with an empty range collection, so it shares no ranges
         ' with the source. It must be attached before Selection or ToTable is used.
         cClone.mSelectionLines = Nothing
-        cClone.mRanges = New QDcRange(Me, "QDbSelectionLine-Ranges", False)
+        cClone.mRanges = New QDcRange(cClone, "QDbSelectionLine-Ranges", False)
         Return cClone
     End Function
 #End Region
