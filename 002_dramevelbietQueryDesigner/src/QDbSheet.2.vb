@@ -457,10 +457,10 @@ Friend Class QDbSheet
     Public ReadOnly Property StructureRow() As QDbStructure
         Get
             Dim tStructure As QDbStructure = SecondStructure
-            If Not tStructure.AreaType = QDeAreaType.Row Then
+            If tStructure Is Nothing OrElse Not tStructure.AreaType = QDeAreaType.Row Then
                 tStructure = FirstStructure
             End If   
-            If Not tStructure.AreaType = QDeAreaType.Row Then
+            If tStructure IsNot Nothing AndAlso Not tStructure.AreaType = QDeAreaType.Row Then
                 tStructure = StructureKeyfigure
                 If tStructure Is Nothing Then
                     tStructure = SecondStructure
@@ -479,10 +479,10 @@ Friend Class QDbSheet
     Public ReadOnly Property StructureColumn() As QDbStructure
         Get
             Dim tStructure As QDbStructure = FirstStructure
-            If Not tStructure.AreaType = QDeAreaType.Column Then
+            If tStructure IsNot Nothing AndAlso Not tStructure.AreaType = QDeAreaType.Column Then
                 tStructure = SecondStructure
             End If
-            If Not tStructure.AreaType = QDeAreaType.Column Then
+            If tStructure IsNot Nothing AndAlso Not tStructure.AreaType = QDeAreaType.Column Then
                 tStructure = StructureKeyfigure
                 If tStructure Is Nothing Then
                     tStructure = FirstStructure
@@ -977,9 +977,8 @@ Friend Class QDbSheet
             For Each tElement As QDbElement In CType(iStructure, QDbStructure).Using
                 If TypeOf tElement Is QDbSelection Then
                     For Each tSelectionLine As QDbSelectionLine In DirectCast(tElement, QDbSelection).SelectionLinesSpace
-                        Dim tAllowed As Boolean = IsCharacteristicAllowed( _
-                            tSelectionLine.Characteristic, FirstStructure)
-                        If tAllowed Then
+                        Dim tAllowed As Boolean = Not FirstStructure.Contains(tSelectionLine.Characteristic)
+                        If Not tAllowed Then
                             tAllIsAllowed = False
                             Exit For
                         End If
