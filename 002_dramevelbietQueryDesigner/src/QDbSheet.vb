@@ -756,12 +756,12 @@ End If
             If [Using].Contains(iElement) = False Then
                 lDoEvents = True
             End If
-            MyBase.UsingAdd(iElement)
             ' You may only add structures once to a sheet.
             If (TypeOf iElement Is QDbStructure) Then
                 Dim lElement As QDbStructure = CType(iElement, QDbStructure)
                 StructureAdd(lElement, QDeAreaType.Column)
             End If
+            MyBase.UsingAdd(iElement)
             mUsingAddBusy = False
         End If
 
