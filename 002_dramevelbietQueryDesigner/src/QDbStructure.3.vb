@@ -445,7 +445,8 @@ Friend Class QDbStructure
 					End If
 
 					If lPasteAllowed Then
-						If cPasteInfo.ApplicationData.Query.Sheet.IsCharacteristicAllowed(lChar, Me) Then
+						lQuery = cPasteInfo.ApplicationData.Query
+						If lQuery Is Nothing OrElse lQuery.Sheet.IsCharacteristicAllowed(lChar, Me) Then
 							' This overrides the AboveAndBelow set for a sheet target whenever the
 							' characteristic is allowed in this structure.
 							lResult = QDeRelativePositions.OnItem
