@@ -351,7 +351,7 @@ Friend Class QDbStructure
                                                    ByVal iIgnoreList As QDcElement, _
                                                    ByRef cWhereUsed As QDcWhereUsedInfo) As Boolean
 
-        Dim Result As Boolean = True
+        Dim Result As Boolean = False
 
         ' For a deep delete of a reusable structure the base check is not called; structure
         ' members are only taken out of the delete list.
