@@ -262,18 +262,18 @@ Friend Class QDbStructureMemberSelection
 
     If TypeOf iDisplayable Is IQDValueType Then
       uSelectionLine = CreateSelectionLine(QDeFilterType.Space, DirectCast(iDisplayable, IQDValueType).Characteristic)
-    End If
 
-    Dim uNewRange As QDbRange = New QDbRange(uSelectionLine.Ranges)
+      Dim uNewRange As QDbRange = New QDbRange(uSelectionLine.Ranges)
 
-    uNewRange.Sign = QDeSign.Include
-    uNewRange.Operator = QDeOpt.Equal
-    uNewRange.Low = uIInfoProviderCharacteristic
+      uNewRange.Sign = QDeSign.Include
+      uNewRange.Operator = QDeOpt.Equal
+      uNewRange.Low = uIInfoProviderCharacteristic
 
-    ' Registers the characteristic as used by this selection, which keeps where-used in step.
-    ' This happens only when the characteristic is itself a QDbElement.
-    If TypeOf uIInfoProviderCharacteristic Is QDbElement Then
-      UsingAdd(CType(uIInfoProviderCharacteristic, QDbElement))
+      ' Registers the characteristic as used by this selection, which keeps where-used in step.
+      ' This happens only when the characteristic is itself a QDbElement.
+      If TypeOf uIInfoProviderCharacteristic Is QDbElement Then
+        UsingAdd(CType(uIInfoProviderCharacteristic, QDbElement))
+      End If
     End If
 
   End Sub
