@@ -352,15 +352,15 @@ Friend Class QDbAttribute
   End Function
 
   ''' <summary>
-  ''' Paths that do not reach the drilldown's Paste return False, the default value of the
-  ''' function.
+  ''' Paths that reach neither the flat area's nor the drilldown's Paste return False, the
+  ''' default value of the function.
   ''' </summary>
   Public Overrides Function Paste(ByVal iPasteInfo As QDbPasteInfo, ByVal iRelativePosition As QDeRelativePositions, ByRef eUndoBuffer As QDbUndoRedoBuffer) As Boolean
 
     If iPasteInfo.SourceAvailable Then
       If iPasteInfo.TargetAreaIsFlat Then
         Dim lArea As QDbArea = ParentArea(QDeAreaType.Flat)
-        lArea.DoAreaPaste(Me, iRelativePosition, iPasteInfo, eUndoBuffer)
+        Return lArea.DoAreaPaste(Me, iRelativePosition, iPasteInfo, eUndoBuffer)
       Else
         Dim lElement As QDbElement = Parent(QDeElementType.Selection)
         Dim lDrilldown As QDbDrilldown = Nothing

@@ -369,7 +369,7 @@ Implements IQDPropertyProvider
       For Each lChild In mChildMembers
          lFound = False
          For Each lIsEltXRef In itStrMemChildMembers
-            If lIsEltXRef.SELTUID = Uid AndAlso lIsEltXRef.TELTUID = lChild.Uid Then
+            If lIsEltXRef.SELTUID = mStructureMember.Uid AndAlso lIsEltXRef.TELTUID = lChild.Uid Then
                lFound = True
                Exit For
             End If
@@ -468,6 +468,7 @@ Implements IQDPropertyProvider
 
          ' Cells that have this member as one of their coordinates are deleted along with it.
          For Each lElement1 In lElement.Using
+            lOK = False
             If TypeOf lElement1 Is IQDCell Then
                lCell = CType(lElement1, IQDCell)
                lOK = lCell.Coordinate1 Is mStructureMember OrElse lCell.Coordinate2 Is mStructureMember
@@ -917,7 +918,7 @@ Implements IQDPropertyProvider
       ElseIf iPasteInfo.TargetAreaIsFlat Then
          lElement = mStructureMember  'Member: assigned by explicit (!) derived class
          lArea = lElement.ParentArea(QDeAreaType.Flat)
-         lArea.DoAreaPaste(lElement, iRelativePosition, iPasteInfo, eUndoBuffer)
+         Paste = lArea.DoAreaPaste(lElement, iRelativePosition, iPasteInfo, eUndoBuffer)
       End If
    End Function
 #End Region
