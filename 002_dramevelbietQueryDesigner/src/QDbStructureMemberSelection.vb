@@ -293,9 +293,9 @@ Partial Friend Class QDbStructureMemberSelection
         Dim lOK As Boolean
 
         lOK = MyBase.ToTable(iSource, isEltXRef, iToTableInfo)
-        lOK = mStructureMember.ToTable(iSource, isEltXRef, iToTableInfo)
+        lOK = mStructureMember.ToTable(iSource, isEltXRef, iToTableInfo) And lOK
 
-        Return True
+        Return lOK
 
     End Function
 
