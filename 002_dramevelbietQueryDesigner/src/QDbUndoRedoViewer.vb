@@ -53,10 +53,14 @@ Friend Class QDbUndoRedoViewer
 
         'use the icon only in debug mode
         Dim lDisp As Boolean = QDgDebug.IsDebugUser
-        mUndoButton.Visible = lDisp
-        mUndoButton.Enabled = lDisp
-        mRedoButton.Visible = lDisp
-        mRedoButton.Enabled = lDisp
+        If Not mUndoButton Is Nothing Then
+            mUndoButton.Visible = lDisp
+            mUndoButton.Enabled = lDisp
+        End If
+        If Not mRedoButton Is Nothing Then
+            mRedoButton.Visible = lDisp
+            mRedoButton.Enabled = lDisp
+        End If
     End Sub
 
     Public Sub UndoAdd(ByVal iText As String)
