@@ -753,10 +753,10 @@ Friend Class QDbVariable
                     ElseIf lVariableType = "3" AndAlso lVariable.VariableType.ValueResolved = "3" Then
                         ' use it
                         lResult.Add(lVariable, False)
-                    ElseIf (iCharacteristic Is QDmMetaBase.MetaVariable) AndAlso lVariable.VariableType.ValueResolved = iVariableType Then
+                    ElseIf (iCharacteristic Is QDmMetaBase.MetaVariable) AndAlso (iVariableType = "" OrElse lVariable.VariableType.ValueResolved = iVariableType) Then
                         ' use it
                         lResult.Add(lVariable, False)
-                    ElseIf lVariable.Characteristic.Name.Value = lCharacteristicName AndAlso lVariable.VariableType.ValueResolved = lVariableType Then
+                    ElseIf lVariable.Characteristic.Name.Value = lCharacteristicName AndAlso (lVariableType = "" OrElse lVariable.VariableType.ValueResolved = lVariableType) Then
                         ' use it
                         lResult.Add(lVariable, False)
                     End If
@@ -1100,9 +1100,10 @@ Friend Class QDbVariable
     ''' </summary>
     Public Function CheckParameterSelection() As Boolean
         Dim lParameter As QDbRange = Nothing
-        ' Assumes a first space selection line exists. IsError calls this check first.
-        Dim lRanges As QDcRange = Me.SelectionLinesSpace.Item(0).Ranges
-        Dim lRangeCount As Integer = lRanges.Count
+        ' Without a first space selection line, the check runs as if no ranges were selected.
+        Dim lRanges As QDcRange = Nothing
+        If Me.SelectionLinesSpace.Count > 0 Then lRanges = Me.SelectionLinesSpace.Item(0).Ranges
+        Dim lRangeCount As Integer = If(lRanges Is Nothing, 0, lRanges.Count)
 
         ' "P" allows no range or one range without high. "M" allows any number of ranges, none
         ' with high. "I" allows at most one range, and "S" allows any. "Q" and "T" allow none. A
@@ -1113,9 +1114,11 @@ Friend Class QDbVariable
                 CheckParameterSelection = lRangeCount = 0 OrElse (lRangeCount = 1 AndAlso lRanges(0).High Is Nothing)
             Case "M"
                 CheckParameterSelection = True
-                For Each lParameter In lRanges
-                    If lParameter.High Is Nothing = False Then CheckParameterSelection = False : Exit For
-                Next
+                If lRanges Is Nothing = False Then
+                    For Each lParameter In lRanges
+                        If lParameter.High Is Nothing = False Then CheckParameterSelection = False : Exit For
+                    Next
+                End If
             Case "I"
                 CheckParameterSelection = lRangeCount <= 1
 
