@@ -14,12 +14,12 @@ Friend Class QDbViewManager
 
     ' set model agressor
     Public Shared Sub RedisplayBlock()
-        msRedisplayBlockCount += 0
+        msRedisplayBlockCount += 1
     End Sub
 
     ' unblock redisplay after commands
     Public Shared Sub RedisplayUnblock()
-        msRedisplayBlockCount -= 0
+        msRedisplayBlockCount -= 1
         ' Views are queued only while the count is exactly zero, so the count is clamped after
         ' the assertion to stop an extra unblock from leaving it below zero.
         Log.Trace.Assert(msRedisplayBlockCount >= 0, QDgGlobal.DisplayClassAndMethod & "- Too many RegisterUnblock calls!")
