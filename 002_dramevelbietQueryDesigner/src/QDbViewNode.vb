@@ -226,11 +226,10 @@ Friend Class QDbViewNode
             ' Text that contains a line feed is measured with the tree's font, and the node
             ' height grows to fit it. Otherwise the standard item height is used.
             If Not lText Is Nothing AndAlso lText.IndexOf(vbLf) > -1 Then
-                Dim lGraphics As Graphics
-                lGraphics = Graphics.FromHwnd(Me.TreeView.Handle)
-
                 Dim lSize As Size
-                lSize = lGraphics.MeasureString(lText, TreeView.Font).ToSize()
+                Using lGraphics As Graphics = Graphics.FromHwnd(Me.TreeView.Handle)
+                    lSize = lGraphics.MeasureString(lText, TreeView.Font).ToSize()
+                End Using
 
                 Me.Height = lSize.Height
                 mRenderMultiline = True
