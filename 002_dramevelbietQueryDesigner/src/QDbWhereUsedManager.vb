@@ -126,7 +126,7 @@ Partial Friend Class QDbWhereUsedManager
                 ' Only rows that FromTable accepts are kept, and rows whose element is in
                 ' iIgnoreList are skipped.
                 If lInfo.FromTable(lRow) Then
-                    If lInfo.Element Is Nothing OrElse (Not iIgnoreList Is Nothing AndAlso Not iIgnoreList.Contains(lInfo.Element)) Then
+                    If lInfo.Element Is Nothing OrElse iIgnoreList Is Nothing OrElse Not iIgnoreList.Contains(lInfo.Element) Then
                         cWhereUsedList.Add(lInfo, True)
                         ' On this branch the result is True only when at least one row was added.
                         lSuccess = True
