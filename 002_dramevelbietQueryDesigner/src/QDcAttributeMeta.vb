@@ -99,5 +99,6 @@ Friend Class QDcAttributeMeta
             isSortNecessary = True
             OnRedisplayNecessary(QDaChangeDetailEventArgs.TextAndUsing)
         End If
+        Return pLoaded
     End Function
 End Class
