@@ -765,7 +765,9 @@ Partial Friend MustInherit Class QDcCollectionBase
     End Property
 
     Private Sub Remove1(ByVal value As Object) Implements IList.Remove
-        pList.Remove(value)
+        If TypeOf value Is IQDCollectionEntry AndAlso Contains(CType(value, IQDCollectionEntry)) Then
+            Remove(CType(value, IQDCollectionEntry))
+        End If
     End Sub
 #End Region
 
@@ -1238,9 +1240,11 @@ Partial Friend MustInherit Class QDcCollectionBase
 
 #Region "Initialization functionality. ISupportInitialize Interface. Adapted for this base class with debugging support"
     Public Sub BeginInit() Implements ComponentModel.ISupportInitialize.BeginInit
-        ' Every call clears the deferred flag, nested calls included. Only changes made after the
-        ' most recent BeginInit lead to the redisplay when the depth returns to zero.
-        pRedisplayNecessaryDeferred = False
+        ' Only the outermost call clears the deferred flag. Changes deferred at any depth lead to
+        ' the redisplay when the depth returns to zero.
+        If pInitCounter = 0 Then
+            pRedisplayNecessaryDeferred = False
+        End If
         pInitCounter += 1
     End Sub
 
