@@ -34,6 +34,7 @@ Partial Friend Class QDcFormulaLine
   End Function
 
   Public Overridable Shadows Sub Insert(ByVal iIndex As Integer, ByVal iValue As QDbFormulaLine)
+    iValue.FormulaLines = Me
     MyBase.Insert(iIndex, iValue)
   End Sub
 
