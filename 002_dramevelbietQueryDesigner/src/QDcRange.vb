@@ -66,9 +66,8 @@ Class QDcRange
     ' --------------------------------------------------------------------------------------------------------------------- Remove
     Public Overridable Overloads Sub Remove(ByVal iValue As QDbRange)
         'extension/selection
-        iValue.Ranges = Nothing 'remove owner
-        ' Remove clears the owner in every mode, before the base removal, even if the range is not
-        ' in this list.
+        If iValue.Ranges Is Me Then iValue.Ranges = Nothing 'remove owner
+        ' Remove clears the owner only when it is this list, before the base removal.
         RefreshSelection()
         MyBase.Remove(iValue)
     End Sub
