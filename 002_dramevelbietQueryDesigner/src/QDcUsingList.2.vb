@@ -110,6 +110,7 @@ Friend Class QDcUsingList
         Dim cResult As New QDcUsingList(mParentElement, mIsWhereUsed, "QDcUsingList::Clone")
 
         For Each lElement As QDbElement In Me
+            cResult.IsReadOnly = False
             cResult.Add(lElement, False)
         Next
 
