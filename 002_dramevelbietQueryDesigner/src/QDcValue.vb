@@ -230,6 +230,7 @@ Friend Class QDcValue
             pLoaded = Characteristic.GetValues(iReload)
         End If
         OnRedisplayNecessary(QDaChangeDetailEventArgs.TextAndUsing)
+        Return pLoaded OrElse Loaded
     End Function
 
     ''' <summary>
