@@ -70,7 +70,7 @@ Friend Class QDcWhereUsedInfo
     Public Shadows Function Add(ByVal iElement As QDbElement, ByVal iWhereUsedType As QDeWhereUsedType) As Integer
         ' Duplicates are allowed, so the same element can be recorded several times, for example
         ' once per usage type.
-        Me.Add(New QDbWhereUsedInfo(iWhereUsedType, iElement), True)
+        Return Me.Add(New QDbWhereUsedInfo(iWhereUsedType, iElement), True)
     End Function
 
 End Class
