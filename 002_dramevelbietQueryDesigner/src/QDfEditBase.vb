@@ -30,6 +30,7 @@ Friend Class QDfEditBase
 
  Protected Overrides Sub OnClosed(ByVal e As EventArgs)
   MyBase.OnClosed(e)
+  RemoveHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickedHandler
   If mAcceptButtonInitialized Then AcceptButton = mAcceptButton
  End Sub
 

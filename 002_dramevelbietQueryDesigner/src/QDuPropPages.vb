@@ -124,6 +124,7 @@ Friend Class QDuPropPages
                 RemoveHandler CType(l_Child, QDuPropPageBase).MessageChanged, AddressOf MessageChangedHandler
             End If
         Next
+        RemoveHandler QDiBarItem.ToolbarClicked, AddressOf ToolbarClickedHandler
     End Sub
 
     ''' <summary>
