@@ -61,6 +61,7 @@ Friend Class QDfEditElement
   Dim lNewEditor As Control
   Dim lOldEditor As Control = CType(oProperties.DetailEditor, Control)
   lNewEditor = CType(iDetailEditor, Control)
+  mDetailEditor = iDetailEditor
   If lOldEditor IsNot iDetailEditor Then
    If lOldEditor IsNot Nothing Then
     EventDispatcher.SetDispatchEvents(lOldEditor, False)
