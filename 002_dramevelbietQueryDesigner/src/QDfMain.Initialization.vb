@@ -430,7 +430,7 @@ Partial Friend Class QDfMain
         oCell.Text = barViewCells.Text
 
 
-        lbarQueriesList.Text = oRecentQueries.Text
+        lbarQueriesList.Text = QDgGlobal.TextPool("050", "Recent queries")
         barViewToolbarList.Text = QDgGlobal.TextPool("051", True, "Toolbar list")
 
         oParentBarQuery.Text = QDgGlobal.TextPool("049", True, "Query")
