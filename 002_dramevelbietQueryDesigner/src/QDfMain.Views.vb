@@ -35,7 +35,9 @@ Partial Friend Class QDfMain
                 oASMgr.PersistNow()
             End If
         Catch lE As System.Exception
-            System.Diagnostics.Debugger.Break()
+            ' A failed save keeps the last saved layout; closing goes on.
+            System.Diagnostics.Trace.WriteLine(QDgGlobal.DisplayClassAndMethod() & " - " & lE.Message)
+            If System.Diagnostics.Debugger.IsAttached Then System.Diagnostics.Debugger.Break()
         End Try
     End Sub
 
@@ -323,12 +325,14 @@ Partial Friend Class QDfMain
             End If
 
             If lMessage.DocuDisplayImmediately Then
-                lMessage.DocuDisplayImmediately = False
-                If lMessage.DocuExistis Then
-                    If lResult Is Nothing Then lResult = lMessage
+                If lMessage.DocuExistis AndAlso lResult Is Nothing AndAlso Not iClear Then
+                    lResult = lMessage
+                Else
+                    lMessage.DocuDisplayImmediately = False
                 End If
             Else
                 If lMessage.Number = 993 Then
+                    If lResult IsNot Nothing Then lResult.DocuDisplayImmediately = False
                     lResult = lMessage
                 End If
             End If
