@@ -226,7 +226,11 @@ Partial Friend Class QDfOptions
                 iTables2Content = CType(iDictionaryEntry.Value, SAP.Connector.SAPTable)
                 ' A pair counts as a difference only if the tables differ and at least one of them
                 ' has rows. Two empty tables are never reported.
-                If Not iTables1Content.Equals(iTables2Content) And _
+                If iTables1Content Is Nothing Then
+                    If iTables2Content.Count > 0 Then
+                        iDiffTables.Add(iKeyName + " (After Save)", iTables2Content)
+                    End If
+                ElseIf Not iTables1Content.Equals(iTables2Content) And _
                     (iTables1Content.Count > 0 Or iTables2Content.Count > 0) Then
 
                     ' Both versions go into the same Hashtable, so the suffixes keep the keys
