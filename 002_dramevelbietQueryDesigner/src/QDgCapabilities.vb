@@ -48,15 +48,15 @@ Friend Class QDgCapabilities
         '  </System_x0020_Releases>
         '
         If (lProductVersion <> "" And lCurrentSAPVersion <> "") Then
-            ' Entries keep any blank after each comma, and all comparisons are on strings,
+            ' Entries are trimmed of any blank after each comma, and all comparisons are on strings,
             ' character by character, so "7022" >= "7002" holds.
             Dim lReleases As String() = lProductVersion.Split(","c)
             For lIndex As Integer = 0 To lReleases.Length - 1
-                Dim lRelease As String = lReleases(lIndex)
+                Dim lRelease As String = lReleases(lIndex).Trim()
                 ' The last entry is a lower bound, not an exact match: with "640,700" a system
                 ' at "701" passes because "701" >= "700".
                 If (lIndex = lReleases.Length - 1) Then ' last element
-                    lInstalled = (lCurrentSAPVersion >= lRelease)
+                    lInstalled = (lCurrentSAPVersion >= lRelease.TrimEnd("+"c))
                     Exit For
                 End If
 
