@@ -1169,6 +1169,7 @@ Friend NotInheritable Class QDgConstants
         Private Shared Function OverlayImage(ByVal iSourceImage As Image, ByVal iTargetBitmap As Bitmap) As Integer
             Dim graphic As Graphics = Graphics.FromImage(iTargetBitmap)
             graphic.DrawImageUnscaled(iSourceImage, 0, 0)
+            graphic.Dispose()
             QDgGlobal.ImageList.Images.Add(iTargetBitmap)
             Return QDgGlobal.ImageList.Images.Count - 1
         End Function
