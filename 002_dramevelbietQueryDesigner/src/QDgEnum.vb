@@ -549,9 +549,8 @@ Friend Class QDgEnum
     ''' <returns>corresponding integer value of given abap value</returns>
     ''' <remarks></remarks>
     Public Shared Function ToSelectionType(ByVal iAbapValue As String) As QDeSelectionType
-        ' Unlike the Val-based converters next to it, CInt throws InvalidCastException for
-        ' empty or non-numeric text instead of returning 0.
-        Return CType(CInt(iAbapValue), QDeSelectionType)
+        ' Like the Val-based converters next to it, empty or non-numeric text reads as 0.
+        Return CType(Val(iAbapValue), QDeSelectionType)
     End Function
 
     ''' <summary>
