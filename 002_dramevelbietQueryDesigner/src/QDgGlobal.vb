@@ -117,15 +117,14 @@ Friend Class QDgGlobal
 
 	Public Shared ReadOnly Property ConnectionSync() As Object
 		Get
-			' The lock object differs between offline and connected states. Code that locks
-			' before connecting and code that locks after connecting do not exclude each
-			' other.
+			' The same lock object serves in offline and connected states, so code that locks
+			' before connecting and code that locks after connecting exclude each other.
 			Static lConnectionSync As New ArrayList
 
 
 			If CommunicationFactory.Connected Then
-				' While connected, the connection object itself serves as the lock.
-				Return CommunicationFactory.SAPConnection
+				' While connected, the same lock object is used as while offline.
+				Return lConnectionSync
 			Else
 				Return lConnectionSync
 			End If
