@@ -145,6 +145,7 @@ Friend Class QDgGraphics
             Dim lImage As Bitmap = New Bitmap(iWidth, 3, Imaging.PixelFormat.Format32bppArgb)
             Dim lG As Graphics = Graphics.FromImage(lImage)
             lG.FillRectangle(lMessageTexture, 0, 0, lImage.Width, lImage.Height)
+            lG.Dispose()
             iGraphics.DrawImageUnscaled(lImage, iX, iY)
             lImage.Dispose()
         End If
