@@ -243,7 +243,6 @@ Friend Class QDgTableServices
 
             Case Else
                 ' Unknown names yield Nothing, and TablesFromXML skips such tables.
-                Stop
                 Return Nothing
         End Select
     End Function
@@ -528,12 +527,14 @@ Friend Class QDgTableServices
         End If
 
         Dim lStreamReader As StreamReader = File.OpenText(lFileName)
+        Try
 
         ' read a first line
         lLine = lStreamReader.ReadLine()
         lText = lStreamReader.ReadLine()
         lName = lStreamReader.ReadLine()
         lToken = lStreamReader.ReadLine()
+        If lToken Is Nothing Then Exit Sub
 
         ' Separate file information part
         laHeader = lLine.Split(mcSeparator)
@@ -605,7 +606,9 @@ Friend Class QDgTableServices
                 ctTable.Clear()
             End If
         End If
-        lStreamReader.Close()
+        Finally
+            lStreamReader.Close()
+        End Try
 
     End Sub
 
@@ -1195,6 +1198,7 @@ Friend Class QDgTableServices
         Dim lTargetIndex As Integer
         Dim lTableName As String
         Dim lIsDifferent As Boolean
+        Dim lLastPair As Boolean
 
         ' The result is True whenever something was reported, not when the tables match.
         TableCompare = True
@@ -1225,6 +1229,7 @@ Friend Class QDgTableServices
             Do
                 ltRowLine = New StringWriter()
                 lIsDifferent = False
+                lLastPair = lSourceIndex >= itSourceTable.Count - 1 And lTargetIndex >= itTargetTable.Count - 1
                 lSourceRow = itSourceTable.GetByIndex(lSourceIndex)
                 lTargetRow = itTargetTable.GetByIndex(lTargetIndex)
                 lSourceKey = TableKey(lSourceRow)
@@ -1240,7 +1245,7 @@ Friend Class QDgTableServices
                     End If
                     lIsDifferent = True
                 ElseIf lSourceKey > lTargetKey Then
-                    ltRowLine.WriteLine("{0}[{1}]({2}) is missing in Target!", lSourceRow.GetType().Name, lSourceIndex, lSourceKey)
+                    ltRowLine.WriteLine("{0}[{1}]({2}) is missing in Source!", lTargetRow.GetType().Name, lTargetIndex, lTargetKey)
                     If lTargetIndex < itTargetTable.Count - 1 Then
                         lTargetIndex += 1
                     Else
@@ -1313,7 +1318,7 @@ Friend Class QDgTableServices
                     TableCompare = True
                 End If
 
-            Loop Until lSourceIndex >= itSourceTable.Count - 1 And lTargetIndex >= itTargetTable.Count - 1
+            Loop Until lLastPair
         End If
 
         ' In compact mode nothing is written when no row differed.
@@ -1457,9 +1462,9 @@ Friend Class QDgTableServices
             ' Compare input and output files
             cProtocol.WriteLine(QDeProtocolEntryType.TestMethod, "Comparing input and output XML files")
             lFileName = Path.Combine(lPath, "Input_E_T_COB_PRO.xml")
-            lContent1 = File.OpenText(lFileName).ReadToEnd()
+            lContent1 = File.ReadAllText(lFileName)
             lFileName = Path.Combine(lPath, "Output_E_T_COB_PRO.xml")
-            lContent2 = File.OpenText(lFileName).ReadToEnd()
+            lContent2 = File.ReadAllText(lFileName)
             ' The whole files are compared ignoring case, so the output must reproduce the
             ' input text apart from letter case. The same table name RSZ_X_COBPRO is used for
             ' reading and for writing.
