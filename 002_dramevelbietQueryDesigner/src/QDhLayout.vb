@@ -807,7 +807,7 @@ Friend Class QDdLayoutBase
                     If Not lPreviousControl Is Nothing Then
                         If lItemWidth > lLayoutExtension.MaximumWidth Then
                             lLeftPos += lItemWidth - lLayoutExtension.MaximumWidth
-                            lPreviousControl.Width = lLeftPos - ItemSpace
+                            lPreviousControl.Width = lLeftPos - ItemSpace - lPreviousControl.Left
                         End If
                     End If
 
