@@ -139,6 +139,18 @@ Friend Class QDiBarItem
     End Sub
 
     ''' <summary>
+    ''' detaches this item from the shared shortcut event
+    ''' </summary>
+    ''' <param name="disposing"></param>
+    ''' <remarks></remarks>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            RemoveHandler DisableShortcuts, AddressOf DisableShortcutsHandler
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    ''' <summary>
     ''' overrides general bar item behavior; keeps track of property assignment
     ''' </summary>
     ''' <value></value>
@@ -185,7 +197,7 @@ Friend Class QDiBarItem
         End Get
         Set(ByVal Value As QDbCommandBase)
             'make sure command never mutates
-            Log.Trace.Assert(Not (mCommand Is Value Xor Value Is Nothing), QDgGlobal.DisplayClassAndMethod & "- Changing of commands is not suppported")
+            Log.Trace.Assert(mCommand Is Nothing OrElse mCommand Is Value, QDgGlobal.DisplayClassAndMethod & "- Changing of commands is not suppported")
 
             mCommand = Value
 
