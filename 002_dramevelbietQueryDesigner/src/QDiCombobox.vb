@@ -19,6 +19,8 @@ Friend Class QDiComboBox
 
     ' Constant from winuser.h as these values are missing in our platform!
     Private Const CBN_CLOSEUP As Integer = 8
+    ' Reflected WM_COMMAND (WM_REFLECT + WM_COMMAND) as delivered to the control
+    Private Const WM_REFLECT_COMMAND As Integer = &H2111
 
     Public Event QDDropDownClose(ByVal iSender As Object)
 
@@ -33,7 +35,7 @@ Friend Class QDiComboBox
         ' The notification code sits in the high word of WParam, and shifting right by 16
         ' extracts it. The event is raised before base processing, so handlers run before the
         ' control handles the message itself.
-        If m.WParam.ToInt32() >> 16 = CBN_CLOSEUP Then
+        If m.Msg = WM_REFLECT_COMMAND AndAlso m.WParam.ToInt32() >> 16 = CBN_CLOSEUP Then
             OnQDDropDownClose()
         End If
 
