@@ -110,9 +110,9 @@ Partial Friend Class QDiEditControl
             ' Assigning the same root again does not redraw.
             If Value IsNot mRoot Then
                 mRoot = Value
-                mRoot.EditControl = Me
 
                 If Not mRoot Is Nothing Then
+                    mRoot.EditControl = Me
                     Me.RedrawFormulaLine()
                 End If
             End If
@@ -279,7 +279,7 @@ Partial Friend Class QDiEditControl
                             mFormula.EditPosition = QDeEditPosition.on
                         ElseIf lToken.TokenType = QDeTokenType.OPERAND Then
                             If TypeOf lToken.ModelObject Is QDbValue Then
-                                If e.Shift Then
+                                If e.Shift OrElse lIndex = 0 Then
                                     'stay at the same token
                                     mFormula.EditPosition = QDeEditPosition.on
                                 Else
@@ -478,6 +478,7 @@ Partial Friend Class QDiEditControl
             e.Handled = True
         End If
         Me.Enabled = True
+        Me.ResumeLayout()
         MyBase.OnKeyDown(e)
     End Sub
 
