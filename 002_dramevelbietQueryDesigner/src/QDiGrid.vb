@@ -480,8 +480,17 @@ Friend Class QDiGrid
             lSelectedViews.Add(Me.Root, False)
             lRange.GetFirstCell(lRow, lColumn)
             If Me.Root.DisplayContext.AreaType = QDeAreaType.CellNormal Then
-                Me.Root.RowSource = CType(Me.FromTag(Me.Item(lRow, 1)).ModelObject, IQDStructureMember)
-                Me.Root.ColumnSource = CType(Me.FromTag(Me.Item(1, lColumn)).ModelObject, IQDStructureMember)
+                Dim lRowHeader As QDbViewCell = Me.FromTag(Me.Item(lRow, 1))
+                Dim lColumnHeader As QDbViewCell = Me.FromTag(Me.Item(1, lColumn))
+                ' A cell without a header view has no source, so none of an earlier selection stays.
+                Me.Root.RowSource = Nothing
+                Me.Root.ColumnSource = Nothing
+                If Not lRowHeader Is Nothing Then
+                    Me.Root.RowSource = CType(lRowHeader.ModelObject, IQDStructureMember)
+                End If
+                If Not lColumnHeader Is Nothing Then
+                    Me.Root.ColumnSource = CType(lColumnHeader.ModelObject, IQDStructureMember)
+                End If
             End If
         End If
 
@@ -741,6 +750,13 @@ Friend Class QDiGrid
     Private Sub UpdateHideSelectionHandler()
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            RemoveHandler QDbViewManager.UpdateHideSelection, AddressOf UpdateHideSelectionHandler
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
     Private mCellBounds As Rectangle
 
     Protected Overrides Sub OnDrawCellDisplayText(ByVal e As Syncfusion.Windows.Forms.Grid.GridDrawCellDisplayTextEventArgs)
@@ -755,7 +771,7 @@ Friend Class QDiGrid
 
         ' A cell without a message counts as Success. A marker is drawn only for message types
         ' whose value is above zero.
-        If lCell.Message Is Nothing Then
+        If lCell Is Nothing OrElse lCell.Message Is Nothing Then
             lMessageType = QDeMessageType.Success
         Else
             lMessageType = lCell.Message.MessageType

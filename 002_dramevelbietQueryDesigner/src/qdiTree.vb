@@ -312,6 +312,13 @@ Partial Friend Class QDiTree
         End If
     End Sub
 
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            RemoveHandler QDbViewManager.UpdateHideSelection, AddressOf UpdateHideSelectionHandler
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
 #End Region
 
 #Region "edit handling"
