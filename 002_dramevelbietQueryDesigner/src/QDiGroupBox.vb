@@ -74,6 +74,8 @@ Partial Friend Class QDiGroupBox
 
 			e.Graphics.DrawString(Text, Font, oBrush, 0, 0)
 			e.Graphics.DrawLine(oPen, iStartLine, iY, Math.Max(Width - 5, 0), iY)
+			oPen.Dispose()
+			oBrush.Dispose()
 		End If
 		MyBase.OnPaint(e)
 	End Sub
