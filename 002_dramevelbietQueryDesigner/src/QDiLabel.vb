@@ -39,11 +39,11 @@ Friend Class QDiLabel
 	End Property
 
 	''' <summary>
-	''' The height is fitted before the base raises TextChanged, so handlers already see the new
-	''' height.
+	''' With AutoHeight set, the height is fitted before the base raises TextChanged, so handlers
+	''' already see the new height.
 	''' </summary>
 	Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
-		DoResize()
+		If AutoHeight Then DoResize()
 		MyBase.OnTextChanged(e)
 	End Sub
 
