@@ -51,7 +51,7 @@ Friend Class QDiParentBarItem
 			Return mCommand
 		End Get
 		Set(ByVal Value As QDbCommandBase)
-			dramevel.bi.et.common.appl.Log.Trace.Assert(Not (mCommand Is Value Xor Value Is Nothing), QDgGlobal.DisplayClassAndMethod & "- Changing of commands is not suppported")
+			dramevel.bi.et.common.appl.Log.Trace.Assert(mCommand Is Nothing OrElse mCommand Is Value, QDgGlobal.DisplayClassAndMethod & "- Changing of commands is not suppported")
 			mCommand = Value
 			If Not mCommand Is Nothing Then
 				' The caption is copied once here. After that, the icon, caption, visibility
