@@ -69,6 +69,7 @@ Friend Class QDiRadioButton
 
 	Private mInSizeChange As Boolean
 	Private Sub DoResize()
+		If Not mAutoHeight Then Return
 		Dim oGraphics As Graphics = CreateGraphics()
 		' The text wraps at Width minus 8 and the height is the text height plus 4. For
 		' example, a width of 120 wraps at 112, and text that measures 13 high gives a Height
