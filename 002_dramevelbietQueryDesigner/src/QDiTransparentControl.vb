@@ -59,7 +59,9 @@ Friend Class QDiTransparentControl
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         ' The text is drawn in the disabled, greyed style using DisplayColor and wraps within
         ' the full client rectangle; an empty DisplayText draws nothing.
-        ControlPaint.DrawStringDisabled(e.Graphics, Me.DisplayText, New Font("Arial", 12, FontStyle.Bold), Me.DisplayColor, New RectangleF(0, 0, Me.Width, Me.Height), StringFormat.GenericDefault)
+        Using lrFont As New Font("Arial", 12, FontStyle.Bold)
+            ControlPaint.DrawStringDisabled(e.Graphics, Me.DisplayText, lrFont, Me.DisplayColor, New RectangleF(0, 0, Me.Width, Me.Height), StringFormat.GenericDefault)
+        End Using
     End Sub
 End Class
 
