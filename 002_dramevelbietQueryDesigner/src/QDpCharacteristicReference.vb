@@ -36,8 +36,9 @@ Friend Class QDpCharacteristicReference
 	
 	''' <summary>
 	''' The default comes from the owning variable. Types "1", "2", "5" and unlisted types use the
-	''' variable's characteristic name. Type "4" with processing type "1" uses the first metadata
-	''' characteristic. Owners that are not variables get an empty string.
+	''' variable's characteristic name. Types "4" and "3" with processing type "1" use the first
+	''' metadata characteristic; type "3" with any other uses the characteristic name. Owners that
+	''' are not variables get an empty string.
 	''' </summary>
 	Protected Overrides Function ValueInitial() As String
 		Dim rValue As String = ""
@@ -68,11 +69,7 @@ Friend Class QDpCharacteristicReference
 							rValue = lMetaItems.Item(0).Name
 						End If
 					End If
-				Else
-					If Not lVariable.Characteristic Is Nothing Then rValue = lVariable.Characteristic.Name.Value
-				End If
-			Else
-				If lVariable.VariableType.Value = "3" Then
+				ElseIf lVariable.VariableType.Value = "3" Then
 					If lVariable.ProcessingType.Value = "1" Then
 						If Not lMetaItems Is Nothing Then
 							If lMetaItems.Count > 0 Then rValue = lMetaItems.Item(0).Name
@@ -82,6 +79,8 @@ Friend Class QDpCharacteristicReference
 							rValue = lVariable.Characteristic.Name.Value
 						End If
 					End If
+				Else
+					If Not lVariable.Characteristic Is Nothing Then rValue = lVariable.Characteristic.Name.Value
 				End If
 			End If
 		End If
