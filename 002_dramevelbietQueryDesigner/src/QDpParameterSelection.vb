@@ -114,7 +114,7 @@ Friend Class QDpParameterSelection
 
                     ' Compared with Nothing, an empty processing type also counts as unset and
                     ' adds no modes; Nil ("0") is not empty, so it falls to Case Else.
-                    If Me.mProcessingType.Value <> Nothing Then
+                    If Me.mProcessingType IsNot Nothing AndAlso Me.mProcessingType.Value <> Nothing Then
                         Select Case Me.mProcessingType.Value
                             Case QDpProcessingType.ReplacementPath
                                 res.Add(meta.Values(QDpParameterSelection.Query), False)
