@@ -169,13 +169,16 @@ Partial Friend MustInherit Class QDpPropertyBase
 
         If Not proVaR Then
             proVaR = True
-            Dim value As Object
-            If Me.IsDefault Then
-                value = Me.ValueDefault
-            Else
-                value = Me.Value
-            End If
-            proVaR = False
+            Dim value As Object = Nothing
+            Try
+                If Me.IsDefault Then
+                    value = Me.ValueDefault
+                Else
+                    value = Me.Value
+                End If
+            Finally
+                proVaR = False
+            End Try
             Return value
 
         Else
