@@ -61,6 +61,8 @@ Friend Class QDpPropertyMulti : Implements IDisposable
     ''' merged value is Multiple, so each element gets back its own value.
     ''' </summary>
     Private mUndoBuffer As Hashtable = New Hashtable()
+    ' The properties whose events this multi-property has subscribed to
+    Private mProperties As ArrayList = New ArrayList()
     ' The values allowed for the property in case of multiple property selection
     Private mValuesAllowed As QDcValue
     Private mValuesAllowedRestricted As Boolean
@@ -232,6 +234,7 @@ Friend Class QDpPropertyMulti : Implements IDisposable
         ' Other handlers on the first property are removed before this multi-property
         ' subscribes. Later properties keep their existing handlers.
         iProperty.RemoveEventHandlers()
+        mProperties.Add(iProperty)
         AddHandler iProperty.MessageChanged, AddressOf MessageChangedHandler
         AddHandler iProperty.VisibleRequested, AddressOf VisibleRequestedHandler
 
@@ -270,7 +273,11 @@ Friend Class QDpPropertyMulti : Implements IDisposable
         ' the restricted lists.
         mValuesAllowedRestricted = mValuesAllowedRestricted OrElse iProperty.ValuesAllowedRestricted
         If mValuesAllowedRestricted Then
-            mValuesAllowed.Union(iProperty.ValuesAllowed)
+            If mValuesAllowed Is Nothing Then
+                mValuesAllowed = CType(iProperty.ValuesAllowed.Clone(), QDcValue)
+            Else
+                mValuesAllowed.Union(iProperty.ValuesAllowed)
+            End If
         End If
 
         If mIsValueAllowed Then
@@ -280,6 +287,7 @@ Friend Class QDpPropertyMulti : Implements IDisposable
             Messages.Add(iProperty.Message, True)
         End If
 
+        mProperties.Add(iProperty)
         AddHandler iProperty.MessageChanged, AddressOf MessageChangedHandler
         AddHandler iProperty.VisibleRequested, AddressOf VisibleRequestedHandler
 
@@ -470,6 +478,11 @@ Friend Class QDpPropertyMulti : Implements IDisposable
 
                 ' remove the event handlers
                 RemoveEventHandlers()
+                For Each lProperty As QDpPropertyBase In mProperties
+                    RemoveHandler lProperty.MessageChanged, AddressOf MessageChangedHandler
+                    RemoveHandler lProperty.VisibleRequested, AddressOf VisibleRequestedHandler
+                Next
+                mProperties.Clear()
             End If
         End If
         ' Set even when called with disposing False, so a later Dispose(True) does no cleanup.
