@@ -151,13 +151,13 @@ Friend Class QDpReplaceAttribute : Inherits QDpEnumeratorBase
         If Not lVariable Is Nothing Then
             If lVariable.ReplaceWith.Value = "4" OrElse _
                 lVariable.ReplaceWith.Value = "6" Then
-                ' "I" takes the characteristic from the constructor argument. "V" takes the
+                ' "I" takes the characteristic reference of the variable. "V" takes the
                 ' characteristic of the variable named in ReplaceSourceText.
                 If lVariable.ReplaceObject.Value = "I" Then
 
                     If Not lVariable.CharacteristicReference.Value Is Nothing AndAlso _
                         lVariable.CharacteristicReference.Value <> Nil Then
-                        lReferenceCharacteristic = QDbCharacteristic.Create(mReferenceCharacteristic.Value)
+                        lReferenceCharacteristic = QDbCharacteristic.Create(lVariable.CharacteristicReference.Value)
                     End If
                     '--------------------------------------------------------------------------------'
                 ElseIf lVariable.ReplaceObject.Value = "V" Then
@@ -208,7 +208,7 @@ Friend Class QDpReplaceAttribute : Inherits QDpEnumeratorBase
             ' computed list. Its key is used as its display text.
             If lVariable.ReplaceSourceAttribute.Value <> Nil _
                 AndAlso lVariable.ReplaceSourceAttribute.Value <> CharacteristicReference _
-                AndAlso lVariable.ReplaceSourceAttribute.Value <> CharacteristicReference _
+                AndAlso lVariable.ReplaceSourceAttribute.Value <> SignInversion _
                 AndAlso Not lValues.Contains(lVariable.ReplaceSourceAttribute.Value) Then
                 lValues.Add(New QDbValue(lVariable.ReplaceSourceAttribute.Value, lVariable.ReplaceSourceAttribute.Value), False)
             End If
