@@ -27,6 +27,7 @@ Friend Class QDuAssistantLabel
     Private mChildren As New QDcAssistantLabel("QDuAssistantLabel::Children")
     Private mShowable As Boolean = True
     Private mIgnoreCommandText As Boolean
+    Private mLinkFont As System.Drawing.Font
 #End Region
 
 #Region "Public Events"
@@ -342,6 +343,15 @@ Friend Class QDuAssistantLabel
         Refresh()
     End Sub
 
+    Private Sub SetLinkFont(ByVal iSize As Single, ByVal iStyle As System.Drawing.FontStyle)
+        Dim fntOld As System.Drawing.Font = mLinkFont
+        If oLinkLabel.Font.Size = iSize AndAlso oLinkLabel.Font.Style = iStyle AndAlso _
+            oLinkLabel.Font.Unit = Drawing.GraphicsUnit.Point Then Exit Sub
+        mLinkFont = New System.Drawing.Font(oLinkLabel.Font.FontFamily, iSize, iStyle)
+        oLinkLabel.Font = mLinkFont
+        If fntOld IsNot Nothing Then fntOld.Dispose()
+    End Sub
+
     Private Sub DoRenderText()
         ' Per-instance re-entry guard. Setting MyBase.Height below raises OnResize, which calls
         ' back into this method.
@@ -356,7 +366,6 @@ Friend Class QDuAssistantLabel
 
         If mFormatingText Then Exit Sub
         mFormatingText = True
-        DoTextIndent()
 
         ' le_Style starts as Nil on every call, so the Header, Paragraph and Link presets are
         ' reapplied on each render. They overwrite indent, skip, underline, link area and image
@@ -366,21 +375,21 @@ Friend Class QDuAssistantLabel
 
             Select Case mStyle
                 Case QDeAssistantLabelStyle.Header
-                    oLinkLabel.Font = New System.Drawing.Font(oLinkLabel.Font.FontFamily, 11, Drawing.FontStyle.Bold)
+                    SetLinkFont(11, Drawing.FontStyle.Bold)
                     mUnderline = True
                     mLinkArea = le
                     mIndent = 0
                     mImageAlignment = ContentAlignment.MiddleCenter
                     mSkip = 10
                 Case QDeAssistantLabelStyle.Paragraph
-                    oLinkLabel.Font = New System.Drawing.Font(oLinkLabel.Font.FontFamily, 9)
+                    SetLinkFont(9, Drawing.FontStyle.Regular)
                     mUnderline = False
                     mLinkArea = le
                     mIndent = 5
                     mImageAlignment = ContentAlignment.TopCenter
                     mSkip = 0
                 Case QDeAssistantLabelStyle.Link
-                    oLinkLabel.Font = New System.Drawing.Font(oLinkLabel.Font.FontFamily, 9)
+                    SetLinkFont(9, Drawing.FontStyle.Regular)
                     mUnderline = False
                     ' The whole text becomes the link; its length is read at render time.
                     mLinkArea = New System.Windows.Forms.LinkArea(0, Text.Length)
@@ -392,6 +401,7 @@ Friend Class QDuAssistantLabel
                     Log.Trace.Fail(QDgGlobal.DisplayClassAndMethod & "- Unknown style", "")
             End Select
         End If
+        DoTextIndent()
 
         grfTextSize = oLinkLabel.CreateGraphics
         ' Measuring against the link label's width makes the height follow word wrapping, so a
@@ -433,7 +443,7 @@ Friend Class QDuAssistantLabel
                     ' 16-pixel image, y = (30 - 10 - 16) \ 2 + 10 = 12.
                     intY = ((intBorderHeight - mSkip - imgImage.Height) \ 2) + mSkip
                 Case ContentAlignment.BottomLeft, ContentAlignment.BottomCenter, ContentAlignment.BottomRight
-                    intY = intBorderHeight - imgImage.Height + mSkip
+                    intY = intBorderHeight - imgImage.Height
             End Select
 
             Select Case ImageAlignment
@@ -444,7 +454,7 @@ Friend Class QDuAssistantLabel
                     ' indent 20 and width 16, x = (38 - 20 - 16) \ 2 + 20 = 21.
                     intX = ((intBorderLeft - mIndent - imgImage.Width) \ 2) + mIndent
                 Case ContentAlignment.TopRight, ContentAlignment.MiddleRight, ContentAlignment.BottomRight
-                    intX = intBorderLeft - imgImage.Width + mIndent
+                    intX = intBorderLeft - imgImage.Width
             End Select
 
             e.Graphics.DrawImage(imgImage, intX, intY)
