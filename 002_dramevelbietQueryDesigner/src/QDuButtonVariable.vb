@@ -273,10 +273,12 @@ Partial Friend Class QDuButtonVariable
                 clippingRegion.Exclude(lMainArea)
             End If
             e.Graphics.Clip = clippingRegion
+            clippingRegion.Dispose()
         End If
 
         MyBase.OnPaint(e)
         e.Graphics.Clip = originalClip
+        originalClip.Dispose()
 
         If Me.mClickArea <> QDeClickArea.None AndAlso Not firstTime Is Nothing Then
             If mClickArea = QDeClickArea.Left Then
@@ -442,7 +444,7 @@ Partial Friend Class QDuButtonVariable
                 mCheckState = value
 
                 If value = CheckState.Indeterminate Then
-                    ButtonStates = QDeButtonStatesAllowed.Three
+                    mButtonStatesAllowed = QDeButtonStatesAllowed.Three
                 End If
 
                 SetCheckState()
@@ -634,9 +636,11 @@ Partial Friend Class QDuButtonVariable
         Select Case e.KeyCode
             Case Keys.Enter, Keys.Return
                 ChangeCheckState()
+                e.SuppressKeyPress = True
             Case Keys.Space
                 ChangeCheckState()
                 MyBase.OnKeyDown(e)
+                e.SuppressKeyPress = True
             Case Keys.Down
                 oContextMenu.Show(Me, New Point(cImageAreaWidth, Me.Height - 1))
         End Select
@@ -662,7 +666,17 @@ Partial Friend Class QDuButtonVariable
     End Sub
 
     Private Sub barChangeButtonStateChecked_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles barChangeButtonStateUncecked.Click, barChangeButtonStateIndeterminate.Click, barChangeButtonStateChecked.Click
-        ChangeCheckState()
+        If ButtonStates > QDeButtonStatesAllowed.One Then
+            If sender Is barChangeButtonStateIndeterminate Then
+                Me.CheckState = CheckState.Indeterminate
+            ElseIf sender Is barChangeButtonStateChecked Then
+                Me.CheckState = CheckState.Checked
+            Else
+                Me.CheckState = CheckState.Unchecked
+            End If
+        Else
+            ChangeCheckState()
+        End If
         ' In one-state mode the menu entry opens the variable selection instead of reporting a
         ' state change.
         If Me.ButtonStates = QDeButtonStatesAllowed.One Then
@@ -728,7 +742,7 @@ Partial Friend Class QDuButtonVariable
         Else
             ' An empty selection clears the variable and always raises VariableChanged, even if
             ' there was none before.
-            mVariable = Nothing
+            Me.Variable = Nothing
             OnVariableChanged(QDaEventArgs.Empty)
         End If
         mOldVariableName = ""
