@@ -31,6 +31,7 @@ Partial Friend Class QDuComboBox
             If (mReadOnly <> Value) Then
                 mReadOnly = Value
                 If mReadOnly Then
+                    mFixSelectionIndex = MyBase.SelectedIndex
                     mDrawModeOld = MyBase.DrawMode
                     ' Owner drawing is needed so OnDrawItem paints every item while read-only.
                     MyBase.DrawMode = Windows.Forms.DrawMode.OwnerDrawFixed
@@ -46,10 +47,9 @@ Partial Friend Class QDuComboBox
 
     Protected Overrides Sub OnSelectedItemChanged(ByVal e As System.EventArgs)
         If (mReadOnly) Then
-            mFixSelectionIndex = MyBase.SelectedIndex
             MyBase.SelectedIndex = mFixSelectionIndex
         Else
-            MyBase.OnSelectedIndexChanged(e)
+            MyBase.OnSelectedItemChanged(e)
         End If
     End Sub
 
