@@ -471,6 +471,8 @@ Friend Class QDuCondition
 
         If Not lStructureMember2 Is Nothing Then
             lNewItem.SubItems.Add(lStructureMember2.Text)
+        ElseIf mStructure2 IsNot Nothing Then
+            lNewItem.SubItems.Add("")
         End If
 
         ' The line's operator value is used as the key into the operator meta values to get the
