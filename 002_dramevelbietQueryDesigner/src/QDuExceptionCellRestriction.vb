@@ -129,6 +129,7 @@ Partial Friend Class QDuExceptionCellRestriction
     ''' </summary>
     ''' <param name="e">EventArgs</param>
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        MyBase.OnLoad(e)
         ' DisplayMode reads mException, so Init must not run while no exception is set.
         If (mException IsNot Nothing) Then
             Init()

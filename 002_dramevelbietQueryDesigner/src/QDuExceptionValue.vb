@@ -137,6 +137,7 @@ Partial Friend Class QDuExceptionValue
 
 #Region " Protected methods "
     Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        MyBase.OnLoad(e)
         If Not (mException Is Nothing) Then
             Init()
         End If
