@@ -227,7 +227,7 @@ Partial Friend Class QDuFormula
 #Region "Keyboard Util"
     Private Sub EditControlKeyDownHandler(ByVal sender As Object, ByVal e As KeyEventArgs) Handles oEditControl.KeyDown
         'IR845524: nicht in ReadOnly & löschen... 
-        If Not e.Handled AndAlso Formula.AccessAchieved() >= QDeAccessRight.selection Then
+        If Not e.Handled AndAlso Formula IsNot Nothing AndAlso Formula.AccessAchieved() >= QDeAccessRight.selection Then
             Select Case e.KeyCode
                 ' The numeric keypad decimal key and the main period key both insert the decimal
                 ' separator token.
