@@ -132,6 +132,7 @@ Friend Class QDuHeaderTree
     ''' from the tree so that it drops its reference.
     ''' </summary>
     Private Sub Cleanup()
+        RemoveHandler UpdateFocus, AddressOf UpdateFocusHandler
         If Not trvTree.Font Is Nothing Then
             trvTree.Font.Dispose()
         End If
@@ -805,7 +806,9 @@ Friend Class QDuHeaderTree
         lEventArgs = Nothing
         lSelectedNodes = CType(e.Data.GetData(GetType(Syncfusion.Windows.Forms.Tools.TreeNodeAdv())), _
             Syncfusion.Windows.Forms.Tools.TreeNodeAdv())
-        lDragSourceNode = CType(lSelectedNodes(0), QDbViewNode)
+        If Not lSelectedNodes Is Nothing AndAlso lSelectedNodes.Length > 0 Then
+            lDragSourceNode = CType(lSelectedNodes(0), QDbViewNode)
+        End If
         lDropTargetNode = Nothing
         lMousePos = lTree.PointToClient(New Point(e.X, e.Y))
         lEffect = DragDropEffects.None
@@ -1060,6 +1063,7 @@ Friend Class QDuHeaderTree
                 lBrush = New SolidBrush(lNodeView.TextColor)
             End If
 
+            If Not lBrush Is Nothing Then lBrush.Dispose()
             lBrush = New SolidBrush(lForeColor)
 
             lBounds = New RectangleF(lNodeView.TextBounds.X, e.Bounds.Y, e.Bounds.Width - lNodeView.TextBounds.X, e.Bounds.Height)
@@ -1265,7 +1269,7 @@ Friend Class QDuHeaderTree
     Private Sub LabelImage_ClickHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles LabelSort.Click
         If mSortAllowed Then
             ChangeSortOrderState()
-            Sort(mRootNode)
+            If Not mRootNode Is Nothing Then Sort(mRootNode)
         End If
     End Sub
 
