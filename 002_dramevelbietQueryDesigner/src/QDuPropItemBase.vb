@@ -588,6 +588,7 @@ Partial Class QDuPropItemBase
 
     'layout changed if property group is invisible
     Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+        MyBase.OnVisibleChanged(e)
         ' Visible is the shadowed flag; And evaluates Disposing in every case.
         If Visible And Not Me.Disposing Then
             UpdateDefaultControl()
