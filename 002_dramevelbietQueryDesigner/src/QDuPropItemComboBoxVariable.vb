@@ -206,6 +206,7 @@ Description("Sets or gets the value of the control")> _
             ' Items are compared by reference in order. The list is rebuilt only if the count or
             ' any entry differs; otherwise the current selection is kept. A rebuild after a failed
             ' GetValues leaves the list empty.
+            If Not Me.pDataProvider Is Nothing Then
             Dim myReturn As Boolean = Me.pDataProvider.GetValues(False)
             ' Falls Die Values sich nicht geändert haben, zerwühlt der neue Aufruf die bereits eingestellten Werte.
             With Me.pDataProvider.Values
@@ -228,8 +229,9 @@ Description("Sets or gets the value of the control")> _
                     End If
                 End If
             End With
+            End If
             ' While loading, the refresh is left to UpdateDropDown at the end of the load.
-            If Not Me.pIsLoading Then
+            If Not Me.pIsLoading AndAlso (myNewValue OrElse Me.pDataProvider Is Nothing) Then
                 Me.UpdateDropDown()
             End If
 
