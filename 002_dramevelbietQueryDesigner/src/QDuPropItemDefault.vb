@@ -131,6 +131,7 @@ Friend Class QDuPropItemDefault
         Dim myPath As New System.Drawing.Drawing2D.GraphicsPath
         myPath.AddLines(myPoints)
         e.Graphics.FillPath(myBrush, myPath)
+        myBrush.Dispose()
         myPath.Dispose()
 
 
@@ -147,7 +148,7 @@ Friend Class QDuPropItemDefault
             ' does nothing.
             If mReadOnly <> Value Then
                 mReadOnly = Value
-                Me.UpdateReadOnly(Value)
+                Me.UpdateReadOnly()
             End If
         End Set
     End Property
