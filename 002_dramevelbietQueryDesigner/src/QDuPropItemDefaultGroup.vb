@@ -95,13 +95,13 @@ Friend Class QDuPropItemDefaultGroup
             Return MyBase.DefaultEnabled
         End Get
         Set(ByVal Value As Boolean)
-            ' After the first assignment the default can only stay enabled while the group itself
-            ' is enabled.
+            ' After the first assignment the default can only stay enabled while every assigned
+            ' value is True.
             If Me.mFirstEnabled Then
                 MyBase.DefaultEnabled = Value
                 Me.mFirstEnabled = False
             Else
-                MyBase.DefaultEnabled = Value AndAlso MyBase.Enabled
+                MyBase.DefaultEnabled = Value AndAlso MyBase.DefaultEnabled
             End If
         End Set
     End Property
