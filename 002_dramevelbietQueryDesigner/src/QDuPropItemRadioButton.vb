@@ -105,7 +105,7 @@ Friend Class QDuPropItemRadioButton
             ' selects index 0.
             If WithMultipleValue Then
                 SelectedIndex = lVal + 1
-                Buttons()(SelectedIndex).Enabled = False
+                Buttons()(0).Enabled = False
             Else
                 SelectedIndex = lVal
             End If
@@ -151,6 +151,7 @@ Friend Class QDuPropItemRadioButton
                 If lHasValues Then
                     mItems.AddRange(pDataProvider.Values)
                 End If
+                pMultipleValueEnabled = False
             End If
 
             UpdateItems()
@@ -234,7 +235,7 @@ Friend Class QDuPropItemRadioButton
 
             ' A negative or out-of-range index leaves every button as it is.
             If Value >= 0 AndAlso Items.Count > Value Then
-                For i As Integer = 0 To Items.Count - 1
+                For i As Integer = 0 To Math.Min(Items.Count, Buttons().Length) - 1
                     Buttons()(i).Checked = (i = Value)
                 Next
             End If
@@ -281,7 +282,7 @@ Friend Class QDuPropItemRadioButton
         ' While hidden, the client panel is cut to end at the bottom of the last used button. With
         ' three entries it ends at the third button.
         If Not Visible AndAlso mItems.Count > 0 Then
-            ClientControl.Height = Buttons(mItems.Count - 1).Bottom
+            ClientControl.Height = Buttons(Math.Min(mItems.Count, Buttons.Length) - 1).Bottom
         End If
 
         MyBase.OnLayout(levent)
