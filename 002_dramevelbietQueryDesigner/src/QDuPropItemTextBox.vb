@@ -102,9 +102,9 @@ Partial Friend Class QDuPropItemTextBox
 		' keeps them from running again while the validated step changes the text.
 		If Me.ValueChanged AndAlso Not Me.mValidatedStarted Then
 			If Me.CheckInteger Then
-				Me.IsInteger(Me.EditText, True)
+				lValid = Me.IsInteger(Me.EditText, True)
 			End If
-			If Me.CheckTechnicalName Then
+			If lValid AndAlso Me.CheckTechnicalName Then
 				' An empty name is checked only when mEmptyTechnicalNameAllowed is False.
 				' ComponentExists never reports "" as a duplicate.
 				If Me.EditText <> "" OrElse Not Me.mEmptyTechnicalNameAllowed Then
@@ -116,7 +116,7 @@ Partial Friend Class QDuPropItemTextBox
 				End If
 			End If
 		End If
-		Return True
+		Return lValid
 	End Function
 
 	''' <summary>
@@ -184,8 +184,8 @@ Partial Friend Class QDuPropItemTextBox
 		Dim lInt As Boolean = QDpInteger.IsInteger(iText)
 		' Messages are cleared even when the text is a valid integer.
 		Me.mProperty.Messages.Clear()
+		Me.pIsError = False
 		If Not lInt Then
-			Me.pIsError = False
 			If iWithMessage Then
 				Me.pIsError = True
 				Me.mProperty.Messages.Add(New QDbMessage(Nothing, QDeAreaType.PropertySelector, QDeMessageType.Error, 35, Me.EditText, "", "", ""), False)
@@ -473,7 +473,7 @@ Partial Friend Class QDuPropItemTextBox
 				lString = lString.Replace("-", "")
 				' Only digits count toward the limit, for example "1,234.5" counts 5. Once 31
 				' digits are present, KeyPress swallows further characters.
-				If lString.Length >= 31 Then
+				If lString.Length >= 31 AndAlso e.KeyChar <> ControlChars.Back Then
 					e.Handled = True
 				End If
 			End If
