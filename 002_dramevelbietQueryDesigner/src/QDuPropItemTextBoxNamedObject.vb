@@ -95,6 +95,7 @@ Friend Class QDuPropItemTextBoxNamedObject
             ' Must follow the text assignments above: changing oEdit.Text raises TextChanged,
             ' which clears mValue.
             Me.mValue = Value
+            Me.mIsError = False
 
             ' Checked is synced with pIsInitializing held True, so VariableButtonClickHanlder
             ' does not clear the value just set; the earlier flag is restored, not reset.
@@ -245,6 +246,7 @@ Friend Class QDuPropItemTextBoxNamedObject
                 End If
 
                 Me.Value = cValue
+                mIsError = Not TextValidating
             End If
         End If
 
@@ -356,7 +358,7 @@ Friend Class QDuPropItemTextBoxNamedObject
     ''' <summary>
     ''' Enter commits before the numeric checks. The length check counts the text before this
     ''' key without separators and signs, e.g. "-1,234.5" counts 5; once 31 are reached, further
-    ''' key presses are refused.
+    ''' key presses are refused unless they are Backspace or replace a selection.
     ''' </summary>
     Private Sub oEditKeyPressHandler(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles oEdit.KeyPress
         Dim cancel As New System.ComponentModel.CancelEventArgs
@@ -382,7 +384,7 @@ Friend Class QDuPropItemTextBoxNamedObject
             cStrg = cStrg.Replace(".", "")
             cStrg = cStrg.Replace("+", "")
             cStrg = cStrg.Replace("-", "")
-            If cStrg.Length >= 31 Then
+            If cStrg.Length >= 31 AndAlso e.KeyChar <> ControlChars.Back AndAlso Me.oEdit.SelectionLength = 0 Then
                 e.Handled = True
             End If
         End If
@@ -486,7 +488,9 @@ Friend Class QDuPropItemTextBoxNamedObject
     ''' Toggling the button state opens the same selection as F4.
     ''' </summary>
     Private Sub CheckStateChangedHandler(ByVal sender As Object, ByVal e As QDaEventArgs) Handles oButtonVariable.CheckStateChanged
-        Call ValueHelpClickHanlder(sender, e)
+        If Not pIsInitializing Then
+            Call ValueHelpClickHanlder(sender, e)
+        End If
     End Sub
 
 
