@@ -177,6 +177,7 @@ Partial Friend Class QDuPropPageAttribute
 
 
     Protected Overrides Sub OnVisibleChanged(ByVal e As System.EventArgs)
+        MyBase.OnVisibleChanged(e)
         ' This normally happens in page ToDialog(), but the pages are removed  
         ' from the tabcontrol when not visible and have wrong size after reinsertion
         If (Me.Visible) Then
