@@ -72,6 +72,7 @@ End Sub
 #End Region
 
     Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+        MyBase.OnVisibleChanged(e)
 
         If Me.Visible Then
             Me.Invalidate()
