@@ -89,6 +89,7 @@ Friend Class QDuPropPageFilter
    End Property
 
    Protected Overrides Sub OnVisibleChanged(ByVal e As System.EventArgs)
+     MyBase.OnVisibleChanged(e)
      If Visible Then
        Invalidate()
      End If
