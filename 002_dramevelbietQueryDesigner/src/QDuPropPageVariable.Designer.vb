@@ -513,7 +513,7 @@ Partial Class QDuPropPageVariable
         Me.oComboReplaceAttribute.PreventChangedEvent = False
         Me.oComboReplaceAttribute.Size = New System.Drawing.Size(216, 38)
         Me.oComboReplaceAttribute.TabIndex = 5
-        Me.oComboReplaceAttribute.Text = "Replace source"
+        Me.oComboReplaceAttribute.Text = "Attribute"
         Me.oComboReplaceAttribute.TextDefault = "Use keyfigure setting"
         Me.oComboReplaceAttribute.WithDefault = False
         '
