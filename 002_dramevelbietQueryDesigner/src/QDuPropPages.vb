@@ -378,6 +378,9 @@ Friend Class QDuPropPages
 
             If lPageToShow Is Nothing Then
                 ' use page empty if no one can display
+                If mPropertyPage IsNot Nothing AndAlso mPropertyPage IsNot oPropEmpty Then
+                    mPropertyPage.Visible = False
+                End If
                 mPropertyPage = oPropEmpty
             Else
                 ' The tab is reset only for a page that is neither current nor the last
