@@ -165,11 +165,16 @@ Friend Class QDuView
             ' Extends over Splitter3 so the bar bridges the gap between the top and bottom panels.
             ' imgSplitbar was added to Controls first, so it lies above them.
             imgSplitbar.Height = mSplitter.Height + Splitter3.Height
-            imgSplitbar.Top = mPoint.Y - Splitter3.Height
+            If mSplitter Is Splitter1 Then
+                imgSplitbar.Top = mPoint.Y
+            Else
+                imgSplitbar.Top = mPoint.Y - Splitter3.Height
+            End If
             imgSplitbar.Visible = True
         End If
 
         imgSplitbar.Left = e.SplitX
+        mDrawContext.Dispose()
 
     End Sub
 
@@ -407,7 +412,7 @@ Friend Class QDuView
                     If mCount = 0 Then
                         eEmptyData += 1
                     Else
-                        mResult *= mCount
+                        mResult = CInt(Math.Min(CLng(mResult) * mCount, 2050L))
                     End If
                 ElseIf mResult < 2050 Then
                     mResult *= 2
