@@ -333,7 +333,9 @@ Partial Friend Class QDbCell
     '--------------------------------------------------------------------------------
     '- WhereUsed & SwitchDependent
     Public Function GetSwitchDependencies() As QDcElement Implements IQDCell.GetSwitchDependencies
-        Return New QDcElement("QDbElement::GetSwitchDependencies")
+        Dim lElements As New QDcElement("QDbElement::GetSwitchDependencies")
+        GetSwitchDependencies(lElements)
+        Return lElements
     End Function
     Public Sub GetSwitchDependencies(ByVal cElements As QDcElement)
         Dim lElement As QDbElement
