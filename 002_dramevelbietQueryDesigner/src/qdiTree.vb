@@ -219,7 +219,12 @@ Partial Friend Class QDiTree
 
     Protected Overrides Sub OnItemDrag(ByVal e As System.Windows.Forms.ItemDragEventArgs)
         mIsDragging = True
-        MyBase.OnItemDrag(e)
+        Try
+            MyBase.OnItemDrag(e)
+        Finally
+            ' DoDragDrop is modal in the ItemDrag handlers, so the drag has ended here.
+            mIsDragging = False
+        End Try
     End Sub
 
     Protected Overrides Sub OnDragDrop(ByVal drgevent As System.Windows.Forms.DragEventArgs)
