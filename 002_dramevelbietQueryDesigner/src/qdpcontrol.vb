@@ -245,7 +245,7 @@ Friend Class QDuPropItemComboBox
     End Property
 
     Public Function AddItem(ByVal iKey As Object, ByVal iText As String) As Integer
-        Me.oDropDown.AddItem(iKey, iText)
+        Return Me.oDropDown.AddItem(iKey, iText)
     End Function
 #End Region
 
