@@ -613,7 +613,7 @@ Friend Class QDuPropPageQuery
       lb_Result = True
     End If
 
-    Me.oZeroPresentation.Visible = lb_Result
+    Me.oZeroSuppressionVisualization.Visible = lb_Result
     Return lb_Result
   End Function
 
