@@ -15,7 +15,7 @@ Public Class BExFileServices
 #Region "Interop Declarations"
     Private Declare Function GetSystemDirectory Lib "kernel32" Alias "GetSystemDirectoryA" (ByVal lpBuffer As String, ByVal nSize As Integer) As Integer
     Private Declare Function GetWindowsDirectory Lib "kernel32" Alias "GetWindowsDirectoryA" (ByVal lpBuffer As String, ByVal nSize As Integer) As Integer
-    Private Declare Function GetShortPathName Lib "kernel32" Alias "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal lpszShortPath As String, ByVal cchBuffer As Long) As Long
+    Private Declare Function GetShortPathName Lib "kernel32" Alias "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal lpszShortPath As String, ByVal cchBuffer As Integer) As Integer
 #End Region
 
     Private Const cMIMEDIRPrefix As String = "mime\"
@@ -206,7 +206,7 @@ Public Class BExFileServices
     ''' </summary>
     ''' <returns></returns>
     Public Shared Function GetEntryAssemblyAssemblyVersion() As String
-        Return BExTrace.GetEntryAssemblyFileVersion
+        Return BExTrace.GetEntryAssemblySafe.GetName().Version.ToString()
     End Function
     ''' <summary>
     ''' Returns the Full Directory of the Executable
@@ -290,7 +290,7 @@ Public Class BExFileServices
         End If
         ' Do not make entries if they are not needed: The cost for tracedir is pairly low (ca. 100k  if there are not 10000+ files to add)
         If BExTrace.TrcApp.TraceWarning Then
-            tmpFileCollection.AddFile(GetTempFileName, BExTrace.TrcApp.TraceError)
+            tmpFileCollection.AddFile(ResolveFilename(GetTempFileName), BExTrace.TrcApp.TraceError)
         End If
     End Function
 
@@ -454,10 +454,9 @@ Public Class BExFileServices
     End Function
     Public Shared Function FileToByteArrFN(ByVal iFullname As String) As Byte()
         Dim fs As System.IO.FileStream
-        ' FileMode.Open without an access argument asks for read-write access, so a read-only file
-        ' or one locked by another process fails here. The length is cast to Integer, so the whole
-        ' file must fit in one array below 2 GB.
-        fs = New System.IO.FileStream(iFullname, IO.FileMode.Open)
+        ' The file is opened for reading only and shares read access. The length is cast to
+        ' Integer, so the whole file must fit in one array below 2 GB.
+        fs = New System.IO.FileStream(iFullname, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
         Dim ret() As Byte
         ret = CType(Array.CreateInstance(GetType(Byte), fs.Length), Byte())
         fs.Read(ret, 0, CInt(fs.Length))
@@ -581,8 +580,10 @@ Public Class BExFileServices
             End If
             ' Shell blocks for up to 30000 ms with a hidden window.
             iRet = Shell(sExecuteString, AppWinStyle.Hide, True, 30000)
+            Return iRet
         Catch ex As Exception
             BExTrace.WriteException("ExecutePath", ex)
+            Return -1
         Finally
             PopLocalDir()
         End Try
@@ -636,6 +637,7 @@ Public Class BExFileServices
             Dim sExecuteString As String
             sExecuteString = iFilename
             iRet = Shell(sExecuteString, AppWinStyle.Hide, True, 30000)
+            Return iRet
         Catch ex As Exception
             BExTrace.WriteException("ExecutePath", ex)
             Throw ex
@@ -725,7 +727,7 @@ Public Class BExFileServices
                 Try
                     ' Attributes such as read-only are cleared so the overwriting copy is allowed.
                     ' A target that does not exist yet is expected and ignored.
-                    System.IO.File.SetAttributes(iToDirectoryFN & ExtractFile(sfns), IO.FileAttributes.Normal)
+                    System.IO.File.SetAttributes(mCreateFile2(ifromDirectoryFN, iToDirectoryFN, sfns), IO.FileAttributes.Normal)
                 Catch ex As System.IO.FileNotFoundException ' or someone preempted..... who cares .... fine
                 Catch ex As Exception
                     BExTrace.WriteException("$ syndir set attrib to normal: " & iToDirectoryFN & sfns, ex)
@@ -779,7 +781,7 @@ Public Class BExFileServices
                 Try
                     If br1.BaseStream.Length = br2.BaseStream.Length Then
                         CompareFiles = 0
-                        While CompareFiles = 0 AndAlso br1.PeekChar <> -1
+                        While CompareFiles = 0 AndAlso br1.BaseStream.Position < br1.BaseStream.Length
                             If br1.ReadByte <> br2.ReadByte Then
                                 CompareFiles = 2
                             End If
@@ -789,6 +791,7 @@ Public Class BExFileServices
                         CompareFiles = 1
                     End If
                 Catch ex As Exception
+                    CompareFiles = -1
                 Finally
                     br2.Close()
                 End Try
@@ -890,13 +893,13 @@ Public Class BExFileServices
     Public Shared Sub RemoveDirForcedFN(ByVal iDirectoryFN As String)
         Dim sfns As String
 
-        ' Files are listed recursively, but the final Directory.Delete is non-recursive. Any
-        ' subfolder left behind makes that delete fail, and the failure is traced, not thrown.
+        ' Files are listed recursively, and the final Directory.Delete removes the remaining
+        ' subfolders as well. A failure of that delete is traced, not thrown.
         Dim alist As ArrayList = BExDirectoryServices.GetFiles(iDirectoryFN, "*.*", True, 0)
         For Each sfns In alist
             Try
                 Try
-                    System.IO.File.SetAttributes(iDirectoryFN & ExtractFile(sfns), IO.FileAttributes.Normal)
+                    System.IO.File.SetAttributes(sfns, IO.FileAttributes.Normal)
                 Catch ex As Exception
                     BExTrace.WriteException("$set attrib to normal: " & iDirectoryFN & sfns, ex)
                 End Try
@@ -906,7 +909,7 @@ Public Class BExFileServices
             End Try
         Next
         Try
-            IO.Directory.Delete(iDirectoryFN)
+            IO.Directory.Delete(iDirectoryFN, True)
         Catch ex As Exception
             BExTrace.WriteException("$Removal of Directory failed  " & iDirectoryFN, ex)
         End Try
@@ -925,7 +928,7 @@ Public Class BExFileServices
         For Each sfns In alist
             Try
                 Try
-                    System.IO.File.SetAttributes(iDirectoryFN & ExtractFile(sfns), IO.FileAttributes.Normal)
+                    System.IO.File.SetAttributes(sfns, IO.FileAttributes.Normal)
                 Catch ex As Exception
                     BExTrace.WriteException("$ syndir set attrib to normal: " & iDirectoryFN & sfns, ex)
                 End Try
@@ -1322,7 +1325,7 @@ Public Class BExFileServices
         BExTrace.WriteLine("ForceReloadFile :" + fn)
 
         Try
-            CreatePath(ResolveFilename(ExtractPath(fn)))
+            CreatePath(ExtractPath(fn))
         Catch ex As Exception
             BExTrace.WriteException("ForceReloadFile: Exception when creating path", ex)
         End Try
