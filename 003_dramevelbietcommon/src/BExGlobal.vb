@@ -531,7 +531,7 @@ Error_:
         Dim lhFont As Integer = SelectObject(lhWnd, GetStockObject(gcDefaultGuiFont))
         GetTextFace(lhWnd, 80, lFontName.Value)
         SelectObject(lhWnd, lhFont)
-        ReleaseDC(lctrlhWnd, lhWnd)
+        ReleaseDC(ihWnd, lhWnd)
 
         Const lSeperator As String = vbNullChar
         ' The face name ends at the first null that GetTextFace writes into the 80-character
@@ -547,7 +547,7 @@ Error_:
     Public Shared Function Execute(ByVal iFile As String, Optional ByVal iParameters As String = "", Optional ByVal iDirectory As String = "", Optional ByVal ihWnd As Integer = 0, Optional ByVal iOperation As String = "open", Optional ByVal iShowCmd As tShowWindow = tShowWindow.swNormal) As Integer
         ' With the defaults, the file or link opens with its associated program in a normal
         ' window. iShowCmd is passed as a Short to match the declaration.
-        ShellExecute(ihWnd, iOperation, iFile, iParameters, iDirectory, iShowCmd)
+        Return ShellExecute(ihWnd, iOperation, iFile, iParameters, iDirectory, iShowCmd)
     End Function
 
 
@@ -698,6 +698,10 @@ Error_:
                                 gOSVersionString = "Windows XP"
                                 gOSVersion = EnumOSVersion.WXP
                         End Select
+
+                    Case Is >= 6
+                        gOSVersionString = "Windows NT " & System.Environment.OSVersion.Version.ToString()
+                        gOSVersion = EnumOSVersion.WXP
                 End Select
         End Select
 
