@@ -473,9 +473,9 @@ Public Class BExImageServices
         End If
         Dim tintIndex As Integer
         Try
-            ' A name missing from the table reads as Nothing, and CInt turns Nothing into 0. Such
-            ' a name goes on to the last line with position 0 and is cached under its own name.
-            ' Position 0 is named ICON_DUMMY in the table built by CreateIconIndex.
+            ' A name missing from the table is sent to the K-number and fallback handling below,
+            ' rather than being read as position 0 (named ICON_DUMMY in CreateIconIndex).
+            If Not SAPIconIndex.Contains(iKey) Then Throw New ArgumentException(iKey)
             tintIndex = CInt(SAPIconIndex.Item(iKey))
         Catch ex As ArgumentException
             ' The digits after K give the GUI library position directly, so "K123" loads position
@@ -731,6 +731,7 @@ Public Class BExImageServices
                 'occurs very frequently
                 tico = SAPIcon(3)
                 tbmp = CType(SAPImage(3), Bitmap)
+                If tbmp Is Nothing Then Return Nothing
             End Try
             ticoExisting = tico
 
@@ -743,6 +744,7 @@ Public Class BExImageServices
                 'special case
                 'occurs very frequently
                 tbmp = CType(SAPImage(3), Bitmap)
+                If tbmp Is Nothing Then Return Nothing
             End Try
             ' In this branch the icon is always rebuilt from the bitmap, including the fallback
             ' bitmap, rather than reusing the cached failure icon.
