@@ -116,6 +116,7 @@ Public Class BExParameter
             s.Serialize(lOut, lParams)
         Catch e As Exception
             System.Diagnostics.Trace.WriteLine("Serialization failed: " + e.Message)
+            Throw
         End Try
 
         Return lOut.GetStringBuilder().ToString()
