@@ -336,7 +336,7 @@ Public Class BExRegistryServices
         lValue = ""
 
         Try
-            lKey = Registry.LocalMachine.OpenSubKey(ikey1 & "\" & ikey2)
+            lKey = Registry.LocalMachine.OpenSubKey(ikey1 & "\" & ikey2, True)
             If lKey Is Nothing Then
                 lKey = Registry.LocalMachine.CreateSubKey(ikey1 & "\" & ikey2)
             End If
