@@ -31,10 +31,13 @@ Partial Public NotInheritable Class BExTools
     Private Shared mReportDesignerWeakRef As WeakReference
     Public Shared ReadOnly Property ReportDesigner(ByVal iPath As String) As IReportDesigner
         Get
-            If mReportDesignerWeakRef Is Nothing OrElse mReportDesignerWeakRef.IsAlive = False Then
-                mReportDesignerWeakRef = New WeakReference(CType(GetClassFromAssembly(iPath, cReportDesignerAssemblyFile, cReportDesignerClass), IReportDesigner))
+            Dim lDesigner As IReportDesigner = Nothing
+            If mReportDesignerWeakRef IsNot Nothing Then lDesigner = CType(mReportDesignerWeakRef.Target, IReportDesigner)
+            If lDesigner Is Nothing Then
+                lDesigner = CType(GetClassFromAssembly(iPath, cReportDesignerAssemblyFile, cReportDesignerClass), IReportDesigner)
+                mReportDesignerWeakRef = New WeakReference(lDesigner)
             End If
-            Return CType(mReportDesignerWeakRef.Target, IReportDesigner)
+            Return lDesigner
         End Get
     End Property
 
@@ -45,10 +48,13 @@ Partial Public NotInheritable Class BExTools
     Public Shared ReadOnly Property QueryDesigner(ByVal iPath As String) As IQueryDesigner
         Get
 
-            If mQueryDesignerWeakRef Is Nothing OrElse mQueryDesignerWeakRef.IsAlive = False Then
-                mQueryDesignerWeakRef = New WeakReference(CType(GetClassFromAssembly(iPath, cQueryDesignerAssemblyFile, cQueryDesignerClass), IQueryDesigner))
+            Dim lDesigner As IQueryDesigner = Nothing
+            If mQueryDesignerWeakRef IsNot Nothing Then lDesigner = CType(mQueryDesignerWeakRef.Target, IQueryDesigner)
+            If lDesigner Is Nothing Then
+                lDesigner = CType(GetClassFromAssembly(iPath, cQueryDesignerAssemblyFile, cQueryDesignerClass), IQueryDesigner)
+                mQueryDesignerWeakRef = New WeakReference(lDesigner)
             End If
-            Return CType(mQueryDesignerWeakRef.Target, IQueryDesigner)
+            Return lDesigner
         End Get
     End Property
 
