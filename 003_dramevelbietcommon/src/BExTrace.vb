@@ -149,21 +149,18 @@ Public Class BExTrace
 
             lCnt = lCnt + 1
 
-            ' Each directory gets about twenty attempts, then the counter restarts at 0 in the
-            ' temp folder.
-            If lCnt > 20 Then
+            ' Each directory gets about twenty attempts, then the search moves on to the temp
+            ' folder while the counter keeps running.
+            If lCnt = 21 Then
                 iDirRoot = Path.GetTempPath
-                lCnt = 0
             End If
 
-            If lCnt > 40 Then
+            If lCnt = 41 Then
                 iDirRoot = "c:\"
-                lCnt = 0
             End If
 
-            If lCnt > 45 Then
+            If lCnt = 46 Then
                 iDirRoot = BExFileServices.SafeTerminalServerUserDirectory()
-                lCnt = 0
             End If
 
             If lCnt > 100 Then
@@ -541,7 +538,11 @@ Public Class BExTrace
         ' of finished holds: Hold adds the start tick count and Go subtracts the end one. Held
         ' time is therefore taken out of the running total, so 30 s elapsed with one 5 s hold
         ' gives 25000.
-        mStartDelta = (mCurr - mStart + mHold) \ 10000
+        If msPerformanceOnHold Then
+            mStartDelta = (mCurr - mStart + mHold - mCurr) \ 10000
+        Else
+            mStartDelta = (mCurr - mStart + mHold) \ 10000
+        End If
         mLast = mCurr
         ' The comma before the decimal point in "00,.00" scales by 1000, so the delta prints as
         ' seconds: 2500 ms becomes "02.50". The start delta stays in milliseconds, zero-padded to
@@ -869,7 +870,7 @@ Public Class BExTrace
         If Not iException Is Nothing Then
             lstr = lstr + iException.Message + vbNewLine
         End If
-        If iTraceLevel > TraceLevel.Verbose And Not iException Is Nothing Then
+        If iTraceLevel >= TraceLevel.Verbose And Not iException Is Nothing Then
             lstr = lstr + "Ex:;" + iException.ToString + _
                 ";Mgs:;" + iException.Message + _
                 ";StackTrace:;" + iException.StackTrace
