@@ -132,8 +132,8 @@ Friend Module BexDebug
     Public Sub TRACE(ByVal ParamArray iParams() As Object)
         If Not DoTrace Then Exit Sub
 
-        If TraceWithMsgBox AndAlso LBound(iParams) >= 0 Then MsgBox(iParams(LBound(iParams)), , "BEx Trace")
-        Dim lIndex As Byte
+        If TraceWithMsgBox AndAlso UBound(iParams) >= LBound(iParams) Then MsgBox(iParams(LBound(iParams)), , "BEx Trace")
+        Dim lIndex As Integer
         Print(9, CStr(TimeOfDay) & "> ")
         ' Each parameter is followed by a tab, after a time prefix.
         For lIndex = LBound(iParams) To UBound(iParams)
