@@ -20,7 +20,7 @@ Public Class EscapingServices : Inherits Uri
     Private Const cBufferSize As Integer = 1024
 
     Public Sub New()
-        MyBase.New("")
+        MyBase.New("", UriKind.Relative)
     End Sub
     ''' -----------------------------------------------------------------------------
     ''' <summary>
@@ -147,7 +147,7 @@ Public Class EscapingServices : Inherits Uri
     Public Shared Function string2ByteArrWideBE(ByVal iStr As String) As Byte
         Dim i As Integer
         Dim c(2 * iStr.Length - 1) As Byte
-        For i = 0 To iStr.Length
+        For i = 0 To iStr.Length - 1
             c(2 * i) = CByte(AscW(iStr.Chars(i)) \ 256)
             c(2 * i + 1) = CByte(AscW(iStr.Chars(i)) Mod 256)
         Next i
