@@ -272,6 +272,7 @@ Public Class TableServices
       If Not IO.File.Exists(tPath) Then Exit Sub
 
 		Dim tStreamTextFile As StreamReader = IO.File.OpenText(tPath)
+		Try
 
 		Dim tLine, tLineCol, tLineText, tLineAbap, tLineData As String
 
@@ -281,6 +282,7 @@ Public Class TableServices
 		tLineCol = tStreamTextFile.ReadLine
 		tLineText = tStreamTextFile.ReadLine
 		tLineAbap = tStreamTextFile.ReadLine
+		If tLineAbap Is Nothing Then Exit Sub
 
 
 		Dim nSplitLine() As String
@@ -358,7 +360,9 @@ Public Class TableServices
          If fIsEmptyTable Then ctTable.Clear()
       End If
 
+		Finally
       tStreamTextFile.Close()
+		End Try
    End Sub
 
    '+++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++++
