@@ -140,8 +140,8 @@ Namespace VBColl
          Try
             tObj = mCollection.Item(iKey)
          Catch tErr As Exception
-            ' A missing key gives 0, which is also the position of the first item.
-            IndexOfKey = 0
+            ' A missing key gives -1, which is never the position of an item.
+            IndexOfKey = -1
 
             Exit Function
          End Try
@@ -204,7 +204,7 @@ Namespace VBColl
          iIndex = iIndex + 1
          ' With Count 3, iIndex 0 becomes 1 and the item goes before the current first one. An
          ' empty collection always appends.
-         If (Me.Count = 0) Or (Me.Count <= iIndex) Then
+         If (Me.Count = 0) Or (Me.Count < iIndex) Then
             Me.Add(iObject, iKey)
             Exit Sub
          End If
@@ -237,7 +237,7 @@ Namespace VBColl
       ''' <remarks></remarks>
       Public Sub RemoveRange(ByVal iIndex As Integer, ByVal iCount As Integer)
          '-------------------------------------------------------------------------
-         For tiIndex As Integer = 1 To Me.Count
+         For tiIndex As Integer = 1 To iCount
             If iIndex < mCollection.Count Then
                Me.RemoveAt(iIndex)
             End If
