@@ -88,9 +88,10 @@ Friend Class frmHtmlMessage
                 cmdButton.Item(2).Visible = False
             End If
             ' Style 1 shows the form modally, blocking until it is hidden or closed.
+            gClicked = 0
             VB6.ShowForm(Me, 1, iParentWindow)
-            ' gClicked is not cleared before showing, so it keeps the last button index pressed on
-            ' this instance; it is 0 before any press.
+            ' gClicked is cleared before showing, so it holds the button index pressed during this
+            ' call; it is 0 when the window is closed without a press.
             Message = gClicked
         End If
     End Function
@@ -110,6 +111,7 @@ Friend Class frmHtmlMessage
             On Error Resume Next
             gctlDHTMLControl = New Control("DHTMLEdit.DHTMLEdit")
             Controls.Add(gctlDHTMLControl)
+            gDHTMLControl = gctlDHTMLControl
             If Not gDHTMLControl Is Nothing Then
                 gDHTMLEdit = CObj(gDHTMLControl).object
                 With gDHTMLEdit
@@ -119,12 +121,12 @@ Friend Class frmHtmlMessage
             End If
             On Error GoTo 0
         End If
-        InitDHTMLControl = Not gDHTMLControl Is Nothing
+        InitDHTMLControl = Not gDHTMLEdit Is Nothing
     End Function
 
 
     Private Sub frmHtmlMessage_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
-        Controls.Remove(gDHTMLEdit)
+        Controls.Remove(gDHTMLControl)
         gDHTMLControl = Nothing
         gDHTMLEdit = Nothing
     End Sub
