@@ -210,7 +210,13 @@ Friend Class OSCtrlSearchOption
         End If
 
         Dim lAbsPos As Point = Me.PointToScreen(New Point(edtText.Left, edtText.Bottom + 1))
-        mDateEditForm.DateSelection = OSDateSelection.CreateFromString(edtText.Text)
+        Try
+            mDateEditForm.DateSelection = OSDateSelection.CreateFromString(edtText.Text)
+        Catch e2 As OSSyntaxException
+            ' Text that does not parse opens the help with no dates set, as the getter reads
+            ' it as no value.
+            mDateEditForm.DateSelection = New OSDateSelection
+        End Try
         If mDateEditForm.Run(lAbsPos, Me.Width - edtText.Left) Then
             edtText.Text = mDateEditForm.DateSelection.ToString()
         End If
@@ -270,6 +276,9 @@ Friend Class OSCtrlSearchOption
 
         edtText.Left = cbxAttribute.Width + gcVSpace
         edtText.Width = Me.Width - gcVSpace - cbxAttribute.Width
+        If Not SelectedAttribute Is Nothing AndAlso SelectedAttribute.ValueType = OSSearchAttrType.DateVal Then
+            edtText.Width = edtText.Width - btnValueHelp.Width
+        End If
 
         'Hoehe
         Me.Height = gcHeight
@@ -281,6 +290,13 @@ Friend Class OSCtrlSearchOption
     End Sub
 
     Private mDateEditForm As OSFormDateRangeEdit
+
+    Private Sub OSCtrlSearchOption_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        If Not mDateEditForm Is Nothing Then
+            mDateEditForm.Dispose()
+            mDateEditForm = Nothing
+        End If
+    End Sub
 
     Private Sub btnValueHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnValueHelp.Click
         OnValueHelpClicked()
