@@ -80,6 +80,19 @@ Public Class LogonTests
     End Sub
 
     <Fact>
+    Public Sub LogOnAfterFileModeCallsTheServer()
+        CommunicationFactory.SetCommunicationMethod(CommunicationFactory.BExCommunicationMethod.File)
+        Assert.IsType(Of RZX0file)(CommunicationFactory.RZX0)
+        CommunicationFactory.LogOn(TestDestination("test1234"))
+        Try
+            Assert.Equal(CommunicationFactory.BExCommunicationMethod.RFC, CommunicationFactory.CommunicationMethod)
+            Assert.IsNotType(Of RZX0file)(CommunicationFactory.RZX0)
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SystemInformationIsReadAtLogon()
         Dim lConnection As BExSAPConnection = CommunicationFactory.LogOn(TestDestination("test1234"))
         Try
