@@ -43,4 +43,17 @@ Public Class Controls2Tests
         Assert.DoesNotContain("0CALMONTH", lPage)
     End Sub
 
+    <Fact>
+    Public Sub ComboKeysStayInStepWithTheListedItems()
+        Dim lBox As New BExControls2.BExComboBox
+        lBox.Add("0PLANT", "Plant")
+        lBox.Add("0CALMONTH", "Month")
+        lBox.InsertAt(1, "0MATERIAL", "Material")
+        Assert.Equal("0MATERIAL", lBox.xComboItems(1).Key)
+        Assert.Equal(2, lBox.xComboItems.IndexOfKey("0CALMONTH"))
+        Assert.False(lBox.xComboItems.Remove("0CUSTOMER"))
+        Assert.Equal(3, lBox.Items.Count)
+        Assert.Equal("0PLANT", lBox.xComboItems(0).Key)
+    End Sub
+
 End Class
