@@ -63,6 +63,15 @@ Public Class CommonTests
     End Sub
 
     <Fact>
+    Public Sub EmptyTableFileLoadsNothing()
+        Dim lPath As String = NewFolder()
+        File.WriteAllText(Path.Combine(lPath, "E_T_IOBJ_CMP.txt"), "")
+        Dim lTable As New RSZ_X_IOBJ_CMPTable
+        TableServices.TableFromTXT(lPath, "E_T_IOBJ_CMP", lTable)
+        Assert.Equal(0, lTable.Count)
+    End Sub
+
+    <Fact>
     Public Sub TableWrittenAsXmlIsReadBack()
         Dim lPath As String = NewFolder()
         Dim lTable As New RSZ_X_IOBJ_CMPTable
