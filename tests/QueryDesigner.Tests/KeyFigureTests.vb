@@ -58,6 +58,21 @@ Public Class KeyFigureTests
         Assert.Equal("ZCOUNTRY", CType(lRange.Low, QDbVariable).Name.Value)
     End Sub
 
+    <Fact>
+    Public Sub DigitsMeltedIntoOneValueStillLeadToTheirTokens()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lTokens As New QDcFormulaToken("Digits")
+        For Each lDigit As String In {"1", "2"}
+            lTokens.Add(New QDbFormulaToken(CType(QDgGlobal.CreateValue(dramevel.bi.et.selector.api.QDeLowHighFlag.Constant, lDigit, CType(QDmMetaBase.MetaFormula, QDbCharacteristic)), IQDDisplayable)))
+        Next
+        lTokens.Add(New QDbFormulaTokenBracketOpen())
+
+        Dim lMelted As QDcFormulaToken = QDbFormulaToken.MeltTokens(lTokens)
+        ' the formula editor marks a wrong value at its first digit and any other token as it is in the formula
+        Assert.Same(lTokens(0), lMelted(0).Tokens(0))
+        Assert.Same(lTokens(2), lMelted(1))
+    End Sub
+
     ''' <summary>A new query on ZSALES_C1 with a structure in the columns holding one new selection.</summary>
     Private Shared Function NewSelection() As QDbSelection
         Designer.NewQuery("ZSALES_C1")
