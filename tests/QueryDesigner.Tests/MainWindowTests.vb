@@ -96,6 +96,23 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub QuitAfterACancelledExitAsksAgainToSaveTheChangedQuery()
+        Designer.App().SyncLoadQuery("ZSALES_Q001")
+        Designer.App().Query.Changed(False) = True
+        Try
+            Dim lExit As New Designer(Designer.Shown("QDfMessageBox"), AddressOf AnswerCancel)
+            Designer.Execute("Exit")
+            Assert.True(lExit.Done, lExit.ToString())
+            Dim lQuit As New Designer(Designer.Shown("QDfMessageBox"), AddressOf AnswerCancel)
+            Designer.Execute("Quit")
+            Assert.True(lQuit.Done, lQuit.ToString())
+            Assert.False(Designer.App().MainWindow.IsDisposed)
+        Finally
+            Designer.DiscardQuery()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub NewQueryAsksForTheInfoProviderAndLoadsIt()
         Designer.App().SyncLoadQuery("ZSALES_Q001")
         Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtName", "ZSALES_C1"), Designer.Click("btnOK"))
@@ -129,6 +146,13 @@ Public Class MainWindowTests
         Next
         Assert.Contains(lTexts, Function(t) t.Contains("Component ZQD_NOT_THERE does not exist"))
     End Sub
+
+    Private Shared Function AnswerCancel() As Boolean
+        Dim lCancel As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.Cancel)
+        If lCancel Is Nothing Then Return False
+        lCancel.BeginInvoke(New MethodInvoker(AddressOf lCancel.PerformClick))
+        Return True
+    End Function
 
     Private Shared Function Check(ByVal iName As String) As Boolean
         Dim lButton As RadioButton = TryCast(Designer.Find(iName), RadioButton)
