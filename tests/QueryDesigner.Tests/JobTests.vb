@@ -147,4 +147,28 @@ Public Class JobTests
         Designer.Expand(lFolder, Function(n) TypeOf n.ModelObject Is QDbValue)
         Assert.Contains(Designer.Nodes(lFolder), Function(n) TypeOf n.ModelObject Is QDbValue)
     End Sub
+
+    <Fact>
+    Public Sub ExpandOfTwoSelectedValueFoldersLoadsTheValuesOfBoth()
+        Designer.NewQuery("ZSALES_C1")
+        Designer.WaitForCheck()
+        Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
+        Dim lFolders As New QDcView("selected value folders")
+        For Each lName As String In {"Country", "Calendar Year"}
+            Dim lCharacteristic As QDbViewNode = Designer.Nodes(lTree.Root).First(Function(n) n.Text = lName)
+            Dim lFolder As QDbViewNode = Designer.Nodes(lCharacteristic).First(Function(n) n.Text = "Values")
+            CType(lFolder.ModelObject, QDcValue).Loaded = False
+            lFolders.Add(lFolder, False)
+        Next
+        Dim lManager As QDbCommandManager = Designer.App().CurrentCommandManager
+        lManager.DoExecuteCommand(lManager.CommandGet("Expand", New QDbCommandContext(QDeAreaType.InfoProvider, lFolders)))
+        Dim lEnd As DateTime = DateTime.Now.AddSeconds(10)
+        Do
+            System.Windows.Forms.Application.DoEvents()
+        Loop Until lFolders.Cast(Of QDbViewNode)().All(Function(f) CType(f.ModelObject, QDcValue).Loaded) OrElse DateTime.Now > lEnd
+        Designer.WaitForCheck()
+        For Each lFolder As QDbViewNode In lFolders
+            Assert.True(CType(lFolder.ModelObject, QDcValue).Loaded, lFolder.Parent.ToString())
+        Next
+    End Sub
 End Class
