@@ -48,6 +48,25 @@ Public Class KeyFigureTests
     End Sub
 
     <Fact>
+    Public Sub FormulaOfOnlyANumberIsAnAssignmentTheQueryCheckCanShow()
+        Dim lSelection As QDbSelection = NewSelection()
+        Dim lStructure As QDbStructure = CType(lSelection, IQDStructureMember).ParentStructure
+        Designer.App().CurrentCommandManager.CalculateContext(lSelection)
+        Designer.Execute("NewFormula")
+        Dim lFormula As QDbFormula = CType(lStructure.Using(1), QDbFormula)
+        Designer.App().CurrentCommandManager.CalculateContext(lFormula)
+        Dim lDriver As New Designer(Designer.Shown("QDfElement"), Designer.Click("oKey5"), Designer.Click("oOK"))
+        Designer.Execute("EditElement")
+        Assert.True(lDriver.Done, lDriver.ToString())
+        ' the background check reads the tokens of the line "= 5"
+        Designer.WaitForCheck()
+
+        Dim lLine As QDbFormulaLine = Assert.Single(lFormula.FormulaLines.Cast(Of QDbFormulaLine)())
+        Assert.Equal("=", lLine.Operator.Key)
+        Assert.Equal("5", lLine.Operand1.Key)
+    End Sub
+
+    <Fact>
     Public Sub SelectionRestrictedByAVariableOfTheServerHoldsTheVariable()
         Dim lSelection As QDbSelection = NewSelection()
 
