@@ -36,6 +36,13 @@ Friend Class OSCtrlSearchOptions
         Dim mOptionControl As OSCtrlSearchOption
         Dim lLastControl As OSCtrlSearchOption
         mDisplayedRows = pDisplayedRows
+        If Not mOptionControls Is Nothing Then
+            For i = 1 To mOptionControls.Count
+                lLastControl = CType(mOptionControls.Item(i), OSCtrlSearchOption)
+                RemoveHandler lLastControl.OptionChanged, AddressOf OnOptionChanged
+                lLastControl.Dispose()
+            Next
+        End If
         Me.Controls.Clear()
         mOptionControls = New Collection()
         lLastControl = Nothing
