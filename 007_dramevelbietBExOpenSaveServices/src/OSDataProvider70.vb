@@ -1125,7 +1125,7 @@ Friend Class OSDataProvider70
 
         siCheckResults = Nothing : siNewNode = Nothing : etWhereUsedList = Nothing : iMsgList = Nothing
         Return RFCAlterNodeRefs(siInputParams, iDeleteOptions, siCheckResults, _
-                                           siNewNode, etWhereUsedList, iMsgList)
+                                           siNewNode, etWhereUsedList, peMsgList)
     End Function
 
     Function DeleteHistoryEntry(ByVal piObjType As BExObjectType, ByVal piObjKey As String, ByRef peMsgList As BExMessages) As Boolean Implements IOSDataProvider.DeleteHistoryEntry
@@ -1171,7 +1171,7 @@ Friend Class OSDataProvider70
 
         siCheckResults = Nothing : siNewNode = Nothing : etWhereUsedList = Nothing : iMsgList = Nothing
         If Not RFCAlterNodeRefs(siInputParams, iDeleteOptions, siCheckResults, _
-                                           siNewNode, etWhereUsedList, iMsgList) Then
+                                           siNewNode, etWhereUsedList, peMsgList) Then
             Return Nothing
         End If
 
@@ -1199,7 +1199,7 @@ Friend Class OSDataProvider70
 
         siCheckResults = Nothing : siNewNode = Nothing : etWhereUsedList = Nothing : iMsgList = Nothing
         Return RFCAlterNodeRefs(siInputParams, iDeleteOptions, siCheckResults, _
-                                           siNewNode, etWhereUsedList, iMsgList)
+                                           siNewNode, etWhereUsedList, peMsgList)
     End Function
 
     Function DeleteFolder(ByVal piViewID As String, ByVal piFolderKey As String, ByRef peMsgList As BExMessages) As OSDeleteResult Implements IOSDataProvider.DeleteFolder
@@ -1282,7 +1282,7 @@ Friend Class OSDataProvider70
         siCheckResults = Nothing : siNewNode = Nothing : etWhereUsedList = Nothing : iMsgList = Nothing
         suDeleteResult.Deleted = RFCAlterNodeRefs(siInputParams, iDeleteOptions, _
                                                   siCheckResults, siNewNode, _
-                                                  etWhereUsedList, iMsgList)
+                                                  etWhereUsedList, peMsgList)
         suDeleteResult.CheckResult = Structure2CheckResult(siCheckResults, etWhereUsedList) 'RFC sets check results
         Return suDeleteResult 'OSService uses suDeleteResult.checkresult for reusing warnings/error message handler
     End Function
@@ -1442,7 +1442,7 @@ Friend Class OSDataProvider70
         itSearchParamsTable = New RSOBJS_T_SEARCH_ATTR
         etNodes = Nothing : etNodeProperties = Nothing : iMsgList = Nothing
         If RFCGetNodes(siIParams, isSearchParams, itSearchParamsTable, _
-                       etNodes, etNodeProperties, iMsgList) Then
+                       etNodes, etNodeProperties, peMessages) Then
             suHistory = New OSHistory
 
             For Each iNode As RSOBJS_S_NODES_RFC In etNodes
@@ -1506,14 +1506,14 @@ Friend Class OSDataProvider70
                 Next
                 etNodes.RemoveAt(0) 'Node "All roles" is removed
             End If
-        End If
 
-        For Each suNode In etNodes
-            ' Each role row is validated against the type info for PFCGRole and dropped if
-            ' invalid.
-            iRoleData = Structure2NodeData(suNode, True, BExObjectType.PFCGRole)
-            If Not iRoleData Is Nothing Then enResult.Add(iRoleData)
-        Next
+            For Each suNode In etNodes
+                ' Each role row is validated against the type info for PFCGRole and dropped if
+                ' invalid.
+                iRoleData = Structure2NodeData(suNode, True, BExObjectType.PFCGRole)
+                If Not iRoleData Is Nothing Then enResult.Add(iRoleData)
+            Next
+        End If
 
         Return enResult
     End Function
