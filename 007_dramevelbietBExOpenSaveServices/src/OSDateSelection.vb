@@ -66,7 +66,7 @@ Class OSDateSelection
         Dim lsDateFrom As String
         Dim lsDateTo As String
         With piString
-            ' Any "-" makes the input a closed range, so a lone date must not contain one.
+            ' A single "-" makes the input a closed range, so a lone date must not contain exactly one.
             li = .IndexOf("-"c)
             If li < 0 Then
                 Return False
@@ -80,7 +80,7 @@ Class OSDateSelection
             Else
                 li = .IndexOf(" - ")
                 If li < 0 Then
-                    Throw New OSSyntaxException
+                    Return False
                 End If
                 lsDateFrom = piString.Substring(0, li).Trim
                 lsDateTo = piString.Substring(li + 3).Trim
