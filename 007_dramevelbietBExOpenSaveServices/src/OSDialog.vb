@@ -167,6 +167,7 @@ Friend Class OSDialog
             osDeleteResult = New OSDeleteResult
             osDeleteResult.CheckResult = mDataProv.CheckDeleteObject(piObjType, piObjKey, "", osMessages)
             osDeleteResult.Deleted = False
+            peMessages = osMessages
         Else
             osDeleteResult = mDataProv.DeleteObject(piObjType, piObjKey, "", piCanDeleteIfLockedBySameUser, False, osMessages)
             ' In non-silent mode the result and messages are shown to the user. In silent mode
