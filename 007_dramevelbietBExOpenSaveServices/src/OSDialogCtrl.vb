@@ -391,6 +391,8 @@ Partial Friend Class OSDialogCtrl
     Private Sub mListView_AfterLabelEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.LabelEditEventArgs) Handles mListView.AfterLabelEdit
         Dim lMsg As String
         Dim peMsgList As BExMessages = Nothing
+        ' Make it non-editable:
+        Me.mListView.FullRowSelect = True
         ' Under Mono the button-up of the right click that opened the context menu reaches the
         ' list after the menu's new folder was selected, and clears the selection; the edited
         ' item is selected again, as the code below renames the selected node.
@@ -407,9 +409,6 @@ Partial Friend Class OSDialogCtrl
             ' Cancelling the edit restores the old label when the rename fails.
             e.CancelEdit = True
         End If
-
-        ' Make it non-editable:
-        Me.mListView.FullRowSelect = True
     End Sub
 
     Private Sub btnStartSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStartSearch.Click
