@@ -1640,7 +1640,13 @@ Partial Friend Class OSDialogForm
                 Return False
             End If
 
-            OSGlobal.HandleMessages(lMessages, "", "", Me)
+            Try
+                OSGlobal.HandleMessages(lMessages, "", "", Me)
+            Catch ex As OSFatalServerMsgException
+                mException = ex
+                btnCancel_Click(Nothing, Nothing)
+                Return False
+            End Try
         End If
 
         If lAlreadyQueriedOverwrite = False Then
