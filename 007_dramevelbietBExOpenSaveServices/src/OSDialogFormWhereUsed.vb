@@ -79,9 +79,10 @@ Partial Friend Class OSDialogFormWhereUsed
     Public Sub SetWhereUsedList(ByVal pWhereUsedList As OSWhereUsedList)
         Dim lEntry As OSWhereUsedEntry
 
-        ' A null list leaves the tree unchanged, so entries from the previous Run stay on
+        ' A null list empties the tree, so no entries from the previous Run stay on
         ' screen.
         If pWhereUsedList Is Nothing Then
+            mTree.Nodes.Clear()
             Exit Sub
         End If
 
