@@ -456,6 +456,7 @@ Friend NotInheritable Class OSDlgController
             ' there may be messages attached to the exception, hence put them into the message handler.
             mMessageHandler.AddMessages(messages)
             mMessageHandler.HandleException(ex)
+            Return Nothing
         End Try
         mMessageHandler.AddMessages(messages)
 
@@ -981,7 +982,7 @@ Friend NotInheritable Class OSDlgController
         ' An empty table cannot hold the leaf.
         If piNodesTable.Count = 0 Then Return False
         ' Treatment first node: if there is an _ and then a NodeID the folder as a selectable leaf node exists.
-        Dim node As OSNodeData = piNodesTable.Item(1)	' first folder entry
+        Dim node As OSNodeData = piNodesTable.Item(1)	' first folder entry (Item is 1-based)
         With node	' avoid multiple indexing ops
             ' A folder entry in first position cannot be the inserted leaf.
             If .IsFolder Then Return False
@@ -1273,8 +1274,12 @@ Friend NotInheritable Class OSDlgController
 
         Public Sub Callback(ByVal ar As IAsyncResult)
             ' EndInvoke completes the delegate call and rethrows, on this thread, any exception
-            ' from ReadFolderNodes. mCallback runs only when EndInvoke returns normally.
-            mCall.EndInvoke(ar)
+            ' from ReadFolderNodes. Such an exception is traced, and mCallback runs in any case.
+            Try
+                mCall.EndInvoke(ar)
+            Catch ex As Exception
+                System.Diagnostics.Trace.TraceError(ex.ToString())
+            End Try
             ' Core module frees the handle automatically (EndInvoke called)
             'handlers of events of the Controller run in the UIs thread context
             'run back in the Controller thread context for finalization of the async call chain
