@@ -369,6 +369,10 @@ Friend Class OSFormCreateReference
         Dim lSummaryMsg As String
 
         If lParentFolder Is Nothing Then Exit Sub
+        ' Existing subfolders of a parent that has not been read yet are loaded first. Those of the
+        ' favorites pseudo root were read with the tree, and the server knows no such key.
+        If lParentFolder.NodeID <> gcFavoritesNodeID AndAlso mTree.SelectedNode.Nodes.Count = 1 AndAlso _
+            mTree.SelectedNode.Nodes.Item(0).Tag Is Nothing Then ReadAndDisplayFolders(lParentFolder.NodeID, False)
         Me.Cursor = Cursors.WaitCursor
         lNewFolder = mDataProv.CreateFolder(lViewID, lParentFolder.RoleKey, lNewFolderName, lMsgList)
         Me.Cursor = Cursors.Default
