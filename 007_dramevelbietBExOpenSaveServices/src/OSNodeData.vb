@@ -144,6 +144,10 @@ Friend Class OSNodesTable : Inherits CollectionBase
                 loHelpCollection.Add(loListEntry)
                 liCnt += 1
             Next
+            'index at the end? append it
+            If liCnt = piIndex Then
+                loHelpCollection.Add(piNodeData)
+            End If
         End If
 
         'clear current collection
