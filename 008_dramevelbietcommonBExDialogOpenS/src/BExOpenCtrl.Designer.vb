@@ -344,37 +344,37 @@ Partial Class BExOpenCtrl
 		'
 		'MenuChange
 		'
-		Me.MenuChange.Index = 1
+		Me.MenuChange.Index = 2
 		Me.MenuChange.Text = "Ändern"
 		'
 		'MenuCreate
 		'
-		Me.MenuCreate.Index = 2
+		Me.MenuCreate.Index = 3
 		Me.MenuCreate.Text = "Anlegen"
 		'
 		'MenuDelete
 		'
-		Me.MenuDelete.Index = 3
+		Me.MenuDelete.Index = 4
 		Me.MenuDelete.Text = "Löschen"
 		'
 		'MenuFolderCreate
 		'
-		Me.MenuFolderCreate.Index = 4
+		Me.MenuFolderCreate.Index = 5
 		Me.MenuFolderCreate.Text = "Ordner anlegen"
 		'
 		'MenuFolderDelete
 		'
-		Me.MenuFolderDelete.Index = 5
+		Me.MenuFolderDelete.Index = 6
 		Me.MenuFolderDelete.Text = "Ordner löschen"
 		'
 		'MenuLine
 		'
-		Me.MenuLine.Index = 6
+		Me.MenuLine.Index = 7
 		Me.MenuLine.Text = "-"
 		'
 		'MenuProperties
 		'
-		Me.MenuProperties.Index = 7
+		Me.MenuProperties.Index = 8
 		Me.MenuProperties.Text = "Eigenschaften"
 		'
 		'dtsPROPERTIES
