@@ -428,7 +428,7 @@ Friend Class BExOpenCtrl
 				ocxButtonBar.ColorButton("B")
 				System.Windows.Forms.Application.DoEvents()
 				DisplayFolders()
-				RaiseEvent ButtonClicked(4, BExTextPool.R3Text("ID_OS30_BUTTON_FOLDERS", "Folders"))
+				RaiseEvent ButtonClicked("B", BExTextPool.R3Text("ID_OS30_BUTTON_FOLDERS", "Folders"))
 			Else
 				ocxButtonBar.ColorButton("R")
 				System.Windows.Forms.Application.DoEvents()
@@ -1054,6 +1054,12 @@ Friend Class BExOpenCtrl
 
 		''--- Ausführen Info-Objekt-Tree-Funktion
 		CommunicationFactory.RZX2.OpenObjectsGet(lrc, lProperties, lTreeNodes, lEXPORT_Table, lFilterList, llist_INPUT)
+		If lrc <> 0 Then
+			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_INT", "OpenObjectsGet (Expand Node) not successful"), True)
+			interruptedByServer = False
+			RaiseEvent Wait(False)
+			Exit Sub
+		End If
 
 		'lTreeNodes ist von Typ RSZW_TREENODESTable
 		If lTreeNodes.Count > 0 Then lTreeNodes.RemoveAt(0)
@@ -1105,6 +1111,7 @@ Friend Class BExOpenCtrl
 		''--- Ausführen Info-Objekt-Tree-Funktion
 		CommunicationFactory.RZX2.OpenObjectsGet(lrc, lProperties, lTreeNodes, lEXPORT_Table, lFilterList, lIPAR_OOBJGET)
 		If lrc <> 0 Then
+			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_INT", "OpenObjectsGet (Display InfoAreas) not successful"), True)
 			RaiseEvent Wait(False)
 			interruptedByServer = False
 			Exit Sub
@@ -1306,6 +1313,12 @@ Friend Class BExOpenCtrl
 		lIPAR_OOBJGET_Table.Add(lINPUT)
 
 		CommunicationFactory.RZX2.OpenObjectsGet(lrc, lProperties, lTreeNodes, lEXPORT_Table, lFilterList, lIPAR_OOBJGET_Table)
+		If lrc <> 0 Then
+			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_INT", "OpenObjectsGet (Search) not successful"), True)
+			interruptedByServer = False
+			RaiseEvent Wait(False)
+			Exit Sub
+		End If
 
 		ShowFoundNodes(lTreeNodes, 1)
 
@@ -1458,6 +1471,7 @@ Friend Class BExOpenCtrl
 				lResult = lAnswerForm.OKCode
 				' OKCode 1 means cancel.
 				If lResult = 1 Then
+					lAnswerForm.Dispose()
 					Exit Sub
 				ElseIf lAnswerForm.rdbDeleteCompletely.Checked Then
 					DeleteObjectCompletely(eSuccessful, False)
@@ -1557,6 +1571,12 @@ Friend Class BExOpenCtrl
 				lINPUT.URL = "X"
 		End Select
 		CommunicationFactory.RZX2.TreeDeleteRFC(lrc, lEL_DELETE_ITEMS)
+		If lrc <> 0 Then
+			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_DELETE", "Object Delete not successful"), True)
+			interruptedByServer = False
+			RaiseEvent Wait(False)
+			Exit Sub
+		End If
 
 		' The climb continues while each parent has the node as its only child, so emptied folders
 		' go too. Example: Root > Folder > Item, where Folder holds only Item and Root has other
@@ -1784,6 +1804,13 @@ Friend Class BExOpenCtrl
 		lOINPUT.OBJTYPE = pObjectType
 		lOINPUT.OPEN_MODE = Chr(34)
 		lIPAR_OOBJGET_Table.Add(lOINPUT)
+		CommunicationFactory.RZX2.OpenObjectsGet(lrc, lProperties, lTreeNodes, lEXPORT_Table, lFilterList, lIPAR_OOBJGET_Table)
+		If lrc <> 0 Then
+			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_DISP_FAVO", "OpenObjectsGet (Display Favorites) not successful"), True)
+			interruptedByServer = False
+			RaiseEvent Wait(False)
+			Exit Sub
+		End If
 		RaiseEvent Wait(False)
 		interruptedByServer = False
 		' This forces the favorites tree to fetch again on next display, so the new favorite
@@ -1800,10 +1827,12 @@ Friend Class BExOpenCtrl
 		' OKCode 1 means cancel.
 		If lFavoritesTreeOKCode = 1 Then
 			lFavoritesTree.Close()
+			lFavoritesTree.Dispose()
 			Exit Sub
 		End If
 
 		lSelectedNodeUID = lFavoritesTree.SelectedNodeUID
+		lFavoritesTree.Dispose()
 		lrc = 0
 		lIPAR_OOBJGET_Table = Nothing
 		lEXPORT_Table = Nothing
@@ -1845,6 +1874,7 @@ Friend Class BExOpenCtrl
 		If lrc <> 0 Then
 			CommunicationFactory.HandleSubRc(lrc, BExTextPool.R3Text("ID_OS30_ERR_CREATE_FAVO", "Create Favorite not successful"), True)
 			interruptedByServer = False
+			RaiseEvent Wait(False)
 		Else
 			lINPUT = New RZX2_IPAR_NODE_PROPERTIES()
 			lIPAR_NODE_PROPERTIES.Add(lINPUT)
