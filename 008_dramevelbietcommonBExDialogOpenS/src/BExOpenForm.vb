@@ -289,9 +289,15 @@ Imports BExCommunication = dramevel.bi.et.Communication
         Dim loRC As Integer
         ' Results come back through the node table the caller passed in; the return code is not
         ' inspected here.
-        dramevel.bi.et.Communication.CommunicationFactory.RZX2.OpenObjectsGet( _
-              loRC, tPropertiesTab, etNodes, tObjListTab, tFilterTab, iParOObjGet)
-        ocxOpenCtrl.interruptedByServer = False
+        Try
+            dramevel.bi.et.Communication.CommunicationFactory.RZX2.OpenObjectsGet( _
+                  loRC, tPropertiesTab, etNodes, tObjListTab, tFilterTab, iParOObjGet)
+        Catch
+            ocxOpenCtrl_Wait(False)
+            Throw
+        Finally
+            ocxOpenCtrl.interruptedByServer = False
+        End Try
 
     End Sub
 
@@ -422,7 +428,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
     End Sub
 
     Private Sub picHeader_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles picHeader.Resize
-        Me.ocxToolbar.SetBounds(Me.picHeader.Width - Me.Width - 200, 0, 0, 0, BoundsSpecified.X)
+        Me.ocxToolbar.SetBounds(Me.picHeader.Width - Me.ocxToolbar.Width - 200, 0, 0, 0, BoundsSpecified.X)
     End Sub
 
     Private Sub picFooter_Resize(ByVal iEventSender As System.Object, ByVal iEventArgs As System.EventArgs) Handles picFooter.Resize
@@ -675,7 +681,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
                 Me.ctlSearchTxt.Text = ""
                 If lTechnameSwitched Then
                     TBB_SHOW_TECHNAME.Pushed = True
-                    ocxOpenCtrl.SwitchTechname(False)
+                    ocxOpenCtrl.SwitchTechname(True)
                 End If
                 InitSelectedItem()
             End If
