@@ -462,7 +462,7 @@ Friend Class BExSaveForm
 #Region "BExSaveForm Events"
 
     Private Sub BExSaveForm_Paint(ByVal iEventSender As Object, ByVal iEventArgs As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        ocxToolbar.Visible = True
+        ocxToolbar.Visible = (pObjectType <> "MA")
     End Sub
 
     Private Sub BExSaveForm_Closing(ByVal iEventSender As Object, ByVal iEventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
@@ -553,6 +553,7 @@ Friend Class BExSaveForm
             ' Pushed True means technical names are shown. SwitchTechname passes the negated value
             ' to the control.
             SwitchTechname(iEventArgs.Button.Pushed)
+            pShowTechnames = iEventArgs.Button.Pushed
 
 
         ElseIf iEventArgs.Button Is cmdSearch Then
@@ -619,8 +620,9 @@ Friend Class BExSaveForm
         lForm.ShowDialog()
         lOKCode1 = lForm.OKCode
         ' OKCode 1 from FolderNameForm means the user cancelled; the server is not called.
-        If lOKCode1 = 1 Then Exit Sub
+        If lOKCode1 = 1 Then lForm.Dispose() : Exit Sub
         lMsg = lForm.ctlFolderName.Text
+        lForm.Dispose()
 
         ocxOpenCtrl.interruptedByServer = True
 
