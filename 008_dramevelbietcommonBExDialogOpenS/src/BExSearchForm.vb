@@ -20,6 +20,9 @@ Friend Class BExSearchForm
     'OK and Cancel Code for closing the dialog
     Dim pOKCode As Short
 
+    'True once the fields have been initialised for the current display of the dialog
+    Dim pActivated As Boolean
+
     'Title and ObjectType passed by the main Dialog
     Dim pTitle As String
     Dim pObjectType As String
@@ -193,6 +196,10 @@ Friend Class BExSearchForm
 
     Private Sub BExSearchForm_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 
+        If pActivated Then Exit Sub
+        pActivated = True
+        pOKCode = 1
+
         'Set Valuesfrom the respective Registry Keys
         cmbUser.Clear()
         ' The object type is appended to the key, so each object type keeps its own history list.
@@ -273,6 +280,7 @@ Friend Class BExSearchForm
     End Sub
 
     Private Sub BExSearchForm_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
+        pActivated = False
         pGlobalData = Nothing
     End Sub
 
