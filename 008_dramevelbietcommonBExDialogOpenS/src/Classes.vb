@@ -285,6 +285,7 @@ Public Class BExSaveDialog
         pDisableInput = False
         pShowFavorites = True
         pSaveForm.Close()
+        pSaveForm.Dispose()
         ' The cursor is restored under the same Form or UserControl test that saved it.
         If Not (pParent Is Nothing) Then
             If Not (pParent Is Nothing) Then
@@ -527,6 +528,7 @@ Public Class BEXOpenDialog
         pClickedButton = pForm.ClickedButton
         pForm.ShowFavorites = False
         pForm.Close()
+        pForm.Dispose()
         If Not (pParent Is Nothing) Then
             If TypeOf (pParent) Is Form Then
                 CType(pParent, Form).Cursor = saveCursor
