@@ -48,14 +48,12 @@ Friend Class FavoritesTreeForm
 	
 	Private mInitializing As Boolean
 	''' <summary>
-	''' The form is hidden, not closed, so the caller can still read OKCode and the selection once
-	''' ShowDialog returns.
+	''' The form ends by its dialog result (a form only hidden leaves its owner disabled under Mono);
+	''' the caller still reads OKCode and the selection once ShowDialog returns.
 	''' </summary>
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		pOKCode = 1
-		' Hide this form
-		Me.Hide()
-		System.Windows.Forms.Application.DoEvents()
+		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 	End Sub
 	
 	Private Sub cmdNewFolder_Click()
@@ -64,9 +62,7 @@ Friend Class FavoritesTreeForm
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		pOKCode = 0
-		' Hide this form
-		Me.Hide()
-		System.Windows.Forms.Application.DoEvents()
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
 	
 	
@@ -104,8 +100,10 @@ Friend Class FavoritesTreeForm
 		' typed name to the server.
 		Select Case getTextDlg.OKCode
 		Case 1
+			getTextDlg.Dispose()
 		Case Else
 			FolderName = getTextDlg.ctlFolderName.Text
+			getTextDlg.Dispose()
 			getTextDlg = Nothing
 			
 			Dim IPAR_NODE_PROPERTIES_Item As New RZX2_IPAR_NODE_PROPERTIES
@@ -182,6 +180,7 @@ Friend Class FavoritesTreeForm
 						iNode = FavoritesTree.AddEx(iParent, Btt.InsertLast, iKeyN, iTextN, iIcon, iIcon, Ntt.Folder, .OBJTECHNAME)
 						iNode.EnsureVisible()
 						iNode.Items("UID").Text = .OBJUID
+						iNode.Items("Techname").Text = .OBJTECHNAME
 						iNode.IsFolder = true
 						' set the new folder selected (for appending favorites)
 						iNode.Selected = True
@@ -248,9 +247,14 @@ Friend Class FavoritesTreeForm
 				iTextN = iNodeItem.OBJTEXT
 				iExpander = ((iNodeItem.EXPANDER = "X") Or (iNodeItem.EXPANDER = "1"))
 				iExpanded = ((iNodeItem.EXPANDED = "X") Or (iNodeItem.EXPANDED = "1"))
-				' ICONID must be numeric here, because Integer.Parse throws on an empty or
-				' non-numeric value.
-				iIcon = Integer.Parse(iNodeItem.ICONID)
+				' An empty ICONID gets the document icon. Otherwise ICONID must be numeric here,
+				' because Integer.Parse throws on a non-numeric value.
+				If iNodeItem.ICONID = "" Then
+					'ICON_DOCUMENT
+					iIcon = 665
+				Else
+					iIcon = Integer.Parse(iNodeItem.ICONID)
+				End If
 
 				' add Node
 
@@ -287,7 +291,7 @@ Friend Class FavoritesTreeForm
 		FavoritesTree.Nodes.Item(1).EnsureVisible()
 		
 		' Selection change must be called "manually"
-		Call FavoritesTree_SelChange(FavoritesTree.NodesI(1), 0)
+		Call FavoritesTree_SelChange(FavoritesTree.Nodes.Item(1), 0)
 		
 		FavoritesTree.ScreenUpdate = True
 	
@@ -354,6 +358,7 @@ Friend Class FavoritesTreeForm
 		If RC <> 0 Then
 			Call CommunicationFactory.HandleSubRc(RC, _
 			BExTextPool.R3Text("ID_OS30_ERR_FOLDER_DEL", "Delete Folder not successful"), True)
+			Exit Sub
 		End If
 		
 		Call DeleteNodeFrontend()
