@@ -10,9 +10,9 @@ Partial Friend Class FolderNameForm
     'global handle to global data
     Private pGlobalData As BExGlobal
     ''' <summary>
-    ''' Only the button handlers set this: 0 after OK with a non-blank name, 1 after Cancel.
+    ''' Starts at 1 (cancelled); the button handlers set this: 0 after OK with a non-blank name, 1 after Cancel.
     ''' </summary>
-    Private pOKCode As Short
+    Private pOKCode As Short = 1
 	
     Public Property GlobalData() As BExGlobal
         Get
