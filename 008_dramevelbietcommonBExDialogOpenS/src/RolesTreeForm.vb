@@ -93,6 +93,7 @@ Friend Class RolesTreeForm
 
     Private Sub RolesTreeForm_Closing(ByVal iEventSender As System.Object, ByVal iEventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         iEventArgs.Cancel = iEventArgs.Cancel
+        If Me.Visible Then pOKCode = 1
     End Sub
 
     Private Sub RolesTree_ExpandNoChildren(ByVal iNodeKey As String)
@@ -112,6 +113,7 @@ Friend Class RolesTreeForm
 
         ' DoEvents lets the wait cursor show before the blocking server call below.
         Wait(True)
+        Try
         System.Windows.Forms.Application.DoEvents()
         selected = Me.RolesTree.NodesK(iNodeKey)
 
@@ -141,7 +143,9 @@ Friend Class RolesTreeForm
         'Roles filtert
         FillTree(ETRoleNodes)
 
-        Wait(False)
+        Finally
+            Wait(False)
+        End Try
 
     End Sub
 
@@ -165,6 +169,7 @@ Friend Class RolesTreeForm
 
         Me.RolesTree.ScreenUpdate = False
 
+        Try
         For Each seg In etNodes
             ' A flag counts as set only when it is "X" or "1". Any other value, including blank,
             ' means no.
@@ -211,7 +216,9 @@ Friend Class RolesTreeForm
                 End If
             End If
         Next
-        Me.RolesTree.ScreenUpdate = True
+        Finally
+            Me.RolesTree.ScreenUpdate = True
+        End Try
 
     End Sub
 
