@@ -22,6 +22,7 @@ Public Class xBExTableTree
 		' The plain text is kept apart from the label so SwitchTechName can rebuild labels
 		' later.
 		node.Items("Text").Text = iObj.ToString
+		node.Items("Techname").Text = iTechname
 		If mTechMode Then
 			node.Text = GetText(iTechname, iObj.ToString)
 		End If
