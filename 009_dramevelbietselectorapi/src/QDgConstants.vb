@@ -308,8 +308,8 @@ Public NotInheritable Class QDgConstants
       StructureShared = ImageIndex("ICON_BIW_REF_STRUCTURE", QDgConstants.LocalIconIndex.Shared)
       Drilldown = ImageIndex("ICON_CHARACTERISTICS_ACT")
       DrilldownHierarchy = ImageIndex("ICON_CHARACTERISTICS_HIER")
-      DrilldownShared = ImageIndex("ICON_CHARACTERISTICS_ACT")
-      DrilldownHierarchyShared = ImageIndex("ICON_CHARACTERISTICS_HIER")
+      DrilldownShared = ImageIndex("ICON_CHARACTERISTICS_ACT", QDgConstants.LocalIconIndex.Shared)
+      DrilldownHierarchyShared = ImageIndex("ICON_CHARACTERISTICS_HIER", QDgConstants.LocalIconIndex.Shared)
       StructureMemberSelection = ImageIndex("ICON_CHARACTERISTICS_ACT")
       StructureMemberFormula = ImageIndex("ICON_CHARACTERISTICS_FML")
       StructureMemberKeyfigSelection = ImageIndex("ICON_KEYFIGURE_ACT")
@@ -437,6 +437,7 @@ Public NotInheritable Class QDgConstants
       ' than the target it is clipped, and where it is smaller it covers only the top-left part
       ' of the base.
       lGraphics.DrawImageUnscaled(iSourceImage, 0, 0)
+      lGraphics.Dispose()
 
       ' Add overlayed image to image list
       BExImageServices.ImageList.Images.Add(iTargetBitmap)
