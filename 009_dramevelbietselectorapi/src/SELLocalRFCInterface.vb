@@ -35,8 +35,11 @@ Public Class SELLocalRFCInterface
             ' A cache file containing a DTD fails to load instead of being processed.
             lTextReader.DtdProcessing = DtdProcessing.Prohibit
             lDoc = New XmlDocument
-            lDoc.Load(lTextReader)
-            lTextReader.Close()
+            Try
+                lDoc.Load(lTextReader)
+            Finally
+                lTextReader.Close()
+            End Try
             lDocNode = lDoc.GetElementsByTagName(pDocumentNodePrefix & iInfoObjName).Item(0)
             ' The first element with the method's name anywhere in the document is used, not only
             ' a direct child of the root.
@@ -85,12 +88,15 @@ Public Class SELLocalRFCInterface
             lTextReader = New XmlTextReader(pFilePathPrefix & iInfoObjName & ".xml")
             lTextReader.DtdProcessing = DtdProcessing.Prohibit
             lDoc = New XmlDocument
-            lDoc.Load(lTextReader)
-            lTextReader.Close()
+            Try
+                lDoc.Load(lTextReader)
+            Finally
+                lTextReader.Close()
+            End Try
             If (lDoc.GetElementsByTagName(iMethodName).Count >= 1) Then
                 lMethodNode = lDoc.GetElementsByTagName(iMethodName).Item(0)
             End If
-            lOutputNode = GetNodebyName(lMethodNode, "OutPut")
+            If lMethodNode Is Nothing Then lOutputNode = Nothing Else lOutputNode = GetNodebyName(lMethodNode, "OutPut")
             If Not (lOutputNode Is Nothing) Then
                 eOutPut = lOutputNode.InnerText
             End If
