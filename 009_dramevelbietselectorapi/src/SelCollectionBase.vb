@@ -141,7 +141,8 @@ Public Class SelCollectionBase
         Dim oldEntry As ISelCollectionEntry = CType(MyBase.List(iIndex), ISelCollectionEntry)
         ' Setting the same instance again is a no-op. Otherwise the handlers and the hashtable
         ' entry move from the old entry to the new one at the same position.
-        If (Value IsNot oldEntry) AndAlso CheckExistingKey(oldEntry) Then
+        If (Value IsNot oldEntry) AndAlso CheckExistingKey(oldEntry) AndAlso
+           (Equals(Value.Key, oldEntry.Key) OrElse CheckDuplicateKey(Value)) Then
           RemoveHandlers(oldEntry)
           pHashtable.Remove(oldEntry.Key)
           pHashtable.Add(Value.Key, Value)
@@ -216,9 +217,9 @@ Public Class SelCollectionBase
                     ByVal iEventArgs As SelKeyChangedEventArgs)
     ' Re-keys the hashtable so lookups follow the entry's new key. The list position stays the
     ' same.
-    If pHashtable.ContainsKey(iEventArgs.OldKey) Then
-      pHashtable.Remove(iEventArgs.OldKey)
+    If pHashtable.ContainsKey(iEventArgs.OldKey) AndAlso Not Equals(iEventArgs.OldKey, iEventArgs.NewKey) Then
       pHashtable.Add(iEventArgs.NewKey, iSender)
+      pHashtable.Remove(iEventArgs.OldKey)
     End If
   End Sub
 
