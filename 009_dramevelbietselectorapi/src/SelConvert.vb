@@ -254,6 +254,8 @@ Public Class SELConvert
                     lAllowedOperators.Equal = True
                 Case SELTOperatorType.GreaterEqual
                     lAllowedOperators.GreaterEqual = True
+                Case SELTOperatorType.GreaterThan
+                    lAllowedOperators.GreaterThan = True
                 Case SELTOperatorType.LessEqual
                     lAllowedOperators.LessEqual = True
                 Case SELTOperatorType.LessThan
@@ -780,17 +782,17 @@ Public Class SELConvert
                 Return "2"
 
             Case SELTPresentation.KeyText
-                If (iTextType = SELTTextType.LongText) Then Return "G"
+                If (iTextType = SELTTextType.LongText OrElse iTextType = SELTTextType.None) Then Return "G"
                 If (iTextType = SELTTextType.MediumText) Then Return "F"
                 If (iTextType = SELTTextType.ShortText) Then Return "E"
 
             Case SELTPresentation.TextKey
-                If (iTextType = SELTTextType.LongText) Then Return "D"
+                If (iTextType = SELTTextType.LongText OrElse iTextType = SELTTextType.None) Then Return "D"
                 If (iTextType = SELTTextType.MediumText) Then Return "C"
                 If (iTextType = SELTTextType.ShortText) Then Return "B"
 
             Case SELTPresentation.Text
-                If (iTextType = SELTTextType.LongText) Then Return "4"
+                If (iTextType = SELTTextType.LongText OrElse iTextType = SELTTextType.None) Then Return "4"
                 If (iTextType = SELTTextType.MediumText) Then Return "5"
                 If (iTextType = SELTTextType.ShortText) Then Return "7"
 
@@ -1669,7 +1671,7 @@ Public Class SELConvert
 
     Private Shared Function TrimEntry(ByVal iStringEntry As String) As String
         iStringEntry = Trim(iStringEntry)
-        iStringEntry.Trim(New Char() {"["c})
+        iStringEntry = iStringEntry.Trim(New Char() {"["c})
         Return iStringEntry
     End Function
 
@@ -1809,11 +1811,11 @@ Public Class SELConvert
             End If
             lPersonalValue.HighValue = iHighValue.ValueLowInt
             lPersonalValue.HighValueNC = iHighValue.ValueLowIntNC
-            lPersonalValue.HighExternalValue = iHighValue.ValueHighExt
-            lPersonalValue.HighExternalValueNC = iHighValue.ValueHighExtNC
-            ' Interval text is built from iLowValue's two ends, for example "1000 - 2000".
-            lPersonalValue.TechName = iLowValue.ValueLowExt + " - " + iLowValue.ValueHighExt
-            lPersonalValue.DisplayText = iLowValue.ValueLowText + " - " + iLowValue.ValueHighText
+            lPersonalValue.HighExternalValue = iHighValue.ValueLowExt
+            lPersonalValue.HighExternalValueNC = iHighValue.ValueLowExtNC
+            ' Interval text is built from the low value and the high value, for example "1000 - 2000".
+            lPersonalValue.TechName = iLowValue.ValueLowExt + " - " + iHighValue.ValueLowExt
+            lPersonalValue.DisplayText = iLowValue.ValueLowText + " - " + iHighValue.ValueLowText
         End If
 
         Return lPersonalValue
