@@ -1062,7 +1062,8 @@ Public Class SelGetMetaData
             lFavourite.ObjName = iInfoObject.TechName
             lFavourite.LowValueNC = lPersSet.LOW_INT_NC
             lFavourite.LowValue = lPersSet.LOW_INT
-            lFavourite.HighValue = lPersSet.HIGH_INT_NC
+            lFavourite.HighValue = lPersSet.HIGH_INT
+            lFavourite.HighValueNC = lPersSet.HIGH_INT_NC
             lFavourite.LowExternalValue = lPersSet.LOW_EXT
             lFavourite.HighExternalValue = lPersSet.HIGH_EXT
             lFavourite.LowExternalValueNC = lPersSet.LOW_EXT_NC
@@ -1124,8 +1125,8 @@ Public Class SelGetMetaData
             lFavourite.ObjName = iInfoObject.TechName
             lFavourite.LowValueNC = lPersSet.LOW_INT_NC
             lFavourite.LowValue = lPersSet.LOW_INT
-            lFavourite.HighValue = lPersSet.HIGH_INT_NC
-            lFavourite.HighValueNC = lPersSet.HIGH_INT
+            lFavourite.HighValue = lPersSet.HIGH_INT
+            lFavourite.HighValueNC = lPersSet.HIGH_INT_NC
             lFavourite.LowExternalValue = lPersSet.LOW_EXT
             lFavourite.HighExternalValue = lPersSet.HIGH_EXT
             lFavourite.LowExternalValueNC = lPersSet.LOW_EXT_NC
@@ -1832,6 +1833,8 @@ Public Class SelGetMetaData
                 If iReturn <> 0 Then
                     Throw New SelSelectorException(New Exception("GetVariables: Backend error"))
                 Else 'Fill infoobject depending on whether its a compound char or not
+                    ' Start a new list so that a list held by the cache is not cleared and refilled.
+                    pAllVariables = Nothing
                     FillVariablesFromTable(iInfoObject, _
                               etValueVars, etHNodeVars, etHierVars, _
                               etVersVars, etDateVars, _
@@ -2906,6 +2909,7 @@ Public Class SelGetMetaData
         'Calling the function deifined in SELRFCInterface for serialsing the method call.
         Dim iNewBinData() As Byte  'Not used in this application
         pSelRFCInterface.SAPNetInterfaceGet(lParameter.ToString, lString, iNewBinData, iInfoObject.TechName, "ValidateHierSelections")
+        FillValidatedValues(lString, iInfoObject, cSelValues)
 
     End Sub
 
