@@ -105,7 +105,7 @@ Class SelHierNodeValues
   End Sub
 
   Public Function Contains1(ByVal iKey As String) As Boolean Implements ISelHierNodeValues.Contains
-    Return Me.Contains(iKey)
+    Return MyBase.Contains(iKey)
   End Function
 
   ''' <summary>
