@@ -116,7 +116,7 @@ Public Class SelHierValues
   End Sub
 
   Public Function Contains1(ByVal iKey As String) As Boolean Implements ISelSelectionValues.Contains
-    Return Me.Contains(iKey)
+    Return MyBase.Contains(iKey)
   End Function
 
   ''' <summary>
