@@ -124,7 +124,7 @@ Class SelHierarchies
   End Function
 
   Public Function Contains1(ByVal iKey As String) As Boolean Implements ISelHierarchies.Contains
-    Return Me.Contains(iKey)
+    Return MyBase.Contains(iKey)
   End Function
 
   Private Property ISelHierarchies_Item(ByVal iIndex As Integer) As ISelHierarchy Implements ISelHierarchies.Item
