@@ -108,7 +108,7 @@ Class SelInfoObjects
   End Property
 
   Private Function ISelInfoObjects_Contains(ByVal iKey As String) As Boolean Implements ISelInfoObjects.Contains
-    Return Contains(iKey)
+    Return MyBase.Contains(iKey)
   End Function
 
   Private Property ISelInfoObjects_Item1(ByVal iKey As String) As ISelInfoObject Implements ISelInfoObjects.Item
