@@ -151,7 +151,7 @@ Public Class SelPersonalValues
   End Sub
 
   Public Function Contains1(ByVal iKey As String) As Boolean Implements ISelPersonalValues.Contains
-    Return Contains(iKey)
+    Return MyBase.Contains(iKey)
   End Function
 
   Public Shadows ReadOnly Property Count() As Integer Implements ISelPersonalValues.Count
@@ -163,7 +163,7 @@ Public Class SelPersonalValues
   Public Sub Remove1(ByVal iKey As String) Implements ISelPersonalValues.Remove
     ' ISelPersonalValues removes by key, unlike the sibling collections, whose interface Remove
     ' takes the value itself.
-    Remove(iKey)
+    MyBase.Remove(iKey)
   End Sub
 
   ''' <summary>
