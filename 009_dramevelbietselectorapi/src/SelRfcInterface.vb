@@ -58,7 +58,7 @@ Public Class SelRfcInterface
         If dramevel.bi.et.Communication.CommunicationFactory.SAPConnection.ServerVersion <> "" Then
             dramevel.bi.et.Communication.CommunicationFactory.RZX0.rszxMessagesGet("1", mMessages, lErrorEntry)
         End If
-        If (lErrorEntry = 0) And Not mMessages.Count = 0 Then
+        If (lErrorEntry = 0) AndAlso Not mMessages Is Nothing AndAlso Not mMessages.Count = 0 Then
 
             If mMessages.Count > 0 Then
                 ' Only the newest entry is used: with three messages, index 2 is shown and the
