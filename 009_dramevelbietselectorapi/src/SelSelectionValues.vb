@@ -91,7 +91,9 @@ Friend Class SelSelectionValues
   Private ReadOnly Property Item1(ByVal iKey As String) As ISelSelectionValue Implements ISelSelectionValues.Item
     Get
       ' Find returns Nothing for an unknown key.
-      Return New SelSelectionValue(pDataTable.Rows.Find(iKey), pColumnNames)
+      Dim lRow As DataRow = pDataTable.Rows.Find(iKey)
+      If lRow Is Nothing Then Return Nothing
+      Return New SelSelectionValue(lRow, pColumnNames)
     End Get
   End Property
   '=Generated
