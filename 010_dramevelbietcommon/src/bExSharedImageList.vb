@@ -1519,9 +1519,13 @@ Public NotInheritable Class BExSharedImageList
             Throw New Exception("Invalid Cursor  (probably corroput image file):  " & iName)
         End If
 
-        ' The Cursor is built straight from the resource stream, and the stream is not closed
-        ' here.
-        CurrentCursor = New Cursor(CurrentStream)
+        ' The Cursor is built straight from the resource stream and reads it completely, so the
+        ' stream is closed afterwards.
+        Try
+            CurrentCursor = New Cursor(CurrentStream)
+        Finally
+            CurrentStream.Close()
+        End Try
 
         ' The key is stored as a boxed Integer, and the Cursor property looks it up with CInt as
         ' well. A boxed BExCursor key does not compare equal to a boxed Integer, so both sides
