@@ -37,9 +37,8 @@ Public Class BExBCDataBoundComboBox
                 ' changed.
                 Dim lHandle As IntPtr = Me.Handle
                 If TypeOf Me.DataSource Is System.Data.DataTable AndAlso Me.ValueMember <> String.Empty Then
-                    ' Keys containing an apostrophe trip the assert; the Replace below doubles it
-                    ' so the filter stays valid.
-                    Trace.Assert(Not Value.IndexOf("'"c) <> -1) ' Key should not contain ' - escape string
+                    ' An apostrophe in the key is doubled by the Replace below, so the filter stays
+                    ' valid.
                     ' Only ExecutionEngineException is caught; other errors from Select reach the
                     ' caller.
                     Try
@@ -81,7 +80,6 @@ Public Class BExBCDataBoundComboBox
                     End Try
 
                 ElseIf TypeOf Me.DataSource Is System.Data.DataView AndAlso Me.ValueMember <> String.Empty Then
-                    Trace.Assert(Not Value.IndexOf("'"c) <> -1) ' Key should not contain ' - escape string
                     Try
                         Dim lDv As System.Data.DataView
                         lDv = CType(Me.DataSource, System.Data.DataView)
