@@ -37,7 +37,7 @@ Namespace BExControls
             For Each lKidCtl In iParentControl.Controls
                 ' A named match gets the error style; with iFirst the depth-first search ends at
                 ' the first match.
-                If lKidCtl.Name = iName AndAlso TypeOf (lKidCtl) Is IBExBCHighlightControl Then
+                If iName <> String.Empty AndAlso lKidCtl.Name = iName AndAlso TypeOf (lKidCtl) Is IBExBCHighlightControl Then
                     CType(lKidCtl, IBExBCHighlightControl).HighLight(IBExBCHighlightControl.BExBCHighLightStyle.Err)
                     lResult = True
                     If iFirst Then Return True
