@@ -426,7 +426,7 @@ Public Class BExBCHistTextBox
             End If
         End If
         Dim KeyAscii As Integer = Asc(e.KeyChar)
-        oManualInput = ((KeyAscii <> System.Windows.Forms.Keys.Back) And (KeyAscii <> System.Windows.Forms.Keys.Delete))
+        oManualInput = ((KeyAscii <> System.Windows.Forms.Keys.Back) And (KeyAscii <> 127))
 
         ' Handlers receive KeyAscii by reference, and setting it to 0 cancels the key. Any other
         ' change does not alter e.KeyChar.
