@@ -233,11 +233,12 @@ Public Class BExBCHistoryTextBox
             mFilterOff = False
             If smDebug Then DebugOut("KEypress SetFilter On" & mHistory.Filter)
         End If
+        MyBase.OnKeyPress(e)
     End Sub
 #End Region
 #Region "highlight"
     Sub HighLight(ByVal iHighLightStyle As IBExBCHighlightControl.BExBCHighLightStyle) Implements IBExBCHighlightControl.HighLight
-        If (mGUID Is String.Empty) Then mGUID = BExGUID.GetGuid25
+        If String.IsNullOrEmpty(mGUID) Then mGUID = BExGUID.GetGuid25
         BExBCHighLight.Highlight(Me, iHighLightStyle, mGUID)
     End Sub
 #End Region
@@ -287,6 +288,7 @@ Public Class BExBCHistoryTextBox
             If smDebug Then DebugOut("Leave:Save history" & Key)
             mHistory.HistorySaveHistoryValue(Key)
         End If
+        If Not mTimer Is Nothing Then mTimer.Dispose()
         mTimer = New Timer
         mTimer.Interval = 100
         mTimer.Start()
@@ -317,8 +319,9 @@ Public Class BExBCHistoryTextBox
                         ' In this mode a leading digit or underscore is not allowed, so the text
                         ' and caret go back to the last valid state.
                         If Char.IsDigit(MyBaseText(0)) Or MyBaseText(0) = "_"c Then
+                            Dim lRestoreSelectionStart As Integer = mLastValidSelectionStart
                             MyBaseText = mLastValidText
-                            MyBaseSelectionStart = mLastValidSelectionStart
+                            MyBaseSelectionStart = lRestoreSelectionStart
                         End If
                     End If
             End Select
