@@ -23,11 +23,10 @@ Namespace BExControls
 
             ' An empty or missing application key never reaches the registry.
             If iRegKeyAppKey Is Nothing OrElse iRegKeyAppKey.Length = 0 Then Return iDefault
-            ' Under ModeGet and ModeExplicit the stored value is not read and the caller gets
-            ' iDefault. Only other modes, including the default ModeSetGet, query the registry.
+            ' Under ModeExplicit the stored value is not read and the caller gets
+            ' iDefault. Other modes, including ModeGet and the default ModeSetGet, query the registry.
             ' iRegKeyValueKey is passed on unchecked.
-            If iRegMode = BExControlsConst.EnumRegMode.ModeGet OrElse _
-                iRegMode = BExControlsConst.EnumRegMode.ModeExplicit Then Return iDefault
+            If iRegMode = BExControlsConst.EnumRegMode.ModeExplicit Then Return iDefault
 
             Return BExRegistryServices.RegistryGet( _
                 iRegKeyAppKey, _
