@@ -54,7 +54,7 @@ Namespace BExControls
                     If iUseNativeCasing Then iTextBox.CharacterCasing = CharacterCasing.Lower
                     ValidChars = "abcdefghijklmnopqrstuvwxyz"
                 Case IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09
-                    If iUseNativeCasing Then iTextBox.CharacterCasing = CharacterCasing.Lower
+                    If iUseNativeCasing Then iTextBox.CharacterCasing = CharacterCasing.Normal
                     ValidChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789_"
                 Case IBExBCRestriction.BExBCRestrictionMode.Escaped
                     If iUseNativeCasing Then iTextBox.CharacterCasing = CharacterCasing.Upper
