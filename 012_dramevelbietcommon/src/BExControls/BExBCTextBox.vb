@@ -187,7 +187,7 @@ Public Class BExBCTextBox
                 Me.Select(0, 0)
             End If
 
-            If lSelectionLengthBeforeTextChanged < -1 OrElse lSelectionLengthBeforeTextChanged + lSelectionLengthBeforeTextChanged > lText.Length Then
+            If lSelectionLengthBeforeTextChanged < -1 OrElse lSelectionStartBeforeTextChanged + lSelectionLengthBeforeTextChanged > lText.Length Then
                 Me.Select(0, 0)
                 lSelectionLengthBeforeTextChanged = 0
             End If
@@ -278,8 +278,9 @@ Public Class BExBCTextBox
             Case IBExBCRestriction.BExBCRestrictionMode.UppercaseAZnoleading_09
 
                 If Me.Text.Length > 0 AndAlso (Char.IsDigit(Me.Text(0)) Or Me.Text(0) = "_"c) Then
+                    Dim lRestoreSelectionStart As Integer = mLastValidSelectionStart
                     Me.Text = mLastValidText
-                    Me.SelectionStart = mLastValidSelectionStart
+                    Me.SelectionStart = lRestoreSelectionStart
                 End If
 
         End Select
@@ -320,21 +321,24 @@ Public Class BExBCTextBox
                     ' converts case, so either case form is accepted.
                     If MyBase.CharacterCasing = System.Windows.Forms.CharacterCasing.Normal AndAlso mValidChars.IndexOf(e.KeyChar) = -1 Then
                         e.Handled = True
+                        MyBase.OnKeyPress(e)
                         Return
                     End If
 
                     If MyBase.CharacterCasing <> System.Windows.Forms.CharacterCasing.Normal AndAlso mValidChars.IndexOf(Char.ToUpper(e.KeyChar)) = -1 AndAlso mValidChars.IndexOf(Char.ToLower(e.KeyChar)) = -1 Then
                         e.Handled = True
+                        MyBase.OnKeyPress(e)
                         Return
                     End If
                 End If
             End If
         End If
+        MyBase.OnKeyPress(e)
     End Sub
 
 
     Sub HighLight(ByVal iHighLightStyle As IBExBCHighlightControl.BExBCHighLightStyle) Implements IBExBCHighlightControl.HighLight
-        If mGUID Is System.String.Empty Then
+        If System.String.IsNullOrEmpty(mGUID) Then
             mGUID = BExGUID.GetGuid25()
         End If
         BExBCHighLight.Highlight(Me, iHighLightStyle, mGUID)
