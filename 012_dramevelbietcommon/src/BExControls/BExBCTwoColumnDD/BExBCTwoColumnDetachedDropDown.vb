@@ -748,7 +748,7 @@ Namespace BExControls.BExBCTwoColumnDD
                     iStr = iStr.ToLower
                     lsb = New System.Text.StringBuilder(iStr.Length)
                     For li = 0 To iStr.Length - 1
-                        If mValidChars.IndexOf(iStr.Chars(li)) <> -1 Then _
+                        If mValidChars.ToLower.IndexOf(iStr.Chars(li)) <> -1 Then _
                             lsb.Append(iStr.Chars(li))
                     Next
                     Return lsb.ToString
@@ -825,7 +825,7 @@ Namespace BExControls.BExBCTwoColumnDD
                     liSelStart = 0
                     MyBaseSelect(0, 0) 'should be done 
                 End If
-                If liSelEnd < -1 OrElse liSelEnd + liSelEnd > lsText.Length() Then
+                If liSelEnd < -1 OrElse liSelStart + liSelEnd > lsText.Length() Then
                     MyBaseSelect(0, 0)
                     liSelEnd = 0
                 End If
@@ -898,8 +898,9 @@ Namespace BExControls.BExBCTwoColumnDD
                 Case IBExBCRestriction.BExBCRestrictionMode.UppercaseAZnoleading_09
                     'do not allow leading digit for nonliterals
                     If MyBaseText.Length > 0 AndAlso (Char.IsDigit(MyBaseText(0)) Or MyBaseText(0) = "_"c) Then
+                        Dim lRestoreSelectionStart As Integer = Me.mLastValidSelectionStart
                         MyBaseText = Me.mLastValidText
-                        MyBaseSelectionStart = Me.mLastValidSelectionStart
+                        MyBaseSelectionStart = lRestoreSelectionStart
                     End If
             End Select
 
@@ -960,8 +961,8 @@ Namespace BExControls.BExBCTwoColumnDD
 
         Private mSelectionChangedByMe As Boolean
         ''' <summary>
-        ''' DropDown style refills the string items and lets the list grow to show every entry once
-        ''' there are more than 5. It opens the list when the history has entries. Refilling and
+        ''' DropDown style refills the string items and lets the list grow to show up to 100 entries
+        ''' once there are more than 5. It opens the list when the history has entries. Refilling and
         ''' opening can replace the edit text, so the selected item's text is put back. DropDownList
         ''' style just rebinds to the history.
         ''' </summary>
@@ -969,7 +970,7 @@ Namespace BExControls.BExBCTwoColumnDD
             If DropDownStyle = ComboBoxStyle.DropDown Then
                 FillStringDataSource()
                 If Not oDataSource Is Nothing AndAlso oDataSource.Count > 5 Then _
-                    MyBaseMaxDropDownItems = oDataSource.Count
+                    MyBaseMaxDropDownItems = Math.Min(oDataSource.Count, 100)
                 If Not MyBaseDroppedDown Then
                     Dim lCount As Integer = 3
                     Dim lsItemText As String = String.Empty
@@ -1448,8 +1449,9 @@ Namespace BExControls.BExBCTwoColumnDD
                                 e.Graphics.FillRectangle(Brushes.Orange, New RectangleF(e.Bounds.X, e.Bounds.Y, _
                                     CInt(e.Bounds.Width / 2), e.Bounds.Height))
                                 If Me.DropDownStyle = ComboBoxStyle.DropDown Then
-                                    e.Graphics.DrawString(lCB.getKey(), Me.Font, Brushes.Black, e.Bounds.X, e.Bounds.Y)
+                                    e.Graphics.DrawString(lsText, Me.Font, Brushes.Black, e.Bounds.X, e.Bounds.Y)
 
+                                    lSB.Dispose()
                                     Exit Sub
                                 Else : e.Graphics.FillRectangle(Brushes.Magenta, New RectangleF(e.Bounds.X, e.Bounds.Y, _
                                     CInt(e.Bounds.Width / 2), e.Bounds.Height))
@@ -1470,11 +1472,12 @@ Namespace BExControls.BExBCTwoColumnDD
 
                             End If
                             e.Graphics.FillRectangle(lBackBrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+                            lBackBrush.Dispose()
                             lStringSize = New SizeF(0.0F, 0.0F)
                             Select Case mParent.mDDKeyValueMode ' Ich will hier nochmal auf Enum Switchen; aber OnlyValue!!
                                 Case BExBCTwoColumnDropDown.EnumDDKeyValueMode.TwoColumn
                                     ' Teil 1 Key + Value
-                                    If lCB.getDisplayText <> String.Empty Then
+                                    If lsText <> String.Empty Then
                                         e.Graphics.DrawString(lsText, e.Font, lSB, New RectangleF( _
                                             e.Bounds.X + lStringSize.Width * liIndex + lStringSize.Width, _
                                              e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
@@ -1485,7 +1488,7 @@ Namespace BExControls.BExBCTwoColumnDD
                                     End If
 
                                     ' Teil 2 Description
-                                    If lCB.getDisplayKey <> String.Empty Then
+                                    If lsText <> String.Empty Then
                                         e.Graphics.DrawLine(Pens.DarkGray, _
                                                         e.Bounds.X + SplitWidth + lStringSize.Width * liIndex + lStringSize.Width, _
                                                         e.Bounds.Y, _
@@ -1530,6 +1533,7 @@ Namespace BExControls.BExBCTwoColumnDD
                                     End If
 
                             End Select
+                            lSB.Dispose()
                             Exit Sub
                         End If
                     Else
@@ -1546,6 +1550,7 @@ Namespace BExControls.BExBCTwoColumnDD
                                 If BExBCTwoColumnDetachedDropDown.smDebug Then _
                                     mParent.DebugOut("DrawItem:SetText" & lCB.getKey)
                                 Me.Text = lCB.getKey
+                                lSB.Dispose()
                                 Exit Sub
                             Else
                                 e.Graphics.FillRectangle(Brushes.Beige, New RectangleF(e.Bounds.X, e.Bounds.Y, _
@@ -1567,6 +1572,7 @@ Namespace BExControls.BExBCTwoColumnDD
 
                         End If
                         e.Graphics.FillRectangle(lBackBrush, e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
+                        lBackBrush.Dispose()
                         ' liIndex is 0 and the size is zeroed, so all offsets come down to the
                         ' bounds and SplitWidth. Example: X 0 and DropDownWidth 200 put the
                         ' divider at 100 and the second column text at 102.
@@ -1597,9 +1603,9 @@ Namespace BExControls.BExBCTwoColumnDD
                                 Else
                                     e.Graphics.DrawLine(Pens.DarkGray, _
                                                     e.Bounds.X + SplitWidth + lStringSize.Width * liIndex + lStringSize.Width, _
-                                                    0, _
+                                                    e.Bounds.Y, _
                                                     e.Bounds.X + SplitWidth + lStringSize.Width * liIndex + lStringSize.Width, _
-                                                    ItemHeight)
+                                                    e.Bounds.Y + ItemHeight)
                                     e.Graphics.DrawString(SelectedText, e.Font, lSB, New RectangleF( _
                                         e.Bounds.X + SplitWidth + lStringSize.Width * liIndex + lStringSize.Width, _
                                          e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
@@ -1630,6 +1636,7 @@ Namespace BExControls.BExBCTwoColumnDD
                                          e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
                                 End If
                         End Select
+                        lSB.Dispose()
                     End If
                 End If
             End Sub
