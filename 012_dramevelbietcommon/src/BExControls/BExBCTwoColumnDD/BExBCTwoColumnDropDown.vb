@@ -119,6 +119,7 @@ Public Class BExBCTwoColumnDropDown
                 If DropDownStyle = ComboBoxStyle.DropDown Then
                     e.Graphics.DrawString(lItem.getKey, Font, Brushes.Black, e.Bounds.X, e.Bounds.Y)
                     Me.Text = lItem.getKey
+                    lBrushText.Dispose()
                     Exit Sub
                 Else
                     e.Graphics.FillRectangle(Brushes.Beige, New RectangleF(e.Bounds.X, e.Bounds.Y, CType(e.Bounds.Width / 2, Integer), e.Bounds.Height))
@@ -155,7 +156,7 @@ Public Class BExBCTwoColumnDropDown
                         e.Graphics.DrawLine(Pens.DarkGray, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, e.Bounds.Y, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, e.Bounds.Y + ItemHeight)
                         e.Graphics.DrawString(lItem.getDisplayKey, e.Font, lBrushText, New RectangleF(e.Bounds.X + SplitWidth + 2 + lCharSize.Width * lItemIndent + llSizeSpace.Width, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
                     Else
-                        e.Graphics.DrawLine(Pens.DarkGray, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, 0, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, CType(ItemHeight, Single))
+                        e.Graphics.DrawLine(Pens.DarkGray, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, e.Bounds.Y, e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, e.Bounds.Y + ItemHeight)
                         e.Graphics.DrawString(Me.SelectedText, e.Font, lBrushText, New RectangleF(e.Bounds.X + SplitWidth + (lCharSize.Width * lItemIndent) + llSizeSpace.Width, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
                     End If
                 Case EnumDDKeyValueMode.KeyOnly
@@ -177,6 +178,8 @@ Public Class BExBCTwoColumnDropDown
                         e.Graphics.DrawString(SelectedText, e.Font, lBrushText, New RectangleF(e.Bounds.X + lCharSize.Width * lItemIndent + llSizeSpace.Width, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sStringFormat)
                     End If
             End Select
+            lBrush.Dispose()
+            lBrushText.Dispose()
 
         End If
     End Sub
@@ -331,8 +334,7 @@ Public Class BExBCTwoColumnDropDown
             Dim lmStringBackValue As String
             Dim lSetValue As Boolean = False
             If MyBase.DropDownStyle = ComboBoxStyle.DropDownList AndAlso Not SelectedItem Is Nothing Then
-                ' mHistory.getKey needs a history whenever an item is selected in DropDownList
-                ' style.
+                ' getKey is Shared, so it also works while there is no history.
                 lmStringBackValue = mHistory.getKey(SelectedItem)
                 lSetValue = True
             End If
@@ -597,7 +599,7 @@ Public Class BExBCTwoColumnDropDown
                 iStr = iStr.ToLower
                 Dim llBuffer As New System.Text.StringBuilder(iStr.Length)
                 For li As Integer = 0 To iStr.Length - 1
-                    If mValidChars.IndexOf(iStr.Chars(li)) <> -1 Then
+                    If mValidChars.IndexOf(iStr.Chars(li)) <> -1 OrElse mValidChars.IndexOf(Char.ToUpper(iStr.Chars(li))) <> -1 Then
                         llBuffer.Append(iStr.Chars(li))
                     End If
                 Next
@@ -662,7 +664,7 @@ Public Class BExBCTwoColumnDropDown
                 Me.Select(0, 0)
             End If
 
-            If lstartLen < -1 OrElse (lstartLen + lstartLen) > lOriginal.Length Then
+            If lstartLen < -1 OrElse (lSelectionStart + lstartLen) > lOriginal.Length Then
                 Me.Select(0, 0)
                 lstartLen = 0
             End If
@@ -750,11 +752,12 @@ Public Class BExBCTwoColumnDropDown
             Case Common.BExControls.IBExBCRestriction.BExBCRestrictionMode.UppercaseAZnoleading_09
                 If Me.Text.Length > 0 Then
                     If Char.IsDigit(Me.Text.Chars(0)) Or Me.Text.Chars(0) = "_"c Then
-                        ' Assigning Text re-enters this method, which cleanses and records the
-                        ' restored value before this call continues. Example: typing "1AB" in
-                        ' UppercaseAZnoleading_09 brings back the previous text and caret.
+                        ' Assigning Text re-enters this method, which records the restored value
+                        ' and its caret, so the caret to restore is kept first. Example: typing
+                        ' "1AB" in UppercaseAZnoleading_09 brings back the previous text and caret.
+                        Dim lRestoreSelectionStart As Integer = mLastValidSelectionStart
                         Text = mLastValidText
-                        SelectionStart = mLastValidSelectionStart
+                        SelectionStart = lRestoreSelectionStart
                     End If
                 End If
         End Select
@@ -806,6 +809,7 @@ Public Class BExBCTwoColumnDropDown
                 End If
             End If
         End If
+        MyBase.OnKeyPress(e)
 
     End Sub
 
@@ -838,7 +842,7 @@ Public Class BExBCTwoColumnDropDown
 
             ' Example: 8 entries set MaxDropDownItems to 8; 5 or fewer leave it unchanged.
             If Not oDataSource Is Nothing AndAlso oDataSource.Count > 5 Then
-                MaxDropDownItems = oDataSource.Count
+                MaxDropDownItems = Math.Min(oDataSource.Count, 100)
             End If
 
             If Not DroppedDown Then
@@ -878,20 +882,18 @@ Public Class BExBCTwoColumnDropDown
     End Sub
 
     ''' <summary>
-    ''' In DropDown style oDataSource must be set; the list opens on entry when it holds more than
-    ''' one entry.
+    ''' In DropDown style the list opens on entry when the data source holds more than one entry.
     ''' </summary>
     Protected Overrides Sub OnEnter(ByVal e As System.EventArgs)
         MyBase.OnEnter(e)
-        If (DropDownStyle = ComboBoxStyle.DropDown AndAlso Me.oDataSource.Count > 1) Then
+        If (DropDownStyle = ComboBoxStyle.DropDown AndAlso Not Me.oDataSource Is Nothing AndAlso Me.oDataSource.Count > 1) Then
             DroppedDown = True
         End If
     End Sub
 
     ''' <summary>
     ''' Simple style returns Nothing. In DropDown style with no data the last valid text is
-    ''' returned; with a selected item, the entry whose key matches Text, or Text itself when none
-    ''' matches.
+    ''' returned; otherwise the entry whose key matches Text, or Text itself when none matches.
     ''' </summary>
     Public Function GetSelectedObject() As Object
 
@@ -902,11 +904,7 @@ Public Class BExBCTwoColumnDropDown
                 If oDataSource.Count = 0 Then
                     Return mLastValidText
                 Else
-                    If Not SelectedItem Is Nothing Then
-                        Return ResolveKey(Me.Text)
-                    Else
-                        Return SelectedItem
-                    End If
+                    Return ResolveKey(Me.Text)
                 End If
         End Select
     End Function
