@@ -121,7 +121,7 @@ Public Class BExHistoryEnabledSet
     Public Shared Function IListGetKeyEntry(ByVal iList As IList, ByVal iKey As String) As Object
         For Each li As Object In iList
             If iKey = String.Empty Then
-                Return True
+                Return Nothing
             Else
                 If TypeOf li Is IBExCBItemKeyText Then
                     If CType(li, IBExCBItemKeyText).getKey <> iKey Then
@@ -206,6 +206,7 @@ Public Class BExHistoryEnabledSet
 
         ' Without an app key there is no registry location, so history stays empty.
         If Len(RegKeyAppKey) = 0 Then
+            Rebuild()
             Return
         End If
 
@@ -523,8 +524,8 @@ Friend Class BExKEy
         mArtificial = iArtificial
     End Sub
 
-    Function toString() As String
-        Return MyBase.ToString & ":[" & mKey & "/" & mArtificial.ToString & "]"
+    Public Overrides Function ToString() As String
+        Return mKey
     End Function
 
     Public Property BackColor() As System.Drawing.Color Implements IBExCBItemColor.BackColor
