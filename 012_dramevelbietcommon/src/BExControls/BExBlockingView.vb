@@ -81,15 +81,22 @@ Public Class BExBlockingView
     ''' Shows the blocking view
     ''' </summary>
     Public Shared Sub ShowBlockingView(ByVal iAppLabel As BExApps, Optional ByVal iAppInfo As String = "")
+        HideBlockingView()
+        If Not mImage Is Nothing Then mImage.Dispose()
+        If Not mLabel Is Nothing Then mLabel.Dispose()
 
         'set the Context
         mContext = Context.SplashScreen
 
         'get the image for the given context
-        mImage = New System.Drawing.Bitmap(GetBExContextImage(mContext))
+        Using lContextImage As Drawing.Image = GetBExContextImage(mContext)
+            mImage = New System.Drawing.Bitmap(lContextImage)
+        End Using
 
         'get the Image for the given application
-        mLabel = New System.Drawing.Bitmap(GetBExAppsImage(iAppLabel))
+        Using lAppImage As Drawing.Image = GetBExAppsImage(iAppLabel)
+            mLabel = New System.Drawing.Bitmap(lAppImage)
+        End Using
         If Not mImage Is Nothing Then
             'Write the Version Info on the image
             AddTextToImage(iAppInfo, 0)
@@ -122,6 +129,7 @@ Public Class BExBlockingView
             ' mIsShown is cleared only when a form was created.
             mForm.Close()
             mForm.Dispose()
+            mForm = Nothing
             mIsShown = False
         End If
     End Sub
@@ -247,7 +255,9 @@ Public Class BExBlockingView
         ' Nothing.
         mStream = mAssembly.GetManifestResourceStream(iImageName)
         If Not (mStream Is Nothing) Then
-            lImage = CType(System.Drawing.Bitmap.FromStream(mStream), System.Drawing.Bitmap)
+            Using lStreamImage As Drawing.Image = System.Drawing.Bitmap.FromStream(mStream)
+                lImage = New System.Drawing.Bitmap(lStreamImage)
+            End Using
             mStream.Close()
         End If
 
