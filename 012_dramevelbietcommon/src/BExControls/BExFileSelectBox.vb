@@ -479,6 +479,7 @@ Public Class BExFileSelectBox
         If OpenFileDialog1 Is Nothing Then
             OpenFileDialog1 = New OpenFileDialog()
         End If
+        Dim ifdirname As String = dirname
 
         Try
             Dim buf As String = dirname
@@ -495,9 +496,9 @@ Public Class BExFileSelectBox
 
 
         OpenFileDialog1.InitialDirectory = BExCommon.BExFileServices.RemoveTrailingSlash(dirname)
-        OpenFileDialog1.FileName = BExCommon.BExFileServices.RemoveTrailingSlash(dirname) & BExCommon.BExFileServices.cDirSep & BExCommon.BExFileServices.ExtractFile(dirname)
-        ' FileName is cleared unless dirname names an existing file.
-        If Not System.IO.File.Exists(dirname) Then
+        OpenFileDialog1.FileName = BExCommon.BExFileServices.RemoveTrailingSlash(dirname) & BExCommon.BExFileServices.cDirSep & BExCommon.BExFileServices.ExtractFile(ifdirname)
+        ' FileName is cleared unless it names an existing file.
+        If Not System.IO.File.Exists(OpenFileDialog1.FileName) Then
             OpenFileDialog1.FileName = ""
         End If
         OpenFileDialog1.Filter = mask
