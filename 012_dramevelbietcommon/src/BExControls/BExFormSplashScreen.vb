@@ -24,6 +24,7 @@ Namespace BExControls
                 Return mContext
             End Get
             Set(ByVal Value As Context)
+                mContext = Value
                 If Value = Context.SplashScreen Then
                     SetSplashContext()
                 End If
