@@ -78,7 +78,7 @@ Public Class BExHEditDoNotUSE
 
     Private gEditID As String
     Private gUserID As String
-    Private gHistoryLength As Short
+    Private gHistoryLength As Short = gcDefaultHistoryLength
     Private gManualInput As Boolean
 
     Const gcDefaultHistoryLength As Short = 15
@@ -258,7 +258,7 @@ Public Class BExHEditDoNotUSE
 
     Private Sub ocxCombo_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles ocxCombo.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
-        gManualInput = (KeyAscii <> System.Windows.Forms.Keys.Back) And (KeyAscii <> System.Windows.Forms.Keys.Delete)
+        gManualInput = (KeyAscii <> System.Windows.Forms.Keys.Back) And (KeyAscii <> 127)
         ' Handlers take KeyAscii by reference, and setting it to 0 swallows the key.
         RaiseEvent KeyPress(KeyAscii)
         If KeyAscii = 0 Then eventArgs.Handled = True
