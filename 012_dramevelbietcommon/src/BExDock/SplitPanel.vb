@@ -233,7 +233,7 @@ Partial Public Class SplitPanel
 
     Public Function IsOverBottomRight(ByVal iP As Point) As Boolean
         iP = Me.PointToClient(iP)
-        If Me.TPBottomRight.ClientRectangle.Contains(iP) Then
+        If Me.TPBottomRight.Bounds.Contains(iP) Then
             Return True
         Else
             Return False
@@ -282,7 +282,7 @@ Partial Public Class SplitPanel
             Else
                 Console.WriteLine(" crectHeight = " & Me.ClientRectangle.Height & " - p.Y " & iP.Y.ToString() & " = " & (Me.ClientRectangle.Height - iP.Y).ToString() & " ")
                 If Me.ClientRectangle.Height - iP.Y < SplitBorderSensitivity _
-                OrElse Me.ClientRectangle.Width - iP.Y + iFW.Width < SplitBorderSensitivity Then Return True
+                OrElse Me.ClientRectangle.Height - iP.Y + iFW.Height < SplitBorderSensitivity Then Return True
             End If
             Return False
         Else
