@@ -271,7 +271,13 @@ Public Class TabPaned
             Me.ActivateLabel1(remainingDCW.Text, remainingDCW.Image)
             ' The remaining window was moved out of its page by Controls.Add, so clearing the
             ' pages leaves it in place.
+            Dim oldTabPages As New ArrayList(Me.mTabControl.TabPages)
             Me.mTabControl.TabPages.Clear()
+            Me.mTabControl.Dispose()
+            For Each oldTabPage As TabPage In oldTabPages
+                oldTabPage.Controls.Clear()
+                oldTabPage.Dispose()
+            Next
             Me.mTabControl = Nothing
             Me.UpdateContextMenuState()
 
@@ -284,7 +290,10 @@ Public Class TabPaned
             ' With three or more windows, only the selected tab goes, and the tabs stay.
             Dim NewControl = DirectCast(Me.mTabControl.TabPages(Me.mTabControl.SelectedIndex).Controls(0), DockControlWrapper)
             Me.mDCWControls.Remove(NewControl)
+            Dim TP = Me.mTabControl.TabPages(Me.mTabControl.SelectedIndex)
             Me.mTabControl.TabPages.RemoveAt(Me.mTabControl.SelectedIndex)
+            TP.Controls.Clear()
+            TP.Dispose()
             Dim FW = New FloatWindow(MyDockFormPlugin, NewControl, Nothing)
             MyDockFormPlugin.fParentForm.AddOwnedForm(FW)
             FW.Visible = True
