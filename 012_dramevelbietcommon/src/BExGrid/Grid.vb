@@ -61,7 +61,7 @@ Partial Public Class Grid
     ''' </summary>
     Public Function GetRowIndexByKeySafe(ByVal iKey As String) As Integer Implements IBExGrid.GetRowIndexByKeySafe
         For Each oDR As System.Data.DataRow In C1FlexGrid1.Rows()
-            If iKey = oDR("UserData") Then
+            If Not oDR.IsNull("UserData") AndAlso iKey = CStr(oDR("UserData")) Then
                 Return CInt(oDR("Index"))
             End If
         Next
