@@ -59,16 +59,16 @@ Public Class BExHTMLBrowser1
     End Sub
 
     Private Sub Browser_BeforeNavigate2(sender As Object, e As AxSHDocVw.DWebBrowserEvents2_BeforeNavigate2Event)
-        MsgBox("before navigate " & e.uRL)
+        BExTrace.WriteLine(Diagnostics.TraceLevel.Verbose, "$Browser1.before navigate " & e.uRL)
         RaiseEvent BeforeNavigate2(Me, e)
     End Sub
 
     Private Sub Browser_NavigateComplete(sender As Object, e As AxSHDocVw.DWebBrowserEvents2_NavigateComplete2Event)
-        MsgBox("NavigateComplete")
+        BExTrace.WriteLine(Diagnostics.TraceLevel.Verbose, "$Browser1.NavigateComplete")
     End Sub
 
     Private Sub Browser_DocumentComplete(sender As Object, ByVal e As AxSHDocVw.DWebBrowserEvents2_DocumentCompleteEvent)
-        MsgBox("DocumentComplete")
+        BExTrace.WriteLine(Diagnostics.TraceLevel.Verbose, "$Browser1.DocumentComplete")
         RaiseEvent DocumentComplete(Me, e)
     End Sub
 
@@ -121,8 +121,8 @@ Public Class BExHTMLBrowser1
 
     Public Property EditMode() As Boolean
         Get
-            ' Only the exact value "ON" reads as True.
-            EditMode = Browser.Document.designMode = "ON"
+            ' Only the value "ON", in any letter case, reads as True.
+            EditMode = String.Equals(CStr(Browser.Document.designMode), "ON", StringComparison.OrdinalIgnoreCase)
         End Get
         Set(ByVal Value As Boolean)
             If Value Then

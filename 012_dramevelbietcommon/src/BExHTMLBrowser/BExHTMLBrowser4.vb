@@ -731,7 +731,7 @@ Namespace BExHTMLBrowser
 
         Public Property BrowserDesignMode() As Boolean
             Get
-                Return (AxWebBrowser1.Document.designMode = "ON")
+                Return String.Equals(CStr(AxWebBrowser1.Document.designMode), "ON", StringComparison.OrdinalIgnoreCase)
             End Get
             Set(ByVal value As Boolean)
                 Try
