@@ -6,7 +6,7 @@ Namespace BExHTMLBrowser
         'UserControl overrides dispose to clean up the component list.
         Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then
-                AxWebBrowser1.Dispose()
+                If Not (AxWebBrowser1 Is Nothing) Then AxWebBrowser1.Dispose()
 
                 AxWebBrowser1 = Nothing
                 If Not (components Is Nothing) Then
