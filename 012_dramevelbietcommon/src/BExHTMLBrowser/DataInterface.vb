@@ -280,7 +280,7 @@ err_handler:
 
         AddParamTable(lParamSpace, 0, "E_T_TEXT", etParams)
 
-        ExecuteRfc(lParamSpace, cFuncName, eSubRc, False)
+        ExecuteRfc(lParamSpace, cFuncName, eSubRc, True)
         mTableToFileCounter = mTableToFileCounter + 1
 
     End Sub
@@ -323,7 +323,7 @@ err_handler:
         AddParamTable(lParamSpace, 1, "MIME", etMime)
         AddParamTable(lParamSpace, 2, "C_T_FILES", etFiles)
 
-        ExecuteRfc(lParamSpace, cFuncName, cLineLength, False)
+        ExecuteRfc(lParamSpace, cFuncName, cLineLength, True)
         mSAPGetMimesCounter = mSAPGetMimesCounter + 1
 
         MimeTableToFiles(etFiles, etHtml, etMime)
@@ -383,7 +383,7 @@ err_handler:
         AddParamTable(lParamSpace, 3, "QUERY_STRING", etQuery)
         AddParamTable(lParamSpace, 4, "I_T_POSTDATA", i_t_postdata)
 
-        ExecuteRfc(lParamSpace, cFuncName, lSubRc, False)
+        ExecuteRfc(lParamSpace, cFuncName, lSubRc, True)
         mHttpResponse2FileCounter = mHttpResponse2FileCounter + 1
 
         c_t_files = TableToFileExtracting(iFileName, etHtml)
@@ -482,7 +482,7 @@ err_handler:
         AddParamTable(lParamSpace, 3, "QUERY_STRING", etQuery)
         AddParamTable(lParamSpace, 4, "I_T_POSTDATA", i_t_postdata)
 
-        ExecuteRfc(lParamSpace, cFuncName, lSubRc, False)
+        ExecuteRfc(lParamSpace, cFuncName, lSubRc, True)
         mHttp3responsecounter = mHttp3responsecounter + 1
 
         ' Both calls open iFileName for Output, so the rewritten content from
@@ -721,8 +721,7 @@ err_handler:
                 ' less writes nothing and leaves cStartRow unchanged.
                 If lCurrentLength < iContentLength - cLineLength Then
                     Print(1, itTable(lRow, 1))
-                    ' Each full row is followed by a line break. The final partial row is not.
-                    PrintLine(1, "")
+                    ' Rows are written back to back with no line breaks.
                     lCurrentLength = lCurrentLength + cLineLength
                 ElseIf lCurrentLength < iContentLength Then
                     Print(1, Left(CStr(itTable(lRow, 1)), iContentLength - lCurrentLength))
