@@ -685,10 +685,13 @@ Public Class NBExTreeItem
         End Get
         Set(ByVal Value As Image)
             If fColName = fNode.Tree.Columns.Item(0).ColumnName Then
-                ' The image must already be in the tree's ImageList. IndexOf returns -1 for an
-                ' image that is not in the list. The same index is used when the node is selected,
+                ' The image is added to the tree's ImageList once, keyed by the image object, and
+                ' found again by that key. The same index is used when the node is selected,
                 ' so the icon does not change on selection.
-                fNode.ImageIndex = CType(fNode.Tree, TreeView).ImageList.Images.IndexOf(Value)
+                Dim vImages As ImageList.ImageCollection = CType(fNode.Tree, TreeView).ImageList.Images
+                Dim vKey As String = Value.GetHashCode().ToString()
+                If Not vImages.ContainsKey(vKey) Then vImages.Add(vKey, Value)
+                fNode.ImageIndex = vImages.IndexOfKey(vKey)
                 fNode.SelectedImageIndex = fNode.ImageIndex
             End If
         End Set

@@ -658,17 +658,22 @@ Public Class NBExTableTree
         End If
     End Sub
     ''' <summary>
-    ''' Image lookups need MyBase.ImageList to be set whenever an image is passed. An image missing
-    ''' from the list gives IndexOf -1, and the integer overload reads -1 as "leave the node's image
-    ''' index unchanged". Passing Nothing gives index 0, so the first image in the list is used.
+    ''' Image lookups need MyBase.ImageList to be set whenever an image is passed. An image is added
+    ''' to the list once, keyed by the image object, and found again by that key. Passing Nothing
+    ''' gives index 0, so the first image in the list is used.
     ''' </summary>
     Public Function NodesAddEx(ByVal iRoot As IBExTreeNode, ByVal iAddType As BExTreeConst.TreeAddType, ByVal iItemOpenKey As String, ByVal iObj As Object, ByVal iImg As System.Drawing.Image, ByVal iSelectedImg As System.Drawing.Image, ByVal iNodeType As BExTreeConst.TreeNodeType) As IBExTreeNode Implements IBExTableTree.NodesAddEx
 
         Dim iImgIndex As Integer = 0
         Dim iSelectedImgIndex As Integer = 0
-        If iImg IsNot Nothing Then iImgIndex = MyBase.ImageList.Images.IndexOf(iImg)
-        If iSelectedImg IsNot Nothing Then iSelectedImgIndex = MyBase.ImageList.Images.IndexOf(iSelectedImg)
+        If iImg IsNot Nothing Then iImgIndex = ImageIndexOf(iImg)
+        If iSelectedImg IsNot Nothing Then iSelectedImgIndex = ImageIndexOf(iSelectedImg)
         Return NodesAddEx(iRoot, iAddType, iItemOpenKey, iObj, iImgIndex, iSelectedImgIndex, iNodeType)
+    End Function
+    Private Function ImageIndexOf(ByVal iImg As System.Drawing.Image) As Integer
+        Dim lKey As String = iImg.GetHashCode().ToString()
+        If Not MyBase.ImageList.Images.ContainsKey(lKey) Then MyBase.ImageList.Images.Add(lKey, iImg)
+        Return MyBase.ImageList.Images.IndexOfKey(lKey)
     End Function
     Public Function NodesAddEx(ByVal iRoot As IBExTreeNode, ByVal iAddType As BExTreeConst.TreeAddType, ByVal iItemOpenKey As String, ByVal iObj As Object, ByVal iImgIndex As Integer, ByVal iSelectedImgIndex As Integer, ByVal iNodeType As BExTreeConst.TreeNodeType) As IBExTreeNode
 
