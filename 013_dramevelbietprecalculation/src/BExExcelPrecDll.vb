@@ -100,7 +100,7 @@ Public Class BexExcelPrecDll
                             End SyncLock
                         Catch ex2 As Exception
                             BExTrace.WriteLine("BExExcelPrecDll.ExcelApp-78:")
-                            BExTrace.WriteLine(ex)
+                            BExTrace.WriteLine(ex2)
                             BExTrace.WriteLineSeparator()
                         End Try
                     End While
@@ -336,7 +336,11 @@ Public Class BexExcelPrecDll
 
             For Each lRow In iDataTable.Rows
                 For i = 0 To iDataTable.Columns.Count - 1
-                    lValues(lRowcount, i) = lRow.Item(i)
+                    If IsDBNull(lRow.Item(i)) Then
+                        lValues(lRowcount, i) = ""
+                    Else
+                        lValues(lRowcount, i) = lRow.Item(i)
+                    End If
                 Next
                 lRowcount += 1
             Next
@@ -404,7 +408,7 @@ Public Class BexExcelPrecDll
 
             For Each l_wb In ExcelApp.workbooks
                 l_wb.saved = True
-                Dim l_name As String = l_workbook.name
+                Dim l_name As String = l_wb.name
                 l_wb.close()
             Next
 
