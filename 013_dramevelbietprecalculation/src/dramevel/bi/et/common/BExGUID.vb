@@ -44,7 +44,7 @@ Public Class BExGUID
 
         ' Convert Byte[16] into Long[8]
         For iX = 0 To 7
-            iGuid4Long(iX) = &H10000L * iByte(iX * 2) + iByte(iX * 2 + 1)
+            iGuid4Long(iX) = &H100L * iByte(iX * 2) + iByte(iX * 2 + 1)
         Next
 
         ' Always 25 passes with one base-36 digit each, so the result is always 25 characters long
