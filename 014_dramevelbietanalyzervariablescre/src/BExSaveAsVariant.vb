@@ -15,7 +15,7 @@ Partial Public Class BExSaveAsVariant
 
     Private Sub BExSaveAsVariant_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadVariants()
-        cmdOk.Enabled = False
+        cmdOk.Enabled = (Trim(txtDescription.Text) <> "")
     End Sub
     Public Sub New(ByVal iVariableContainer As BExVariables, ByVal iVarScreen As BExVarScreen)
         MyBase.New()
@@ -85,6 +85,10 @@ Partial Public Class BExSaveAsVariant
                     i = i + 1
                 End If
             Next
+            ' The edited variant is counted once even when it is being renamed.
+            If CStr(pVariantList(pVariantKey)) <> iUniqueDescription Then
+                i = i + 1
+            End If
             ' For example, if the edited variant keeps "Q1" and no other variant is named
             ' "Q1", then i = 1, and the old key is removed before it is saved again.
             If i <= 1 Then
@@ -98,6 +102,11 @@ Partial Public Class BExSaveAsVariant
                 If MsgBoxResult.Yes <> MsgBox(BExVariableTexts.VariantAlreadyExists(iUniqueDescription) & BExVariableTexts.DoYouWanttoOverwriteThisVariantWithTheCurrentSettings, MsgBoxStyle.YesNo) Then
                     Exit Sub
                 End If
+                For Each vName As String In CType(pVariantList, Hashtable).Keys
+                    If vName = pVariantKey OrElse CStr(pVariantList(vName)) = iUniqueDescription Then
+                        pVariables.DeleteVariant(vName)
+                    End If
+                Next
             End If
         Else
             ' Code for save variant as ...
@@ -119,6 +128,7 @@ Partial Public Class BExSaveAsVariant
             Catch ex As BExApplication.BExConnectionLostException
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Me.Tag = ex
+                Exit Sub
             End Try
         End If
         ' save the variants
@@ -131,9 +141,11 @@ Partial Public Class BExSaveAsVariant
                 Me.DialogResult = Windows.Forms.DialogResult.Abort
                 Me.Tag = ex
             Finally
-                Me.DialogResult = Windows.Forms.DialogResult.OK
-                Me.pVarScreen.VariableContainer = pVariables
-                Me.pVarScreen.SelectedVariant = iUniqueDescription
+                If Me.DialogResult <> Windows.Forms.DialogResult.Abort Then
+                    Me.DialogResult = Windows.Forms.DialogResult.OK
+                    Me.pVarScreen.VariableContainer = pVariables
+                    Me.pVarScreen.SelectedVariant = iUniqueDescription
+                End If
                 Me.Close()
             End Try
         End If
