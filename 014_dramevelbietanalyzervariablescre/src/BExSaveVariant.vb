@@ -101,6 +101,10 @@ Public Class BExSaveVariant
                 ' SaveVariant returns a container, which replaces pVariables and is handed to the
                 ' calling screen.
                 pVariables = pVariables.SaveVariant(vDescription)
+                DialogResult = System.Windows.Forms.DialogResult.OK
+
+                pVarScreen.VariableContainer = pVariables
+                pVarScreen.SelectedVariant = vDescription
                 Return
             Catch vCLE As BExConnectionLostException
                 DialogResult = System.Windows.Forms.DialogResult.Abort
@@ -109,10 +113,6 @@ Public Class BExSaveVariant
                 Me.Tag = vCLE
                 Return
             Finally
-                DialogResult = System.Windows.Forms.DialogResult.OK
-
-                pVarScreen.VariableContainer = pVariables
-                pVarScreen.SelectedVariant = vDescription
                 Me.Close()
             End Try
         End If
