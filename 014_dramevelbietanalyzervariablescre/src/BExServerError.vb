@@ -152,7 +152,7 @@ Public Class BExServerError
     Private Sub ListView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstErrors.DoubleClick
         Dim lFilename As String
         Dim lMessage As BExMessage
-        If Me.lstErrors.SelectedItems.Item(0) Is Nothing Then Exit Sub
+        If Me.lstErrors.SelectedItems.Count = 0 Then Exit Sub
         lMessage = CType(Me.lstErrors.SelectedItems.Item(0).Tag, BExMessage)
         lFilename = GetLongText(lMessage)
 
