@@ -427,7 +427,7 @@ Partial Public NotInheritable Class BExVarPersonalize
     ''' Only INT variables can be edited in place. Clicks in the description column (index 0) never
     ''' open the editor.
     ''' </summary>
-    Private Sub ltvPersonalizedVariables_DoubleClick(ByVal iSender As System.Object, ByVal iEventArgs As System.EventArgs) Handles lblPersonalizedVariables.DoubleClick
+    Private Sub ltvPersonalizedVariables_DoubleClick(ByVal iSender As System.Object, ByVal iEventArgs As System.EventArgs) Handles ltvPersonalizedVariables.DoubleClick
         Dim lColumnStart As Integer = pX
         Dim lColumnEnd As Integer = 0
         Dim lWidth As Integer
@@ -439,6 +439,7 @@ Partial Public NotInheritable Class BExVarPersonalize
         Dim lVariable As BExVariable = lVariableSelections.Variable
         If lVariable.VarType <> BExVariable.VariableType.INT Then Exit Sub
 
+        pSubItemSelected = 0
         For i = 0 To Me.ltvPersonalizedVariables.Columns.Count - 1
             If lColumnStart > lColumnEnd AndAlso lColumnStart < lWidth Then
                 pSubItemSelected = i
@@ -446,7 +447,7 @@ Partial Public NotInheritable Class BExVarPersonalize
                 Exit For
             Else
                 lColumnEnd = lWidth
-                lWidth += Me.ltvPersonalizedVariables.Columns(i).Width
+                If i + 1 < Me.ltvPersonalizedVariables.Columns.Count Then lWidth += Me.ltvPersonalizedVariables.Columns(i + 1).Width
             End If
         Next
 
@@ -627,12 +628,13 @@ Partial Public NotInheritable Class BExVarPersonalize
     End Sub
 
     ''' <summary>
-    ''' Enter (13) writes the text and Esc (27) closes the editor. Only the row's display text
-    ''' changes and the Tag is untouched. A row whose text is made blank is still skipped on Ok.
+    ''' Enter (13) writes the text and Esc (27) closes the editor. The row's display text and the
+    ''' selections in its Tag are both updated. A row whose text is made blank is still skipped on Ok.
     ''' </summary>
     Private Sub txtValue_KeyPress(ByVal iSender As System.Object, ByVal iEventArgs As System.Windows.Forms.KeyPressEventArgs) Handles txtValue.KeyPress
         If iEventArgs.KeyChar = Chr(13) Then
             Me.pSelectedItem.SubItems(pSubItemSelected).Text = Me.txtValue.Text
+            Me.StoreEditedValue(Me.txtValue.Text)
             Me.txtValue.Hide()
 
         End If
@@ -647,11 +649,30 @@ Partial Public NotInheritable Class BExVarPersonalize
     ''' </summary>
     Private Sub txtValue_LostFocus(ByVal iSender As System.Object, ByVal iEventArgs As System.EventArgs) Handles txtValue.LostFocus
         Me.pSelectedItem.SubItems(pSubItemSelected).Text = Me.txtValue.Text
+        Me.StoreEditedValue(Me.txtValue.Text)
         Me.txtValue.Hide()
     End Sub
 
+    Private Sub StoreEditedValue(ByVal iText As String)
+        Dim lVariableSelections As VariableSelections = CType(Me.pSelectedItem.Tag, VariableSelections)
+        Dim lSelections As ISelFullSelectedValues = New SelSelectedValues("dummy")
+        Dim lSelection As ISelFullSelectedValue = New SelSelectedValue
+        If Not lVariableSelections.Selections Is Nothing Then
+            For Each lOld As ISelFullSelectedValue In lVariableSelections.Selections
+                lSelection.ValueOperator = lOld.ValueOperator
+                lSelection.ValueSign = lOld.ValueSign
+                Exit For
+            Next
+        End If
+        lSelection.ValueLowInt = iText
+        lSelection.ValueLowText = iText
+        lSelections.Add(lSelection)
+        lVariableSelections.Selections = lSelections
+        Me.pSelectedItem.Tag = lVariableSelections
+    End Sub
+
     ' <summary>
-    '   Save initial width of form
+    '   Save last width of form
     ' </summary>
     Private pWidth As Integer
     ' <summary>
@@ -660,15 +681,16 @@ Partial Public NotInheritable Class BExVarPersonalize
     Private Sub ResizeControls()
         Dim lFactor As Double
 
-        ' Factor is the stored width divided by the current width. For example, 506 / 600 ≈ 0.84,
-        ' so both panels are scaled by about 0.84.
-        lFactor = pWidth / Me.Width
+        ' Factor is the current width divided by the stored width. For example, 600 / 506 ≈ 1.19,
+        ' so both panels are scaled by about 1.19.
+        If pWidth <> 0 Then lFactor = Me.Width / pWidth
         ' pWidth is still 0 during resizes raised before Init, including those from
         ' InitializeComponent and from the parameterless constructor. The factor is then 0 and
         ' nothing is scaled.
         If lFactor <> 0 Then
             pnlLeft.Width = CType(pnlLeft.Width * lFactor, Integer)
             pnlRight.Width = CType(pnlRight.Width * lFactor, Integer)
+            pWidth = Me.Width
         End If
     End Sub
 
