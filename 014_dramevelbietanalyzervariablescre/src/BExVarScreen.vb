@@ -1391,6 +1391,7 @@ Public NotInheritable Class BExVarScreen
         Catch ex As BExApplication.BExConnectionLostException
             Me.Tag = ex
             Me.DialogResult = DialogResult.Abort
+            Return
         End Try
 
         ' Personalization continues only when DisplayErrors left pDisplayErrors False after
