@@ -763,7 +763,9 @@ Public Class BExApplication
                             If Not pTransferConfirmed Then
                                 'The user chose not to save back to the buffer'
                                 For Each ClearDataProvider In pDataProviders
-                                    ClearDataProvider.ChangeLog.Clear()
+                                    If Not ClearDataProvider.ChangeLog Is Nothing Then
+                                        ClearDataProvider.ChangeLog.Clear()
+                                    End If
                                 Next
                             End If
 
@@ -875,10 +877,14 @@ Public Class BExApplication
             Dim myRegKey As Microsoft.Win32.RegistryKey
 
             ' Returns Nothing when the key or the value does not exist.
-            myRegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\SAP\SAP Business Explorer Analyzer\BEx Addin", True)
+            myRegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\SAP\SAP Business Explorer Analyzer\BEx Addin", False)
 
             If Not myRegKey Is Nothing Then
-                Return CType(myRegKey.GetValue(iKey), String)
+                Try
+                    Return CType(myRegKey.GetValue(iKey), String)
+                Finally
+                    myRegKey.Close()
+                End Try
             End If
 
         End Get
@@ -1098,6 +1104,7 @@ Public Class BExApplication
         ' lengths. The container keeps the arrays set by the last row.
         For Each myRow In iVariables.Rows
 
+            myVariableValuesArray.Clear()
             myVariableValue.HIGH = CType(myRow(7), String)
             myVariableValue.HIGH_EXT = CType(myRow(8), String)
             myVariableValue.HIGHTXT = CType(myRow(11), String)
