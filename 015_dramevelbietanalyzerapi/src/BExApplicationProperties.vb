@@ -19,14 +19,13 @@ Public NotInheritable Class BExApplicationProperties
 
     Friend Sub New()
         Dim loInputParameter As New BExParameter
+        loInputParameter.Add("HIDE_WORKBOOK", "X") ' constant value, always pass X
+        loInputParameter.Add("PROCESS_VARIABLE", "")
+        loInputParameter.Add("PROTECT_WORKBOOK", "")
         pTable = New Hashtable
         ' SetProperties replaces both pTable and pProperties with new instances, so the
         ' Hashtable created just above is discarded by this call.
         SetProperties(loInputParameter)
-
-        loInputParameter.Add("HIDE_WORKBOOK", "X") ' constant value, always pass X
-        loInputParameter.Add("PROCESS_VARIABLE", "")
-        loInputParameter.Add("PROTECT_WORKBOOK", "")
     End Sub
 
 #End Region
@@ -157,8 +156,8 @@ Public NotInheritable Class BExApplicationProperties
             ' that a read and a later Serialize agree.
             pTable.Add(loNew.ID, loNew.VALUE)
             ' An array taken over by CreateFromDeSer can be shorter than 13. One with fewer
-            ' than 9 entries is grown to 13, keeping its existing entries.
-            If pProperties.Length < 9 Then
+            ' than 12 entries, or no array, is grown to 13, keeping its existing entries.
+            If pProperties Is Nothing OrElse pProperties.Length < 12 Then
                 ReDim Preserve pProperties(12)
             End If
             ' Slot 11 is the fixed REFRESH_EXIT_MACRO slot set up by SetProperties.
@@ -372,7 +371,7 @@ Public NotInheritable Class BExApplicationProperties
             loNew.ID = "WORKBOOK_MODE"
             loNew.VALUE = lWB_MODE
             pTable.Add(loNew.ID, loNew.VALUE)
-            If pProperties.Length < 9 Then
+            If pProperties Is Nothing OrElse pProperties.Length < 10 Then
                 ReDim Preserve pProperties(12)
             End If
             ' Slot 9 is the fixed WORKBOOK_MODE slot. SetProperties writes only its ID, so the
@@ -403,7 +402,7 @@ Public NotInheritable Class BExApplicationProperties
 
     ''' <summary>
     ''' Raised by SetProperties when the THEME value it writes into slot 7 differs from the
-    ''' value read from that slot just before.
+    ''' theme held before the call.
     ''' </summary>
     Friend Event ThemeChanged()
 
@@ -458,6 +457,7 @@ Public NotInheritable Class BExApplicationProperties
     ''' the exception: it is taken from the field, not from iParameter.
     ''' </summary>
     Public Sub SetProperties(ByVal iParameter As BExParameter)
+        Dim lTheme As String = Theme
         'make sure that the dictionary is empty
         pTable = New Hashtable()
 
@@ -498,7 +498,6 @@ Public NotInheritable Class BExApplicationProperties
         pProperties(6).ID = "WORKBOOK_PASSWORD"
         pProperties(6).VALUE = iParameter.Item("WORKBOOK_PASSWORD", 0)
         pProperties(7).ID = "THEME"
-        Dim lTheme As String = pProperties(7).VALUE
         pProperties(7).VALUE = iParameter.Item("THEME", 0)
         If lTheme <> pProperties(7).VALUE Then RaiseEvent ThemeChanged()
         pProperties(8).ID = "STYLE_UPDATE_MODE"
