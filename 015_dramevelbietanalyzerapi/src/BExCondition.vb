@@ -80,10 +80,10 @@ Public Class BExCondition
 
         Dim con As BExDeSer_Con
 
-        ' Every record with this ELTUID adds its IOBJNM, whatever its CONTYPE. If two records name
-        ' the same characteristic, Hashtable.Add throws.
+        ' Every record with this ELTUID adds its IOBJNM, whatever its CONTYPE. A characteristic that
+        ' is already listed, or a missing name, is skipped.
         For Each con In iCon
-            If con.ELTUID = iEltuid Then
+            If con.ELTUID = iEltuid AndAlso con.IOBJNM IsNot Nothing AndAlso Not pDimensions.Contains(con.IOBJNM) Then
                 pDimensions.Add(con.IOBJNM, "")
             End If
         Next
