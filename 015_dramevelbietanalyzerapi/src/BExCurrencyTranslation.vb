@@ -25,13 +25,15 @@ Public Class BExCurrencyTranslation
         Get
             Dim lTranslationList As New ArrayList
 
-            For Each lTrans As BExTranslation In psTranslation
-                ' A translation with no target currency applies to every target. VB treats
-                ' Nothing = "" as True, so a null target also matches.
-                If lTrans.TargetCurrency = iCurrency Or lTrans.TargetCurrency = "" Then
-                    lTranslationList.Add(lTrans)
-                End If
-            Next
+            If psTranslation IsNot Nothing Then
+                For Each lTrans As BExTranslation In psTranslation
+                    ' A translation with no target currency applies to every target. VB treats
+                    ' Nothing = "" as True, so a null target also matches.
+                    If lTrans.TargetCurrency = iCurrency Or lTrans.TargetCurrency = "" Then
+                        lTranslationList.Add(lTrans)
+                    End If
+                Next
+            End If
 
             Dim lTranslationArray As BExTranslation() = CType(lTranslationList.ToArray(GetType(BExTranslation)), BExTranslation())
 
@@ -92,6 +94,10 @@ Public Class BExCurrencyTranslation
             lReader.XmlResolver = Nothing
             Dim lSerializer As New System.Xml.Serialization.XmlSerializer(GetType(BExDeSer_CurTransl))
             lPage = CType(lSerializer.Deserialize(lReader), BExDeSer_CurTransl)
+        End If
+
+        If lNoteNodes.Count = 0 Then
+            Exit Sub
         End If
 
         For Each lDeSerCurrency As BExDeSer_Currency In lPage.Currencies
