@@ -236,7 +236,7 @@ Public Class BExDataProvider
         ' pQuery becomes "!SALES" and the QUERY parameter "SALES/!SALES".
         pQuery = "!" & iInfoProvider
         pGenUniID = ""
-        pAssignmentType = BExAssignmentType.Query
+        pAssignmentType = BExAssignmentType.InfoProvider
         pInfocube = iInfoProvider
         lParameter.Add("QUERY", 0, "" & iInfoProvider & "/!" & iInfoProvider)
         lParameter.Add("INFOCUBE", 0, iInfoProvider)
@@ -400,7 +400,7 @@ Public Class BExDataProvider
                 ' and set the flag to True to force a send even when the change log is empty.
                 RaiseEvent CollectNewLines(lAtLeastOne, lParameter)
                 ' A request flagged invalid is sent as well, even with no VALUE_ entries.
-                If lAtLeastOne Or Request.State.Invalid = True Then
+                If lAtLeastOne OrElse (Not Request Is Nothing AndAlso Request.State.Invalid = True) Then
                     lParameter.Add("CMD", "VALUE_CHECK")
                     lParameter.Add("DATA_PROVIDER", pName)
                     lParameter.Add("REFRESH_DATA", "X")
@@ -504,6 +504,7 @@ Public Class BExDataProvider
         pQuery = iParameter.Item("QUERY", 0)
         pGenUniID = iParameter.Item("GENUNIID", 0)
         pInfocube = iParameter.Item("INFOCUBE", 0)
+        pChangeLog = New BExChangeLog(Me)
         ' Only an exact "X" sets a flag. Any other value, including empty or lowercase, counts
         ' as False.
         If iParameter.Item("PROFF", 0) = "X" Then
