@@ -237,6 +237,7 @@ Public Class BExException
     Friend Sub New(ByVal iRequest As BExRequest)
         MyBase.new()
         pRequest = iRequest
+        pExcTerms = New BExExceptionTerms
     End Sub
 
 
