@@ -738,7 +738,15 @@ Public Class BExFactors
 
     Default Public ReadOnly Property Item(ByVal iIndex As Integer) As BExFactor
         Get
-            Return CType(pDic.Item(iIndex), BExFactor)
+            Dim cFactor As BExFactor
+            Dim cIndex As Integer
+            For Each cFactor In pDic.Values
+                If iIndex = cIndex Then
+                    Return cFactor
+                End If
+                cIndex = 1 + cIndex
+            Next
+            Return Nothing
         End Get
     End Property
 
