@@ -177,6 +177,7 @@ Public Class BExFormats
                         ' Split: the upper part keeps rows Y1 to iPos and the lower part moves
                         ' down by iNumber. Example: rows 3 to 8, iPos 5, iNumber 2 gives 3 to
                         ' 5 and 8 to 10, leaving rows 6 and 7 to the fill.
+                        If iPos < myRange.Y2 Then
                         ipNew = New BExDeSer_Ranges
                         ipNew.Y1 = iPos + iNumber + 1
                         ipNew.Y2 = myRange.Y2 + iNumber
@@ -188,6 +189,7 @@ Public Class BExFormats
                         pDic.Insert(counter, pNew)
                         ' Step past the piece just inserted so that it is not processed again.
                         counter += 1
+                        End If
                         myRange.Y2 = iPos
                     End If
                 End If
