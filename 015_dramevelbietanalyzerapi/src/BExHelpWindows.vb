@@ -33,6 +33,7 @@ Public Class BExHelpWindows
                 BExApplication.SendProcessDialogEndEvent()
                 OpenPlanningFunction = lOpenResult
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
         End If
@@ -48,6 +49,7 @@ Public Class BExHelpWindows
                 BExApplication.SendProcessDialogEndEvent()
                 OpenPlanningSequence = lOpenResult
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
         End If
@@ -71,8 +73,10 @@ Public Class BExHelpWindows
             Catch ex As OSFatalServerMsgException
                 ' A fatal server message ends the whole session, not just this dialog. The
                 ' function then returns Nothing.
+                BExApplication.SendProcessDialogEndEvent()
                 CommunicationFactory.LogOff()
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
         End If
@@ -90,8 +94,10 @@ Public Class BExHelpWindows
                 lOpenResult = lOpenSaveServicesProvider.OpenObject(BExObjectType.eWorkbook, , , BExAPITexts.OpenWorkbook)
                 BExApplication.SendProcessDialogEndEvent()
             Catch ex As OSFatalServerMsgException
+                BExApplication.SendProcessDialogEndEvent()
                 CommunicationFactory.LogOff()
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
         End If
@@ -109,8 +115,10 @@ Public Class BExHelpWindows
                 lOSSaveAsNewResult = lOpenSaveServicesProvider.SaveObjectAsNew(BExObjectType.eQueryView, "", iText)
                 BExApplication.SendProcessDialogEndEvent()
             Catch ex As OSFatalServerMsgException
+                BExApplication.SendProcessDialogEndEvent()
                 CommunicationFactory.LogOff()
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
             ' Nothing here means the save dialog was cancelled or failed, so the delegate is
@@ -150,8 +158,10 @@ Public Class BExHelpWindows
                                                                                 BExAPITexts.SaveWorkbook)
                 BExApplication.SendProcessDialogEndEvent()
             Catch ex As OSFatalServerMsgException
+                BExApplication.SendProcessDialogEndEvent()
                 CommunicationFactory.LogOff()
             Catch ex As Exception
+                BExApplication.SendProcessDialogEndEvent()
                 BExXMessage.RaiseXMessage(ex)
             End Try
             If Not lOSSaveAsNewResult Is Nothing Then
@@ -309,6 +319,7 @@ Public Class BExHelpWindows
         Dim lKeyDate As String
         Dim lSelContext As ISelContext
         BExApplication.SendProcessDialogStartEvent("SELECTOR")
+        Try
         If Not iDimension.IsStructure Then
             Dim lSelector As New SelUIDialog
             If iDimension.HierarchyActive Then
@@ -350,7 +361,9 @@ Public Class BExHelpWindows
                 End If
             End If
         End If
-        BExApplication.SendProcessDialogEndEvent()
+        Finally
+            BExApplication.SendProcessDialogEndEvent()
+        End Try
         Return CType(lArr.ToArray(GetType(String)), String())
     End Function
 
