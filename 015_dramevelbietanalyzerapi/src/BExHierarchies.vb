@@ -84,7 +84,7 @@ Public Class BExHierarchies
             ' SortedList.Add throws on a duplicate key. The error is passed to RaiseXMessage, and
             ' the remaining hierarchies are still processed.
             Try
-                If pHrys.Contains(hier.HIENM & "!" & hier.VERSION) = False Then
+                If pHrys.Contains(hier.HIENM & "!" & hier.VERSION & "!" & hier.DATETO) = False Then
                     pHrys.Add(hier.HIENM & "!" & hier.VERSION & "!" & hier.DATETO, _
                         New BExHierarchy(pDimension, hier))
                 End If
