@@ -74,8 +74,8 @@ Imports System.ComponentModel
     ''' Installation of BEx Analyzer API
     ''' </summary>
     Public Overloads Sub Install()
-        ' Registration failures are only logged and setup continues. Counter failures are rethrown
-        ' and fail the installation.
+        ' Registration and counter exceptions are logged and rethrown, and fail the
+        ' installation.
         RegisterComComponents()
         CreatePerformanceCounter()
     End Sub
@@ -101,7 +101,8 @@ Imports System.ComponentModel
             End If
         Catch ex As Exception
             ' Event ID 1, category 0.
-            psLog.WriteEntry("Registration of BEXAPI did not succeed", EventLogEntryType.Error, 1, 0S)
+            psLog.WriteEntry("Registration of BEXAPI did not succeed: " + ex.Message + " " + ex.StackTrace, EventLogEntryType.Error, 1, 0S)
+            Throw
         End Try
     End Sub
     Private Overloads Shared Sub CreatePerformanceCounter()
