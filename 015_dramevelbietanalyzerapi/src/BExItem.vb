@@ -185,7 +185,7 @@ Public MustInherit Class BExItem
         Get
             ' A read with an empty collection adds the main DataProvider as the only target
             ' and subscribes to its Remove event, so this getter changes state.
-            If pTargetDataProvider.Count = 0 Then SetTargetDataProvider(DataProvider)
+            If pTargetDataProvider.Count = 0 AndAlso Not DataProvider Is Nothing Then SetTargetDataProvider(DataProvider)
 
             ' These are Hashtable values, so the order is not the order in which providers
             ' were added.
@@ -313,6 +313,11 @@ Public MustInherit Class BExItem
         pApplication = Nothing
         pDataProvider = Nothing
         pParameter = Nothing
+        If Not pTargetDataProvider Is Nothing Then
+            For Each lTDP As BExDataProvider In pTargetDataProvider.Values
+                RemoveHandler lTDP.Remove, AddressOf RemoveTargetDataProvider
+            Next lTDP
+        End If
         pTargetDataProvider = Nothing
         GC.SuppressFinalize(Me)
     End Sub
@@ -578,6 +583,9 @@ Public MustInherit Class BExItem
                 If Not pTargetDataProvider.Contains(lTargetDataProvider.Name) Then AddHandler lTargetDataProvider.Remove, AddressOf RemoveTargetDataProvider
             Next lTargetDataProviderCount
         End If
+        For Each lOldTDP As BExDataProvider In pTargetDataProvider.Values
+            If Not loTargetDataProviders.Contains(lOldTDP.Name) Then RemoveHandler lOldTDP.Remove, AddressOf RemoveTargetDataProvider
+        Next lOldTDP
         pTargetDataProvider = loTargetDataProviders
     End Sub
 
