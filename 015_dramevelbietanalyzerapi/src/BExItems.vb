@@ -74,7 +74,8 @@ Public Class BExItems
                 ' CreationFailed drop it without a message.
                 lInstance.CreateInternal(iParameter, pApp)
                 ' A duplicate ITEM_NAME makes Hashtable.Add throw; the outer handler reports it
-                ' and the existing item stays.
+                ' and the existing item stays. The new instance is disposed first.
+                If pDic.Contains(iParameter.Item("ITEM_NAME", 0)) Then lInstance.Dispose()
                 pDic.Add(iParameter.Item("ITEM_NAME", 0), lInstance)
             Catch ex As BExItem.DeleteMe
 
