@@ -240,18 +240,19 @@ Public Class BExMembers
         lResult = ""
 
         Dim lFirst As Boolean = True
+        Dim lCut As Boolean = False
 
         For Each lDimension In Me
-            If lDimension.Visiblity = BExMember.BExVisibility.Visible Then
+            If lDimension.Visiblity = BExMember.BExVisibility.Visible And Not lCut Then
                 lResult = lResult & lDelimeter & lDimension.Text
                 ' An iMaxLen of 0 or less means no limit. The length checked still includes the
                 ' leading comma. Example: with iMaxLen 5 and "North" first, ",North" has length 6,
                 ' which is more than 5, so the result is "North...".
                 If iMaxLen > 0 And lResult.Length > iMaxLen Then
                     lResult = lResult & cContinue
-                    Exit For
+                    lCut = True
                 End If
-            Else
+            ElseIf lDimension.Visiblity <> BExMember.BExVisibility.Visible Then
                 ' One hidden member is enough to keep the list; lFirst stays True only when every
                 ' member is visible.
                 lFirst = False
@@ -583,8 +584,9 @@ Public Class BExMembers
 
         ''' <summary>
         ''' Parentheses depend on the parent operator. Under POWER every binary child is wrapped,
-        ''' and under Plus none are. Under Times and By, Plus, Minus and By children are wrapped.
-        ''' Under Minus only a Plus child is wrapped, and only on the right side; iLeft marks the
+        ''' and under Plus none are. Under Times and By, Plus, Minus and By children are wrapped,
+        ''' and under By a Times child is wrapped too.
+        ''' Under Minus only a Plus or Minus child is wrapped, and only on the right side; iLeft marks the
         ''' left side. Example: (a+b)-(c+d) shows as 'a'+'b'-('c'+'d').
         ''' </summary>
         Private Function toString(ByVal iParentOperator As BExOperator, Optional ByVal iLeft As Boolean = False) As String
@@ -656,7 +658,11 @@ Public Class BExMembers
                                 Return "(" & Me.Operand1.toString(Me.Operator) & "+" & Me.Operand2.toString(Me.Operator) & ")"
                             End If
                         Case BExOperator.Minus
-                            Return Me.Operand1.toString(Me.Operator, True) & "-" & Me.Operand2.toString(Me.Operator)
+                            If iLeft Then
+                                Return Me.Operand1.toString(Me.Operator, True) & "-" & Me.Operand2.toString(Me.Operator)
+                            Else
+                                Return "(" & Me.Operand1.toString(Me.Operator, True) & "-" & Me.Operand2.toString(Me.Operator) & ")"
+                            End If
                         Case BExOperator.Times
                             Return Me.Operand1.toString(Me.Operator) & "*" & Me.Operand2.toString(Me.Operator)
                         Case BExOperator.By
@@ -712,7 +718,7 @@ Public Class BExMembers
                         Case BExOperator.Minus
                             Return "(" & Me.Operand1.toString(Me.Operator, True) & "-" & Me.Operand2.toString(Me.Operator) & ")"
                         Case BExOperator.Times
-                            Return Me.Operand1.toString(Me.Operator) & "*" & Me.Operand2.toString(Me.Operator)
+                            Return "(" & Me.Operand1.toString(Me.Operator) & "*" & Me.Operand2.toString(Me.Operator) & ")"
                         Case BExOperator.By
                             Return "(" & Me.Operand1.toString(Me.Operator) & "/" & Me.Operand2.toString(Me.Operator) & ")"
                         Case BExOperator.POWER
