@@ -661,6 +661,7 @@ Public Class BExApplication
             pItems.Dispose()
         End If
         pItems = Nothing
+        If Not pMessages Is Nothing Then pMessages.Destroy()
         pMessages = Nothing
         pProperties = Nothing
         pHelpWindows = Nothing

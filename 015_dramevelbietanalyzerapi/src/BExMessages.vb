@@ -47,6 +47,7 @@ Public Class BExMessages
   ''' Front-end messages, kept across server batches and removed only by ClearFEMessages.
   ''' </summary>
   Private pFEMessages As IList = New ArrayList 'frontend message
+  Private pFEMessageIds As IList = New ArrayList
   ''' <summary>
   ''' Set by CreateFromDeSer and by a lost connection; consumed and reset by RaiseDataChanged.
   ''' </summary>
@@ -251,7 +252,7 @@ Public Class BExMessages
   ''' -----------------------------------------------------------------------------
   ''' <exclude />
   Friend Sub Destroy()
-
+    RemoveHandler CommunicationFactory.MainConnectionChanged, AddressOf ConnectionLost
   End Sub
 
   ''' -----------------------------------------------------------------------------
@@ -363,7 +364,7 @@ Public Class BExMessages
     Dim lFEMessage As BExMessage
     Dim ldeserMessage As BExDeSer_Message
 
-    If Not pFEMessages.Contains(iId) Then
+    If Not pFEMessageIds.Contains(iId) Then
       lFEMessage = New BExMessage(Me)
       ' HASLONGTEXT is only ever set to "X"; with False the field keeps its default value. Class
       ' and number are written only when given, so a plain text message keeps their defaults.
@@ -391,6 +392,7 @@ Public Class BExMessages
       ' Front-end messages are not affected by the Displayed logic; only ClearFEMessages removes
       ' them. Adding one does not set pDataChanged.
       Me.pFEMessages.Add(lFEMessage)
+      Me.pFEMessageIds.Add(iId)
     End If
 
   End Sub
@@ -439,6 +441,7 @@ Public Class BExMessages
   ''' -----------------------------------------------------------------------------
   Public Sub ClearFEMessages()
     pFEMessages.Clear()
+    pFEMessageIds.Clear()
   End Sub
 
   ''' -----------------------------------------------------------------------------
@@ -1100,9 +1103,9 @@ Public Class BExMessage
   ''' -----------------------------------------------------------------------------
   Public Function GetLongText() As String
     ' The empty string doubles as "not fetched yet". In Visual Basic a Nothing string compares
-    ' equal to "", so the first call always goes to the server. If the server returns no text,
-    ' every later call repeats the backend call.
-    If Me.pLongText = "" Then
+    ' equal to "", so the first call goes to the server when the owning collection has an
+    ' application. If the server returns no text, every later call repeats the backend call.
+    If Me.pLongText = "" AndAlso Me.pMessages.Application IsNot Nothing Then
       Dim backendCallParams As BExParameter
       Dim strBACKEND As String = ""
       Dim dummyChar(1) As Byte

@@ -262,6 +262,7 @@ Namespace variables
                     ' earlier through SingleVariables or Messages keep pointing at the old
                     ' objects.
                     pVariables = New SortedList
+                    pMessages.Destroy()
                     pMessages = New BExMessages
                     CreateFromDeSer(DeSerCont)
                 End If
@@ -638,6 +639,7 @@ Namespace variables
                 xml_Serializer = New XmlSerializer(DeSerCont.GetType)
                 DeSerCont = CType(xml_Serializer.Deserialize(sStream), BExDeSer_VariableContainer)
                 pVariables = New SortedList
+                pMessages.Destroy()
                 pMessages = New BExMessages
                 CreateFromDeSer(DeSerCont)
             End If
@@ -907,6 +909,7 @@ Namespace variables
                     xml_Serializer = New XmlSerializer(DeSerCont.GetType)
                     DeSerCont = CType(xml_Serializer.Deserialize(sStream), BExDeSer_VariableContainer)
                     pVariables = New SortedList
+                    pMessages.Destroy()
                     pMessages = New BExMessages
                     CreateFromDeSer(DeSerCont)
                 End If
@@ -1019,6 +1022,7 @@ Namespace variables
                 xml_Serializer = New XmlSerializer(DeSerCont.GetType)
                 DeSerCont = CType(xml_Serializer.Deserialize(sStream), BExDeSer_VariableContainer)
                 pVariables = New SortedList
+                pMessages.Destroy()
                 pMessages = New BExMessages
                 CreateFromDeSer(DeSerCont)
 
@@ -1163,6 +1167,7 @@ Namespace variables
                         xml_Serializer = New XmlSerializer(DeSerCont.GetType)
                         DeSerCont = CType(xml_Serializer.Deserialize(sStream), BExDeSer_VariableContainer)
                         pVariables = New SortedList
+                        pMessages.Destroy()
                         pMessages = New BExMessages
                         CreateFromDeSer(DeSerCont)
                     End If
