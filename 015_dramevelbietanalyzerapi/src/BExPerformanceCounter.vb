@@ -17,6 +17,11 @@ Friend NotInheritable Class BExPerformanceCounter
     Private Shared psGridCreateNumber As System.Diagnostics.PerformanceCounter
     Private Shared psGridCreateTicks As System.Diagnostics.PerformanceCounter
     Private Shared psGridCreateRows As System.Diagnostics.PerformanceCounter
+    Private Shared psBackEndCallRemainder As Long
+    Private Shared psSerializeRemainder As Long
+    Private Shared psDeserializeRemainder As Long
+    Private Shared psGridCreateRemainder As Long
+    Private Shared ReadOnly psRemainderLock As New Object()
 
     Friend Shared Sub InitializeCounter(ByRef eCounter As System.Diagnostics.PerformanceCounter, ByVal iName As String)
 
@@ -58,10 +63,9 @@ Friend NotInheritable Class BExPerformanceCounter
     ''' </desc>
     '''--------------------------------------------------------------------------------
     Friend Shared Sub IncreaseBackEndCall(ByVal iTicks As Long)
-        ' The division gives a Double, which is rounded to the nearest even Long when passed on.
-        ' For example, 1,500,000 ticks become 2, 2,500,000 become 2, and 500,000 or less becomes
-        ' 0.
-        IncreaseCounterPair(psBackEndCallCount, psBackEndCallTicks, iTicks / 1000000)
+        ' The ticks are counted in whole millions; the part below a million carries over to the
+        ' next call, so the summed figure keeps the total time.
+        IncreaseCounterPair(psBackEndCallCount, psBackEndCallTicks, ScaleTicks(psBackEndCallRemainder, iTicks))
     End Sub
 
 
@@ -80,13 +84,22 @@ Friend NotInheritable Class BExPerformanceCounter
     End Sub
 
 
+    Private Shared Function ScaleTicks(ByRef ioRemainder As Long, ByVal iTicks As Long) As Long
+        SyncLock psRemainderLock
+            ioRemainder += iTicks
+            ScaleTicks = ioRemainder \ 1000000
+            ioRemainder -= ScaleTicks * 1000000
+        End SyncLock
+    End Function
+
+
     ''' --------------------------------------------------------------------------------
     ''' <desc>
     '''     increases the counters for a deserialization
     ''' </desc>
     '''--------------------------------------------------------------------------------
     Friend Shared Sub IncreaseDeSerialize(ByVal iTicks As Long)
-        IncreaseCounterPair(psDeserializeCount, psDeserializeTicks, iTicks / 1000000)
+        IncreaseCounterPair(psDeserializeCount, psDeserializeTicks, ScaleTicks(psDeserializeRemainder, iTicks))
     End Sub
 
 
@@ -96,7 +109,7 @@ Friend NotInheritable Class BExPerformanceCounter
     ''' </desc>
     '''--------------------------------------------------------------------------------
     Friend Shared Sub IncreaseGridCreate(ByVal iTicks As Long)
-        IncreaseCounterPair(psGridCreateNumber, psGridCreateTicks, iTicks / 1000000)
+        IncreaseCounterPair(psGridCreateNumber, psGridCreateTicks, ScaleTicks(psGridCreateRemainder, iTicks))
     End Sub
 
 
@@ -118,7 +131,7 @@ Friend NotInheritable Class BExPerformanceCounter
     ''' </desc>
     '''--------------------------------------------------------------------------------
     Friend Shared Sub IncreaseSerialize(ByVal iTicks As Long)
-        IncreaseCounterPair(psSerializeCount, psSerializeTicks, iTicks / 1000000)
+        IncreaseCounterPair(psSerializeCount, psSerializeTicks, ScaleTicks(psSerializeRemainder, iTicks))
     End Sub
 
 
