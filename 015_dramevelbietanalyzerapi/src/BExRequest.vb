@@ -104,7 +104,8 @@ Public Class BExRequest
 
     Public ReadOnly Property Handle() As String
         Get
-            Return String.Format(pHandle, "0000")
+            If pHandle Is Nothing Then Return Nothing
+            Return pHandle.PadLeft(4, "0"c)
         End Get
     End Property
 
