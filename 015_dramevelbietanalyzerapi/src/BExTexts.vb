@@ -47,11 +47,11 @@ Public Class BExTexts
         Dim BExText As BExText
         Dim myText As RSR_XLS_RFC.RRX_TEXT
         Dim myDeSerText As BExDeSer_Text
-        ' Stores the RFC record itself, so enumeration yields that record type here.
+        ' Stores the converted record, so enumeration yields the same type as CreateFromDeSer.
         For Each myText In iTexts
             myDeSerText = ConvertToDeSer(myText)
             BExText = New BExText(myDeSerText)
-            pDic.Add(myText)
+            pDic.Add(myDeSerText)
         Next
     End Sub
     ''' <summary>
