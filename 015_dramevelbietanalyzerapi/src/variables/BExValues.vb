@@ -68,7 +68,7 @@ Namespace variables
         End Enum
         ''' <summary>
         ''' A value for another variable is ignored, because both handle and name must match.
-        ''' pVariable is set only when the factory has seen a matching record.
+        ''' pVariable is set whenever the factory runs.
         ''' </summary>
         Public Overridable Sub SetValue(ByVal iValue As VariableValue)
             If iValue.VarHandle = pVariable.Handle And iValue.VarID = pVariable.Name Then
@@ -107,11 +107,12 @@ Namespace variables
         End Sub
         ''' <summary>
         ''' Rebuilds the list from scratch on every call, dropping earlier values. Only records
-        ''' whose handle and name both match are read. If none match, the list stays empty and
-        ''' pVariable is not set.
+        ''' whose handle and name both match are read. If none match, the list stays empty, but
+        ''' pVariable is still set.
         ''' </summary>
         Friend Sub VariableValueFactory(ByVal iVarDefn As BExVariable, ByVal iVarValues() As BExDeSer_VariableValues)
             oVariableValues = New System.Collections.ArrayList
+            pVariable = iVarDefn
             Dim lVarValue As BExDeSer_Value
             Dim lVariable As BExDeSer_VariableValues
             For Each lVariable In iVarValues
