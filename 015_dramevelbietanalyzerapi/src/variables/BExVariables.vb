@@ -190,6 +190,7 @@ Namespace variables
                 ' Enumeration follows the SortedList key order, so values are numbered in
                 ' variable-name order, not in the order the backend sent them.
                 For Each v In Me
+                    If REQ Is Nothing Then REQ = v.Handle
                     Dim value As BExValue
                     For Each value In v.VariableValues
 
@@ -239,8 +240,8 @@ Namespace variables
                 Next
 
                 ' REQ holds the handle of the last variable that had at least one value. If no
-                ' variable has a value, no VAR_ID rows are sent and REQUEST_NO gets an unassigned
-                ' string.
+                ' variable has a value, no VAR_ID rows are sent and REQUEST_NO takes the handle of
+                ' the first variable.
                 Param.Add("REQUEST_NO", REQ)
                 Param.Add("WORKBOOK_NAME", Application.Name)
 
@@ -353,15 +354,11 @@ Namespace variables
             'Check if Variables are present
             If TypeOf iVariableContainer.Definitions Is BExDeSer_VariableDefinition() Then
 
-                ' These flags are only ever set to True here. A later container without "X" leaves
-                ' an earlier True in place.
-                If iVariableContainer.POSSIBLE = "X" Then
-                    pVarPossible = True
-                End If
+                ' These flags follow the latest container, so a container without "X" clears an
+                ' earlier True.
+                pVarPossible = (iVariableContainer.POSSIBLE = "X")
 
-                If iVariableContainer.NECESSARY = "X" Then
-                    pVarNecessary = True
-                End If
+                pVarNecessary = (iVariableContainer.NECESSARY = "X")
 
                 For Each VariableDefinition In iVariableContainer.Definitions
                     VariableFactory(VariableDefinition, iVariableContainer.Values)
@@ -1101,6 +1098,7 @@ Namespace variables
                 Dim v As BExVariable
                 Dim Index, HilfsIndex As [String]
                 For Each v In Me
+                    If REQ Is Nothing Then REQ = v.Handle
 
                     Dim value As BExValue
                     For Each value In v.VariableValues
