@@ -21,6 +21,7 @@ Public Class BExCAServices
                 Dim f As New BufferedStream(fs, 2045)
                 Dim actLength As Integer
                 Dim actLine As RSZW_BLOBDATA
+                Try
                 '
                 If .LENGTH > 0 Then
                     For actLength = .LENGTH To 1 Step -255
@@ -28,16 +29,19 @@ Public Class BExCAServices
                             actLine = i_t_xmime_data(dataLineIndex)
                         Else
                             BExTrace.WriteLine("Misaligned binary data ! " & CStr(dataLineIndex) & fn)
+                            Exit For
                         End If
                         f.Write(actLine.LINE, 0, Math.Min(255, actLength))
                         dataLineIndex += 1
                     Next
                 End If
                 f.Flush()
+                Finally
                 f.Close()
+                End Try
             End With
         Next
-        If dataLineIndex + 1 < i_t_xmime_data.Count Then
+        If dataLineIndex < i_t_xmime_data.Count Then
             BExTrace.WriteLine("Misaligned binary data ! ")
         End If
         If i_t_smime_entries IsNot Nothing AndAlso i_t_smime_entries.Count > 0 Then
@@ -118,7 +122,7 @@ Public Class BExCAServices
                     decEntityStartIndex = decEntityStartIndex + 1
                 End While
 
-                If decEntityStartIndex - hexEntityStartIndex > 1 AndAlso decEntityStartIndex < sourceLength AndAlso source(decEntityStartIndex) = ";"c Then
+                If decEntityStartIndex - hexEntityStartIndex > 0 AndAlso decEntityStartIndex < sourceLength AndAlso source(decEntityStartIndex) = ";"c Then
                     Dim str As String = source.Substring(hexEntityStartIndex, decEntityStartIndex - hexEntityStartIndex)
                     Dim decString As String
                     Dim hex As Long
@@ -151,7 +155,7 @@ Public Class BExCAServices
                     decEntityStartIndex = decEntityStartIndex + 1
                 End While
 
-                If decEntityStartIndex - hexEntityStartIndex > 1 AndAlso decEntityStartIndex < sourceLength AndAlso source(decEntityStartIndex) = ";"c Then
+                If decEntityStartIndex - hexEntityStartIndex > 0 AndAlso decEntityStartIndex < sourceLength AndAlso source(decEntityStartIndex) = ";"c Then
                     Dim str As String = source.Substring(hexEntityStartIndex, decEntityStartIndex - hexEntityStartIndex)
                     Dim decString As String
                     Dim hex As Long
@@ -191,7 +195,7 @@ Public Class BExCAServices
             If iDate = Nothing Then Return BExTextPool.BWTextReport("RSWADWADTEXTS", "I26", "not available")
             ldeltaDateTick = lDate.Subtract(iDate)
             If ldeltaDateTick.Days < 1 AndAlso iDate.DayOfWeek = lDate.DayOfWeek Then Return BExTextPool.BWTextReport("RSWADWADTEXTS", "I28", "Today")
-            If ldeltaDateTick.Days < 2 AndAlso iDate.DayOfYear + 1 = lDate.DayOfYear Then Return BExTextPool.BWTextReport("RSWADWADTEXTS", "I27", "Yesterday")
+            If ldeltaDateTick.Days < 2 AndAlso iDate.Date.AddDays(1) = lDate.Date Then Return BExTextPool.BWTextReport("RSWADWADTEXTS", "I27", "Yesterday")
             Return iDate.ToShortDateString()
         End Function
     End Class
