@@ -1112,9 +1112,9 @@ Public Class BExBCHistoryTextBox2
         Dim lItem As Object
 
         Dim lIndex As Integer
-        If Not MyBaseDatasource Is Nothing Then
+        If Not oDatasource Is Nothing Then
             lIndex = 0
-            For Each lItem In MyBaseDatasource
+            For Each lItem In oDatasource
 
                 If TypeOf lItem Is BExBCTwoColumnDD.IBExCBItemKeyText Then
                     If CType(lItem, BExBCTwoColumnDD.IBExCBItemKeyText).getKey = iKey Then
