@@ -143,6 +143,7 @@ Partial Public Class BExSystemProperties
         If CommunicationFactory.Connected Or iAllowConnectDisconnect Then
             Dim form As System.Windows.Forms.Form = New BExSystemProperties(iAllowConnectDisconnect, iLogonWithGUI)
             form.ShowDialog()
+            form.Dispose()
         Else
             MsgBox(BExCAControlsTexts.YouAreNotConnected, MsgBoxStyle.OkOnly, BExCAControlsTexts.YourConnectionParametersAreAsFollows)
         End If
@@ -174,6 +175,7 @@ Partial Public Class BExSystemProperties
     Private Sub pcbTechnicalNames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pcbTechnicalNames.Click
         Dim systemInfo As New BExFrmSysInfo
         systemInfo.ShowDialog(Me)
+        systemInfo.Dispose()
     End Sub
 
     Private Sub btnTechnicalNames_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTechnicalNames.Click
