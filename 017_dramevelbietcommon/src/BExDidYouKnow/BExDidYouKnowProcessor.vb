@@ -56,6 +56,7 @@ Namespace BExDidYouKnow
                 form.Show()
             Else
                 form.ShowDialog()
+                form.Dispose()
             End If
         End Sub
 
@@ -133,7 +134,7 @@ Namespace BExDidYouKnow
             If mIndex >= mSeenMsgNumbers.Count Then
                 mIndex = 0
             End If
-            Dim li As Integer = CType(mSeenMsgNumbers.Item(mIndex), Integer)
+            Dim li As Integer = CType(mAllMsgNumbers.Item(CType(mSeenMsgNumbers.Item(mIndex), Integer)), Integer)
             Dim dum As Boolean
             Dim l_short_string As String = BExTextPool.BWMessage(mMsgClass, li, "--", dum, Nothing)
 
@@ -159,6 +160,7 @@ Namespace BExDidYouKnow
         End Sub
         Friend Sub Close()
             mTimer.Stop()
+            mTimer.Dispose()
         End Sub
 
         Friend Sub btnPrevious_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrevMessage.Click
@@ -171,6 +173,7 @@ Namespace BExDidYouKnow
             SetIndex()
         End Sub
         Friend Sub Init(ByVal iForm As System.Windows.Forms.Form, ByVal ibtnPrev As Button, ByVal ibtnNext As Button)
+            If mTimer IsNot Nothing Then mTimer.Dispose()
             mTimer = New System.Timers.Timer
             Me.btnNextMessage = ibtnNext
             Me.btnPrevMessage = ibtnPrev
