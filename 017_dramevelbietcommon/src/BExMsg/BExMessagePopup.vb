@@ -48,7 +48,9 @@ Namespace BExMsg
 #End Region
 
         Private Sub cmdOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOk.Click
-            CommunicationFactory.BExUserSettings.DisplayMessagesAutomatically = chkShowAutomatically.Checked
+            If chkShowAutomatically.Visible Then
+                CommunicationFactory.BExUserSettings.DisplayMessagesAutomatically = chkShowAutomatically.Checked
+            End If
         End Sub
 
         Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
@@ -115,6 +117,7 @@ Namespace BExMsg
 
             chkShowAutomatically.Visible = piShowFlag
             If piShowFlag Then
+                chkShowAutomatically.Checked = piFlagValue
                 chkShowAutomatically.Text = piFlagText
                 ' An empty caller text falls back to the text-pool default.
                 If chkShowAutomatically.Text = "" Then
@@ -140,6 +143,7 @@ Namespace BExMsg
                 ListView1.Visible = False
                 Return
             End If
+            ListView1.Visible = True
 
 
             For Each lMessage In pMessages
