@@ -316,10 +316,12 @@ Public Class BExMessages
 					   ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		' A missing or empty table returns before PostProcessServerMessages, so the list stays
-		' empty whatever pcResultOK says.
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		' A missing or empty table still goes through PostProcessServerMessages, so a failed
+		' call without messages gets the generic error.
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RSBOLAP_BICS.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -329,8 +331,10 @@ Public Class BExMessages
 						ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RSBOLAP_BICS_CONSUMER.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -340,8 +344,10 @@ Public Class BExMessages
 					   ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RSOBJS_RFC_INTERFACE.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -352,8 +358,10 @@ Public Class BExMessages
 					   ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RSR_XLS_RFC.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -363,8 +371,10 @@ Public Class BExMessages
 					  ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RSWAD.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -374,8 +384,10 @@ Public Class BExMessages
 						  ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RZX0.RRX_MESG In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
@@ -386,8 +398,10 @@ Public Class BExMessages
 				   ByVal pcResultOK As Boolean)
 
 		pList = New ArrayList
-		If piServerMsgs Is Nothing Then Return
-		If piServerMsgs.Count = 0 Then Return
+		If piServerMsgs Is Nothing OrElse piServerMsgs.Count = 0 Then
+			Me.PostProcessServerMessages(pcResultOK)
+			Return
+		End If
 		For Each lServerMsg As RS_BEX_REPORT.BICS_PROV_MESSAGE In piServerMsgs
 			Me.Append(New BExMessage(lServerMsg))
 		Next
