@@ -150,7 +150,9 @@ Public Class BExOHLinkListView
         ' Everything but the first child is removed, so rows from an earlier Init do not pile up;
         ' index 0 is never touched.
         Do While Me.pnlHistory.Controls.Count > 1
+            Dim c As System.Windows.Forms.Control = Me.pnlHistory.Controls(1)
             Me.pnlHistory.Controls.RemoveAt(1)
+            c.Dispose()
         Loop
     End Sub
 
