@@ -115,7 +115,7 @@ Namespace BExOH
         Public Shared Sub ResetHistory()
             ' This clears rows of every system held in the dataset and saves at once.
             msdtaBExOH.Clear()
-            SaveHistory()
+            AlignMenuOH()
         End Sub
         ''' <summary>
         ''' Will save the history in the registry
@@ -319,6 +319,7 @@ Namespace BExOH
                     lr.TMSTMP = Date.Now
                     lr.ISOPEN = True
                     lr.AcceptChanges()
+                    AlignMenuOH()
                     Return
                 End If
             Next
@@ -347,14 +348,14 @@ Namespace BExOH
         Public Shared Sub RecordDocumentClose(ByVal iTechName As String, ByVal iObjecttype As BExObjectType, _
                                         Optional ByVal iText As String = "")
             Dim lBExAccessInfoInformation As BExSAPConnection = CommunicationFactory.SAPConnection
-            ' Without a connection object, nothing is marked closed and menus are not realigned.
-            If lBExAccessInfoInformation Is Nothing Then Return
+            ' Without a connection object while connected, nothing is marked closed and menus are not realigned.
+            If lBExAccessInfoInformation Is Nothing AndAlso CommunicationFactory.Connected Then Return
 
             Dim dr As BExOHdtsOpenHistory.dtaBExOHRow
             For Each dr In msdtaBExOH.Rows
                 ' IsSystem compares only the system name and ignores the language. Every matching
                 ' row is closed, not just the first.
-                If iTechName = dr.TECHNAME AndAlso iObjecttype = dr.OBJTYPE AndAlso IsSystem(dr, lBExAccessInfoInformation.BWLogSystemName, lBExAccessInfoInformation.BWLanguage) Then
+                If iTechName = dr.TECHNAME AndAlso iObjecttype = dr.OBJTYPE AndAlso IsSystem(dr, CurrentLogSystemName, String.Empty) Then
                     dr.ISOPEN = False
                 End If
             Next
@@ -369,9 +370,9 @@ Namespace BExOH
             Dim lArl As New ArrayList()
             Dim dr As BExOHdtsOpenHistory.dtaBExOHRow
             For Each dr In msdtaBExOH.Rows
-                ' The system is not compared, and Exit For removes at most the first matching row
-                ' in table order, whatever its system.
-                If iTechName = dr.TECHNAME AndAlso iObjecttype = dr.OBJTYPE Then
+                ' Only rows of the current system are compared, and Exit For removes at most the
+                ' first matching row in table order.
+                If iTechName = dr.TECHNAME AndAlso iObjecttype = dr.OBJTYPE AndAlso dr.LOGSYSTEMNAME = CurrentLogSystemName Then
                     lArl.Add(dr)
                     Exit For
                 End If
@@ -436,11 +437,13 @@ Namespace BExOH
             RaiseEvent SelectOpenEntry(New BExOpenHistoryEventArgs(lrOpen))
         End Sub
         ''' <summary>
-        ''' AlignMenuOH ends in SaveHistory. After a switch, the in-memory history is therefore
-        ''' written under the new system's value name. The registry value of the new system is not
-        ''' reloaded here.
+        ''' AlignMenuOH ends in SaveHistory. After a switch, the history of the new system is
+        ''' loaded first, so the value written under the new system's name is that system's own
+        ''' history.
         ''' </summary>
         Private Shared Sub CommunicationFactory_MainConnectionChanged(ByVal iArgs As BExCommunicationEventArgs)
+            LoadHistory()
+            InitDataViewMenuOH()
             AlignMenuOH()
         End Sub
 #End Region
