@@ -158,7 +158,7 @@ Public Class BExSBMgr
         For Each lSBwr As WeakReference In mStatusBars
             If lSBwr.IsAlive Then
                 Dim lSB As BExStatusBar = CType(lSBwr.Target, BExStatusBar)
-                SetSB(iBExSBmsg, lSB)
+                If lSB IsNot Nothing Then SetSB(iBExSBmsg, lSB)
             End If
         Next
 
@@ -194,7 +194,7 @@ Public Class BExSBMgr
         For Each lSBwr As WeakReference In mStatusBars
             If lSBwr.IsAlive Then
                 Dim lSB As BExStatusBar = CType(lSBwr.Target, BExStatusBar)
-                If lSB.Visible Then
+                If lSB IsNot Nothing AndAlso lSB.Visible Then
                     lSB.SetFocusOnMsgPanel()
                 End If
             End If
