@@ -122,6 +122,9 @@ Public Class FrmBExPrompt
             btnTwo = btnNo
             btnThree = btnCancel
         End If
+        If btnOne Is Nothing Then
+            btnOne = btnOK
+        End If
 
         Me.AcceptButton = btnOne
         ' Replaced below when only one button is shown.
