@@ -213,7 +213,7 @@ Namespace BExTextsServices
             'BExdlgTextpoolMaintenance
             '
             Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
-            Me.CancelButton = Me.btnSave
+            Me.CancelButton = Me.btnCancel
             Me.ClientSize = New System.Drawing.Size(692, 571)
             Me.Controls.Add(Me.pnlTop)
             Me.Controls.Add(Me.pnlBottom)
