@@ -236,7 +236,7 @@ Namespace BExTextsServices
             pr.LANG2 = CommunicationFactory.SAPConnection.BWLanguage
 
             'CTextKey, TXTKEY  CHAR 10, TypeId
-            pr.TXTKEY = lr.KEY
+            pr.TXTKEY = CStr(lr("KEY", DataRowVersion.Original))
             pr.TXTTYPE = cTXTTYPEBEX
 
             cTtext.Add(pr)
