@@ -10,6 +10,10 @@ Partial Public Class BExTreeAdv
             If Not (components Is Nothing) Then
                 components.Dispose()
             End If
+            If Not (oForm Is Nothing) Then
+                oForm.Dispose()
+                oForm = Nothing
+            End If
 
         End If
         MyBase.Dispose(disposing)
