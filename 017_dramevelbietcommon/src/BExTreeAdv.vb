@@ -99,13 +99,13 @@ Public Class BExTreeAdv
     End Sub
 
     Private Sub ProcessAutoExpandCollapse(ByVal e As Syncfusion.Windows.Forms.Tools.TreeViewAdvCancelableNodeEventArgs)
-        e.Cancel = mSuppressAutoExpandCollapse
+        If mSuppressAutoExpandCollapse Then e.Cancel = True
         mSuppressAutoExpandCollapse = False
     End Sub
 
     Protected Overrides Sub OnBeforeExpand(ByVal e As Syncfusion.Windows.Forms.Tools.TreeViewAdvCancelableNodeEventArgs)
-        ' The base and its handlers run first. The assignment in ProcessAutoExpandCollapse then
-        ' sets e.Cancel.
+        ' The base and its handlers run first. ProcessAutoExpandCollapse then sets e.Cancel
+        ' only when the flag is set.
         MyBase.OnBeforeExpand(e)
         ProcessAutoExpandCollapse(e)
     End Sub
