@@ -77,7 +77,10 @@ Partial Public Class FrmReplayController
     ''' </summary>
     Public StepNo As Integer = 0
     Private Sub btnStep_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStep.Click
+        If mReplaying Then Exit Sub
+        mReplaying = True
         ReplayTo(StepNo)
+        mReplaying = False
         StepNo += 1
         UpdateTitle()
     End Sub
@@ -97,11 +100,11 @@ Partial Public Class FrmReplayController
             ' With the current step at 2 and StepNo at 5 in a 10-step trace, this gives "Replaying
             ' 2 to 5 of 10 / file".
             Me.Text = lstr & " " & mCurrentReplayStep & " to " & StepNo & " of " & sReplaySteps.ReplaySteps.Count & " / " & sReplaySteps.FileName
-            ToolTip1.SetToolTip(Me, " Replaying:  " & lstr & " " & grdREPLAYSTEPS.CurrentRowIndex & " to " & sReplaySteps.FileName & " recorded on " & sReplaySteps.DateTimeSave.ToLongDateString & "  " & sReplaySteps.DateTimeSave.ToLongDateString)
+            ToolTip1.SetToolTip(Me, " Replaying:  " & lstr & " " & grdREPLAYSTEPS.CurrentRowIndex & " to " & sReplaySteps.FileName & " recorded on " & sReplaySteps.DateTimeSave.ToLongDateString & "  " & sReplaySteps.DateTimeSave.ToLongTimeString)
 
         Else
             Me.Text = lstr & " " & StepNo & " of " & sReplaySteps.ReplaySteps.Count & " / " & sReplaySteps.FileName
-            ToolTip1.SetToolTip(Me, " Replay-Trace:  " & lstr & " " & sReplaySteps.FileName & " recorded on " & sReplaySteps.DateTimeSave.ToLongDateString & "  " & sReplaySteps.DateTimeSave.ToLongDateString)
+            ToolTip1.SetToolTip(Me, " Replay-Trace:  " & lstr & " " & sReplaySteps.FileName & " recorded on " & sReplaySteps.DateTimeSave.ToLongDateString & "  " & sReplaySteps.DateTimeSave.ToLongTimeString)
         End If
     End Sub
 
@@ -130,9 +133,12 @@ Partial Public Class FrmReplayController
         End If
         Dim i As Integer
         i = grdREPLAYSTEPS.CurrentRowIndex
-        If i <= StepNo Then
+        If i < StepNo Then
+            mForcedSelection = True
             grdREPLAYSTEPS.CurrentRowIndex = StepNo
+            mForcedSelection = False
             SetMessage("You cannot go backwards in time, you may restart the application to proceed to this point")
+            Exit Sub
         End If
         SetMessage("")
         StepNo = i
