@@ -190,7 +190,7 @@ Private Shared msCurrentRecordingToken As String
     Private Shared Sub RecordByPassInt(ByRef iMethodInfo As Reflection.MethodBase, ByVal iMethodArgs() As Object, _
     Optional ByVal iDispString As String = "ByPassCall")
         Dim lRS As New ReplayStep
-        lRS.StepType = ReplayStep.RPTypes.Method
+        lRS.StepType = ReplayStep.RPTypes.ByPass
         lRS.DisplayString = iDispString
         lRS.MemberName = iMethodInfo.Name
         ' Bypass steps are not bound to a control.
@@ -274,6 +274,7 @@ Private Shared msCurrentRecordingToken As String
         lFrame = lTrace.GetFrame(1)
         Dim lFrameName As Reflection.MethodBase = lFrame.GetMethod
         RecordByPassInt(lFrameName, iByPassArgs, iDispString)
+        msCurrentRecordingToken = ""
     End Sub
 
 #End Region
@@ -338,11 +339,11 @@ Private Shared msCurrentRecordingToken As String
         lNumReplaytoDirect = 0
         lStartTimer = 2000
         Try
-            ' The environment variable wins: when it is set, its file is loaded and replayed and
-            ' -RPS is ignored, though a later -RPO still replaces the file name.
+            ' The environment variable names the record file; a later -RPS or -RPO still replaces
+            ' the file name.
             sReplaySteps.FileName = Environment.GetEnvironmentVariable(cENVKEYRECORDFILE & BExTrace.APPPrefix)
             If Not sReplaySteps.FileName Is Nothing Then
-                lGotReplayFileFromCommandline = True
+                lokLine = True
                 GoTo endw2
 
             Else
@@ -437,6 +438,9 @@ endw2:
         If lGotReplayFileFromCommandline And lNumReplaytoDirect > 0 Then
             sNumberDirectReplaySteps = lNumReplaytoDirect
             sTimerReplayStart = New System.Timers.Timer(lStartTimer)
+            Dim lSyncControl As New Control
+            Dim lSyncHandle As IntPtr = lSyncControl.Handle
+            sTimerReplayStart.SynchronizingObject = lSyncControl
             sTimerReplayStart.Start()
         End If
         mStrippedCommandline = CType(lNewCommandline.ToArray(GetType(String)), String())
@@ -520,7 +524,7 @@ endw2:
         ' The recorded index is tried first. If the child there has a different name, the children
         ' are searched by name, so a path still resolves after siblings are reordered. Without an
         ' "[n]" suffix, lYI stays 0.
-        If iControl.Controls.Item(lYI).Name = lHead Then
+        If lYI < iControl.Controls.Count AndAlso iControl.Controls.Item(lYI).Name = lHead Then
             Return GetControlRecurse(iControl.Controls.Item(lYI), lTail)
         End If
         For Each lCx As Control In iControl.Controls
@@ -975,9 +979,13 @@ endw2:
         End If
 
         Dim writer As New StreamWriter(iFullFN)
-        lx.Serialize(writer, eout)
-        writer.Close()
+        Try
+            lx.Serialize(writer, eout)
+        Finally
+            writer.Close()
+        End Try
         eMsg = "Replaylist saved to File " & iFullFN
+        Return True
     End Function
 
     Public Shared Function LoadFromFile(ByVal iFullFN As String, ByRef eMsg As String) As Boolean
