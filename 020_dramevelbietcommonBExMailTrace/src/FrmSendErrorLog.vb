@@ -27,7 +27,7 @@ Friend Class FrmSendErrorLog
         Setting = iSetting
         'This call is required by the Windows Form Designer.
         InitializeComponent()
-
+        mInitializing = False
     End Sub
 
     Public Enum EnumStep
@@ -125,6 +125,8 @@ Friend Class FrmSendErrorLog
         Try
             Setting.EMailSizeLimit = Integer.Parse(Me.txtEmailSize.Text)
         Catch ex As FormatException
+            BExTrace.WriteException("$ bad format EMailSizeLimit" + Me.txtEmailSize.Text, ex)
+        Catch ex As OverflowException
             BExTrace.WriteException("$ bad format EMailSizeLimit" + Me.txtEmailSize.Text, ex)
         End Try
 
