@@ -104,6 +104,7 @@ Partial Public Class SZFMailer
         lPS.CollectorThread.Start()
         lPS.ShowDialog()
         If Not lPS.CollectorThread Is Nothing Then lPS.CollectorThread.Join()
+        lPS.Dispose()
     End Sub
 
     Partial Private Class SZFCollector
@@ -405,7 +406,9 @@ L1:
             Dim lstrFN As String
             Dim ltrueDate As DateTime
 
+            If Not iToDir.EndsWith(IO.Path.DirectorySeparatorChar.ToString) AndAlso Not iToDir.EndsWith(IO.Path.AltDirectorySeparatorChar.ToString) Then iToDir &= IO.Path.DirectorySeparatorChar.ToString
             lBinWriter = New IO.BinaryReader(New IO.FileStream(iFn, IO.FileMode.Open))
+            Try
 
             ' Do it 
             While lBinWriter.BaseStream.Position + 2 < lBinWriter.BaseStream.Length
@@ -419,7 +422,9 @@ L1:
                 End If
                 ltrueDate = BExHEncDec.ExtractFile(lBinWriter, iToDir & lstrFN)
             End While
-            lBinWriter.Close()
+            Finally
+                lBinWriter.Close()
+            End Try
         End Sub
 
         Private Shared Function IsInsideFolder(ByVal iToDir As String, ByVal iFN As String) As Boolean
