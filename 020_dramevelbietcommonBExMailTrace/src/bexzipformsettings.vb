@@ -62,9 +62,9 @@ Public Class SZFSettings
         End Get
     End Property
     Public Function MakeEMailFileName() As String
-        ' EMailDir is joined without a separator, so it must end with one. "hh" is the 12-hour
-        ' clock, so 14:05 gives "_0205".
-        mLastEmailFN = EMailDir & "bexdump_" & DateTime.Now.ToString("yyyyMMdd_hhmm") & ".dmp.zxx"
+        ' EMailDir is joined without a separator, so it must end with one. "HH" is the 24-hour
+        ' clock, so 14:05 gives "_1405".
+        mLastEmailFN = EMailDir & "bexdump_" & DateTime.Now.ToString("yyyyMMdd_HHmm") & ".dmp.zxx"
         Return mLastEmailFN
     End Function
     Public ReadOnly Property Mail() As Boolean
