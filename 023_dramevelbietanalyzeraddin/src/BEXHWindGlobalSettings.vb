@@ -209,8 +209,8 @@ Friend Class BEXHWindGlobalSettings
      XLSheet.Cells(1, 17).value = "TIMESID"
      XLSheet.Cells(1, 18).value = "WP_ID"
 
-     XLSheet.Range("A1:Q1").Font.Bold = True
-     XLSheet.Range("A1:Q1").BorderAround
+     XLSheet.Range("A1:R1").Font.Bold = True
+     XLSheet.Range("A1:R1").BorderAround
 
      'Fill data rows with the values of the data manager statistic
      i = 0
@@ -249,7 +249,7 @@ Friend Class BEXHWindGlobalSettings
 
        Next
 
-       XLSheet.range(XLSheet.Cells(1, 1), XLSheet.cells(1 + i, 17)).BorderAround()
+       XLSheet.range(XLSheet.Cells(1, 1), XLSheet.cells(1 + i, 18)).BorderAround()
      End If
 
      ' DisplayGridlines applies to the active sheet of the window. Sheet 2 is activated first to
@@ -280,7 +280,7 @@ Friend Class BEXHWindGlobalSettings
      ' The default workbook is written only after one of the three buttons changed it, so an
      ' untouched default is never overwritten.
      If pDefaultWorkbookChanged Then
-       BExExcelApplication.SetDefaultWorkbook(tbxCurrentDefaultWorkbook.Text, cbxGlobal.Checked)
+       BExExcelApplication.SetDefaultWorkbook(pWorkbookDescription.ObjTechName, cbxGlobal.Checked)
      End If
      ' The listener is switched as well as the stored setting, so recording starts or stops at
      ' once.
