@@ -13,6 +13,12 @@ Partial Friend NotInheritable Class BEXSaveView
     Friend Function DoSaving(ByVal iViewName As String, ByVal iText As String) As Boolean
         pDataProvider.SaveView(iViewName, iText, False)
         DoSaving = True
+        Dim lMessage As BExMessage
+        For Each lMessage In pDataProvider.Application.Messages
+            If lMessage.MsgTy = 3 Then
+                DoSaving = False
+            End If
+        Next
     End Function
 
     Public Sub New(ByVal iDataProvider As BExDataProvider)
