@@ -1513,7 +1513,7 @@ Friend NotInheritable Class BExAddInTexts
 
     Friend Shared ReadOnly Property DrillDown(ByVal iString As String) As String
         Get
-            DrillDown = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "508", "Drill" & iString & " Down", iString)
+            DrillDown = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "508", "Drill " & iString & " Down", iString)
         End Get
     End Property
 
@@ -2075,7 +2075,7 @@ Friend NotInheritable Class BExAddInTexts
 
     Friend Shared ReadOnly Property Maximum() As String
         Get
-            Maximum = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "602", "Count (do not count zero values)")
+            Maximum = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "602", "Maximum")
         End Get
     End Property
 
@@ -3366,7 +3366,7 @@ Friend NotInheritable Class BExAddInTexts
 
     Friend Shared ReadOnly Property CreateNewQueryBasedOn(ByVal iInfoProviderName As String) As String
         Get
-            CreateNewQueryBasedOn = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "826", "Create new query based on " & iInfoProviderName & "...")
+            CreateNewQueryBasedOn = BExTextPool.BWTextReport("RSR_BEXANALYZER_TEXT", "826", "Create new query based on " & iInfoProviderName & "...", iInfoProviderName)
         End Get
     End Property
 
