@@ -188,6 +188,10 @@ Public Class BExCWCollectionBase
 				Dim lOldValue As IBExCWCollectionEntry = CType(MyBase.List.Item(iIndex), IBExCWCollectionEntry)
 				' ist der neue Wert anders als der alte und ist der alte, alte key in der Hashtable enthalten?
 				If (Not iValue Is lOldValue) AndAlso CheckExistingKey(lOldValue) Then
+					If Not Object.Equals(iValue.Key, lOldValue.Key) AndAlso pHashtable.ContainsKey(iValue.Key) Then
+						Throw New ArgumentException("Key " & iValue.Key & _
+							  " is already contained in the collection", "iValue.Key")
+					End If
 					' Entfernen der Handler
 					RemoveHandlers(lOldValue)
 					pHashtable.Remove(lOldValue.Key)
@@ -282,6 +286,10 @@ Public Class BExCWCollectionBase
 		  ByVal iSender As IBExCWCollectionEntry, _
 		  ByVal iEventArgs As BExCWKeyChangedEventArgs)
 		If pHashtable.ContainsKey(iEventArgs.OldKey) Then
+			If Not Object.Equals(iEventArgs.OldKey, iEventArgs.NewKey) AndAlso pHashtable.ContainsKey(iEventArgs.NewKey) Then
+				Throw New ArgumentException("Key " & iEventArgs.NewKey & _
+					  " is already contained in the collection", "iEventArgs.NewKey")
+			End If
 			pHashtable.Remove(iEventArgs.OldKey)
 			pHashtable.Add(iEventArgs.NewKey, iSender)
 		End If
