@@ -66,4 +66,8 @@ Public Class BExCWCtrlParamSelection
         pControl.HandleSelectionChanged(iSender)
     End Sub
 
+    Private Sub ReleaseSelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        RemoveHandler BExCWContext.SelectionChanged, AddressOf HandleSelectionChanged
+    End Sub
+
 End Class
