@@ -62,9 +62,10 @@ Public Class BExCWCtrlSingleSelection
 
     Private Sub FillDimKeyFigureList(ByVal iItemParam As BExCWItemParam, ByVal iDPName As String)
 
-        ' The list is cleared before the empty-name return, so a blank data provider leaves no
-        ' stale dimensions.
+        ' The list and the stored value are cleared before the empty-name return, so a blank
+        ' data provider leaves no stale dimensions.
         cmbSingleSelection.Items.Clear()
+        pSelectedValue = Nothing
         Dim lNewEntry As CWComboEntry
         If iDPName Is Nothing OrElse iDPName = "" Then Return
         Dim lDimension As api.BExDimension
@@ -117,7 +118,7 @@ Public Class BExCWCtrlSingleSelection
 
     Private Sub cmbSingleSelection_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbSingleSelection.SelectedIndexChanged
         Dim lSelectedEntry As CWComboEntry = cmbSingleSelection.SelectedItem
-        ' With no selection (index -1) the stored value is kept, even after the list was cleared.
+        ' With no selection (index -1) the stored value is kept. A dimension refill resets it.
         If Not lSelectedEntry Is Nothing Then
             pSelectedValue = lSelectedEntry.Key
         End If
