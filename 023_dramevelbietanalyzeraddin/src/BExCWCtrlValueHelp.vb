@@ -40,6 +40,7 @@ Public Class BExCWCtrlValueHelp
 
         ' A Nothing or empty name leaves the current context and its choices unchanged.
         If iCharName Is Nothing OrElse iCharName = "" Then Return
+        pSelectedValue = Nothing
         Dim lNewContext As ISelContext = SELContextFactory.GetDefaultContext(SELTCaller.EXG, iCharName)
         lNewContext.SelectionObject.AllowVariables = False
         lNewContext.SelectionObject.MetaDataLoaded = False
