@@ -45,6 +45,7 @@ Public Class BExCWFormCommandOverview
             LoadCommandList(pCommands)
         End If
 
+        frmNewCommand.Dispose()
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
@@ -147,6 +148,8 @@ Public Class BExCWFormCommandOverview
             pCommands.Insert(commandIndex, frmEditCommand.Command)
             LoadCommandList(pCommands)
         End If
+
+        frmEditCommand.Dispose()
     End Sub
 
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
@@ -163,6 +166,15 @@ Public Class BExCWFormCommandOverview
                 nCmdName = CType(eItem.Tag, BExCWMetaItem).Name
                 nNewCommand = New BExCWCommand(nCmdName)
                 pCommands.Add(nNewCommand)
+            Next
+        Else
+            Dim nIndex As Integer = 0
+            For Each eItem In lsvListView.Items
+                nCmdName = CType(eItem.Tag, BExCWMetaItem).Name
+                nNewCommand = pCommands(nCmdName)
+                pCommands.Remove(nCmdName)
+                pCommands.Insert(nIndex, nNewCommand)
+                nIndex += 1
             Next
         End If
     End Sub
