@@ -114,6 +114,8 @@ Partial Public Class BExCWFormCommandWizard
             selectedMetaItem = Me.lsvListView.SelectedItems(0).Tag
             Me.lblHelpPanel.Text = selectedMetaItem.HelpText
             Me.btnNext.Enabled = True
+        Else
+            Me.btnNext.Enabled = False
         End If
     End Sub
 
