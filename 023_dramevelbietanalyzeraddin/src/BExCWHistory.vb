@@ -22,13 +22,13 @@ Public Class BExCWHistory
 		If pHistory.Count > 0 Then
 			pCurrentIndex = pCurrentIndex - 1
 			lStep = CType(pHistory.Item(pCurrentIndex), BExCWStep)
-			pHistory.Remove(lStep)
+			pHistory.RemoveAt(pCurrentIndex)
 		End If
 		Return lStep
 	End Function
 
 	Friend Shared Function [Next]() As BExCWStep
-		If pHistory.Count - 1 < pCurrentIndex Then
+		If pCurrentIndex < pHistory.Count - 1 Then
 			pCurrentIndex = pCurrentIndex + 1
 			Return CType(pHistory.Item(pCurrentIndex), BExCWStep)
 		End If
@@ -52,7 +52,11 @@ Public Class BExCWHistory
 	End Sub
 
 	Friend Shared Sub Remove(ByVal iStep As BExCWStep)
-		pHistory.Remove(iStep)
+		Dim lIndex As Integer = pHistory.IndexOf(iStep)
+		If lIndex >= 0 Then
+			pHistory.RemoveAt(lIndex)
+			If lIndex < pCurrentIndex Then pCurrentIndex = pCurrentIndex - 1
+		End If
 	End Sub
 
 End Class
