@@ -39,6 +39,8 @@ Public Class BExCWMetaDataHelper
 		' every occurrence of "BExApi.tlb" in the path, not only the file name.
 		lURI = BExConnect.Location.Replace("BExApi.tlb", "Planning_Analyzer.xml")
 		lXmlDocument.Load(lURI)
+		pItemsByNames.Clear()
+		pTopItemGroups = New BExCWMetaItems("dummy")
 		' Returns every "item" element at any depth, including nested ones.
 		pXmlItems = lXmlDocument.GetElementsByTagName("item")
 		pItems = ConvertToItems(pXmlItems)
