@@ -172,9 +172,13 @@ Partial Public Class BExChangeDataProvider
 
 		' The selection is written back to the caller only on OK. Cancel leaves the caller's
 		' description as it was.
-		If changeDP.ShowDialog(iWindow) = DialogResult.OK Then
-			iQueryDescription = changeDP.pQueryDescription
-		End If
+		Try
+			If changeDP.ShowDialog(iWindow) = DialogResult.OK Then
+				iQueryDescription = changeDP.pQueryDescription
+			End If
+		Finally
+			changeDP.Dispose()
+		End Try
 
 		' The provider is looked up again by name and returned whatever the dialog result was.
 		Return iApplication.DataProviders(iDPName)
