@@ -690,6 +690,7 @@ Public NotInheritable Class BExSharedImageList
         ScrollToRightMostDisabled = XLA_PageRightMostDisabled
         ScrollToTop = XLA_PageTop
         ScrollToTopDisabled = XLA_PageTopDisabled
+        ScrollUp = XLA_PageUp
         ScrollUpDisabled = XLA_PageUpDisabled
         Collapse = XLA_Collapsed
         Expand = XLA_Expanded

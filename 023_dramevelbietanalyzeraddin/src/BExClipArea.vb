@@ -131,19 +131,19 @@ Imports dramevel.bi.et.common
                    Case ClipMode.Clip
                        If TypeOf pItem Is BExItemGrid Then
                            If (Y1 + pItem.Range.rows.count) < pItem.DataProvider.Result.Grid.Rows Then
-                               Y2 = X1 + pItem.Range.rows.count - 1
+                               Y2 = Y1 + pItem.Range.rows.count - 1
                            Else
                                Y2 = pItem.DataProvider.Result.Grid.Rows - 1
                            End If
                        ElseIf TypeOf pItem Is BExItemMessageList Then
                            If (Y1 + pItem.Range.rows.count) < pItem.Application.Messages.Count Then
-                               Y2 = X1 + pItem.Range.rows.count - 1
+                               Y2 = Y1 + pItem.Range.rows.count - 1
                            Else
                                Y2 = pItem.Application.Messages.Count
                            End If
                        ElseIf TypeOf pItem Is BExItemNavBlock Then
                            If (Y1 + pItem.Range.rows.count) < pItem.RecordCount Then
-                               Y2 = X1 + pItem.Range.Rows.Count
+                               Y2 = Y1 + pItem.Range.Rows.Count
                            Else
                                Y2 = pItem.RecordCount
                            End If
@@ -253,7 +253,7 @@ Imports dramevel.bi.et.common
                                   , pItem.Worksheet.Cells(pItem.Range.Rows.Count + pItem.Range.Row - 1, pItem.Range.Columns.Count + pItem.Range.Column - 1))
                            ElseIf pClipModeX = ClipMode.Scroll Then
                                'Größe des Scrollbars ermitteln (nur soviel vorhandene Spalten existieren)
-                               myLength = Min(pItem.DataProvider.Result.Grid.Columns - pOffsetX, pItem.Range.Columns.Count - pOffsetY)
+                               myLength = Min(pItem.DataProvider.Result.Grid.Columns - pOffsetX, pItem.Range.Columns.Count - pOffsetX)
                                'Shape unter den Daten
                                ScrollRange = pItem.Worksheet.Range(pItem.Worksheet.Cells(pItem.Range.Row + pItem.DataProvider.Result.Grid.Rows, pItem.Range.Column) _
                                    , pItem.Worksheet.Cells(pItem.Range.Row + pItem.DataProvider.Result.Grid.Rows, myLength + pItem.Range.Column + 1))
@@ -305,7 +305,7 @@ Imports dramevel.bi.et.common
 
                Case ClipMode.Clip
                    If TypeOf pItem Is BExItemGrid Then
-                       ItemRange.X = Min(pItem.Range.Columns.Count - 1, pItem.DataProvider.Result.Grid.Columns - Y1)
+                       ItemRange.X = Min(pItem.Range.Columns.Count - 1, pItem.DataProvider.Result.Grid.Columns - X1)
                    ElseIf TypeOf pItem Is BExItemMessageList Then
                        ItemRange.X = Min(pItem.Range.Columns.Count - 1, pItem.RecordCount - Y1)
                    ElseIf TypeOf pItem Is BExItemNavBlock Then
@@ -313,7 +313,7 @@ Imports dramevel.bi.et.common
                    End If
 
                Case ClipMode.Scroll
-                   ItemRange.X = Min(pItem.Range.Columns.Count - 1, pItem.DataProvider.Result.Grid.Columns - Y1)
+                   ItemRange.X = Min(pItem.Range.Columns.Count - 1, pItem.DataProvider.Result.Grid.Columns - X1)
 
            End Select
 
@@ -921,7 +921,7 @@ Imports dramevel.bi.et.common
                myShape = BExShape.CreateShapeFromFile( _
                    cScrollTop, _
                    pItem.Worksheet, _
-                   BExPictureService.Name(BExSharedImageList.BExImage.ScrollUpDisabled), _
+                   BExPictureService.Name(BExSharedImageList.BExImage.ScrollUp), _
                    pItem, _
                    "DesignIconClicked", _
                    "", _
@@ -1223,6 +1223,8 @@ Imports dramevel.bi.et.common
                    Trace.WriteLine("BExClipArea.MergeScrollBar ")
                Catch eMiss As MissingMemberException
                    Trace.WriteLine("BExClipArea.MergeScrollBar ")
+               Catch eNullReference As NullReferenceException
+                   Trace.WriteLine("BExClipArea.MergeScrollBar: " & eNullReference.Message)
                End Try
            End If
        End Sub
@@ -1240,7 +1242,7 @@ Imports dramevel.bi.et.common
                If ((Not DataRange Is Nothing) AndAlso (Not pItem.DataProvider Is Nothing) AndAlso (Not pItem.DataProvider.Request Is Nothing)) Then
                    ' Buttons are needed only when the displayed rows are fewer than the grid
                    ' rows, that is, when part of the result is cut off.
-                   If (pItem.DataProvider.Result Is Nothing AndAlso DataRange.rows Is Nothing) OrElse DataRange.Rows.Count < pItem.DataProvider.Result.Grid.Rows Then
+                   If (pItem.DataProvider.Result Is Nothing AndAlso DataRange.rows Is Nothing) OrElse (pItem.DataProvider.Result IsNot Nothing AndAlso DataRange.Rows.Count < pItem.DataProvider.Result.Grid.Rows) Then
                        mySetDataChanged = True
                    Else
                        mySetDataChanged = False
@@ -1256,7 +1258,7 @@ Imports dramevel.bi.et.common
 
            ' A horizontally cut-off grid also needs the buttons, even when all rows fit.
            If pClipModeX = ClipMode.Scroll Then
-               If (pItem.DataProvider.Result Is Nothing AndAlso DataRange.Columns Is Nothing) OrElse DataRange.Columns.Count < pItem.DataProvider.Result.Grid.Columns Then
+               If (pItem.DataProvider.Result Is Nothing AndAlso DataRange.Columns Is Nothing) OrElse (pItem.DataProvider.Result IsNot Nothing AndAlso DataRange.Columns.Count < pItem.DataProvider.Result.Grid.Columns) Then
                    mySetDataChanged = True
                End If
            End If
