@@ -16,9 +16,10 @@ Public Class BExCommandWizard
 	''' return False.
 	''' </summary>
 	Public Function ShowWizard() As Boolean
-		Dim lFormCommandStart As New BExCWFormCommandOverview(pCommands)
 		Dim lResult As DialogResult
-		lResult = lFormCommandStart.ShowDialog
+		Using lFormCommandStart As New BExCWFormCommandOverview(pCommands)
+			lResult = lFormCommandStart.ShowDialog
+		End Using
 		If lResult = DialogResult.OK Then
 			Return True
 		Else
