@@ -213,7 +213,7 @@ Public Class BExContextMenuDisplay
             ' not applied.
             pData = New DataTable
             pData.DefaultView.AllowDelete = False
-            pData.DefaultView.AllowEdit = False
+            pData.DefaultView.AllowEdit = True
             pData.DefaultView.AllowNew = False
 
             pData.Columns.Add("Text")
