@@ -97,7 +97,7 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
                     If NullText.Equals(lValue) Then
                         lValue = Convert.DBNull
                     End If
-                    SetColumnValueAtRow(iDataSource, iRowNum, lValue.ToString)
+                    SetColumnValueAtRow(iDataSource, iRowNum, lValue)
                 End If
             Catch ex As Exception
                 ' Write failures are only traced. The edit still ends below.
@@ -213,14 +213,14 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
     End Function
 
     Protected Overrides Function GetPreferredHeight(ByVal iG As Graphics, ByVal iValue As Object) As Int32
-        Dim l As Int32 = 0
         Dim v As String = GetText(iValue)
-        Dim k As Int32 = 0
+        Dim l As Int32 = v.IndexOf(vbLf)
+        Dim k As Int32 = 1
         While l <> -1
-            l = v.IndexOf("r\n", l + 1)
+            l = v.IndexOf(vbLf, l + 1)
             k = k + 1
         End While
-        Return k
+        Return k * Me.DataGridTableStyle.DataGrid.Font.Height + pYMargin
     End Function
 
     ''' <summary>
@@ -287,11 +287,12 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
         Dim backBrush As SolidBrush = New SolidBrush(Me.DataGridTableStyle.BackColor)
         Dim foreBrush As SolidBrush = New SolidBrush(Me.DataGridTableStyle.ForeColor)
         Me.PaintText(iG, iBounds, iText, backBrush, foreBrush, iAlignToRight)
+        backBrush.Dispose()
+        foreBrush.Dispose()
     End Sub
 
     Private Sub PaintText(ByVal iG As Graphics, ByVal iTextBounds As Rectangle, ByVal iText As String, ByVal iBackBrush As Brush, ByVal iForeBrush As Brush, ByVal iAlignToRight As Boolean)
         Dim l As Rectangle = iTextBounds
-        Dim layout As New RectangleF(l.X, l.Y, l.Width, l.Height)
         Dim fmt As New StringFormat
         If iAlignToRight Then
             fmt.FormatFlags = StringFormatFlags.DirectionRightToLeft
@@ -306,6 +307,7 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
         iG.FillRectangle(iBackBrush, l)
         l.Offset(0, (Me.pYMargin))
         l.Height -= pYMargin
+        Dim layout As New RectangleF(l.X, l.Y, l.Width, l.Height)
         iG.DrawString(iText, Me.DataGridTableStyle.DataGrid.Font, iForeBrush, layout, fmt)
         fmt.Dispose()
     End Sub
@@ -409,14 +411,18 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
             End If
 
             For Each lVariableDefinitions As api.variables.BExDeSer_VariableDefinition In lDeser.VariableContainer.Definitions
+                Dim lExists As Boolean = False
                 For Each lRows As DataRow In CType(pCombo.DataSource, DataTable).Rows
                     If CType(lRows.Item("Name"), String) = lVariableDefinitions.VNAM Then
-                        Exit Sub
+                        lExists = True
+                        Exit For
                     End If
                 Next
 
                 'If variable doesn't exist yet -> add it
-                CType(pCombo.DataSource, DataTable).Rows.Add(New Object() {lVariableDefinitions.VNAM, lVariableDefinitions.VNAM})
+                If Not lExists Then
+                    CType(pCombo.DataSource, DataTable).Rows.Add(New Object() {lVariableDefinitions.VNAM, lVariableDefinitions.VNAM})
+                End If
             Next
 
         Catch ex As Exception
@@ -452,7 +458,9 @@ Friend NotInheritable Class BExDataGridComboButton
         l.Y = Me.Top
         l.Height = Me.Height
         l.Width = Me.Width
-        Me.InvokePaint(Me, New PaintEventArgs(Me.CreateGraphics, l))
+        Using lG As Graphics = Me.CreateGraphics
+            Me.InvokePaint(Me, New PaintEventArgs(lG, l))
+        End Using
     End Sub
 
     Protected Overrides Sub RefreshItem(ByVal iIndex As Int32)
