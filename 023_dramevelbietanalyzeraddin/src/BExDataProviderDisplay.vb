@@ -109,7 +109,9 @@ Partial Public Class BExDataProviderDisplay
 
         Catch eConnectionLost As BExApplication.BExConnectionLostException
             ' A lost connection closes the whole dialog that hosts this panel.
+            Me.ParentForm.Hide()
             Me.ParentForm.Close()
+            BExTools.ShowServerErrorBox(eConnectionLost)
 
         Catch ex As ThreadAbortException
             Throw ex
@@ -162,6 +164,7 @@ Partial Public Class BExDataProviderDisplay
             For Each lDataProvider In Me.pApplication.DataProviders
                 cbxDataProviderName.Items.Add(lDataProvider.Name)
             Next
+            cbxDataProviderName.Items.Add("")
 
             RaiseEvent DataProviderChanged()
         Else
