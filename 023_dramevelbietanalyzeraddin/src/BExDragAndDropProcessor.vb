@@ -232,6 +232,7 @@ Public NotInheritable Class BExDragAndDropProcessor
                                         BExConnect.SetStatusBar(BExAddInTexts.ExchangeD1WithD2(pDropSource.Dimension.Text, pDragSource.Dimension.Text))
                                     Else
                                         If pDragSource.Dimension.Axis = pDropSource.Dimension.Axis And pDragSource.Dimension.Posit = (pDropSource.Dimension.Posit + 1) Then
+                                            pDropAllowed = False
                                         Else
                                             If pDropSource.Dimension.Axis = BExDimension.BExAxis.Rows Then
                                                 cursorToUse = psDropDrillRowCursor
@@ -239,8 +240,8 @@ Public NotInheritable Class BExDragAndDropProcessor
                                                 cursorToUse = psDropDrillColCursor
                                             End If
                                             BExConnect.SetStatusBar(BExAddInTexts.AddD1ToDrillDownAfterD2(pDragSource.Dimension.Text, pDropSource.Dimension.Text))
+                                            pDropAllowed = True
                                         End If
-                                        pDropAllowed = True
                                     End If
                                 Else 'pdropsource.dimension.Infoobject = pdragsource.dimension.Infoobject
                                     pDropAllowed = False
@@ -709,6 +710,7 @@ Public NotInheritable Class BExDragAndDropProcessor
             Catch missingMember As System.MissingMemberException
             End Try
 
+            windowProcedure = CType(pWindowList(iWindowHandle), WindowProcedureTuple)
             Dim retP As Integer = BExWinAPI.CallWindowProc(windowProcedure.OriginalProcedure, iWindowHandle, iMessage, iwParam, ilParam)
             Return retP
         End If
@@ -724,7 +726,10 @@ Public NotInheritable Class BExDragAndDropProcessor
             Dim range As Object = Nothing
             Dim ret As Integer
 
-            range = pApplication.Workbook.Windows(1).RangeFromPoint(point.X, point.Y)
+            Try
+                range = pApplication.Workbook.Windows(1).RangeFromPoint(point.X, point.Y)
+            Catch ex As System.Runtime.InteropServices.COMException
+            End Try
             If pDropAllowed Then
                 If Not range Is Nothing Then
                     Try
@@ -775,6 +780,7 @@ Public NotInheritable Class BExDragAndDropProcessor
                 Catch ex As System.NullReferenceException
                 Catch com As System.Runtime.InteropServices.COMException
                 End Try
+                windowProcedure = CType(pWindowList(iWindowHandle), WindowProcedureTuple)
                 ret = BExWinAPI.CallWindowProc(windowProcedure.OriginalProcedure, iWindowHandle, iMessage, iwParam, ilParam)
                 Return ret
 
@@ -972,7 +978,7 @@ Public NotInheritable Class BExDragAndDropProcessor
             If returnValue = 1 Then
                 Return returnValue
             ElseIf pDragging Then
-                Dim point As Drawing.Point
+                Dim point As Drawing.Point = Cursor.Position
                 'Scrolling up (excludes scrolling for settings window)
                 If pApplication.Workbook.windows(1).top + pApplication.Workbook.windows(1).height < point.Y Then
 
@@ -988,6 +994,7 @@ Public NotInheritable Class BExDragAndDropProcessor
                 Return 0
 
             End If
+            Return returnValue
 
         Else
             If Not pWindowList.Contains(iWindowHandle) Then
