@@ -122,9 +122,12 @@ Partial Public Class BExExcelApplication
 
     Protected Overrides Sub BeforeRender()
         Try
-            ' The loop has no other exit than Exit Do, so it retries for as long as Excel
-            ' rejects the DisplayAlerts assignment with a COMException.
-            Do While True
+            ' The loop retries a limited number of times while Excel rejects the
+            ' DisplayAlerts assignment with a COMException, then rendering continues.
+            Const cMaxDisplayAlertsAttempts As Integer = 10
+            Dim lAttempts As Integer = 0
+            Do While lAttempts < cMaxDisplayAlertsAttempts
+                lAttempts += 1
                 Try
                     BExConnect.ExcelApplication.DisplayAlerts = False
                     Trace.WriteLine("BExExcelApplication.BeforeRender: Trying to set Display Alerts to false")
