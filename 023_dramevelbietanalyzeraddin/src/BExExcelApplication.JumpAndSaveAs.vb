@@ -34,10 +34,10 @@ Partial Public Class BExExcelApplication
                 If iReceiverContext.URL <> "" Then
                     StartWebPage(iReceiverContext.URL)
                 ElseIf iReceiverContext.TEMPLATE_ID <> "" Then
-                    Dim cUrl As String = CommunicationFactory.SAPConnection.HttpsPrefix & "/SAP/BW/BEX?TEMPLATE_ID=" + iReceiverContext.TEMPLATE_ID
+                    Dim cUrl As String = CommunicationFactory.SAPConnection.HttpsPrefix & "/SAP/BW/BEX?TEMPLATE_ID=" + System.Uri.EscapeDataString(iReceiverContext.TEMPLATE_ID)
                     If iReceiverContext.PARAM_NAME <> "" Then
-                        cUrl = cUrl + "&" + "VAR_NAME" & "=" & iReceiverContext.PARAM_NAME & "&" + _
-                            "VAR_VALUE" & "=" & iReceiverContext.PARAM_VALUE
+                        cUrl = cUrl + "&" + "VAR_NAME" & "=" & System.Uri.EscapeDataString(iReceiverContext.PARAM_NAME) & "&" + _
+                            "VAR_VALUE" & "=" & System.Uri.EscapeDataString(iReceiverContext.PARAM_VALUE)
                     End If
                     StartWebPage(cUrl)
                 End If
@@ -279,6 +279,10 @@ Partial Public Class BExExcelApplication
         Catch rfcEx As RfcException
             Throw rfcEx
         Catch ex As Exception
+            BExConnect.ExcelApplication.ScreenUpdating = True
+            For Each lWindow As Object In Workbook.Windows
+                lWindow.Visible = True
+            Next
             BExXMessage.RaiseXMessage(ex)
             Return False
         End Try
@@ -374,9 +378,9 @@ Partial Public Class BExExcelApplication
             lObj = pColumnWidth(i)
             Try
                 Dim l As Object
-                ' The address has the external form "[Book]Sheet!Range", so it resolves in this
+                ' The address has the external form "'[Book]Sheet'!Range", so it resolves in this
                 ' workbook even when another one is active.
-                l = BExConnect.ExcelApplication.Range("[" & Workbook.Name & "]" & lObj.lWorksheetName & "!" & lObj.RangeAddress)
+                l = BExConnect.ExcelApplication.Range("'[" & Replace(Workbook.Name, "'", "''") & "]" & Replace(lObj.lWorksheetName, "'", "''") & "'!" & lObj.RangeAddress)
 
                 ' Columns are only widened to the stored width, never narrowed. A COM error on one
                 ' entry is traced and the rest are still processed.
