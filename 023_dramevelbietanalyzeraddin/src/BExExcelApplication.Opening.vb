@@ -301,8 +301,9 @@ Partial Public Class BExExcelApplication
                If lStream Is Nothing Then
                    BExXMessage.RaiseXMessage(New Exception("BExExcelApplication.OpenWOrkbookGetTheMimeAndStoreItOnTemp: 01"))
                End If
-               ReDim lMime(lStream.Length)
+               ReDim lMime(lStream.Length - 1)
                lStream.Read(lMime, 0, lStream.Length)
+               lStream.Close()
            End If
 
            If cLocalFileName = "" Then
@@ -348,7 +349,7 @@ Partial Public Class BExExcelApplication
                        Try
                            IO.File.Delete(cLocalFileName)
                        Catch exInner As IO.IOException
-                           BExXMessage.RaiseXMessage(ex)
+                           BExXMessage.RaiseXMessage(exInner)
                        End Try
                    End If
                End Try
