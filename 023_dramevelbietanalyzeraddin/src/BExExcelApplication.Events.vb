@@ -283,7 +283,7 @@ Partial Public Class BExExcelApplication
             End If
             ' DoubleClick handlers share cCancel with the value help. A handler that sets it to
             ' True suppresses the F4ValueHelp event.
-            If Not cCancel Then
+            If Not cCancel AndAlso iWorkbookName = Workbook.Name Then
                 ' If the event was not cancelled, then forward it to the
                 ' value help
                 RaiseEvent F4ValueHelp(iSheetName, iRangeAddress, cCancel)
