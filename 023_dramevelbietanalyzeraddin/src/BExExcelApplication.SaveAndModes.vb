@@ -87,6 +87,7 @@ Partial Public Class BExExcelApplication
                 ' Set only around iWorkbook.Save below; it is False again before the bytes are
                 ' read.
                 pServerSave = True
+                Try
                 ' save in a modal window and close it immediately
                 ' avoids freeze after saving
                 For iWindow As Integer = 1 To iWorkbook.windows.count
@@ -94,11 +95,14 @@ Partial Public Class BExExcelApplication
                     iWorkbook.windows(iWindow).Visible = False
                 Next
                 iWorkbook.Save()
+                Finally
                 For iWindow As Integer = 1 To iWorkbook.windows.count
                     System.Diagnostics.Trace.WriteLine("BExExcelApplication - SaveWorkbook ---- Windows visible is set to true after save")
                     iWorkbook.windows(iWindow).Visible = True
                 Next
                 pServerSave = False
+                BExConnect.ExcelApplication.ScreenUpdating = screenUpdateFlag
+                End Try
 
                 pWorkbook = iWorkbook
                 pWorkbookName = iWorkbook.Name
@@ -232,9 +236,6 @@ Partial Public Class BExExcelApplication
     End Sub
 
     Friend Function SwitchModeToDesignMode() As Boolean
-        ' Unprotect runs before the password check.
-        Call Unprotect(True)
-
         If (Me.Properties.ProtectWB AndAlso Not Me.PasswordValidated) Then
             Dim password As New BExPassword(Me)
             password.ShowDialog()
@@ -244,6 +245,8 @@ Partial Public Class BExExcelApplication
         If (Me.Properties.ProtectWB AndAlso Not Me.PasswordValidated) Then
             Return False
         End If
+        ' Unprotect runs after the password check.
+        Call Unprotect(True)
         BExConnect.Logon()
 
         ' If logon did not connect, the function falls through and returns the default False, with
