@@ -79,7 +79,7 @@ Partial Public Class BExExcelApplication
                     Style = Common.BExTheme.BExStyle.Title
                 Case "SAPBEXresDataEmph"
                     Style = Common.BExTheme.BExStyle.ResDataEmph
-                Case "SAPBEXresDataEmph"
+                Case "SAPBEXresData"
                     Style = Common.BExTheme.BExStyle.ResData
                 Case "SAPBEXunassignedItem"
                     Style = Common.BExTheme.BExStyle.UnassignedItem
@@ -190,7 +190,7 @@ Partial Public Class BExExcelApplication
                 Case Common.BExTheme.BExStyle.ResDataEmph
                     lName = "SAPBEXresDataEmph"
                 Case Common.BExTheme.BExStyle.ResData
-                    lName = "SAPBEXresDataEmph"
+                    lName = "SAPBEXresData"
                 Case Common.BExTheme.BExStyle.UnassignedItem
                     lName = "SAPBEXunassignedItem"
                 Case Common.BExTheme.BExStyle.Undefined

@@ -284,7 +284,7 @@ Private Shared ReadOnly Property IsBexStyle(ByVal iStyleName As String) As Boole
             "SAPBEXchaText", "SAPBEXexcBad7", "SAPBEXexcBad8", "SAPBEXexcBad9", "SAPBEXexcCritical4", "SAPBEXexcCritical5", "SAPBEXexcCritical6", _
             "SAPBEXexcGood1", "SAPBEXexcGood2", "SAPBEXexcGood3", "SAPBEXfilterDrill", "SAPBEXfilterItem", "SAPBEXfilterText", "SAPBEXformats", _
             "SAPBEXheaderItem", "SAPBEXheaderText", "SAPBEXHLevel0", "SAPBEXHLevel1", "SAPBEXHLevel2", "SAPBEXHLevel3", "SAPBEXstdData", _
-            "SAPBEXstdDataEmph", "SAPBEXstdItem", "SAPBEXtitle", "SAPBEXresDataEmph", "SAPBEXresDataEmph", "SAPBEXaggData", "SAPBEXaggData"
+            "SAPBEXstdDataEmph", "SAPBEXstdItem", "SAPBEXtitle", "SAPBEXresData", "SAPBEXresDataEmph"
                 Return True
             Case Else
                 Return False
