@@ -206,7 +206,7 @@ Public MustInherit Class BExExcelItem
         Get
             Dim lRange As Object
             Try
-                lRange = BExConnect.ExcelApplication.Range(iRows, iColumns)
+                lRange = Application.Workbook.Sheets(iSheetName).Range(iRows, iColumns)
             Catch ex As Exception
                 BExXMessage.RaiseXMessage(ex)
             End Try
@@ -374,7 +374,7 @@ Public MustInherit Class BExExcelItem
         pExcelName = "BEx" & dramevel.bi.et.common.BExGUID.GetGuid25()
         ' The workbook name refers to the item's range, so Excel moves it when rows or columns
         ' are inserted. SwitchToDesignMode reads it back to pick up the shifted address.
-        oBExApplication.AddExcelName(pExcelName, "=" & Worksheet.Name & "!" & RangeAddress)
+        oBExApplication.AddExcelName(pExcelName, "='" & Worksheet.Name.Replace("'", "''") & "'!" & RangeAddress)
 
     End Sub
 
@@ -454,6 +454,7 @@ Public MustInherit Class BExExcelItem
 
             ' check if drop source intersects with this item
             Dim l_Range As Object = Me.Range(iSheetName, iRangeAddress)
+            If l_Range Is Nothing Then Return
             ' Only an item whose range intersects the dragged cells fills iDropSource, so the
             ' source type is left Undefined for OnDrag to refine.
             If Me.IntersectsWith(l_Range, Me.Range) Then
@@ -1362,10 +1363,10 @@ Public MustInherit Class BExExcelItem
             Exit Sub
         End If
 
-        ' The column test is inclusive of start plus count, so one column past the right edge
-        ' is still accepted. Example: item columns 3 to 5 (Column 3, count 3) accepts clicked
-        ' columns 3 to 6.
-        If Not lColumnStart <= lRangeColumnStart + Me.Range.columns.count Then
+        ' The column test is exclusive of start plus count, so only the item's own columns
+        ' are accepted. Example: item columns 3 to 5 (Column 3, count 3) accepts clicked
+        ' columns 3 to 5.
+        If Not lColumnStart < lRangeColumnStart + Me.Range.columns.count Then
             Exit Sub
         End If
 

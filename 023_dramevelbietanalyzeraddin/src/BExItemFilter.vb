@@ -258,8 +258,8 @@ Public Class BExItemFilter : Inherits BExExcelItem
          SetOldRange()
          AdjustRangeAddress(eRange)
          If Me.ExcelName <> "" Then
-            ' Stored as "=Sheet!address", the same form RenderClearOldRange parses back.
-            Me.Application.SetNameAddress(Me.ExcelName, "=" & CType(Me.Worksheet.Name, String) & "!" & Me.RangeAddress)
+            ' Stored as "='Sheet'!address"; RenderClearOldRange parses the address after the "!" back.
+            Me.Application.SetNameAddress(Me.ExcelName, "='" & CType(Me.Worksheet.Name, String).Replace("'", "''") & "'!" & Me.RangeAddress)
          End If
       Catch ex As Exception
          BExXMessage.RaiseXMessage(ex)

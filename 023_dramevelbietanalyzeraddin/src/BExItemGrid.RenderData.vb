@@ -82,7 +82,7 @@ Partial Public Class BExItemGrid
                     If Me.ExcelName <> "" Then
                         ' The name points at "=Sheet1!$A$1:$D$10" style text built from the sheet
                         ' name and the range address.
-                        Me.Application.SetNameAddress(Me.ExcelName, ("=" & Me.Worksheet.Name & "!" & Me.RangeAddress))
+                        Me.Application.SetNameAddress(Me.ExcelName, ("='" & Me.Worksheet.Name.Replace("'", "''") & "'!" & Me.RangeAddress))
                     End If
                 End If
                 ' This runs even when nothing was redrawn. A provider without a result gets the

@@ -982,7 +982,7 @@ Public Class BExItemNavBlock
             If Me.ExcelName <> "" Then
                 ' Keeps the item's Excel name pointing at the current range, qualified with the
                 ' sheet name.
-                Application.SetNameAddress(Me.ExcelName, "=" & Worksheet.Name & "!" & Me.RangeAddress)
+                Application.SetNameAddress(Me.ExcelName, "='" & Worksheet.Name.Replace("'", "''") & "'!" & Me.RangeAddress)
             End If
 
         Catch ex As Exception

@@ -518,7 +518,7 @@ Public Class BExItemTextElement
             If Me.ExcelName <> "" Then
                 ' This runs in both modes, so the Excel name always follows the current
                 ' RangeAddress.
-                Me.Application.SetNameAddress(Me.ExcelName, "=" & Me.Worksheet.Name & "!" & Me.RangeAddress)
+                Me.Application.SetNameAddress(Me.ExcelName, "='" & Me.Worksheet.Name.Replace("'", "''") & "'!" & Me.RangeAddress)
             End If
 
         Catch ex As Exception
