@@ -346,7 +346,7 @@ Public Class BExHWindCharacteristicProperties
         ' A copy inserted above the dragged row in the same table pushes the original one place
         ' down, so the original is removed one index further on. Example: dragged from 3 and
         ' dropped on 1, the copy sits at 1 and the original has moved to 4.
-        If sourceDataTable Is targetDataTable And targetIndex < dropContext.Index Then
+        If sourceDataTable Is targetDataTable And targetIndex <> -1 And targetIndex < dropContext.Index Then
             sourceDataTable.Rows.RemoveAt(dropContext.Index + 1)
         Else
             sourceDataTable.Rows.RemoveAt(dropContext.Index)
@@ -371,9 +371,9 @@ Public Class BExHWindCharacteristicProperties
 
             If Me.lbxDisplayedAttributes.SelectedIndex = i Then
                 lProperty = pDimension.Attributes(Me.lbxDisplayedAttributes.SelectedValue.ToString)
-                ' Only Text and Name are filled. Presentation and TextType stay empty in this pool
-                ' row.
-                Me.pAttributePool.Rows.Add(New Object() {lProperty.Text, lProperty.AttributeName})
+                ' Presentation and TextType are taken from the attribute in pDimension, as in
+                ' MoveRight.
+                Me.pAttributePool.Rows.Add(New Object() {lProperty.Text, lProperty.AttributeName, lProperty.Presentation, lProperty.TextType})
                 For Each row In pDisplayedAttributes.Rows
                     If lProperty.AttributeName = CType(row("Name"), String) Then
                         ' Rows are collected here and removed after the loop, because removing
@@ -655,8 +655,8 @@ Public Class BExHWindCharacteristicProperties
     End Sub
 
     Private Sub SetAccessibilityNames()
-        If comboSortObject.SelectedIndex >= 0 Then comboSortObject.AccessibleName = comboSortObject.Items(comboSortObject.SelectedIndex).ToString
-        If comboHierarchies.SelectedIndex >= 0 Then comboHierarchies.AccessibleName = comboHierarchies.Items(comboHierarchies.SelectedIndex).ToString
+        If comboSortObject.SelectedIndex >= 0 Then comboSortObject.AccessibleName = comboSortObject.GetItemText(comboSortObject.SelectedItem)
+        If comboHierarchies.SelectedIndex >= 0 Then comboHierarchies.AccessibleName = comboHierarchies.GetItemText(comboHierarchies.SelectedItem)
         btnMoveDown.AccessibleName = BExAddInTexts.MoveDisplayAttributeOnPositionDown
         btnMoveUp.AccessibleName = BExAddInTexts.MoveDisplayAttributeOnPositionUp
         btnMoveRight.AccessibleName = BExAddInTexts.AddTheSelectedAttributesToTheDisplayedAttributes
@@ -994,7 +994,7 @@ Public Class BExHWindCharacteristicProperties
 
     ''' <summary>
     ''' Row 0 holds pDimension and the later rows hold its attributes, so the SortObject column is
-    ''' typed Object. The selection always comes from pDimension.SortObject.
+    ''' typed Object. The selection comes from pDimension.SortObject unless iIndex names a row to keep.
     ''' </summary>
     Private Sub SetSortObject(Optional ByVal iIndex As Integer = -1)
         Dim lAttribute As BExAttribute
@@ -1045,6 +1045,10 @@ Public Class BExHWindCharacteristicProperties
             If pDimension.InfoObject = pDimension.SortObject Then
 
                 Me.comboSortObject.SelectedValue = pDimension
+            End If
+
+            If iIndex >= 0 Then
+                Me.comboSortObject.SelectedIndex = iIndex
             End If
         Catch ex As Exception
             BExXMessage.RaiseXMessage(ex)
@@ -1186,7 +1190,7 @@ Public Class BExHWindCharacteristicProperties
                 End If
             Next dr
         End If
-        ' Rebuilding the sort object list resets its selection from pDimension.SortObject.
+        ' Rebuilding the sort object list keeps the current selection by index.
         SetSortObject(Me.comboSortObject.SelectedIndex)
         SetNodeTypes()
         SetToolTips()
@@ -1216,13 +1220,13 @@ Public Class BExHWindCharacteristicProperties
     End Sub
 
     Private Sub SetToolTips()
-        If Me.comboSortObject.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortObject, Me.comboSortObject.Items(comboSortObject.SelectedIndex).ToString)
-        If Me.comboHierarchies.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboHierarchies, Me.comboHierarchies.Items(comboHierarchies.SelectedIndex).ToString)
-        If Me.comboPresentation.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboPresentation, Me.comboPresentation.Items(comboPresentation.SelectedIndex).ToString)
-        If Me.comboTextType.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboTextType, Me.comboTextType.Items(comboTextType.SelectedIndex).ToString)
-        If Me.comboSortType.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortType, Me.comboSortType.Items(comboSortType.SelectedIndex).ToString)
-        If Me.comboSortDirection.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortDirection, Me.comboSortDirection.Items(comboSortDirection.SelectedIndex).ToString)
-        If Me.comboSuppressResultRows.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSuppressResultRows, Me.comboSuppressResultRows.Items(comboSuppressResultRows.SelectedIndex).ToString)
+        If Me.comboSortObject.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortObject, Me.comboSortObject.GetItemText(Me.comboSortObject.SelectedItem))
+        If Me.comboHierarchies.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboHierarchies, Me.comboHierarchies.GetItemText(Me.comboHierarchies.SelectedItem))
+        If Me.comboPresentation.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboPresentation, Me.comboPresentation.GetItemText(Me.comboPresentation.SelectedItem))
+        If Me.comboTextType.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboTextType, Me.comboTextType.GetItemText(Me.comboTextType.SelectedItem))
+        If Me.comboSortType.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortType, Me.comboSortType.GetItemText(Me.comboSortType.SelectedItem))
+        If Me.comboSortDirection.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSortDirection, Me.comboSortDirection.GetItemText(Me.comboSortDirection.SelectedItem))
+        If Me.comboSuppressResultRows.SelectedIndex >= 0 Then Me.ttpChaProp.SetToolTip(Me.comboSuppressResultRows, Me.comboSuppressResultRows.GetItemText(Me.comboSuppressResultRows.SelectedItem))
         ' The window tooltip is the title, so it shows technical names whenever they are switched
         ' on.
         Me.ttpChaProp.SetToolTip(Me, Me.Text)
