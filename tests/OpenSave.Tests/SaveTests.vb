@@ -134,6 +134,28 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub NewFolderInAnUnreadFolderKeepsItsSubfolders()
+        Using New OpenSaveServer
+            If Favorites() Is Nothing Then Store.Put("OS_FOLDERS", "FA:TESTUSER", New List(Of Row))
+            Favorites().Add(New Row From {{"ID", "KEEP1"}, {"PARENT", ""}, {"FOLDER", "X"}, {"TEXT", "Projects"}})
+            Favorites().Add(New Row From {{"ID", "KEEP2"}, {"PARENT", "KEEP1"}, {"FOLDER", "X"}, {"TEXT", "Archive"}})
+            Dim lShown As String = ""
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("OSFormCreateReference"), DialogDriver.SelectNode("Projects"),
+                                            DialogDriver.ClickItem("btnNewFolder"),
+                                            Function()
+                                                Dim lProjects As TreeNode = CType(DialogDriver.Find("mTree"), TreeView).Nodes(0).Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Projects")
+                                                lShown = String.Join("|", lProjects.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                                                Return lShown.Contains("New Folder")
+                                            End Function,
+                                            DialogDriver.EditNode("New Folder", "Later"), DialogDriver.Click("btnCancel"))
+            OpenSaveServer.Services.CreateObjectRefInFolder(BExObjectType.Query, "4A1B00000000000000000QU01", "Sales Germany", OSFolderView.Favorites)
+            Favorites().RemoveAll(Function(r) r.Text("ID").StartsWith("KEEP") OrElse r.Text("PARENT") = "KEEP1")
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.Contains("Archive", lShown)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FolderCreatedInTheListTakesTheTypedName()
         Using New OpenSaveServer
             Dim lDriver As New DialogDriver(DialogDriver.Shown("OSDialogForm"), DialogDriver.View("FA"), DialogDriver.ClickItem("btnNewFolder"),
