@@ -156,6 +156,17 @@ Public Class SaveTests
     End Sub
 
     <Fact>
+    Public Sub DeleteCheckOfAUsedQueryReturnsTheReason()
+        Using New OpenSaveServer
+            Dim lMessages As dramevel.bi.et.common.BExMsg.BExMessages = Nothing
+            Dim lResult As OSDeleteResult = OpenSaveServer.Services.DeleteObject(BExObjectType.Query, "4A1B00000000000000000QU01", True, True, peMessages:=lMessages)
+            Assert.False(lResult.CheckResult.OverallOK)
+            Assert.NotNull(lMessages)
+            Assert.Contains(lMessages.Cast(Of dramevel.bi.et.common.BExMsg.IBExMessage)(), Function(m) m.Text.Contains("is used by other objects"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FolderCreatedInTheListTakesTheTypedName()
         Using New OpenSaveServer
             Dim lDriver As New DialogDriver(DialogDriver.Shown("OSDialogForm"), DialogDriver.View("FA"), DialogDriver.ClickItem("btnNewFolder"),
