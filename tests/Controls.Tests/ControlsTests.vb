@@ -93,6 +93,29 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub EditableTwoColumnDropDownPutsLastTypedKeyFirst()
+        Dim lApp As String = NewAppKey()
+        Dim lEntries As New ArrayList
+        lEntries.Add(New BExKeyValue("0CALMONTH", "Calendar month", False))
+        lEntries.Add(New BExKeyValue("0COUNTRY", "Country", False))
+        Dim lDropDown As New BExBCTwoColumnDropDown
+        Dim lOther As New TextBox
+        Dim lForm As Form = ShowOn(lDropDown, lOther)
+        lDropDown.DropDownStyle = ComboBoxStyle.DropDown
+        lDropDown.SetDataSourceWithHistoryOn(lApp, "INFOOBJECT", lEntries)
+        lForm.ActiveControl = lDropDown
+        lDropDown.Text = "0MATERIAL"
+        lForm.ActiveControl = lOther
+        Application.DoEvents()
+        lForm.Close()
+
+        Dim lNext As New BExBCTwoColumnDropDown
+        lNext.SetDataSourceWithHistoryOn(lApp, "INFOOBJECT", lEntries)
+
+        Assert.Equal("0MATERIAL", CType(lNext.DataSource(0), IBExCBItemKeyText).getKey)
+    End Sub
+
+    <Fact>
     Public Sub ColourBoxTakesColourAcceptedInDialog()
         Dim lBox As New BExWebColorTextBox
         Dim lForm As Form = ShowOn(lBox)
