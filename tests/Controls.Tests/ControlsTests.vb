@@ -116,6 +116,18 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TwoColumnDropDownWithoutAppKeyListsItsEntries()
+        Dim lEntries As New ArrayList
+        lEntries.Add(New BExKeyValue("0CALMONTH", "Calendar month", False))
+        lEntries.Add(New BExKeyValue("0COUNTRY", "Country", False))
+        Dim lDropDown As New BExBCTwoColumnDropDown
+
+        lDropDown.SetDataSourceWithHistoryOn("", "INFOOBJECT", lEntries)
+
+        Assert.Equal(2, lDropDown.DataSource.Count)
+    End Sub
+
+    <Fact>
     Public Sub ColourBoxTakesColourAcceptedInDialog()
         Dim lBox As New BExWebColorTextBox
         Dim lForm As Form = ShowOn(lBox)
