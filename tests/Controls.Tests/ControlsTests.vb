@@ -128,6 +128,19 @@ Public Class ControlsTests
     End Sub
 
     <Fact>
+    Public Sub TwoColumnDropDownKeepsLowercaseLetters()
+        Dim lDropDown As New BExBCTwoColumnDropDown
+        Dim lForm As Form = ShowOn(lDropDown)
+        lDropDown.DropDownStyle = ComboBoxStyle.DropDown
+        lDropDown.RestrictionMode = IBExBCRestriction.BExBCRestrictionMode.lowercaseAZ
+        lDropDown.Text = "sales"
+        Dim lText As String = lDropDown.Text
+        lForm.Close()
+
+        Assert.Equal("sales", lText)
+    End Sub
+
+    <Fact>
     Public Sub ColourBoxTakesColourAcceptedInDialog()
         Dim lBox As New BExWebColorTextBox
         Dim lForm As Form = ShowOn(lBox)
