@@ -60,6 +60,28 @@ Public Class VariableTests
     End Sub
 
     <Fact>
+    Public Sub EachVariableSetFromATableKeepsOnlyItsOwnValue()
+        Dim lTable As New System.Data.DataTable
+        For i As Integer = 0 To 19
+            lTable.Columns.Add()
+        Next
+        For Each lName As String In {"ZVAR1", "ZVAR2"}
+            Dim lRow As System.Data.DataRow = lTable.NewRow()
+            For i As Integer = 0 To 19
+                lRow(i) = ""
+            Next
+            lRow(0) = lName
+            lRow(5) = lName & "_VALUE"
+            lTable.Rows.Add(lRow)
+        Next
+        Dim lApp As New BExApplication
+        lApp.SetVariables(lTable)
+        Dim lValues As BExValues = CType(lApp.VariableContainer.SingleVariables("ZVAR2"), BExVariable).VariableValues
+        Assert.Equal(1, lValues.Count())
+        Assert.Equal("ZVAR2_VALUE", lValues.Item(0).GetValue.LowInt)
+    End Sub
+
+    <Fact>
     Public Sub SaveAndLoadVariant()
         Using New AnalysisServer
             Dim lApp As BExApplication = AnalysisServer.OpenQuery("ZSALES_Q002", "ZSALES_C1", New SubmittingDisplay With {.Value = "FR"})
