@@ -32,6 +32,16 @@ Public Class ViewTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ValuesOfAViewProviderAreChecked()
+        Using New AnalysisServer
+            AnalysisServer.OpenQuery("ZSALES_Q001").DataProviders("DP_1").SaveView("ZSALES_VIEW3", "Countries", False)
+            Dim lViewApp As BExApplication = OpenView("ZSALES_VIEW3")
+            lViewApp.DataProviders("DP_1").CheckValues()
+            Assert.Equal("Overall Result|745.75|53", AnalysisServer.GridText(lViewApp).Last())
+        End Using
+    End Sub
+
     ''' <summary>A new page whose data provider DP_1 is assigned the view.</summary>
     Private Shared Function OpenView(ByVal iView As String) As BExApplication
         Dim lApp As New BExApplication
