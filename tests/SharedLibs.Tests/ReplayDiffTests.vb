@@ -33,6 +33,28 @@ Public Class ReplayDiffTests
     End Sub
 
     <Fact>
+    Public Sub TwoBypassedCallsAreBothSavedAsBypassSteps()
+        Dim lFile As String = IO.Path.Combine(NewTempDir(), "bypass.trpc")
+        Dim lSaved As Boolean
+        ReplayController.Record.Level = TraceLevel.Verbose
+        Try
+            LoadData(1)
+            LoadData(2)
+            lSaved = ReplayController.SaveToFile(lFile)
+        Finally
+            ReplayController.Record.Level = TraceLevel.Off
+        End Try
+        Dim lXml As String = IO.File.ReadAllText(lFile)
+        Assert.Equal(2, lXml.Split(New String() {"<StepType>ByPass</StepType>"}, StringSplitOptions.None).Length - 1)
+        Assert.True(lSaved)
+    End Sub
+
+    Private Shared Sub LoadData(ByVal iValue As Integer)
+        Dim lToken As String = Nothing
+        If Not ReplayController.ByPass(lToken) Then ReplayController.RecordByPass(lToken, New Object() {iValue})
+    End Sub
+
+    <Fact>
     Public Sub DiffViewerShowsTheChangedLinesOfTwoTexts()
         BExFileServices.CurrentRootFN = NewTempDir()
         Using lForm As New frmDiff
