@@ -71,4 +71,25 @@ Public Class SettingsTests
         Assert.True(Host.OnHost(Function() ActiveProperties().ProcessVariableOnRefresh))
     End Sub
 
+    <Fact>
+    Public Sub ThemeFromTheWorkbookTakesTheResultDataStyle()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lTheme As dramevel.bi.et.common.BExTheme = dramevel.bi.et.common.BExThemes.Add("Result Rows")
+        Host.OnHost(Function()
+                        Dim lStyles As Object = Host.App.ActiveWorkbook.Styles
+                        Dim lStyle As Object
+                        Try
+                            lStyle = lStyles("SAPBEXresData")
+                        Catch ex As Runtime.InteropServices.COMException
+                            lStyle = lStyles.Add("SAPBEXresData")
+                        End Try
+                        lStyle.Interior.Color = RGB(10, 20, 30)
+                        ' What the workbook settings' Apply does with the theme chosen there.
+                        GetType(BExExcelApplication).GetMethod("UpdateThemeFromCurrentStyles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(BExExcelApplication.BExApplication(CStr(Host.App.ActiveWorkbook.Name)), {lTheme})
+                        Return True
+                    End Function)
+        Dim lBack As dramevel.bi.et.common.BExSemanticStyle.BExColor = lTheme.Styles(dramevel.bi.et.common.BExTheme.BExStyle.ResData).BackColor
+        Assert.Equal({10, 20, 30}, {CInt(lBack.Red), CInt(lBack.Green), CInt(lBack.Blue)})
+    End Sub
+
 End Class
