@@ -72,4 +72,12 @@ Public Class ValueHelpTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub GreaterThanIsOfferedWhenTheServerAllowsIt()
+        Using New SelectorServer
+            Dim lContext As SelContext = SelectorServer.Context(SELTCaller.ValueHelpTool, "0COUNTRY")
+            Assert.True(lContext.SelectionObject.AllowedOperators.GreaterThan)
+        End Using
+    End Sub
+
 End Class
