@@ -80,4 +80,18 @@ Public Class ValueHelpTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub VariablesOfAnotherCharacteristicLeaveTheFirstOnesAlone()
+        Using New SelectorServer
+            SELDataCache.ClearCache()
+            Dim lContext As SelContext = SelectorServer.Context(SELTCaller.VariableFilter, "0COUNTRY")
+            Dim lYear As SelContext = SelectorServer.Context(SELTCaller.VariableFilter, "0CALYEAR")
+            lContext.ValueSource.LoadVariables(lContext.SelectionObject)
+            lContext.ValueSource.LoadVariables(lYear.SelectionObject)
+            Assert.Equal(1, lContext.ValueSource.Variables.Count)
+            lContext.ValueSource.LoadVariables(lContext.SelectionObject)
+            Assert.Equal(4, lContext.ValueSource.Variables.Count)
+        End Using
+    End Sub
+
 End Class
