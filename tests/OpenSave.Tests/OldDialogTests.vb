@@ -56,4 +56,31 @@ Public Class OldDialogTests
             Assert.Equal(1, lDriver.Messages.Count)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OldOpenDialogAddsQueryToFavorites()
+        Using New OpenSaveServer
+            Dim lDialog As New BEXOpenDialog
+            Assert.True(lDialog.CreateBExGlobalResource())
+            lDialog.ObjectTypeString = "QU"
+            lDialog.ShowFavorites = True
+            Dim lDriver As New DialogDriver(DialogDriver.Shown("BExOpenForm"), DialogDriver.ClickTagged("R"), DialogDriver.SelectNode("Sales by Year", ""),
+                                            Function()
+                                                ' The toolbar's Add to Favorites, once the selection has enabled it.
+                                                Dim lBar As ToolBar = CType(DialogDriver.Find("ocxToolbar"), ToolBar)
+                                                Dim lButton As ToolBarButton = CType(DialogDriver.TopForm().GetType().GetProperty("TBB_NEW_FAVORITE", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(DialogDriver.TopForm(), Nothing), ToolBarButton)
+                                                If Not lButton.Enabled Then Return False
+                                                lBar.BeginInvoke(New MethodInvoker(Sub() GetType(ToolBar).GetMethod("OnButtonClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lBar, New Object() {New ToolBarButtonClickEventArgs(lButton)})))
+                                                Return True
+                                            End Function,
+                                            DialogDriver.Shown("FavoritesTreeForm"), DialogDriver.Click("cmdOK"),
+                                            DialogDriver.Shown("BExOpenForm"), DialogDriver.ClickTagged("F"), DialogDriver.SelectNode("Sales by Year", ""), DialogDriver.Click("cmdCancel"))
+            lDialog.Run()
+            Dim lFavorites As List(Of Row) = CType(Store.Get("OS_FOLDERS", "FA:TESTUSER"), List(Of Row))
+            Dim lStored As Integer = If(lFavorites Is Nothing, 0, lFavorites.RemoveAll(Function(r) r.Text("KEY") = "4A1B00000000000000000QU02"))
+            Assert.True(lDriver.Done, lDriver.ToString())
+            Assert.Equal(1, lStored)
+            Assert.Equal(1, lDialog.OKCode)
+        End Using
+    End Sub
 End Class
