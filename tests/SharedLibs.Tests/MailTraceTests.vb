@@ -57,4 +57,19 @@ Public Class MailTraceTests
         Assert.False(IO.File.Exists(lSetting.LastEmailFN))
     End Sub
 
+    <Fact>
+    Public Sub SizeLimitTypedInTheSendErrorLogDialogGoesToTheSettings()
+        Dim lSetting As New SZFSettings
+        Dim lStored As Integer = lSetting.EMailSizeLimit
+        Try
+            Using lForm As Form = CType(Activator.CreateInstance(GetType(SZFSettings).Assembly.GetType("dramevel.bi.et.common.BExMailTrace.FrmSendErrorLog"), lSetting), Form)
+                Find(lForm, "txtEmailSize").Text = (lStored + 1).ToString
+            End Using
+            Assert.Equal(lStored + 1, lSetting.EMailSizeLimit)
+        Finally
+            ' the limit is stored for the user
+            lSetting.EMailSizeLimit = lStored
+        End Try
+    End Sub
+
 End Class
