@@ -37,6 +37,13 @@ Public Class MessageTests
     End Sub
 
     <Fact>
+    Public Sub FailedServerCallWithAnEmptyMessageTableGetsAnError()
+        Dim lFailed As New BExMessages(New RSBOLAP_BICS.BICS_PROV_MESSAGETable, False)
+        Assert.Equal(1, lFailed.Count)
+        Assert.True(lFailed.MaxMessageType.IsCriticalError)
+    End Sub
+
+    <Fact>
     Public Sub RfcMessageListShowsTheMessages()
         Using lForm As New BExfrmRFCMessages
             lForm.MsgInfo = "Server said"
