@@ -110,6 +110,18 @@ Public Class OpenHistoryTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ReopenedDocumentMovesToTheTopOfTheMenuAlreadyShown()
+        Dim lMenu As New MenuItem
+        BExOpenHistory.SetMenuOH(lMenu)
+        BExOpenHistory.RecordDocumentOpen("QUERY_THREE", "Query three", BExObjects.BExObjectType.BExReport)
+        Threading.Thread.Sleep(20)
+        BExOpenHistory.RecordDocumentOpen("QUERY_FOUR", "Query four", BExObjects.BExObjectType.BExReport)
+        Threading.Thread.Sleep(20)
+        BExOpenHistory.RecordDocumentOpen("QUERY_THREE", "Query three", BExObjects.BExObjectType.BExReport)
+        Assert.Contains("Query three", lMenu.MenuItems(0).Text)
+    End Sub
+
 End Class
 
 Public Class SplashTests
