@@ -237,6 +237,7 @@ Partial Friend NotInheritable Class BExHWindKeyfigureProperties
       ' the table's constraints, so they are enforced once more here.
       ModifyCheckboxes()
       SetTooltips()
+      MyBase.OnLoad(e)
    End Sub
 
    Private Sub pcbTechnicalNames_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
