@@ -192,6 +192,7 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
                 Cursor = System.Windows.Forms.Cursors.Default
                 Dim lBExErrorPopup As New BExMessagePopup(pStructure.Request.DataProvider.Application.Messages)
                 lBExErrorPopup.ShowDialog()
+                lBExErrorPopup.Dispose()
                 Exit Sub
             End If
 
@@ -276,7 +277,7 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
     End Function
 
     Private Function BuildTermFromNumber(ByVal iNode As NUMBER) As BExTerm
-        Dim lTerm As New BExTerm(Double.Parse(iNode.yytext))
+        Dim lTerm As New BExTerm(Double.Parse(iNode.yytext, System.Globalization.CultureInfo.InvariantCulture))
         Return lTerm
     End Function
 
@@ -408,7 +409,7 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
         Dim lToken As SYMBOL
         Dim lFont As Font
 
-        lFont = New Font(New FontFamily("Microsoft Sans Serif"), CSng(8), FontStyle.Regular)
+        lFont = New Font("Microsoft Sans Serif", CSng(8), FontStyle.Regular)
         ' The formula is assumed correct until the text is empty or a parse or term-building step
         ' fails.
         pFormulaCorrect = True
@@ -446,7 +447,11 @@ Partial Friend NotInheritable Class BExHWindLocalFormula
             tbxText.ForeColor = Color.Red
         End If
 
-        lblText.Font = lFont
+        If lblText.Font.Name = lFont.Name AndAlso lblText.Font.Size = lFont.Size AndAlso lblText.Font.Style = lFont.Style Then
+            lFont.Dispose()
+        Else
+            lblText.Font = lFont
+        End If
         EnableDisableButton()
     End Sub
 
