@@ -453,11 +453,13 @@ DimensionMenuItem)
                 Case DimensionMenuItem.BExCommand.Properties
                     Dim lDimensionPropertiesForm As Form = New BExHWindCharacteristicProperties(lMenuItem.pDimension)
                     lDimensionPropertiesForm.ShowDialog()
+                    lDimensionPropertiesForm.Dispose()
                 Case DimensionMenuItem.BExCommand.SelectFilter
                     lMenuItem.pDimension.Filters.InvokeSelector()
             End Select
             Me.Cursor = Cursors.Default
         Catch lException As Exception
+            Me.Cursor = Cursors.Default
             BExXMessage.RaiseXMessage(lException)
         End Try
     End Sub
@@ -485,12 +487,14 @@ DimensionMenuItem)
         Dim lDimension As api.BExDimension
         Dim lDimensionPropertiesForm As Form
         Dim lListBox As ListBox = CType(sender, ListBox)
+        If lListBox.SelectedValue Is Nothing Then Return
         lDimension = pDataProvider.Request.Dimensions(lListBox.SelectedValue.ToString())
         ' Structures have no characteristic properties dialog.
         If lDimension.IsStructure Then Return
 
         lDimensionPropertiesForm = New BExHWindCharacteristicProperties(lDimension)
         lDimensionPropertiesForm.ShowDialog()
+        lDimensionPropertiesForm.Dispose()
     End Sub
 
     Private Sub ListDragSource_MouseMove(ByVal sender As Object, _
@@ -627,7 +631,7 @@ DimensionMenuItem)
             SetAccessibilityNames()
 
         Catch lException As Exception
-            BExXMessage.RaiseXMessage(New Exception("BExHWindQueryPropertis.cmbCurrencies_SelectedIndexChanged"))
+            BExXMessage.RaiseXMessage(lException)
         End Try
     End Sub
 
