@@ -214,7 +214,7 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
 
             ' Passes the chosen currency and translation by name, together with the flag for
             ' whether the query definition is also considered.
-            pDataProvider.Request.Properties.SetCurrencyTranslation(currency.Name, translation.Name, cbxConsiderQueryDefintion.Checked)
+            pDataProvider.Request.Properties.SetCurrencyTranslation(If(currency Is Nothing, Nothing, currency.Name), If(translation Is Nothing, Nothing, translation.Name), cbxConsiderQueryDefintion.Checked)
         End If
     End Sub
 
@@ -292,7 +292,7 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
             If cmbUniversalHierarchyRows.SelectedItem Is Nothing Then
                 hierarchyLevel = 1
             Else
-                hierarchyLevel = CType(cmbUniversalHierarchyRows.SelectedItem, Integer)
+                hierarchyLevel = CType(cmbUniversalHierarchyRows.SelectedValue, Integer)
             End If
 
             pDataProvider.Request.Properties.SetUniversalPresentationHierarchyOnRows(True, hierarchyLevel)
@@ -393,23 +393,24 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
         Dim selectedIndexCol As Integer
         Dim selectedIndexRow As Integer
 
+        selectedIndexCol = cmbUniversalHierarchyColumns.SelectedIndex
+        selectedIndexRow = cmbUniversalHierarchyRows.SelectedIndex
+
         cmbColDataTable = New DataTable
         cmbRowDataTable = New DataTable
 
         cmbUniversalHierarchyColumns.DataSource = cmbColDataTable
         cmbColDataTable.Columns.Add("Text").DataType = GetType(String)
-        cmbColDataTable.Columns.Add("Dimension").DataType = GetType(BExDimension)
+        cmbColDataTable.Columns.Add("Dimension").DataType = GetType(Integer)
         cmbUniversalHierarchyColumns.DisplayMember = "Text"
         cmbUniversalHierarchyColumns.ValueMember = "Dimension"
 
         cmbUniversalHierarchyRows.DataSource = cmbRowDataTable
         cmbRowDataTable.Columns.Add("Text").DataType = GetType(String)
-        cmbRowDataTable.Columns.Add("Dimension").DataType = GetType(BExDimension)
-        cmbUniversalHierarchyColumns.DisplayMember = "Text"
-        cmbUniversalHierarchyColumns.ValueMember = "Dimension"
+        cmbRowDataTable.Columns.Add("Dimension").DataType = GetType(Integer)
+        cmbUniversalHierarchyRows.DisplayMember = "Text"
+        cmbUniversalHierarchyRows.ValueMember = "Dimension"
 
-        selectedIndexCol = cmbUniversalHierarchyColumns.SelectedIndex
-        selectedIndexRow = cmbUniversalHierarchyRows.SelectedIndex
         For Each dimension In pDataProvider.Request.Dimensions
             Select Case dimension.Axis
                 Case BExDimension.BExAxis.ColumnsAxis
@@ -423,10 +424,10 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
                         itemCol("Text") = dimension.Text
                     End If
                     ' The stored value is the running position of the dimension on its axis,
-                    ' counted from 0 in collection order. Example: two column dimensions give 0
-                    ' and 1.
-                    itemCol("Dimension") = univHierColIndex
+                    ' counted from 1 in collection order as in SetPresentation. Example: two
+                    ' column dimensions give 1 and 2.
                     univHierColIndex = univHierColIndex + 1
+                    itemCol("Dimension") = univHierColIndex
                     cmbColDataTable.Rows.Add(itemCol)
 
                 Case BExDimension.BExAxis.RowsAxis
@@ -439,9 +440,9 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
                     End If
 
                     ' The row counter runs separately from the column counter, so the first row
-                    ' dimension also gets 0.
-                    itemRow("Dimension") = univHierRowIndex
+                    ' dimension also gets 1.
                     univHierRowIndex = univHierRowIndex + 1
+                    itemRow("Dimension") = univHierRowIndex
                     cmbRowDataTable.Rows.Add(itemRow)
 
             End Select
@@ -449,11 +450,11 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
 
         ' A previous index is restored only when there was one. A negative index leaves the
         ' combo's default selection.
-        If (selectedIndexCol >= 0) Then
+        If (selectedIndexCol >= 0 AndAlso selectedIndexCol < cmbUniversalHierarchyColumns.Items.Count) Then
             cmbUniversalHierarchyColumns.SelectedIndex = selectedIndexCol    ' keeps compatibility to times before feature 1023149
         End If
 
-        If (selectedIndexRow >= 0) Then
+        If (selectedIndexRow >= 0 AndAlso selectedIndexRow < cmbUniversalHierarchyRows.Items.Count) Then
             cmbUniversalHierarchyRows.SelectedIndex = selectedIndexRow    ' keeps compatibility to times before feature 1023149
         End If
     End Sub
