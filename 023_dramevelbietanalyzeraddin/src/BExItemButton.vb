@@ -281,8 +281,9 @@ Public Class BExItemButton
                 If Not lDesignerFormsButton Is Nothing Then
                     ' Customize me
                     BExConnect.ExcelApplication.Run("BExAnalyzer.xla!CustomizeButton", lDesignerFormsButton, pButtonText)
-                    ' An existing button only gets its caption refreshed. It is not moved to the
-                    ' range.
+                    ' An existing button gets its caption refreshed and is shown again, as design
+                    ' mode hides it. It is not moved to the range.
+                    lDesignerFormsButton.Visible = True
                     Exit Sub
                 End If
 
@@ -380,10 +381,12 @@ Public Class BExItemButton
         Next
         BExThreads.Process(lParameter)
     End Sub
-    Private Sub SwitchToDesignMode()
+    Private Sub SwitchToDesignMode() Handles oBExApplication.SwitchToDesignMode
         MyBase.SwitchToDesignMode()
         Dim lButton As Object
         Try
+            ' As in the base, only items of the active workbook react; the event reaches all.
+            If Application.WorkbookName <> BExConnect.ActiveWorkbookName Then Exit Sub
             ' The real button is hidden and the design shape takes its size.
             lButton = Worksheet.OLEObjects.Item(Name)
             If Not lButton Is Nothing Then
