@@ -21,7 +21,7 @@ Public Class BExItemButtonContextMenu
         ' When the common item menu has already handled the request, nothing button-specific is
         ' added.
         If MyBase.BuildMenu(iAreas) Then
-            Exit Function
+            Return True
         End If
 
 
