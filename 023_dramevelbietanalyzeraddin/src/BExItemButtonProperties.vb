@@ -58,7 +58,7 @@ Public Class BExItemButtonProperties
     ''' Last validity reported by pRangeDisplay, reused whenever the command range text changes so
     ''' OK reflects both checks.
     ''' </summary>
-    Private Shared pRangeCorrect As Boolean = True
+    Private pRangeCorrect As Boolean = True
 
     ''' <summary>
     ''' An empty address, or an unnamed sheet or workbook, counts as valid. Otherwise the range must
@@ -75,9 +75,9 @@ Public Class BExItemButtonProperties
                 End If
 
                 ' For workbook Book1, sheet Sheet1 and text " A1:C10 ", this resolves
-                ' "[Book1]Sheet1!A1:C10", which has three columns and is valid. "A1:D1" has four
+                ' "'[Book1]Sheet1'!A1:C10", which has three columns and is valid. "A1:D1" has four
                 ' columns and is not.
-                Dim _Range As Object = BExConnect.ExcelApplication.Range("[" & pItem.Application.Workbook.Name & "]" & pItem.Worksheet.Name & "!" & Trim(tbxCommandRange.Text))
+                Dim _Range As Object = BExConnect.ExcelApplication.Range("'" & Replace("[" & pItem.Application.Workbook.Name & "]" & pItem.Worksheet.Name, "'", "''") & "'!" & Trim(tbxCommandRange.Text))
 
                 If _Range.columns.count <> 3 Then
                     Return False
