@@ -1,4 +1,5 @@
 Imports System.Runtime.InteropServices
+Imports System.Text.RegularExpressions
 Imports dramevel.bi.et.analyzer.api
 Imports dramevel.bi.et.common
 Imports dramevel.bi.et.Communication
@@ -25,6 +26,10 @@ Partial Public Class BExItemCheckbox
     Private pPreviousTop As Single
     Private pDisplayHorizontal As Boolean
     Private pNames As IList = New ArrayList
+    ''' <summary>
+    ''' The member key of each checkbox name, which RenderData rewrote into the name.
+    ''' </summary>
+    Private pKeys As New Hashtable
     Private pDimensionChanged As Boolean
 #End Region
 
@@ -117,9 +122,9 @@ Partial Public Class BExItemCheckbox
                         ' one. With left 48 and width 108, the boxes land at 48, 156 and 264.
                         If pPreviousLeft = 0 Then
                             lOLEObject.Object.Left = lLeft
-                            pPreviousLeft = lLeft
+                            pPreviousLeft = lLeft + lWidth
                         Else
-                            lOLEObject.Object.Left = pPreviousLeft + lWidth
+                            lOLEObject.Object.Left = pPreviousLeft
                             pPreviousLeft = pPreviousLeft + lWidth
                         End If
                         lOLEObject.Object.Top = lTop
@@ -478,15 +483,13 @@ Partial Public Class BExItemCheckbox
 
     ''' <summary>
     ''' Keeps the value of a box of this item in pCheckedBoxes while it is ticked, for Submit. The
-    ''' value is the key that RenderData put into the box's name, after the item's name or "K1_".
+    ''' value is the key that RenderData recorded for the box's name.
     ''' </summary>
     Private Sub OnCheckBoxClick(ByVal iCheckBoxName As String, ByVal iValue As Boolean) Handles oBExApplication.CheckBoxClick
         Dim lDimension As BExDimension = If(Me.DataProvider Is Nothing, Nothing, Me.DataProvider.Request.Dimensions(pDimension))
         If lDimension Is Nothing Then Exit Sub
-        Dim lPrefix As String = If(lDimension.IsStructure, "K1_", Me.Name & "_")
-        If Not iCheckBoxName.StartsWith(lPrefix) Then Exit Sub
-        Dim lValue As String = iCheckBoxName.Substring(lPrefix.Length).Replace("WZX", " ").Replace("FWDSLA", "/").Replace("BCKSLA", "\")
-        If lValue = "HASH" Then lValue = "#"
+        Dim lValue As String = CStr(pKeys(iCheckBoxName))
+        If lValue Is Nothing Then Exit Sub
         Me.pCheckedBoxes.Remove(lValue)
         If iValue Then Me.pCheckedBoxes.Add(lValue)
     End Sub
@@ -540,23 +543,26 @@ Partial Public Class BExItemCheckbox
 
             Dim lIndex As Integer
             Dim lUniqueName As String
+            Dim lKey As String
             Dim lTarget As Object
             Try
                 If BExMenu.DesignMode = False Then
                     If pDimension = "" Then
                         Exit Sub
                     End If
-                    ' A changed setting deletes every control and resets the vertical cursor,
+                    ' A changed setting deletes every control and resets both cursors,
                     ' so all checkboxes are recreated and placed again. Without this, existing
                     ' controls keep their old position and only their value and caption are
                     ' updated.
                     If Me.pDimensionChanged = True Then
                         pPreviousTop = 0
+                        pPreviousLeft = 0
                         Me.RenderClearOldRange()
                         Me.pDimensionChanged = False
                     End If
                     If Me.Range Is Nothing Then
                         Application.Items.Delete(Name)
+                        Exit Sub
                     End If
                     lDimension = Me.DataProvider.Request.Dimensions(pDimension)
                     If lDimension Is Nothing Then
@@ -586,11 +592,13 @@ Partial Public Class BExItemCheckbox
                             Else
                                 lChecked = False
                             End If
+                            lKey = lUniqueName
 
                             ' The key becomes part of a control name and of a VBA sub name, so
-                            ' "#", backslash, slash and space are replaced with letters. Two
-                            ' keys that differ only in these characters could still end up
-                            ' with the same name.
+                            ' "#", backslash, slash and space are replaced with letters, and
+                            ' any other character that is not a letter, digit or underscore
+                            ' becomes an underscore. Two keys that differ only in these
+                            ' characters could still end up with the same name.
                             If lUniqueName = "#" Then
                                 lUniqueName = "HASH"
                             End If
@@ -598,6 +606,7 @@ Partial Public Class BExItemCheckbox
                             lUniqueName = lUniqueName.Replace("\", "BCKSLA")
                             lUniqueName = lUniqueName.Replace("/", "FWDSLA")
                             lUniqueName = lUniqueName.Replace(" ", "WZX")
+                            lUniqueName = Regex.Replace(lUniqueName, "[^\p{L}\p{Nd}_]", "_")
 
                             ' Characteristic values are prefixed with the item name, so two
                             ' items on one sheet get distinct controls. Structure members
@@ -609,6 +618,7 @@ Partial Public Class BExItemCheckbox
                                 lUniqueName = "K1_" & lUniqueName
                                 lObject = AddCheckbox(CType(lObject, BExMember).toString, lIndex, lUniqueName, lChecked, lTarget)
                             End If
+                            pKeys(lUniqueName) = lKey
                             Me.CallbackCode(lUniqueName, lIndex)
 
                             ' Stops after pNumberOfDisplayedValues boxes, leaving lIndex equal
@@ -634,10 +644,8 @@ Partial Public Class BExItemCheckbox
                     ' vertically, iIndex is 8 and the range spans 9 rows and 3 columns.
                     Me.AdjustItemRange(lIndex + 3, lTarget)
 
-                    ' The horizontal cursor is reset after every render, so the next render
-                    ' starts again at the range's left edge. The vertical cursor is reset only
-                    ' when a setting changes.
-                    pPreviousLeft = 0
+                    ' Both cursors are reset only when a setting changes, so new boxes
+                    ' follow the ones already placed.
                 End If
             Catch ex As Exception
                 BExXMessage.RaiseXMessage(ex)

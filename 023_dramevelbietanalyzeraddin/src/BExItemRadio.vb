@@ -102,16 +102,15 @@ Public Class BExItemRadio
                     ''''Radiobutton has to be rendered horizontal or vertical
                     If pDisplayHorizontal Then
 
-                        ' The first button sits at the range's left. Each later one is shifted by
-                        ' its own width from the previous left. Example: left 100, width 72 gives
-                        ' 100, 172, 244.
+                        ' The first button sits at the range's left. Each later one starts where
+                        ' the previous one ends. Example: left 100, width 72 gives 100, 172, 244.
                         If pPreviousLeft = 0 Then
 
                             lrtn.Object.Left = lLeft
-                            pPreviousLeft = lLeft
+                            pPreviousLeft = lLeft + lWidth
 
                         Else
-                            lrtn.Object.Left = pPreviousLeft + lWidth
+                            lrtn.Object.Left = pPreviousLeft
                             pPreviousLeft = pPreviousLeft + lWidth
 
                         End If
