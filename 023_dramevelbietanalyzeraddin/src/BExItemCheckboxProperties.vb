@@ -464,9 +464,9 @@ Imports System.Windows.Forms
                     End If
                 End If
             Next
-
-            SetToolTips()
         End If
+
+        SetToolTips()
     End Sub
 
 
