@@ -33,6 +33,7 @@ Partial Public Class BExItemConditionListContextMenu
         If Not lCondition Is Nothing Then
             AddMenuItemToggleConditionState(lCondition)
         End If
+        Return True
     End Function
 
     Friend Sub New(ByVal iItem As BExItemConditionList)
