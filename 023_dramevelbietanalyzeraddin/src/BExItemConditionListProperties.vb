@@ -33,7 +33,7 @@ Friend Class BExItemConditionListProperties
     End Sub
 
     Private Sub Init()
-        Dim res_mgr As New ResourceManager(GetType(BExItemExceptionListProperties))
+        Dim res_mgr As New ResourceManager(GetType(BExItemConditionListProperties))
 
         Me.Icon = CType(res_mgr.GetObject("$this.Icon"), System.Drawing.Icon)
 
