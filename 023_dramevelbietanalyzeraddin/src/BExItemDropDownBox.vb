@@ -218,12 +218,21 @@ Imports dramevel.bi.et.Communication
             i = CInt(lXL.Object.ListIndex)
 
             ' ListIndex is -1 when nothing is picked, and then nothing happens. An index at or
-            ' past the row count means the trailing blank entry, which removes the filter and
-            ' sets the selection to All.
+            ' past the number of listed entries means a trailing blank entry, which removes the
+            ' filter and sets the selection to All.
             If (i >= 0) And Not pTable Is Nothing Then
-                If i < pTable.Rows.Count Then
+                ' The rows are taken in the same order and with the same selection as in
+                ' RenderData, so the list index refers to the row that was shown.
+                Dim lListedRows As New ArrayList
+                For Each lListedRow As DataRow In pTable.Select(Nothing, pDimension & " ASC", _
+                        DataViewRowState.Added)
+                    If TypeOf lListedRow(pDimension) Is BExDimension.CharacteristicValue Then
+                        lListedRows.Add(lListedRow)
+                    End If
+                Next
+                If i < lListedRows.Count Then
                     'Member selected
-                    Dim lRow As DataRow = pTable.Rows.Item(i)
+                    Dim lRow As DataRow = CType(lListedRows.Item(i), DataRow)
                     Dim lValue As Object = lRow.Item(Dimension)
                     ' The filter uses the internal key or element UID, never the displayed
                     ' text.
