@@ -199,6 +199,8 @@ Partial Public Class BExItemFilterProperties
             ' GetRequest runs first because both list builders read pRequest.
             If Not pDataProviderDisplay.DataProviderName Is Nothing And pDataProviderDisplay.DataProviderName <> "" Then
                 Call GetRequest()
+                pFilterDimensionPool.Clear()
+                ltvSelectedDimensions.Items.Clear()
                 Call SetDimensionPool()
                 Call SetFilteredDimensions()
             End If
@@ -393,36 +395,19 @@ Partial Public Class BExItemFilterProperties
     End Sub
 
     Private Sub MoveDown()
-        Dim counter1 As Integer
+        Dim lIndex As Integer
         Dim lAddItem1 As ListViewItem
-        Dim lRemoveItems As New ArrayList
 
-        If ltvSelectedDimensions.SelectedItems.Count = 0 Then Exit Sub
-        For counter1 = 0 To ltvSelectedDimensions.SelectedItems.Count - 1
-
-            Dim lIndex As Integer
-            lIndex = ltvSelectedDimensions.SelectedItems(counter1).Index + 1
-
-            ' The last item has nowhere to go down and is left where it is.
-            If lIndex <> ltvSelectedDimensions.Items.Count Then
-
-                Dim lArray(1) As String
-                lArray(0) = ltvSelectedDimensions.SelectedItems(counter1).SubItems(0).Text
-                lArray(1) = ltvSelectedDimensions.SelectedItems(counter1).SubItems(1).Text
-                lAddItem1 = New ListViewItem(lArray)
-                lAddItem1.Tag = ltvSelectedDimensions.SelectedItems(counter1).Tag
-
-                ltvSelectedDimensions.Items.Insert(lIndex + 1, lAddItem1)
-                lRemoveItems.Add(ltvSelectedDimensions.SelectedItems(counter1))
-
+        ' From the bottom up, each selected item changes place with the unselected item below
+        ' it. An item at the bottom, or directly above selected items that stay, is left where
+        ' it is. With A, B, C, D, E and B, C, E selected this gives A, D, B, C, E.
+        For lIndex = ltvSelectedDimensions.Items.Count - 2 To 0 Step -1
+            If ltvSelectedDimensions.Items(lIndex).Selected AndAlso Not ltvSelectedDimensions.Items(lIndex + 1).Selected Then
+                lAddItem1 = ltvSelectedDimensions.Items(lIndex + 1)
+                lAddItem1.Remove()
+                ltvSelectedDimensions.Items.Insert(lIndex, lAddItem1)
             End If
-        Next counter1
-
-        ' Originals are removed only after the loop, because removing them inside it would
-        ' shift the SelectedItems being iterated.
-        For Each lAddItem As ListViewItem In lRemoveItems
-            lAddItem.Remove()
-        Next lAddItem
+        Next lIndex
     End Sub
 
 
@@ -475,38 +460,19 @@ Partial Public Class BExItemFilterProperties
 
 
     Private Sub MoveUp()
-        Dim counter1 As Integer
+        Dim lIndex As Integer
         Dim lAddItem1 As ListViewItem
-        Dim lRemoveItems As New ArrayList
 
-        If ltvSelectedDimensions.SelectedItems.Count = 0 Then Exit Sub
-        For counter1 = 0 To ltvSelectedDimensions.SelectedItems.Count - 1
-
-            Dim lIndex As Integer
-            ' Each copy that an earlier pass inserted above this item pushes it down by one,
-            ' and subtracting counter1 undoes that shift. With A, B, C, D and B, D selected,
-            ' B' goes in at 0 and D moves to index 4. 4 - 1 = 3, so D' goes in at 2, and
-            ' removing the originals leaves B, A, D, C.
-            lIndex = ltvSelectedDimensions.SelectedItems(counter1).Index - counter1
-
-            ' An item already at the top stays where it is.
-            If lIndex <> 0 Then
-
-                Dim lArray(1) As String
-                lArray(0) = ltvSelectedDimensions.SelectedItems(counter1).SubItems(0).Text
-                lArray(1) = ltvSelectedDimensions.SelectedItems(counter1).SubItems(1).Text
-                lAddItem1 = New ListViewItem(lArray)
-                lAddItem1.Tag = ltvSelectedDimensions.SelectedItems(counter1).Tag
-
-                ltvSelectedDimensions.Items.Insert(lIndex - 1, lAddItem1)
-                lRemoveItems.Add(ltvSelectedDimensions.SelectedItems(counter1))
-
+        ' From the top down, each selected item changes place with the unselected item above
+        ' it. An item at the top, or directly below selected items that stay, is left where it
+        ' is. With A, B, C, D and B, D selected this gives B, A, D, C.
+        For lIndex = 1 To ltvSelectedDimensions.Items.Count - 1
+            If ltvSelectedDimensions.Items(lIndex).Selected AndAlso Not ltvSelectedDimensions.Items(lIndex - 1).Selected Then
+                lAddItem1 = ltvSelectedDimensions.Items(lIndex - 1)
+                lAddItem1.Remove()
+                ltvSelectedDimensions.Items.Insert(lIndex, lAddItem1)
             End If
-        Next counter1
-
-        For Each lAddItem As ListViewItem In lRemoveItems
-            lAddItem.Remove()
-        Next lAddItem
+        Next lIndex
     End Sub
 
 
