@@ -162,8 +162,8 @@ Partial Public Class BExItemGrid
 
                         ' ''''''''''''''' ColumnHeaders '''''''''''''''
                         lFirstCell = DataProvider.Result.Grid.FirstDataCell
-                        If lFirstCell.Y = 0 Then
-                            lRowHeaderBExCallFormula = ""
+                        If lFirstCell.X = 0 Then
+                            lColumnHeaderBExCallFormula = ""
                         Else
                             Dim lDimensionDescriptionF As String = ""
                             For Each lDimensionIndex In DataProvider.Result.Grid.ColumnDimensionIndices
@@ -234,7 +234,6 @@ Partial Public Class BExItemGrid
             If Me.Formula = False Then
                 cdata.value = cdata.value
             Else
-                cdata.value = cdata.value
                 BExConnect.ExcelApplication.calculatefull()
             End If
             RangeAddress = cdata.Address
