@@ -127,6 +127,9 @@ Partial Public Class BExItemGrid
 
                         If numberOfVisibleMembers = 1 Then
                             Me.DataProvider.Request.Dimensions.Exchange(Me.DataProvider.Result.Grid.CellIObjnm(lItemCoordinates), iDropSource.Dimension.InfoObject)
+                            cHandled = True
+
+                            Application.FrontendUpdate(False)
                         Else
 
                             Dim lDimensionForStructureMemberRow As BExDimension = Me.DataProvider.Request.Dimensions(Me.DataProvider.Result.Grid.CellIObjnm(lItemCoordinates))
@@ -189,6 +192,9 @@ Partial Public Class BExItemGrid
             Case BExDragAndDropProcessor.BExDragDropSourceType.CharacteristicValues
 
                 Dim lCellDimension As BExDimension = Me.DataProvider.Request.Dimensions(Me.DataProvider.Result.Grid.CellIObjnm(lItemCoordinates))
+                If lCellDimension Is Nothing Then
+                    Return
+                End If
 
                 ' Values dropped onto the same characteristic reorder its filter values. Onto a
                 ' different characteristic, the source dimension moves after that one.
@@ -222,7 +228,7 @@ Partial Public Class BExItemGrid
                             Next
                         End If
 
-                        If lMdxValues.Contains(lMemberMDX) = False AndAlso iDropSource.Values.Contains(lMemberMDX) = False Then
+                        If lMdxValues.Contains(lMemberMDX) = False AndAlso ContainsFilterValue(iDropSource.Values, lMemberMDX) = False Then
                             lMdxValues.Add(lMemberMDX)
                         End If
 
@@ -234,6 +240,7 @@ Partial Public Class BExItemGrid
                     Application.FrontendUpdate(False)
                 Else
                     iDropSource.Dimension.SetNavigationState(lCellDimension.Axis, lCellDimension.Posit + 1)
+                    cHandled = True
 
                     Application.FrontendUpdate(False)
                 End If
@@ -268,7 +275,7 @@ Partial Public Class BExItemGrid
                                     End If
                                 Else
                                     If lValue.ToString = lMemberMDX.ElementUID Then
-                                        isadded = False
+                                        isadded = True
                                     End If
                                 End If
                             Next
@@ -329,10 +336,13 @@ Partial Public Class BExItemGrid
 
                         Case BExGrid.BExCellType.DB_CELL_RESULTSET, BExGrid.BExCellType.HE_ROW_SET_HIER
                             Dim lAxis As BExDimension.BExAxis
-                            ' Here the axis comes from comparing the item coordinates with each
-                            ' other: X greater than Y expands onto ROWS, anything else, including
-                            ' X equal to Y, onto COLUMNS.
-                            If lItemCoordinates.X > lItemCoordinates.Y Then
+                            ' Here the axis comes from the position relative to the first data
+                            ' cell, as for a caption: only cells at or above the first data row,
+                            ' to the right of the first data column, expand onto ROWS.
+                            If lItemCoordinates.X <= Me.DataProvider.Result.Grid.FirstDataCell.X Then
+                                ' a column
+                                lAxis = BExDimension.BExAxis.COLUMNS
+                            ElseIf lItemCoordinates.Y <= Me.DataProvider.Result.Grid.FirstDataCell.Y Then
                                 ' a row 
                                 lAxis = BExDimension.BExAxis.ROWS
                             Else
@@ -355,6 +365,15 @@ Partial Public Class BExItemGrid
         End Select
 
     End Sub
+
+    Private Function ContainsFilterValue(ByVal iValues As System.Collections.IList, ByVal iValue As String) As Boolean
+        For Each lValue As dramevel.bi.et.analyzer.api.BExFilters.BexFilterDescription In iValues
+            If lValue.Value = iValue Then
+                Return True
+            End If
+        Next
+        Return False
+    End Function
 
     ''' <summary>
     ''' This handles a drop outside any grid. A caption moves its dimension to the free axis. Values
