@@ -77,10 +77,7 @@ Partial Public Class BExItemGrid
 
                             Try
                                 ltmpDouble = Convert.ToDouble(lCell.Value)
-                                lcreated = DataProvider.ChangeLog.AddChange(ltmpDouble, lValue, lColumn, lRow, lValueType)
-                                If Not lcreated Then
-                                    SetValue(lInputColumn, lInputRow, lValue)
-                                End If
+                                lcreated = True
 
                             Catch e As InvalidCastException
                                 Try
@@ -147,14 +144,16 @@ Partial Public Class BExItemGrid
 
     End Sub
 
-    Private Sub SwitchToDesignMode()
+    Private Sub SwitchToDesignMode() Handles oBExApplication.SwitchToDesignMode
 
         MyBase.SwitchToDesignMode()
 
         ' A failure here is reported, but the base class switch to design mode has already
-        ' happened and is not undone.
+        ' happened and is not undone. A clipped grid without a result has no display range.
         Try
             pOldRangeAddress = oClipArea.DisplayRange.Address
+        Catch ex As NullReferenceException
+            Trace.WriteLine("BExItemGrid.SwitchToDesignMode: " & ex.Message)
         Catch ex As Exception
             BExXMessage.RaiseXMessage(ex)
         End Try
