@@ -177,7 +177,6 @@ Imports dramevel.bi.et.common
             oEntries.Add(BExItemContextMenu.BExEntries.Back)
             oEntries.Add(BExItemContextMenu.BExEntries.BackToStart)
             oEntries.Add(BExItemContextMenu.BExEntries.Properties)
-            oEntries.Add(BExItemContextMenu.BExEntries.Properties)
             oEntries.Add(BExItemContextMenu.BExEntries.CheckValue)
             oEntries.Add(BExItemContextMenu.BExEntries.CurrencyConversion)
             oEntries.Add(BExItemContextMenu.BExEntries.DrillDown)
@@ -275,7 +274,7 @@ Imports dramevel.bi.et.common
     ''' </summary>
     Private Sub AutoFit() Handles oBExApplication.AutoFit
         Try
-            If pAutoFit Then
+            If AutoFitEnabled Then
                 Range.Autofit()
             End If
         Catch ex As Exception
@@ -311,12 +310,16 @@ Imports dramevel.bi.et.common
             sValue = sValue.TrimStart("x"c)
             sValue = sValue.TrimStart("X"c)
 
+            If sValue.Length = 0 Then
+                Throw New ConvertToLocalFailed
+            End If
+
             Select Case sValue.Chars(0)
                 Case "*"c
                     ' The "*" case strips the leading operator and a trailing "%" to read the
                     ' factor. With old value 200, "*50%" gives 50 * 200 / 100 = 100, and "*3"
                     ' gives 600.
-                    If sValue.Trim(" "c).Chars(sValue.Length - 1) = "%"c Then
+                    If sValue.Trim(" "c).Chars(sValue.Trim(" "c).Length - 1) = "%"c Then
                         Try
                             dValue = Convert.ToDouble(sValue.Substring(1, sValue.Length - 2).Trim(" "c))
                             ConvertLocalCalc = dValue * dOldValue / 100
