@@ -178,8 +178,8 @@ Imports dramevel.bi.et.selector.BExSelectorDialog
 
       AddMenuItemQueryPropertiesDialog()
 
-      ' For structure members only the manual input mode is tested, not the online state.
-      If Item.DataProvider.Request.State.Input = BExState.BExInputMode.Manual Then
+      ' For structure members both the online state and the manual input mode are tested.
+      If Item.DataProvider.Request.State.IsOnline AndAlso Item.DataProvider.Request.State.Input = BExState.BExInputMode.Manual Then
          AddMenuItemCheckValues(Item.DataProvider)
          AddMenuItemSubmitValues(Item.Application)
       End If
