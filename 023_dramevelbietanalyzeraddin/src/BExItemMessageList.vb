@@ -255,10 +255,19 @@ Imports Microsoft.Office.Core
                 If Not iLongText = "" AndAlso Not iLongText = iMessage.Text Then
                     iLongText = iLongText & " "
                     ioStream = IO.File.Create(iFilePath)
-                    ' StringToBytes gives one byte per character, so the byte count equals
-                    ' iLongText.Length.
-                    ioStream.Write(StringToBytes(iLongText), 0, iLongText.Length)
-                    ioStream.Close()
+                    Try
+                        ' StringToBytes gives one byte per character, so the byte count equals
+                        ' iLongText.Length.
+                        ioStream.Write(StringToBytes(iLongText), 0, iLongText.Length)
+                        ioStream.Close()
+                    Catch wex As IO.IOException
+                        Try
+                            ioStream.Close()
+                        Finally
+                            IO.File.Delete(iFilePath)
+                        End Try
+                        Throw
+                    End Try
                 Else
                     iFilePath = ""
                 End If
@@ -365,6 +374,8 @@ Imports Microsoft.Office.Core
 
             MergeStyles(True)
 
+            ' Cleared once per render, so the table holds the cells of all rows rendered now.
+            pMessageDetail.Clear()
             ' Set Area for display
             iCound = -1
             'Now Render the data
@@ -376,9 +387,6 @@ Imports Microsoft.Office.Core
                       (pDisplaySuccess = False And iMessage.MsgTy = BExMessage.MessageType.Good) Or _
                       (pDisplayInformation = False And iMessage.MsgTy = BExMessage.MessageType.Info) Then
                     Else
-                        ' Cleared for each shown message, so the table holds only the cells of the
-                        ' most recently rendered row.
-                        pMessageDetail.Clear()
                         iCound += 1
 
                         ' Only messages with Y1 <= index < Y2 are written to cells. Y2 is
