@@ -22,7 +22,6 @@ Public Class BExItemMessageListProperties
            InitializeComponent()
 
            'Add any initialization after the InitializeComponent() call
-           Init()
        End Sub
 
        Dim pItem As BExExcelItem
