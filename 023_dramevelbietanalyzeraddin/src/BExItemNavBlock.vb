@@ -139,10 +139,10 @@ Public Class BExItemNavBlock
             Dim lRange As Object = Me.Range(Worksheet.Name, oRangeAddress)
             If pDisplayFilterTexts Then
                 If pDisplayIcons Then
-                    Me.Range(Worksheet.Name, oRangeAddress).Columns(0).AutoFit()
                     Me.Range(Worksheet.Name, oRangeAddress).Columns(1).AutoFit()
+                    Me.Range(Worksheet.Name, oRangeAddress).Columns(2).AutoFit()
                 Else
-                    Me.Range(Worksheet.Name, oRangeAddress).Columns(0).AutoFit()
+                    Me.Range(Worksheet.Name, oRangeAddress).Columns(1).AutoFit()
                 End If
             End If
             Me.Range(Worksheet.Name, oRangeAddress).Columns(2).wraptext = True
@@ -503,15 +503,14 @@ Public Class BExItemNavBlock
 
                         CopySelectionToParameter(mySelectorDialog, lParameter)
 
+                        ' Only the first selection's low external value is applied, and it is set on
+                        ' every target provider.
+                        Dim lChosenMember As String = lParameter.Item("FILTER_VALUE_LOW_EXT", 1)
+                        For Each lDataProvider As BExDataProvider In TargetDataProviders
+                            lDataProvider.Request.Dimensions.Item(lCommand).Filters.SetFilterValue(lChosenMember)
+                        Next
 
                     End If
-
-                    ' Only the first selection's low external value is applied, and it is set on
-                    ' every target provider.
-                    Dim lChosenMember As String = lParameter.Item("FILTER_VALUE_LOW_EXT", 1)
-                    For Each lDataProvider As BExDataProvider In TargetDataProviders
-                        lDataProvider.Request.Dimensions.Item(lCommand).Filters.SetFilterValue(lChosenMember)
-                    Next
 
 
                 Else
@@ -683,9 +682,11 @@ Public Class BExItemNavBlock
                 Application.Workbook.Name, CStr(iTargetRange.Parent.Name), CStr(iTargetRange.Address))
 
                 ' Exchange swaps the dimension under the drop target with the dragged one.
-                lTargetDimension.Request.Dimensions.Exchange(lTargetDimension.InfoObject, iDropSource.Dimension.InfoObject)
+                If Not lTargetDimension Is Nothing Then
+                    lTargetDimension.Request.Dimensions.Exchange(lTargetDimension.InfoObject, iDropSource.Dimension.InfoObject)
 
-                cHandled = True
+                    cHandled = True
+                End If
             Case Else
         End Select
         ' The frontend is refreshed only when a case above handled the drop.
@@ -873,6 +874,7 @@ Public Class BExItemNavBlock
         ' from an earlier layout.
         oInfoObjectLocation.Clear()
         pCellTypeAddress.Clear()
+        pAutofitAddress = ""
         Try
 
             pDimensionContent = New Hashtable()
@@ -950,7 +952,11 @@ Public Class BExItemNavBlock
                     ' When the lookup returns Nothing, the entry is skipped and does not advance
                     ' the per-row count.
                     lDimension = DataProvider.Request.Dimensions.Item(CType(pDisplayDimensions.Item(i), String))
-                    lColumnCounter = lColumnCounter + 1
+                    If (pCustomStyle = False) Then
+                        lColumnCounter = lColumnCounter + 1
+                    Else
+                        lColumnCounter = lColumnCounter + 2
+                    End If
 
                     If pDisplayStyle Then
                         If lLeftOffset = pNumOfDimsPerRow Then
@@ -1214,7 +1220,7 @@ Public Class BExItemNavBlock
 
         ' An empty value gives 0 dims per row, which RecordCount treats as one dimension per row.
         ' A non-numeric value makes CInt throw.
-        If iParameter.Item("NUMBER_OF_DIMS_PER_ROW", 0) <> "" Then
+        If pDisplayStyle AndAlso iParameter.Item("NUMBER_OF_DIMS_PER_ROW", 0) <> "" Then
             pNumOfDimsPerRow = CInt(iParameter.Item("NUMBER_OF_DIMS_PER_ROW", 0))
         Else
             pNumOfDimsPerRow = 0
@@ -1312,7 +1318,7 @@ Public Class BExItemNavBlock
         lKey.WorksheetName = Worksheet.Name
         lKey.Address = iAddress
         lKey.CellType = iCellType
-        If pCellTypeAddress.Contains(lKey) = False Then
+        If pCellTypeAddress.Contains(iAddress) = False Then
             pCellTypeAddress.Add(iAddress, lKey)
         End If
     End Sub
