@@ -280,9 +280,9 @@ Imports dramevel.bi.et.Communication
         Try
             If pDataProviderDisplay.DataProviderName IsNot Nothing Then
                 GetRequest()
+                pDisplayDimensionPool.Clear()
                 SetDimensionPool()
                 ltvSelectedDimensions.Items.Clear()
-                pDisplayDimensionPool.Clear()
             End If
         Catch ex As Exception
             BExXMessage.RaiseXMessage(ex)
@@ -570,7 +570,8 @@ Imports dramevel.bi.et.Communication
             ' pRequest is whatever GetRequest last set, and GetRequest runs only from the
             ' DataProviderChanged handler. Names that are not found in it are skipped rather than
             ' shown.
-            lDimension = pRequest.Dimensions(lHashList.Item(i))
+            lDimension = Nothing
+            If pRequest IsNot Nothing Then lDimension = pRequest.Dimensions(lHashList.Item(i))
             If Not lDimension Is Nothing Then
 
                 pDisplayDimensionPool.Add(lDimension)
