@@ -202,6 +202,7 @@ Public Class BExItemRadio
         Dim lValueAsList As IList = New ArrayList
         Dim lExcutelist As IList = New ArrayList
         Trace.WriteLine("onButtonClick BExItemButton")
+        If Not iRadioButtonName.StartsWith(Name + "_", StringComparison.Ordinal) Then Exit Sub
         ' Without server state, a logon is attempted first. If it still leaves no connection, the
         ' click is dropped.
         If Not Application.ServerStateExists Then
@@ -221,7 +222,7 @@ Public Class BExItemRadio
             Dim lFilterValue As api.BExParameter = New api.BExParameter
 
             ''''Strip from the ifgno 
-            iRadioButtonName = iRadioButtonName.Substring(iRadioButtonName.LastIndexOf("_") + 1)
+            iRadioButtonName = iRadioButtonName.Substring(Name.Length + 1)
             If iRadioButtonName = "HASH" Then
                 iRadioButtonName = "#"
             End If
