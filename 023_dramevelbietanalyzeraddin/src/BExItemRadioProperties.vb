@@ -303,7 +303,12 @@ Imports dramevel.bi.et.analyzer.api
         If Not pDataProviderDisplay.DataProviderName Is Nothing And Not pDataProviderDisplay.DataProviderName = "" Then
             Me.cbxDimension.Enabled = True
             Me.cbxDimension.Text = ""
-            Me.GetDimensions()
+            Try
+                Me.GetDimensions()
+            Catch ex As BExItemRadioProperties.Failed
+                Me.Close()
+                Exit Sub
+            End Try
             Me.cbxReadMode.Enabled = True
         Else
             Me.cbxDimension.Enabled = False
@@ -428,9 +433,9 @@ Imports dramevel.bi.et.analyzer.api
                     End If
                 End If
             Next
-
-            Me.SetToolTips()
         End If
+
+        Me.SetToolTips()
     End Sub
 
     Private Sub SetToolTips()
