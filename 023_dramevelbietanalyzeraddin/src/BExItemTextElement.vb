@@ -193,9 +193,11 @@ Public Class BExItemTextElement
             lTextRenderer.Value = iValue
             'BAE1081506 -->
             If pDisplayFormats Then
-                ' With formats off, no filter style is set here. Without captions Style stays
-                ' Nothing, so the cell gets no style later and keeps its current one.
                 lTextRenderer.Style = cFilterStyle
+            Else
+                ' With formats off, Style is set to Nothing here, so the cell gets no style later
+                ' and keeps its current one.
+                lTextRenderer.Style = Nothing
             End If
             '<-- BAE1081506
             cList.Add(lTextRenderer, lTextRenderer)
