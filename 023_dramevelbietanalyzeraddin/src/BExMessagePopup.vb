@@ -117,7 +117,7 @@ Imports dramevel.bi.et.common
 
     Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
         Me.Cursor = Cursors.WaitCursor
-        If Not ListView1.SelectedItems(0) Is Nothing Then
+        If ListView1.SelectedItems.Count > 0 Then
 
             Dim lBExMessage As BExMessage = DirectCast(ListView1.SelectedItems(0).Tag, BExMessage)
 
@@ -128,8 +128,8 @@ Imports dramevel.bi.et.common
             Else
                 ShowShortText(lBExMessage)
             End If
-            Me.Cursor = Cursors.Default
         End If
+        Me.Cursor = Cursors.Default
     End Sub
 
     Private Sub ShowShortText(ByVal iMessage As BExMessage)

@@ -127,7 +127,7 @@ Imports dramevel.bi.et.messagehandler
   End Sub
 
   Private Sub ListView1_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListView1.DoubleClick
-    If Not Me.ListView1.SelectedItems(0) Is Nothing Then
+    If Me.ListView1.SelectedItems.Count > 0 Then
       Dim lShortText As String
       Dim lMessage As BExMessage = CType(Me.ListView1.SelectedItems(0).Tag, BExMessage)
       lShortText = GetLongText(lMessage)

@@ -60,7 +60,7 @@ Namespace BExMsg
             Try
                 ' Only one row can be selected (MultiSelect is off), so index 0 is the row that
                 ' was double-clicked.
-                If ListView1.SelectedItems(0) Is Nothing = False Then
+                If ListView1.SelectedItems.Count > 0 Then
                     ' The Tag was set to the message object in SetMessages.
                     lMessage = CType(ListView1.SelectedItems(0).Tag, IBExMessage)
                     lHelpFile = CreateHelpFile(lMessage)
