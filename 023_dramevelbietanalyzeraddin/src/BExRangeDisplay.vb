@@ -57,8 +57,8 @@ Partial Public Class BExRangeDisplay
         End Set
     End Property
     Private Sub tbxRange_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbxRange.TextChanged
-        Dim italicfont As New Font(New FontFamily("Microsoft Sans Serif"), 8, FontStyle.Italic)
-        Dim normalfont As New Font(New FontFamily("Microsoft Sans Serif"), 8, FontStyle.Regular)
+        Static italicfont As New Font(New FontFamily("Microsoft Sans Serif"), 8, FontStyle.Italic)
+        Static normalfont As New Font(New FontFamily("Microsoft Sans Serif"), 8, FontStyle.Regular)
         Dim oRange As Object
         Try
             ' Without both names no check runs, so the font, tooltip and event stay as they were.
