@@ -95,6 +95,7 @@ Imports dramevel.bi.et.common
         Dim i As Integer
         Dim lFileName As String = ""
         Dim lVisibleReset As Boolean
+        Dim lHidden As New ArrayList
         pShapeName = "BEx" & BExGUID.GetGuid25
         Try
             lBook = iParent.Application.Workbook
@@ -112,10 +113,11 @@ Imports dramevel.bi.et.common
             lFileName = BExConnect.Temp & "\" & iFileName
             Dim windowCount As Integer = lBook.windows.count
             ' Excel window collections are 1-based. Any hidden window is shown for the insert, and
-            ' the windows are set hidden again after it.
+            ' those windows are set hidden again after it.
             For i = 1 To windowCount
                 If lBook.windows(i).Visible = False Then
                     lVisibleReset = True
+                    lHidden.Add(i)
                     lBook.windows(i).Visible = True
                 End If
             Next
@@ -130,9 +132,9 @@ Imports dramevel.bi.et.common
             lShape.ControlFormat.PrintObject = iPrintObject
             lShape.Name = Me.pShapeName
             lShape.OnAction = iOnAction
-            lShape.Placement = BExShapePlacement.Move
+            lShape.Placement = iPlacement
             If iUrl <> "" Then
-                iSheet.Hyperlinks.Add(Anchor:=lShape, Address:=iUrl)
+                iSheet.Hyperlinks.Add(Anchor:=lShape, Address:=iUrl, ScreenTip:=iScreenTip)
             End If
             Call BExConnect.InsertShape(lShape)
             ' Add throws on a duplicate key. The GUID-based name keeps the key unique within the
@@ -140,11 +142,14 @@ Imports dramevel.bi.et.common
             psShapes.add(
                 pShapeName & "!" & pWorkbookName, Me)
             If lVisibleReset Then
-                For i = 1 To lBook.windows.count
+                For Each i In lHidden
                     lBook.windows(i).Visible = False
                 Next
             End If
         Catch ex As Exception
+            For Each i In lHidden
+                lBook.windows(i).Visible = False
+            Next
             Trace.WriteLine("BExShape.New1: Unable to create Shape: " & ex.Message)
             Trace.WriteLine("BExShape.New1: Unable to create Shape: Filename is " & lFileName)
             Throw ex
@@ -191,18 +196,18 @@ Imports dramevel.bi.et.common
         Dim lShape As BExShape
         Try
             ' The pool is keyed by the id (the file name for file-created shapes). The last freed
-            ' shape is taken first, and a reused shape stays on its old sheet and position, so
-            ' iSheet is ignored in that case.
+            ' shape is taken first if it is on iSheet, and a reused shape keeps its old position.
             Dim lArrayList As ArrayList = psNotUsedShapes(iFileName)
             If Not lArrayList Is Nothing AndAlso lArrayList.Count >= 1 Then
                 lShape = lArrayList.Item(lArrayList.Count - 1)
                 Try
-                    ' A pooled shape is reused only while its Excel shape can still be found.
-                    ' Otherwise a new picture is inserted and the stale entry is left in the list.
-                    If Not lShape.ControlFormat Is Nothing Then
+                    ' A pooled shape is reused only while its Excel shape can still be found on iSheet.
+                    ' Otherwise a new picture is inserted and the entry is left in the list.
+                    If Not lShape.ControlFormat Is Nothing AndAlso lShape.Control.Parent.Name = iSheet.Name AndAlso lShape.pWorkbookName = iSheet.Parent.Name Then
                         lArrayList.RemoveAt(lArrayList.Count - 1)
                         lShape.pCommand = iCommand
                         lShape.OnAction = iOnAction
+                        lShape.Control.OnAction = iOnAction
                         lShape.pParent = iParent
                         If iUrl <> "" Then
                             lShape.Control.Hyperlink.Address = iUrl
