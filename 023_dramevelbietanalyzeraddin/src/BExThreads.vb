@@ -180,7 +180,7 @@ Friend NotInheritable Class BExThreads
 
     ''' <summary>
     ''' Entry point of every backend thread. A workbook closed during execution (DeleteMe) is
-    ''' only traced. Every other exception leaves the thread unhandled.
+    ''' only traced. Every other exception, except a thread abort, is raised as a message.
     ''' </summary>
     Friend Class DefaultExecuter
 
@@ -197,6 +197,10 @@ Friend NotInheritable Class BExThreads
                 pExecuter.Execute()
             Catch ex1 As dramevel.bi.et.analyzer.api.BExApplication.DeleteMe
                 Trace.WriteLine("BExThreads.DefaultExecuter.Execute: Workbook was closed during execution!")
+            Catch ex2 As ThreadAbortException
+                Throw
+            Catch ex3 As Exception
+                BExXMessage.RaiseXMessage(ex3)
             End Try
         End Sub
 
@@ -229,7 +233,7 @@ Friend NotInheritable Class BExThreads
 
     ''' <summary>
     ''' Protection is lifted for the delete and the toolbar adjustment. If either throws,
-    ''' Protect is not reached and the error is raised instead.
+    ''' the error is raised and Protect still runs.
     ''' </summary>
     Friend Class ProcessDeleteExecuter
         Inherits BExExecuter
@@ -248,10 +252,11 @@ Friend NotInheritable Class BExThreads
                     .Unprotect(False)
                     pItem.Application.Items.Delete(pItem.Name)
                     BExMenu.AdjustToolbars(False)
-                    .Protect(False, False, False)
                 End With
             Catch e As Exception
                 BExXMessage.RaiseXMessage(e)
+            Finally
+                pItem.Application.Protect(False, False, False)
             End Try
         End Sub
     End Class
@@ -787,9 +792,9 @@ Friend NotInheritable Class BExThreads
             Catch ex As dramevel.bi.et.analyzer.api.BExApplication.BExConnectionLostException
                 Trace.WriteLine("BexThreads-> Execute: Lost the connection")
                 ' The nested executers catch a lost connection themselves. Only one raised by
-                ' the update or render just above arrives here. On a backend thread,
-                ' DefaultExecuter does not catch it.
-                Throw ex
+                ' the update or render just above arrives here, and it is shown in the server
+                ' error box.
+                BExTools.ShowServerErrorBox(ex)
 
             Catch e2 As Exception
                 BExXMessage.RaiseXMessage(e2)
@@ -892,8 +897,8 @@ Friend NotInheritable Class BExThreads
 
 
     ''' <summary>
-    ''' Has no exception handling. On a backend thread, any exception escapes DefaultExecuter
-    ''' unless it is DeleteMe. The same holds for the parameter-sub and toggle executers.
+    ''' Has no exception handling. On a backend thread, DefaultExecuter raises any exception
+    ''' other than DeleteMe as a message. The same holds for the parameter-sub and toggle executers.
     ''' </summary>
     Friend Class ProcessJumpExecuter
         Inherits BExExecuter
@@ -1506,7 +1511,7 @@ Friend NotInheritable Class BExThreads
 
         Public Overrides Sub Execute()
             Try
-                pDimension.Sort(pSortType, pSortDirection, "")
+                pDimension.Sort(pSortType, pSortDirection, pObjectName)
                 pDimension.Request.DataProvider.Application.FrontendUpdate(False, False)
             Catch ex As Exception
                 BExXMessage.RaiseXMessage(ex)
@@ -1824,11 +1829,10 @@ Friend NotInheritable Class BExThreads
                 lApplication = BExExcelApplication.BExApplication(BExConnect.ActiveWorkbookName)
                 If lApplication Is Nothing Then
                     BExXMessage.RaiseXMessage(New Exception("Application is nothing"))
-                End If
                 ' Only the messages of the active workbook's application are checked. A lost
                 ' connection reported through AddFrontEndMessage by the executers therefore
                 ' surfaces here, after the action has ended.
-                If lApplication.Messages.Count > 0 Then
+                ElseIf lApplication.Messages.Count > 0 Then
                     If BExUserSettings.DisplayMessagesAutomatically Then
                         BExConnect.SetStatusBar(BExAddInTexts.Ready)
                         ' use message form interface...
@@ -1882,14 +1886,15 @@ Friend NotInheritable Class BExThreads
         If lInvoke Then
             Try
                 ' 2 and -4143 are the Excel XlMousePointer values xlWait and xlDefault. The
-                ' cursor goes back to the default only when Execute returns normally.
+                ' cursor goes back to the default however Execute ends.
                 BExConnect.ExcelApplication.Cursor = 2
                 iExecuter.Execute()
-                BExConnect.ExcelApplication.Cursor = -4143
             Catch ex1 As dramevel.bi.et.analyzer.api.BExApplication.DeleteMe
                 ' DeleteMe signals that the workbook was closed during execution. It is the
                 ' only exception caught here, so any other exception reaches the caller.
                 Trace.WriteLine("BExThreads.Execute1: " & ex1.Message)
+            Finally
+                BExConnect.ExcelApplication.Cursor = -4143
             End Try
 
             ' otherwise execute the function last called...
