@@ -130,19 +130,22 @@ Friend NotInheritable Class BExTools
 
         api.BExApplication.SendProcessDialogStartEvent("QUERY_DESIGNER")
         BExConnect.ExcelApplication.Cursor = 2 'XlMousePointer.xlWait
-        If lQueryDesigner.Run Then
-            lQueryName = lQueryDesigner.QueryName
-            lInfoCubeName = lQueryDesigner.InfoProviderName
-            ' An empty query name after a successful run is treated as a deletion; the old name is
-            ' passed on both paths so listeners can find what referred to it.
-            If lQueryName <> "" Then
-                BExExcelApplication.QueryDefChanged(lQueryName, lOldQueryName, lInfoCubeName)
-            Else
-                BExExcelApplication.QueryDeleted(lQueryName, lOldQueryName, lInfoCubeName)
+        Try
+            If lQueryDesigner.Run Then
+                lQueryName = lQueryDesigner.QueryName
+                lInfoCubeName = lQueryDesigner.InfoProviderName
+                ' An empty query name after a successful run is treated as a deletion; the old name is
+                ' passed on both paths so listeners can find what referred to it.
+                If lQueryName <> "" Then
+                    BExExcelApplication.QueryDefChanged(lQueryName, lOldQueryName, lInfoCubeName)
+                Else
+                    BExExcelApplication.QueryDeleted(lQueryName, lOldQueryName, lInfoCubeName)
+                End If
             End If
-        End If
-        api.BExApplication.SendProcessDialogEndEvent()
-        BExConnect.ExcelApplication.Cursor = -4143 ' Microsoft.Office.Interop.Excel.Constants.xlDefault
+        Finally
+            api.BExApplication.SendProcessDialogEndEvent()
+            BExConnect.ExcelApplication.Cursor = -4143 ' Microsoft.Office.Interop.Excel.Constants.xlDefault
+        End Try
     End Sub
 
     Friend Shared Sub StartQueryDesigner()
