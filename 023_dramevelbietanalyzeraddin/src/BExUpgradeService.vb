@@ -94,6 +94,7 @@ Public Class BExUpgradeService
         ' Each non-empty cell in column 3 is one query; the first empty cell ends the list. Column
         ' 6 holds the query id used to match range names.
         Do While CStr(lRepositorysheets.cells(lCurrentRow, 3).value) <> ""
+            lOneDataProvider = New BExDeSer_DataProvider()
             lQueryText = lRepositorysheets.cells(lCurrentRow, 6).value
 
             Trace.WriteLine("Upgrade Query - " & lQueryText & " : " & "Begin...")
@@ -389,6 +390,7 @@ Public Class BExUpgradeService
 
                                     'Loop through the filters sheet and find the row matching this condition ID
                                     'if it is not 0 then create an exception, else create a condition
+                                    lStartRowIdx = 0
 
                                     Do While CStr(lFilterSheet.cells(4 + lStartRowIdx, psConOffset).value) <> ""
                                         If (CStr(lFilterSheet.cells(4 + lStartRowIdx, psConOffset).value) = lPrefix) Then
@@ -979,7 +981,7 @@ Public Class BExUpgradeService
                 lOneFac.HIENM = iRepositorySheet.cells(4 + lArrayIndex, 228).value
                 lOneFac.HIENMFLAG = iRepositorySheet.cells(4 + lArrayIndex, 229).value
                 lOneFac.HIETXTLG = iRepositorySheet.cells(4 + lArrayIndex, 230).value
-                lOneFac.VERSIONFLAG = iRepositorySheet.cells(4 + lArrayIndex, 231).value
+                lOneFac.VERSION = iRepositorySheet.cells(4 + lArrayIndex, 231).value
                 lOneFac.VERSIONFLAG = iRepositorySheet.cells(4 + lArrayIndex, psProperties).value
                 lOneFac.DATETO = iRepositorySheet.cells(4 + lArrayIndex, 233).value
                 lOneFac.DATETOFLAG = iRepositorySheet.cells(4 + lArrayIndex, 234).value
@@ -1075,8 +1077,7 @@ Public Class BExUpgradeService
                 For Each lShapeObject In lSheet.Shapes
                     ' InStr returning 1 means the name starts with "SAPBEXq", ignoring case.
                     If InStr(lShapeObject.name, "SAPBEXq", CompareMethod.Text) = 1 Then
-                        lSheet.Shapes(CStr(lShapeObject.Name)).Select()
-                        iWorkbook.Application.Selection.Delete()
+                        lSheet.Shapes(CStr(lShapeObject.Name)).Delete()
                     End If
                 Next
             Next
@@ -1193,7 +1194,7 @@ Public Class BExUpgradeService
 
     ''' <summary>
     ''' Repoints macro references from "sapbex.xla!" to "BExAnalyzer.xla!" in every VBA component.
-    ''' It returns True when a module without such references uses SAPBEXonRefresh.
+    ''' It returns True when any module uses SAPBEXonRefresh.
     ''' </summary>
     Private Shared Function AdaptWorkbookAPIs(ByVal iWorkbook As Object) As Boolean
         Dim lModule As Object
@@ -1207,10 +1208,12 @@ Public Class BExUpgradeService
                 Try
                     Dim lCurrentLine As Long
                     Dim lName As String
-                    ' Find with start 1,1 and end -1,-1 searches the whole module. The
-                    ' refresh-exit check in the Else branch runs only for modules that contain no
-                    ' "sapbex.xla!" reference.
+                    ' Find with start 1,1 and end -1,-1 searches the whole module. Modules that
+                    ' contain "sapbex.xla!" references are also checked for the refresh exit.
                     If lModule.CodeModule.Find("sapbex.xla!", 1, 1, -1, -1) Then
+                        If lModule.CodeModule.Find("SAPBEXonRefresh", 1, 1, -1, -1) Then
+                            lRefreshExitExists = True
+                        End If
 
                         lCurrentLine = lModule.CodeModule.CountOfLines()
 
