@@ -266,15 +266,6 @@ Public Class BExUserSettings
             Return
         End If
 
-        ' Drops the oldest entry only when the count equals the limit exactly. A history
-        ' already longer than the limit, for example after the limit was lowered, is not
-        ' trimmed.
-        If psQueryHistory.Count = MaximumHistoryEntries Then
-            ' This runs before the duplicate check below, so re-adding an entry already
-            ' present still shortens a full history by one.
-            psQueryHistory.Dequeue()
-        End If
-
         Dim lQueryDescription As QueryDescription
         Select Case iObjectDescription.ObjType
             Case dramevel.bi.et.common.BExObjects.BExObjectType.Query
@@ -311,6 +302,11 @@ Public Class BExUserSettings
         End If
 
         If Not psQueryHistory.Contains(lQueryDescription) Then
+            ' Drops the oldest entries until there is room, so a history already longer
+            ' than the limit, for example after the limit was lowered, is trimmed too.
+            While psQueryHistory.Count >= MaximumHistoryEntries
+                psQueryHistory.Dequeue()
+            End While
             psQueryHistory.Enqueue(lQueryDescription)
         End If
     End Sub
@@ -409,6 +405,7 @@ Public Class BExUserSettings
             BExXMessage.RaiseXMessage(lEx)
         Finally
             lFileStream.Close()
+            psUserSettings.DisplayMessagesAutomatically = Not psUserSettings.DisplayMessagesAutomatically 'Turn back
         End Try
     End Sub
 End Class
