@@ -455,7 +455,7 @@ Public Class BExWBProperties
         Dim myTable As DataTable = New DataTable()
         myTable.Columns.Add("Name")
         myTable.Columns.Add("Text")
-        myTable.Columns("Name").DataType = GetType(BExApplication.BExStatisticHandleType)
+        myTable.Columns("Name").DataType = GetType(BExApplication.BExTransferMode)
         myTable.Columns("Text").DataType = GetType(String)
         Dim myRow As DataRow = myTable.NewRow()
         myRow("Name") = BExApplication.BExTransferMode.TransferBeforeNavigation
@@ -474,8 +474,8 @@ Public Class BExWBProperties
         cmbTransferMode.DisplayMember = "Text"
         cmbTransferMode.ValueMember = "Name"
         ' Selecting by value picks the row whose Name equals the workbook's current transfer
-        ' mode.
-        cmbTransferMode.SelectedValue = pApplication.Properties.TransferMode
+        ' mode. The column holds its values as Integer, so the mode is given as one.
+        cmbTransferMode.SelectedValue = CInt(pApplication.Properties.TransferMode)
     End Sub
 
     Protected Sub InitializeSettings()
