@@ -18,9 +18,9 @@ Friend NotInheritable Class BExWinAPI
 		<MarshalAs(UnmanagedType.U4)> Dim dwHoverTime As Int32
 	End Structure
 
-	Friend Declare Function GetWindow32 Lib "USER32" Alias "GetWindow" (ByVal hWnd As IntPtr, ByVal wCmd As Int64) As IntPtr
+	Friend Declare Function GetWindow32 Lib "USER32" Alias "GetWindow" (ByVal hWnd As IntPtr, ByVal wCmd As Int32) As IntPtr
 
-	Friend Declare Function GetClassName32 Lib "USER32" Alias "GetClassNameA" (ByVal hWnd As IntPtr, ByVal lpClassName As String, ByVal nmaxCount As Int64) As Int64
+	Friend Declare Function GetClassName32 Lib "USER32" Alias "GetClassNameA" (ByVal hWnd As IntPtr, ByVal lpClassName As String, ByVal nmaxCount As Int32) As Int32
 
 	Friend Declare Function CallWindowProc Lib "USER32" Alias "CallWindowProcA" (ByVal lpPrevWndFunc As Int32, ByVal hWnd As Int32, ByVal Msg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
 
@@ -34,7 +34,7 @@ Friend NotInheritable Class BExWinAPI
 	Friend Shared Function FindWindowEx(ByVal hwndParent As Int32, ByVal hwndChildAfter As Int32, ByVal lpszClass As String, ByVal lpszWindow As String) As Int32
 	End Function
 
-	Friend Declare Function GetCursorPos Lib "user32" (ByVal lpPoint As Point) As Int32
+	Friend Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As Point) As Int32
 
 	<DllImport("user32.dll", EntryPoint:="LoadCursorFromFile")> _
 	Friend Shared Function LoadCursorFromFile(ByVal iFileName As String) As Integer
