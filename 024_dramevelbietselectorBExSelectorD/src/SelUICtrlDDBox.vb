@@ -360,7 +360,7 @@ Partial Public Class SelUICtrlDDBox
 		Else
 			tGetMetaDataProvider = SelUIUtil.DefaultValueSource()
 		End If
-		If pContext.ValueSource.Values Is Nothing Then
+		If tGetMetaDataProvider.Values Is Nothing Then
 			tGetMetaDataProvider.LoadValues(pContext.SelectionObject, pContext.SelectionObject.SelectionConditions, pContext.SelectionObject.Attributes, False)
 		End If
 		FillDropDownEntries(tGetMetaDataProvider.Values)
@@ -525,6 +525,7 @@ Partial Public Class SelUICtrlDDBox
 			pContext.Selections = pValues
 			If CType(pContext.SelectionObject, api.ISelAttribute).AllowValueHelp Then
 				cbxValueHelp.Text = GetDisplayText(pContext.Selections)
+				pValidationRequired = False
 			Else
 				edtValueString.Text = GetDisplayText(pContext.Selections)
 			End If
