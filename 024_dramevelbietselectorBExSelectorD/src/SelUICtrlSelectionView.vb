@@ -288,20 +288,18 @@ Friend Class SelUICtrlSelectionView
                         newIndex = mTree.Nodes.IndexOf(destinationNode)
                         oldIndex = mTree.Nodes.IndexOf(sourceNode)
 
-                        ' Moving down counts one position fewer than the index gap. From index 1
-                        ' dropped below index 4 this reports Down by 2, and a drop directly below
-                        ' the next node reports 0.
+                        ' Moving down counts the full index gap. From index 1 dropped below index
+                        ' 4 this reports Down by 3, and a drop directly below the next node
+                        ' reports 1.
                         If newIndex > oldIndex Then
                             noOfPositions = newIndex - oldIndex
                             moveDirection = SelUIItemMove.Down
-
-                            noOfPositions -= 1
                         End If
 
-                        ' Moving up counts the full gap. From index 5 dropped below index 2 this
-                        ' reports Up by 3.
+                        ' Moving up counts one position fewer than the gap. From index 5 dropped
+                        ' below index 2 this reports Up by 2.
                         If oldIndex > newIndex Then
-                            noOfPositions = oldIndex - newIndex
+                            noOfPositions = oldIndex - newIndex - 1
                             moveDirection = SelUIItemMove.Up
                         End If
 
@@ -438,7 +436,7 @@ Friend Class SelUICtrlSelectionView
         ' A drop is refused when there is no target, or when the target is the source's parent or
         ' the source itself.
         If ((iDestinationNode Is Nothing) OrElse _
-            (iDestinationNode Is iSourceNode.Parent) OrElse _
+            (iSourceNode IsNot Nothing AndAlso iDestinationNode Is iSourceNode.Parent) OrElse _
             (iDestinationNode Is iSourceNode)) Then
 
             Return False
