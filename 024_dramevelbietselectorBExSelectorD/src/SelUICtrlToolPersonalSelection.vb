@@ -223,6 +223,8 @@ Friend Class SelUICtrlToolPersonalSelection
     End Sub
 
     Private Sub DisplayPersonalSelection()
+        ' A first load that finds nothing is left to OnNoPersonalValuesLoaded, which comes after it.
+        If Not pNodes Is Nothing AndAlso pNodes.Count > 0 Then pInitialLoad = False
         mView.DisplayNodes(pNodes, pAppendNodes)
     End Sub
 
