@@ -114,8 +114,9 @@ Partial Friend Class SelUICtrlToolSingleValues
         ' This runs once per InitFromController, which sets pInitialLoad. If the first completed
         ' load holds 1000 or more rows and the characteristic allows restrictions, search is
         ' toggled. pValues is whichever row list was stored last.
-        If pInitialLoad AndAlso Not pValues Is Nothing AndAlso pValues.Count >= 1000 AndAlso Controller.Characteristic.AllowRestrictions Then
-            pInitialLoad = False
+        Dim lToggle As Boolean = pInitialLoad AndAlso Not pValues Is Nothing AndAlso pValues.Count >= 1000 AndAlso Controller.Characteristic.AllowRestrictions
+        pInitialLoad = False
+        If lToggle Then
             ' Control.Invoke calls an EventHandler with the control as sender and EventArgs.Empty,
             ' which matches the signature of OnLoadingValuesFinished.
             Invoke(New EventHandler(AddressOf OnLoadingValuesFinished))
