@@ -243,6 +243,7 @@ Partial Friend Class SelUICtrlTreeView
 
     Private Sub SetNodeDisplayText(ByVal pNode As TreeNodeAdv, ByVal pRecursive As Boolean)
         ' change all dimension display texts
+        If IsDummyNode(pNode) Then Exit Sub
         Dim iNewNode As TreeNodeAdv
         Dim iTagNode As SelUITreeNode = pNode.Tag
         pNode.Text = SelUIGlobal.DisplayText(iTagNode.Value.Key, iTagNode.Value.Text, mDisplayMode)
