@@ -184,7 +184,7 @@ Friend Class SelUIDialogController
         If vValueSource.History Is Nothing Then
             vValueSource.LoadHistory(mContext.SelectionObject, SelUIUtil.GetFilterConditions(SelUIToolType.History, mContext))
         End If
-        For Each vItem In mSelection
+        For Each vItem In pSelection
             vFullValue = vItem.Tag
             vPersValue = SELConvert.ToPersonalValue(vFullValue, Context.SelectionObject.IsCompoundCharacteristic)
             ' An entry with the same key is removed and added again, so the stored value is
@@ -319,6 +319,7 @@ Friend Class SelUIDialogController
         If vDlgResult = Windows.Forms.DialogResult.OK Then
             iSelValue.ShiftLow = CStr(vFormOffset.OffsetValue)
         End If
+        vFormOffset.Dispose()
     End Sub
 
     Private Sub SelectHighOffSet(ByVal iSelValue As ISelFullSelectedValue)
@@ -331,6 +332,7 @@ Friend Class SelUIDialogController
         If vDlgResult = Windows.Forms.DialogResult.OK Then
             iSelValue.ShiftHigh = CStr(vFormOffset.OffsetValue)
         End If
+        vFormOffset.Dispose()
     End Sub
 
     Function GetFavoritesList() As SelUIKeyTextValueList
