@@ -67,23 +67,30 @@ Public Class SelUIDialog
     End Property
 
     ' init
+    Private Shared ReadOnly mHandlerLock As New Object
+    Private Shared mHandlersAdded As Boolean = False
     Public Sub New()
-        ' Both events are process-wide, so every instance adds its own handlers.
-        AddHandler System.AppDomain.CurrentDomain.UnhandledException, AddressOf OnAppDomainUnhandledException
-        AddHandler Application.ThreadException, AddressOf OnGuiUnhandledException
+        ' Both events are process-wide, so the handlers are added once per process.
+        SyncLock mHandlerLock
+            If Not mHandlersAdded Then
+                AddHandler System.AppDomain.CurrentDomain.UnhandledException, AddressOf OnAppDomainUnhandledException
+                AddHandler Application.ThreadException, AddressOf OnGuiUnhandledException
+                mHandlersAdded = True
+            End If
+        End SyncLock
     End Sub
     ' Handlers for unhandled Exceptions 
-    Private Sub OnGuiUnhandledException(ByVal iSender As Object, _
+    Private Shared Sub OnGuiUnhandledException(ByVal iSender As Object, _
     ByVal iEventArgs As ThreadExceptionEventArgs)
         HandleUnhandledException(iEventArgs.Exception)
     End Sub
-    Private Sub HandleUnhandledException(ByVal iException As Exception)
+    Private Shared Sub HandleUnhandledException(ByVal iException As Exception)
         ' The stack trace is logged before rethrowing, because Throw with the variable starts
         ' a new trace.
         SELErrorHandler.LogError("SElUIDialog", "HandleUnhandledException", iException.StackTrace)
         Throw iException
     End Sub
-    Private Sub OnAppDomainUnhandledException(ByVal iSender As Object, _
+    Private Shared Sub OnAppDomainUnhandledException(ByVal iSender As Object, _
     ByVal iEventArgs As UnhandledExceptionEventArgs)
         HandleUnhandledException(CType(iEventArgs.ExceptionObject, Exception))
     End Sub
