@@ -495,6 +495,7 @@ Public Class SelUIFormSettingsDialog
         cmbReadMode.Items.Add(lReadMode)
 
         If pContext.SelectionObject.AllowedReadModes Is Nothing OrElse pContext.SelectionObject.AllowedReadModes.Length < 1 Then
+            cmbReadMode.SelectedIndex = 0
             Return
         End If
 
