@@ -46,6 +46,8 @@ Public Class SelUIFormVariableOffset
       .btnOK.Text = SELTexts.Ok
       .lblVarNameValue.Text = pVarName
       .lblVarDescriptionValue.Text = pVarDescription
+      .nudOffSetValue.Maximum = Integer.MaxValue
+      .nudOffSetValue.Minimum = Integer.MinValue
       .nudOffSetValue.Value = pVarOffset
       .ttVarOffset.SetToolTip(btnOK, SELTexts.OkToolTip)
       .ttVarOffset.SetToolTip(btnCancel, SELTexts.CancelToolTip)
