@@ -27,9 +27,11 @@ Friend Class SelUIHierarchySelectorContext
     ' Functions
     Public Function IsEqual(ByVal pOther As SelUIHierarchySelectorContext) As Boolean
         With pOther
-            ' Only the same instance counts as equal, and the hierarchies' contents are not
-            ' compared. Nothing gives False.
-            If Not pOther Is Me Then Return False
+            ' Equal when built from the same hierarchies and the same variable-selection flag;
+            ' the hierarchies' contents are not compared. Nothing gives False.
+            If pOther Is Nothing Then Return False
+            If Not .mHierarchies Is mHierarchies Then Return False
+            If .mAllowVariableSelection <> mAllowVariableSelection Then Return False
 
             Return True
         End With
