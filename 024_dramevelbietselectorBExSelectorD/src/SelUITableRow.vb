@@ -63,7 +63,7 @@ Friend Class SelUITableRow
             End If
 
             ' An empty low text makes SelUIKeyTextValue show the quoted key instead.
-            mValue = New SelUIKeyTextValue(SelUIUtil.ToTechnicalName(CType(pSelectionRow, ISelSelectedValue).ValueHighExt, pSelectionRow.ValueLowExtNC, iInfoObject.UseConcatenatedValue, iInfoObject.IsCompoundCharacteristic), _
+            mValue = New SelUIKeyTextValue(SelUIUtil.ToTechnicalName(CType(pSelectionRow, ISelSelectedValue).ValueLowExt, pSelectionRow.ValueLowExtNC, iInfoObject.UseConcatenatedValue, iInfoObject.IsCompoundCharacteristic), _
                 CType(pSelectionRow, ISelSelectedValue).ValueLowText)
             mAttributeValues = New SelUIKeyTextValueList
             mTag = pSelectionRow
