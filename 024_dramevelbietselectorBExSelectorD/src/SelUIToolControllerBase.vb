@@ -226,11 +226,16 @@ Friend MustInherit Class SelUIToolControllerBase
         Public Sub Execute() Implements ISelThreadExecutable.Execute
             ' Runs on the fetch thread. Handlers of these events must marshal to the UI thread
             ' before they touch controls.
-            pController.OnThreadStarted()
-            Dim lReadParams As SelUIDataReadParams = _
-                pController.GetDataReadParamsForCurrentState()
-            ' If reading throws, OnThreadFinished is not reached.
-            pController.GetDataAndNotifyUIIfNeeded(lReadParams)
+            Try
+                pController.OnThreadStarted()
+                Dim lReadParams As SelUIDataReadParams = _
+                    pController.GetDataReadParamsForCurrentState()
+                ' If reading throws, the error is logged and OnThreadFinished is still raised. An
+                ' abort (DisposeAll on close) rethrows at the end of Catch and raises nothing.
+                pController.GetDataAndNotifyUIIfNeeded(lReadParams)
+            Catch ex As Exception
+                SELErrorHandler.LogError("SelUIToolControllerBase", "Execute", ex.ToString())
+            End Try
             pController.OnThreadFinished()
         End Sub
     End Class
