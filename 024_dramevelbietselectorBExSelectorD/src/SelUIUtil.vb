@@ -670,7 +670,6 @@ Public Class SelUIUtil
 					Else
 						lOneCond.ValueFlag = SELTPersValFlag.Texts
 					End If
-					lOneCond.ValueFlag = SELTPersValFlag.Texts
 					If iMultiplicity = SELTMultiplicity.One Then
 						lOneCond.ParameterSelection = SELTParameterSelection.Arithmetic
 					End If
