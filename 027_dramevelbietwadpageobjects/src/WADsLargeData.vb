@@ -292,7 +292,7 @@ Public Class WADsLargeData
 
     Public Overloads Shared Sub setLargeParameterValue(ByVal iNode As XmlElement, ByVal iValue As String)
         'I am ripping accross layers here.... BExLargeData...
-        Dim key As String = Add(iNode.FirstChild.OuterXml)
+        Dim key As String = Add(iValue)
         iNode.SetAttribute("value", getHTMLKey(key))
         If iNode.FirstChild IsNot Nothing Then
             iNode.FirstChild.RemoveAll()
@@ -311,6 +311,7 @@ Public Class WADsLargeData
             CType(iParam.OwnerDocument, common.BExXMLServices.BExXMLDoc).MassUpdateInProgress = True
         End If
 
+        Try
         Dim lTopNode As XmlElement = bi.et.wad.WADServices.WADsBIXDoc.FakeInsertNSP(iStr, iPrefix, iNSURI)
 
         'delete value attribute 
@@ -332,9 +333,11 @@ Public Class WADsLargeData
         ' leaving only a key in the value attribute.
         extractLargeDataOnNode(iParam)
 
+        Finally
         If TypeOf iParam.OwnerDocument Is common.BExXMLServices.BExXMLDoc Then
             CType(iParam.OwnerDocument, common.BExXMLServices.BExXMLDoc).MassUpdateInProgress = lOldMassUpdate
         End If
+        End Try
     End Sub
 
     Public Overloads Shared Function getParamValueXMLContent(ByVal iParam As XmlElement, ByVal iNSURI As String) As String
@@ -375,7 +378,7 @@ Public Class WADsLargeData
                 Return CStr(sLargeData(lKey))
             End If
         Else
-            If iNode.FirstChild Is Nothing Then
+            If iNode.FirstChild IsNot Nothing Then
                 Return iNode.InnerXml
             End If
         End If
