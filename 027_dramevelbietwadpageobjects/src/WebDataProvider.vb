@@ -243,12 +243,12 @@ Public Class WebDataProvider
     End Property
 
     ''' <summary>
-    ''' Unlike GetTechnicalName, the path matches on iType alone. It returns the text attribute of
-    ''' the first child param under that state, whatever object that child names.
+    ''' Like GetTechnicalName, the path matches on iType and iObject. It returns the text attribute of
+    ''' the child param named iObject under that state.
     ''' </summary>
     Private Function GetText(ByVal iType As String, ByVal iObject As String)
         Try
-            Dim vObj As Object = WADNS.GetXPATHValueorDBNull(opNode, "bi:param[@name='" + iType + "']/bi:param/@text")
+            Dim vObj As Object = WADNS.GetXPATHValueorDBNull(opNode, "bi:param[@name='" + iType + "' and @value='" + iObject + "']/bi:param[@name='" + iObject + "']/@text")
             If vObj Is DBNull.Value Then Return ""
             Return CType(vObj, String)
         Catch ex As Exception
