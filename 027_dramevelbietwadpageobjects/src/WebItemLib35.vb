@@ -190,7 +190,7 @@ Public Class WebItemLib35
     Public Function ObtainRepresentationAT(ByVal iTrue As Boolean) As Boolean
         ' Without a callback the function falls through and returns False.
         If Not mDelegORCB Is Nothing Then
-            Return (mDelegORCB(True))
+            Return (mDelegORCB(iTrue))
         End If
     End Function
 
