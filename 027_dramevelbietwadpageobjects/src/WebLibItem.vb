@@ -76,9 +76,9 @@ Public Class WebLibItem
 		If iTemplateTexts Is Nothing Then Exit Sub
 		Try
 
-			' The path starts with //, so it matches every bi:text in the document that owns
-			' ipNode, not only ipNode's own subtree.
-			Dim textNodes As XmlNodeList = ipNode.SelectNodes("//bi:text", xmlnsmgr)
+			' The path starts with .//, so it matches only the bi:text elements in ipNode's
+			' own subtree.
+			Dim textNodes As XmlNodeList = ipNode.SelectNodes(".//bi:text", xmlnsmgr)
 			mItemTexts = WADStatics.New_TMPLTEXTTABLE
 			Dim textNode As XmlNode
 			Dim lKey As String
@@ -137,7 +137,7 @@ Public Class WebLibItem
 		If iTarget Is iSrc Then Exit Sub
 		removeAllChildren(iTarget)
 		WADsBIXDoc.CopyChildren(iTarget, iSrc)
-		If iSrc.GetAttribute("text") IsNot Nothing Then
+		If iSrc.GetAttribute("text") <> String.Empty Then
 			iTarget.SetAttribute("text", iSrc.GetAttribute("text"))
 		Else
 			Log.Trace.Fail("Web Item without Description?", "")
@@ -258,9 +258,8 @@ Public Class WebLibItem
 		Set(ByVal Value As Boolean)
 			Log.Debug.Assert(pNode IsNot Nothing, "No information provided", "")
 
-			' Locked is stored as "X" or empty. The shared IsLocked accessors read and write
-			' "True"/"False" instead, so a value set through one form reads as False through
-			' the other.
+			' Locked is stored as "X" or empty. The shared IsLocked accessors write
+			' "True"/"False" instead; the shared getter also reads "X" as locked.
 			pNode.SetAttribute("islocked", CStr(IIf(Value, "X", String.Empty)))
 			oIsLocked = Value
 		End Set
@@ -269,6 +268,7 @@ Public Class WebLibItem
 	Public Shared Property IsLocked(ByVal iLI As XmlElement) As Boolean
 		Get
 			Try
+				If iLI.GetAttribute("islocked") = "X" Then Return True
 				Return Boolean.Parse(iLI.GetAttribute("islocked"))
 			Catch
 				Return False
@@ -372,12 +372,12 @@ Public Class WebLibItem
 	'*** checked ***
 	Public Sub RemoveNonLibItemValuesXXX()
 
-		' These paths also start with //, so the params are removed from the whole owning
-		' document, not only from pNode.
-		RemoveXPathNodes(pNode, "//bi:param[@name='ITEM_REF']")
-		RemoveXPathNodes(pNode, "//bi:param[@name='TARGET_DATA_PROVIDER_REF']")
-		RemoveXPathNodes(pNode, "//bi:param[@name='TARGET_DATA_PROVIDER_REF_LIST']")
-		RemoveXPathNodes(pNode, "//bi:param[@name='DISPLAY_DATA_PROVIDER_REF']")
+		' These paths start with .//, so the params are removed only from pNode's own
+		' subtree.
+		RemoveXPathNodes(pNode, ".//bi:param[@name='ITEM_REF']")
+		RemoveXPathNodes(pNode, ".//bi:param[@name='TARGET_DATA_PROVIDER_REF']")
+		RemoveXPathNodes(pNode, ".//bi:param[@name='TARGET_DATA_PROVIDER_REF_LIST']")
+		RemoveXPathNodes(pNode, ".//bi:param[@name='DISPLAY_DATA_PROVIDER_REF']")
 
 	End Sub
 
