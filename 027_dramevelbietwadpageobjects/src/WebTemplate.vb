@@ -151,7 +151,7 @@ Partial Public Class WebTemplate
     Function isInitialPattern() As Boolean Implements IWebTemplate.isInitialPattern
         ' A pattern type name starting with IP_ or a bi:initialpattern element marks an
         ' initial pattern.
-        If CWTypeName IsNot Nothing AndAlso CWTypeName.StartsWith("IP_") Then
+        If XML IsNot Nothing AndAlso CWTypeName IsNot Nothing AndAlso CWTypeName.StartsWith("IP_") Then
             Return True
         Else
             If XML IsNot Nothing AndAlso XML.SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr) IsNot Nothing Then
@@ -554,6 +554,7 @@ Partial Public Class WebTemplate
     ''' <remarks></remarks>
     Function WriteToFile(ByVal fn As String) As Boolean
         BExFileServices.StringToFile(fn, ValidDocumentText)
+        Return True
     End Function
 
     ''' <summary>
@@ -564,6 +565,7 @@ Partial Public Class WebTemplate
     ''' <remarks></remarks>
     Function WriteToFileFN(ByVal ifnFull As String) As Boolean
         BExFileServices.StringToFileFN(ifnFull, ValidDocumentText)
+        Return True
     End Function
 
 
@@ -705,6 +707,7 @@ Partial Public Class WebTemplate
 
     Private Sub SetXMLAboutFromString(ByVal iParsedString As String)
         If mXMLAbout Is Nothing Then
+            mXMLAbout = New BExXMLDoc
             SyncLock mXMLAbout
                 mXMLAbout.LoadXml(iParsedString)
             End SyncLock
@@ -1803,6 +1806,9 @@ Partial Public Class WebTemplate
         If lSortcutIsEqual Then
             Return True
         Else
+            If Not iRootA.Name.Equals(iRootB.Name) Then
+                Return False
+            End If
             Dim lAttributesAreEqual As Boolean = AttributesAreEqual(iRootA, iRootB, iIgnoreXMLNS, iIgnoreMetaTagAndItsAttributes)
 
             If Not lAttributesAreEqual Then
@@ -1956,7 +1962,7 @@ Partial Public Class WebTemplate
                     Dim listWithItemsAllowed As XmlNodeList
 
                     Try
-                        listWithItemsAllowed = CType(CurrentBestXML, XmlNode).SelectNodes("//bi:item[@name=""" & lNamesOfItems & """]", BINamespaceManager.xmlnsmgr)
+                        listWithItemsAllowed = CType(CurrentBestXML, XmlNode).SelectNodes("//bi:item[@name=" & XPathLiteral(lNamesOfItems) & "]", BINamespaceManager.xmlnsmgr)
 
                     Catch ex As Exception
                     End Try
@@ -2039,7 +2045,7 @@ Partial Public Class WebTemplate
 
                 If lValid Then
                     Dim listWithItemsAllowed As XmlNodeList
-                    listWithItemsAllowed = CType(CurrentBestXML, XmlNode).SelectNodes("//bi:data_provider[@name=""" & lNamesOfDps & """]", BINamespaceManager.xmlnsmgr)
+                    listWithItemsAllowed = CType(CurrentBestXML, XmlNode).SelectNodes("//bi:data_provider[@name=" & XPathLiteral(lNamesOfDps) & "]", BINamespaceManager.xmlnsmgr)
                     If listWithItemsAllowed.Count > 1 Then
                         Dim typeListDP As New Hashtable
                         Dim hit As Boolean
@@ -2090,6 +2096,16 @@ Partial Public Class WebTemplate
             End If
         Next
         Return lArrayList
+    End Function
+
+    Private Shared Function XPathLiteral(ByVal iValue As String) As String
+        If iValue.IndexOf(""""c) = -1 Then
+            Return """" & iValue & """"
+        End If
+        If iValue.IndexOf("'"c) = -1 Then
+            Return "'" & iValue & "'"
+        End If
+        Return "concat(""" & iValue.Replace("""", """,'""',""") & """)"
     End Function
 
     ''' <summary>
@@ -2202,9 +2218,9 @@ Partial Public Class WebTemplate
         End If
 
         If iXmlElement.Name.ToUpper.Equals("BI:ITEM") Then
-            lSpecifiedListOfElements = lRootElement.SelectNodes("//bi:item[@name=""" & iOldName & """]", BINamespaceManager.xmlnsmgr)
+            lSpecifiedListOfElements = lRootElement.SelectNodes("//bi:item[@name=" & XPathLiteral(iOldName) & "]", BINamespaceManager.xmlnsmgr)
         ElseIf iXmlElement.Name.ToUpper.Equals("BI:DATA_PROVIDER") Then
-            lSpecifiedListOfElements = lRootElement.SelectNodes("//bi:data_provider[@name=""" & iOldName & """]", BINamespaceManager.xmlnsmgr)
+            lSpecifiedListOfElements = lRootElement.SelectNodes("//bi:data_provider[@name=" & XPathLiteral(iOldName) & "]", BINamespaceManager.xmlnsmgr)
         Else
             Log.Debug.Fail("can only update references of items and dataproviders, not of: " & iXmlElement.Name, "")
         End If
@@ -2217,7 +2233,7 @@ Partial Public Class WebTemplate
 
         Log.Debug.Assert(Not (lNewName Is Nothing OrElse lNewName.Equals(String.Empty)), "No information provided", "")
 
-        lReferencedElements = lRootElement.SelectNodes("//bi:param[@value=""" & iOldName & """]", BINamespaceManager.xmlnsmgr)
+        lReferencedElements = lRootElement.SelectNodes("//bi:param[@value=" & XPathLiteral(iOldName) & "]", BINamespaceManager.xmlnsmgr)
         Dim lParamElement As XmlElement
         Dim lPossiblePointerToItemOrDpAttribute As XmlNode
         Dim lSomeException As Boolean
@@ -2875,6 +2891,7 @@ Partial Public Class WebTemplate
             End If
             iT.TemplateState = mTemplateState.Clone
             iT.TemplateType = mTemplatetype
+            iT.TemplateTexts = CType(mTemplateTexts.Copy, WADTmplLocalTexts.LOCALTEXTDataTable)
             ' When an XML string was captured, SetXMLFromStringDirect runs after the cloned
             ' state is assigned. It marks that state valid and clears the about document, so
             ' the restored flags end up XMLValid = True and XMLAbout = False.
@@ -3190,7 +3207,7 @@ Partial Public Class WebTemplate
 
         Dim lWebItemTag As XmlElement
         Dim lReturn As ArrayList
-        For Each lWebItemTag In ItemTagsXML
+        For Each lWebItemTag In ItemTags
             If WebItemTag.hasLibItem(lWebItemTag) Then
                 ' Returns Nothing, not an empty list, when no tag has a library item.
                 If lReturn Is Nothing Then
