@@ -210,10 +210,12 @@ Public Class WebTemplate35
 
     Public Function WriteToFile(ByVal fn As String) As Boolean
         StringToFile(fn, ValidDocumentText)
+        Return True
     End Function
 
     Public Function WriteToFileFN(ByVal ifnFull As String) As Boolean
         StringToFileFN(ifnFull, ValidDocumentText)
+        Return True
     End Function
 
     ''' <summary>
@@ -348,6 +350,7 @@ Public Class WebTemplate35
                                                                           "http://xml.sap.com/2005/01/bi/wad/bisp"), XmlElement)
         ' A Nothing reference node inserts the new element as the first child of aNode.
         aNode.InsertAfter(lnode, Nothing)
+        lnode.SetAttribute("name", "CHARTINFO")
         ' datalen is always written. data is left empty unless ByteLen is greater than 0.
         lnode.SetAttribute("datalen", lChartBlob.ByteLen.ToString)
         If lChartBlob.ByteLen > 0 Then
