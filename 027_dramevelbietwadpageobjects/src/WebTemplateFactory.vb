@@ -128,12 +128,13 @@ Public Class WebTemplateFactory : Implements IWebTemplateFactory
         Log.Push("TemplateStorage: Adding Template " & iTemplate.TechName)
         Dim lTemplate As IWebTemplate
         lTemplate = FindTemplateByTechName(iTemplate.TechName)
-        ' On a duplicate TechName the store keeps the instance already held, yet
-        ' TemplateOpened and activation below run with the passed instance.
+        ' On a duplicate TechName the store keeps the instance already held, and the
+        ' passed instance is neither announced nor activated.
         If Not lTemplate Is Nothing Then
             If Len(lTemplate.TechName) > 0 Then
                 Message.MsgBox("Internal error: Template '" & iTemplate.TechName & "' is already loaded.", MsgBoxStyle.OkOnly, Nothing)
             End If
+            Exit Sub
         Else
             ' Hashtable.Add throws on an existing key. The lookup above guards against that.
             msTemplates.Add(iTemplate.TechName, iTemplate)
@@ -260,11 +261,13 @@ Public Class WebTemplateFactory : Implements IWebTemplateFactory
     Public Shared Function CloseTemplate(ByVal iWebTemplate As Object) As Boolean
         Dim lTechName As String
         lTechName = iWebTemplate.TechName
+        Dim lIsCurrentTemplate As Boolean = (iWebTemplate Is CurTemplate)
         RaiseEvent BeforeTemplateClose(CType(iWebTemplate, WebTemplate))
         RemoveTemplateFromStore(iWebTemplate)
-        ' This runs even when the closed template was not current. The active template may
-        ' then switch to whichever entry the Hashtable yields first.
-        ActivateNextTemplate()
+        ' Only closing the current template moves activation on.
+        If lIsCurrentTemplate Then
+            ActivateNextTemplate()
+        End If
         RaiseEvent AfterTemplateClose(lTechName)
     End Function
 
@@ -457,7 +460,7 @@ Public Class WebTemplateFactory : Implements IWebTemplateFactory
         lTemplate.SetErrors(ixdoParseErrors)
     End Sub
    Public Shared Sub ErrorsKillThread()
-fErrorsPushingThread.Suspend()
+ErrorUpdateWaitTimeMS = -1
 fErrorsPushingThread.Abort()
 End Sub
     Private Shared Sub ErrorsThreadStart()
