@@ -24,10 +24,10 @@ Public Class WebTemplatePreviewPusher
 
     Public Shared Property Enabled() As Boolean
         Get
-            Return msSuspend
+            Return Not msSuspend
         End Get
         Set(ByVal value As Boolean)
-            msSuspend = value
+            msSuspend = Not value
         End Set
     End Property
 
