@@ -68,7 +68,7 @@ Public Class UDStepInformation
         If iParameters Is Nothing Then
             ReDim Me.Parameters(-1)
         Else
-            ReDim Me.Parameters(iParameters.Length)
+            ReDim Me.Parameters(iParameters.Length - 1)
         End If
 
         If iParameters IsNot Nothing Then
@@ -326,7 +326,9 @@ Friend Class UDChain
         ' Restores the step just after the current one, and NextPosition moves up by one.
         Trace.Assert(Me.NextPosition < Me.Count, "Attempt Redo w.o. Object on ChainID=" & Me.ChainID.ToString & " NextPosition" & Me.NextPosition.ToString & " Count=" & Me.Count.ToString)
 
+        Dim lStep As UDSnapShot = CType(Me.Item(Me.NextPosition), UDSnapShot)
         Me.GotoPositionGlobal(Me.NextPosition, iGlobal)
+        Return lStep
 
     End Function
 
