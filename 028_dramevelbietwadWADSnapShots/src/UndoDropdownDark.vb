@@ -57,10 +57,14 @@ Public Class UndoDropdownDark
 
     Friend Sub SetData(ByVal iChain As UDChain)
         ' The list is cleared before the null check, so a missing chain leaves it empty.
+        mUpdating = True
         cmbAll.Clear()
         Dim o As Object
         Dim oStepInformation As UDStepInformation
-        If iChain Is Nothing Then Return
+        If iChain Is Nothing Then
+            mUpdating = False
+            Return
+        End If
         oChainNextPosition = iChain.NextPosition
         Dim iTopIndex As Integer = -1
         Dim di As System.Drawing.Color
