@@ -134,7 +134,7 @@ Public Class WADdlgBestMatch
 
 
         Dim token As String = CType(selectedItem.Tag, String)
-        Dim type As WADsTokenSearch.EnumTokenType = WADsTokenSearch.getTokenTypeFromToken(token)
+        Dim type As WADsTokenSearch.EnumTokenType = WADsTokenSearch.getTokenTypeFromXToken(token)
         Select Case type
             Case WADsTokenSearch.EnumTokenType.COMMANDTYPE
                 Me.btnHelp.Enabled = True
@@ -159,7 +159,7 @@ Public Class WADdlgBestMatch
             End If
 
             Dim token As String = CType(Me.lsvParameters.SelectedItems(0).Tag, String)
-            Dim type As WADsTokenSearch.EnumTokenType = WADsTokenSearch.getTokenTypeFromToken(token)
+            Dim type As WADsTokenSearch.EnumTokenType = WADsTokenSearch.getTokenTypeFromXToken(token)
             ' Help is launched with the stripped token, and parameter names use the parameter help
             ' service.
             token = WADsTokenSearch.getTokenFromXToken(token)
