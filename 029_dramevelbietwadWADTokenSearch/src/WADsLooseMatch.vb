@@ -173,6 +173,7 @@ Friend Class WADsLooseMatch
         ' With the leading space, a hit in the k-th token gets word number k + 1 from
         ' Countword, which GetWord maps back to split index k.
         cResultBestString = " " & cResultBestString
+        Dim cOriginalString As String = " " & TextStr
         Dim hshPositionsToken As New Hashtable
         If sResultLen < 29998 Then
 
@@ -195,7 +196,7 @@ Friend Class WADsLooseMatch
         End If
         ' Character positions become word numbers, summing the n-gram weights that fall in
         ' each word.
-        Dim cResultHshNGramEnd As Hashtable = hshPositionToHshWords(cResultBestString, hshPositionsToken)
+        Dim cResultHshNGramEnd As Hashtable = hshPositionToHshWords(cOriginalString, hshPositionsToken)
         Dim AlPositionsBack As New ArrayList(cResultHshNGramEnd.Values)
 
         ' Descending order puts the best word at index 0, which the callers read as the top
@@ -220,11 +221,11 @@ Friend Class WADsLooseMatch
                         If aWeight > 20 Then
                             ' A word already added is not added again, so each word appears
                             ' once.
-                            If cResultWeights.ContainsKey(GetWord(cResultBestString, ipos)) = False Then
-                                cResultMatches.Add(GetWord(cResultBestString, ipos))
-                                cResultWeights.Add(GetWord(cResultBestString, ipos), aWeight)
+                            If cResultWeights.ContainsKey(GetWord(cOriginalString, ipos)) = False Then
+                                cResultMatches.Add(GetWord(cOriginalString, ipos))
+                                cResultWeights.Add(GetWord(cOriginalString, ipos), aWeight)
                             Else
-                                Log.Debug.Assert(CInt(cResultWeights(GetWord(cResultBestString, ipos))) = aWeight, "No information provided", "")
+                                Log.Debug.Assert(CInt(cResultWeights(GetWord(cOriginalString, ipos))) = aWeight, "No information provided", "")
                             End If
                         End If
                     End If

@@ -331,8 +331,8 @@ Public Class WADsTokenSearch
 
     ''' <summary>
     ''' Rates how alike two words are on a 0..1000 scale; identical single words give 1000.
-    ''' iWordB is treated as a word list, so if it holds spaces or other separators, its best
-    ''' word counts. When no word scores above 20, the result is 0.
+    ''' iWordB is treated as a word list, so if it holds spaces, its best word counts. When no
+    ''' word scores above 20, the result is 0.
     ''' </summary>
     Public Shared Function WordDistance(ByVal iWordA As String, ByVal iWordB As String) As Double
         Dim sptPar As ArrayList
