@@ -127,6 +127,7 @@ Public Class WADsTokenSearch
 
         smHshXTokenToToken = New Hashtable
         smHshTokenToTokenType = New Hashtable
+        mSSB = New StringWriter
 
         Dim i As Integer
         Dim pTagListNode As XmlElement
