@@ -178,6 +178,24 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ValuesGivenToABoxStayItsSelectionWhenRead()
+        Using New SelectorServer
+            Dim lContext As SelContext = SelectorServer.Context(SELTCaller.AnalyzerFilter, "0COUNTRY")
+            Dim lValues As ISelFullSelectedValues = Nothing
+            lContext.ValueSource.ValidateInputString("DE;FR", lContext.SelectionObject, Nothing, lValues, Nothing, Nothing)
+            Using lForm As New Form, lBox As New SelUICtrlDDBox
+                lForm.Controls.Add(lBox)
+                lForm.Show()
+                lBox.SelectorContext = lContext
+                lBox.Selections = lValues
+                ' the box's text (the values' texts) was checked as typed keys
+                Assert.Equal(2, lBox.Selections.Count)
+                Assert.True(lBox.ShowSelector())
+            End Using
+        End Using
+    End Sub
+
     ''' <summary>An editable box of countries on the shown form, this text typed into it.</summary>
     Private Shared Function TypedBox(ByVal iForm As Form, ByVal iText As String) As SelUICtrlDDBox
         Dim lBox As New SelUICtrlDDBox
