@@ -379,4 +379,25 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DialogStartingOnAnEmptyHistoryTurnsToTheSingleValues()
+        Using New SelectorServer
+            Dim lContext As SelContext = SelectorServer.Context(SELTCaller.AnalyzerFilter, "0CURRENCY")
+            lContext.SelectionObject.StartMode = SELTStartMode.History
+            Dim lDialog As New SelUIDialog
+            lDialog.SelectorContext = lContext
+            Dim lFailure As New List(Of Exception)
+            Dim lTool As String = Nothing
+            Steps(lFailure,
+                  Sub(f)
+                      AwaitFetch()
+                      lTool = Member(Member(Member(f, "Controller"), "CurrentTool"), "ToolType").ToString()
+                      Button(f, "btnCancel").PerformClick()
+                  End Sub)
+            lDialog.ShowSelector()
+            Assert.Empty(lFailure)
+            Assert.Equal("SingleValues", lTool)
+        End Using
+    End Sub
+
 End Class
