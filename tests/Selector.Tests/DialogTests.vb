@@ -400,4 +400,23 @@ Public Class DialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub OffsetTypedBeyondTheIntegerRangeIsKeptAtTheLargest()
+        Dim lForm As Form = CType(Activator.CreateInstance(GetType(SelUIFormVariableOffset), Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Object() {"ZYEAR", "Year", 0}, Nothing), Form)
+        Dim lFailure As New List(Of Exception)
+        WhenShown(lFailure, Sub(o)
+                                ' typed key by key into the spin box
+                                Dim lText As TextBox = o.Controls.Find("nudOffSetValue", True)(0).Controls.OfType(Of TextBox)().Single()
+                                lText.Clear()
+                                For Each lKey As Char In "3000000000"
+                                    lText.AppendText(lKey)
+                                Next
+                                Button(o, "btnOK").PerformClick()
+                            End Sub)
+        lForm.ShowDialog()
+        ' OK threw OverflowException: the spin box allowed a trillion, the offset is an Integer
+        Assert.Empty(lFailure)
+        Assert.Equal(Integer.MaxValue, CInt(Member(lForm, "OffsetValue")))
+    End Sub
+
 End Class
