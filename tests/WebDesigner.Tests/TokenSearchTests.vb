@@ -12,6 +12,8 @@ Public Class TokenSearchTests
         Private mSelect As String
         Public Shown As Boolean
         Public Rows As String()
+        Public Icons As Integer()
+        Public HelpEnabled As Boolean
 
         Public Sub New(ByVal iButton As String, Optional ByVal iSelect As String = Nothing)
             mButton = iButton
@@ -26,7 +28,9 @@ Public Class TokenSearchTests
             Shown = True
             Dim lList As ListView = CType(lDialog.Controls.Find("lsvParameters", True)(0), ListView)
             Rows = lList.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray
+            Icons = lList.Items.Cast(Of ListViewItem).Select(Function(i) i.ImageIndex).ToArray
             If mSelect IsNot Nothing Then lList.Items.Cast(Of ListViewItem).First(Function(i) i.Text = mSelect).Selected = True
+            HelpEnabled = lDialog.Controls.Find("btnHelp", True)(0).Enabled
             CType(lDialog.Controls.Find(mButton, True)(0), Button).PerformClick()
         End Sub
 
@@ -56,6 +60,16 @@ Public Class TokenSearchTests
 
         Assert.Equal("DATA_PROVIDR", Approximate("DATA_PROVIDR", New DialogAnswer("btnIgnoreAll"), lIgnoreAll))
         Assert.True(lIgnoreAll)
+    End Sub
+
+    <Fact>
+    Public Sub TheDialogShowsTheKindOfEachTermAndNoHelpForAKeyword()
+        Dim lIgnoreAll As Boolean
+        Dim lAnswer As New DialogAnswer("btnIgnore", "TEMPLATE_PARAMETERS")
+        Assert.Equal("TEMPLATE", Approximate("TEMPLATE", lAnswer, lIgnoreAll))
+        Assert.Equal(New String() {"TEMPLATE_INCLUDE_ITEM", "TEMPLATE_PARAMETERS"}, lAnswer.Rows)
+        Assert.Equal(New Integer() {dramevel.bi.et.wad.wadconst.Resources.WADImages.IconIndex_biitem, dramevel.bi.et.wad.wadconst.Resources.WADImages.IconIndex_bikeyword}, lAnswer.Icons)
+        Assert.False(lAnswer.HelpEnabled)
     End Sub
 
     <Fact>
