@@ -206,8 +206,13 @@ Public Class DesignItemTests
     ''' <summary>Inserts the item at F2 into the query's workbook, gives it DATA_PROVIDER_1 and Country in its properties dialog and leaves design mode.</summary>
     Private Shared Function InsertOnCountry(ByVal iTag As String) As Object
         Host.OpenQuery("ZSALES_Q001")
+        Return InsertOn(iTag, 6, "Country")
+    End Function
+
+    ''' <summary>Inserts the item in row 2 of the column into the active workbook, gives it DATA_PROVIDER_1 and the characteristic in its properties dialog and leaves design mode.</summary>
+    Private Shared Function InsertOn(ByVal iTag As String, ByVal iColumn As Integer, ByVal iCharacteristic As String) As Object
         Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
-        Dim lItem As Object = Insert(2, 6, iTag)
+        Dim lItem As Object = Insert(2, iColumn, iTag)
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lItem.GetType().Name & "Properties",
             Function(f)
                 CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
@@ -215,7 +220,7 @@ Public Class DesignItemTests
             End Function,
             Function(f)
                 Dim lBox As ComboBox = CType(Host.Find(f, "cbxDimension"), ComboBox)
-                lBox.SelectedIndex = lBox.FindStringExact("Country")
+                lBox.SelectedIndex = lBox.FindStringExact(iCharacteristic)
                 Return lBox.SelectedIndex >= 0
             End Function, ViewTests.Click("cmdOkay"))
         ClickDesignShape(lItem)
@@ -256,6 +261,16 @@ Public Class DesignItemTests
         Assert.True(Host.OnHost(Function() CBool(lControl("_FR").Object.Value)))
         UseControl(lControl("_Clear"), "Value", True)
         Assert.Equal("Country,Germany,France,Italy,United States,Overall Result", Column("A", 1, 6))
+    End Sub
+
+    <Fact>
+    Public Sub RadioButtonFiltersOnlyTheCharacteristicOfItsItem()
+        ' The item on Calendar Year comes first; a click on France of the item on Country filters Country alone.
+        Host.OpenQuery("ZSALES_Q001")
+        InsertOn("BExItemRadio", 8, "Calendar Year")
+        Dim lItem As Object = InsertOn("BExItemRadio", 6, "Country")
+        UseControl(Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(lItem.Name & "_FR")), "Value", True)
+        Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
     End Sub
 
     <Fact>
