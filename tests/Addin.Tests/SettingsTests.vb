@@ -72,6 +72,22 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub WorkbookSettingsOkKeepsTheTransferModeChosenBefore()
+        Host.OpenQuery("ZSALES_Q001")
+        ' the second entry chosen and OK, then the dialog opened again and OK
+        For Each lIndex As Integer In {1, -1}
+            Dim lDone As Func(Of Boolean) = WhenOpens("BExWBProperties",
+                Sub(f)
+                    If lIndex >= 0 Then CType(Host.Find(f, "cmbTransferMode"), ComboBox).SelectedIndex = lIndex
+                    CType(Host.Find(f, "cmdOk"), Button).PerformClick()
+                End Sub)
+            Host.ClickButton("BEx Design Toolbox", "BExWorkbookProperties")
+            Assert.True(lDone())
+        Next
+        Assert.Equal(dramevel.bi.et.analyzer.api.BExApplication.BExTransferMode.AskWehtherToTransferBeforeNavigation, Host.OnHost(Function() ActiveProperties().TransferMode))
+    End Sub
+
+    <Fact>
     Public Sub ThemeFromTheWorkbookTakesTheResultDataStyle()
         Host.OpenQuery("ZSALES_Q001")
         Dim lTheme As dramevel.bi.et.common.BExTheme = dramevel.bi.et.common.BExThemes.Add("Result Rows")
