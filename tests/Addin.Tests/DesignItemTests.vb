@@ -206,12 +206,12 @@ Public Class DesignItemTests
     ''' <summary>Inserts the item at F2 into the query's workbook, gives it DATA_PROVIDER_1 and Country in its properties dialog and leaves design mode.</summary>
     Private Shared Function InsertOnCountry(ByVal iTag As String) As Object
         Host.OpenQuery("ZSALES_Q001")
+        Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
         Return InsertOn(iTag, 6, "Country")
     End Function
 
     ''' <summary>Inserts the item in row 2 of the column into the active workbook, gives it DATA_PROVIDER_1 and the characteristic in its properties dialog and leaves design mode.</summary>
     Private Shared Function InsertOn(ByVal iTag As String, ByVal iColumn As Integer, ByVal iCharacteristic As String) As Object
-        Host.WhenFormOpens("BExServerError", Sub(f) f.Close())
         Dim lItem As Object = Insert(2, iColumn, iTag)
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog(lItem.GetType().Name & "Properties",
             Function(f)
