@@ -160,6 +160,25 @@ Public Class CellTests
     End Sub
 
     <Fact>
+    Public Sub LocalFormulaReadsItsDecimalPointUnderACultureWithADecimalComma()
+        Host.OpenQuery("ZSALES_Q001")
+        ' The dialog's thread writes decimals with a comma, as a German user's does.
+        Host.WhenFormOpens("BExHWindLocalFormula",
+            Sub(f)
+                Dim lCulture As Globalization.CultureInfo = Thread.CurrentThread.CurrentCulture
+                Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Host.Find(f, "tbxName").Text = "Share"
+                Host.Find(f, "tbxText").Text = "'Revenue' / 2.5"
+                CType(Host.Find(f, "btnOkay"), Button).PerformClick()
+                Thread.CurrentThread.CurrentCulture = lCulture
+            End Sub)
+        ChooseInContextMenu("B1", "Add local formula")
+        Host.WaitForBackend()
+        ' Germany's revenue 200.5 / 2.5, not / 25.
+        Assert.Equal(80.2, Host.OnHost(Function() Host.App.ActiveSheet.Range("D2").Value))
+    End Sub
+
+    <Fact>
     Public Sub ClickAndRightClickIntoTheGridLeaveTheHostRunning()
         Host.OpenQuery("ZSALES_Q001")
         Dim lDialog As Func(Of String) = Host.CloseNextDialog()
