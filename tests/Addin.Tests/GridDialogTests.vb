@@ -18,6 +18,34 @@ Public Class GridDialogTests
     End Sub
 
     <Fact>
+    Public Sub QueryPropertiesTakeADoubleClickOnAnEmptyListAndTheTechnicalNames()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lSeen As String = Nothing
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
+            Function(f)
+                CType(Host.Find(f, "lbxSlicer"), ListBox).SelectedIndex = 0
+                Return True
+            End Function, ViewTests.Click("btnMoveSlicerToRow"),
+            Function(f)
+                Try
+                    ' Calendar Year into the rows leaves the free characteristics empty: a double-click there opens nothing.
+                    Dim lFree As ListBox = CType(Host.Find(f, "lbxSlicer"), ListBox)
+                    GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lFree, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
+                    ' The technical names rebuild the universal hierarchy's rows: Country, the first level.
+                    CType(Host.Find(f, "btnTechnicalNames"), Button).PerformClick()
+                    Dim lRows As ComboBox = CType(Host.Find(f, "cmbUniversalHierarchyRows"), ComboBox)
+                    lSeen = lRows.GetItemText(lRows.SelectedItem) & " " & CStr(lRows.SelectedValue)
+                Catch ex As Exception
+                    lSeen = ex.GetBaseException().Message
+                End Try
+                Return True
+            End Function, ViewTests.Click("btnCancel"))
+        Host.DoubleClick("B2")
+        Assert.True(lDone())
+        Assert.Equal("Country[0COUNTRY] 1", lSeen)
+    End Sub
+
+    <Fact>
     Public Sub ChangeDataProviderAssignsAnotherQueryToTheGrid()
         Host.OpenQuery("ZSALES_Q001")
         Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
