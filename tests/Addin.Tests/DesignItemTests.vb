@@ -320,4 +320,20 @@ Public Class DesignItemTests
         Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
     End Sub
 
+    <Fact>
+    Public Sub ButtonGivesWayToItsDesignShapeInDesignModeAndComesBackAfter()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lItem As Object = Insert(2, 6, "BExItemButton")
+        DesignModeOff()
+        Host.WaitForBackend()
+        Dim lVisible As Func(Of Boolean) = Function() Host.OnHost(Function() CBool(Host.App.ActiveSheet.OLEObjects(lItem.Name).Visible))
+        Assert.True(lVisible())
+        Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
+        Host.WaitForBackend()
+        Assert.False(lVisible())
+        DesignModeOff()
+        Host.WaitForBackend()
+        Assert.True(lVisible())
+    End Sub
+
 End Class
