@@ -336,4 +336,34 @@ Public Class DesignItemTests
         Assert.True(lVisible())
     End Sub
 
+    <Fact>
+    Public Sub FilterListMovesTwoAdjacentCharacteristicsDownTogether()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lItem As Object = Insert(10, 5, "BExItemFilter")
+        Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemFilterProperties",
+            Function(f)
+                CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
+                CType(Host.Find(f, "cbxDisplayCharText"), CheckBox).Checked = True
+                Return CType(Host.Find(f, "ltvDimensionPool"), ListView).Items.Count = 3
+            End Function,
+            Function(f)
+                ' All three characteristics to the selected ones, then the first two one place down.
+                CType(Host.Find(f, "TabControl1"), TabControl).SelectedTab = CType(Host.Find(f, "tabSpecific"), TabPage)
+                For Each lEntry As ListViewItem In CType(Host.Find(f, "ltvDimensionPool"), ListView).Items
+                    lEntry.Selected = True
+                Next
+                CType(Host.Find(f, "btnMoveRight"), Button).PerformClick()
+                Dim lSelected As ListView = CType(Host.Find(f, "ltvSelectedDimensions"), ListView)
+                lSelected.Items(0).Selected = True
+                lSelected.Items(1).Selected = True
+                CType(Host.Find(f, "btnMoveDown"), Button).PerformClick()
+                Return True
+            End Function, ViewTests.Click("cmdOkay"))
+        ClickDesignShape(lItem)
+        Assert.True(lDone())
+        DesignModeOff()
+        Host.WaitForBackend()
+        Assert.Equal("Key Figures,Calendar Year,Country", Column("E", 10, 12))
+    End Sub
+
 End Class
