@@ -234,7 +234,7 @@ Public Class BExItemConditionList
                 If ExcelName <> "" Then
                     ' The name is pointed at the new range so that the next
                     ' RenderClearOldRange can find and clear it.
-                    Application.SetNameAddress(ExcelName, ("=" & Worksheet.Name & "!" & RangeAddress))
+                    Application.SetNameAddress(ExcelName, ("='" & Worksheet.Name.Replace("'", "''") & "'!" & RangeAddress))
                 End If
 
             End If

@@ -222,7 +222,7 @@ Public Class BExItemExceptionList
                     If ExcelName <> "" Then
                         ' Redefines the workbook name to cover the new range, so the next
                         ' clear can find the old area.
-                        Application.SetNameAddress(ExcelName, "=" & Worksheet.Name & "!" & RangeAddress)
+                        Application.SetNameAddress(ExcelName, "='" & Worksheet.Name.Replace("'", "''") & "'!" & RangeAddress)
 
                     End If
 

@@ -80,7 +80,7 @@ Partial Public Class BExItemGrid
 
                     ' set Excel name
                     If Me.ExcelName <> "" Then
-                        ' The name points at "=Sheet1!$A$1:$D$10" style text built from the sheet
+                        ' The name points at "='Sheet1'!$A$1:$D$10" style text built from the sheet
                         ' name and the range address.
                         Me.Application.SetNameAddress(Me.ExcelName, ("='" & Me.Worksheet.Name.Replace("'", "''") & "'!" & Me.RangeAddress))
                     End If
@@ -110,9 +110,12 @@ Partial Public Class BExItemGrid
         ' Alerts are off so unmerging shows no Excel prompt. The previous setting is restored
         ' right after.
         Me.Worksheet.Application.DisplayAlerts = False
-        ' unmerge cells here in this function to have the formats working properly
-        Me.MergeStyles(False)
-        Me.Worksheet.Application.DisplayAlerts = lAlert
+        Try
+            ' unmerge cells here in this function to have the formats working properly
+            Me.MergeStyles(False)
+        Finally
+            Me.Worksheet.Application.DisplayAlerts = lAlert
+        End Try
         Dim lStartCell As Object = Me.Range(Me.Worksheet.Name, oRangeAddress)
 
         If Me.Format Then

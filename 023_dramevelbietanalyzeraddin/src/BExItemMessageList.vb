@@ -416,8 +416,8 @@ Imports Microsoft.Office.Core
             Try
                 If Not ExcelName = "" Then
                     ' Keeps the workbook name pointing at the displayed area, in the form
-                    ' =Sheet!$B$2:$E$6.
-                    Application.SetNameAddress(ExcelName, "=" & Worksheet.Name & "!" & RangeAddress)
+                    ' ='Sheet'!$B$2:$E$6.
+                    Application.SetNameAddress(ExcelName, "='" & Worksheet.Name.Replace("'", "''") & "'!" & RangeAddress)
                 End If
             Catch nex As NullReferenceException
                 Trace.WriteLine("BExItemMessageList.Renderdata 01: " & nex.Message)
