@@ -30,4 +30,16 @@ Public Class InputTests
         Assert.True(Host.OnHost(Function() Object.Equals(Host.App.ActiveSheet.Range("C2").Value, 20.0) AndAlso QueryTests.SheetHolds(57.0)))
     End Sub
 
+    <Fact>
+    Public Sub QuickEntryTypedWithATrailingSpaceMultipliesTheOldValue()
+        Host.OpenQuery("ZSALES_Q003")
+        ' Germany's quantity 16 doubled by "*2 " as typed, a space after it; the quantity total 53 becomes 69
+        Host.OnHost(Function() Host.App.GetType().GetMethod("EnterValue", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("C2"), "*2 "}))
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Host.RunMacro("MenuRefresh")
+        Host.WaitForBackend()
+        Assert.True(Host.OnHost(Function() Object.Equals(Host.App.ActiveSheet.Range("C2").Value, 32.0) AndAlso QueryTests.SheetHolds(69.0)))
+    End Sub
+
 End Class
