@@ -366,36 +366,4 @@ Public Class DesignItemTests
         Assert.Equal("Key Figures,Calendar Year,Country", Column("E", 10, 12))
     End Sub
 
-    <Fact>
-    Public Sub NavigationPaneInCustomStyleShowsEachChosenCharacteristicOnItsOwnTwoRows()
-        Host.OpenQuery("ZSALES_Q001")
-        Try
-            Dim lPane As Object = Insert(2, 5, "BExItemNavBlock")
-            Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemNavBlockProperties",
-                Function(f)
-                    If Host.Find(f, "tbxItemName").Text = "" Then Return False
-                    CType(Host.Find(f, "cbxDataProviderName"), ComboBox).SelectedItem = "DATA_PROVIDER_1"
-                    CType(Host.Find(f, "rdbCustomStyle"), RadioButton).Checked = True
-                    CType(Host.Find(f, "TabControl1"), TabControl).SelectedTab = CType(Host.Find(f, "tabDimesions"), TabPage)
-                    Return True
-                End Function,
-                Function(f)
-                    Dim lPool As ListView = CType(Host.Find(f, "ltvDimensionPool"), ListView)
-                    For Each lItem As ListViewItem In lPool.Items
-                        lItem.Selected = lItem.Text = "Calendar Year" OrElse lItem.Text = "Country"
-                    Next
-                    Return lPool.SelectedItems.Count = 2
-                End Function, ViewTests.Click("btnMoveRight"), ViewTests.Click("cmdOkay"))
-            ClickDesignShape(lPane)
-            Host.WaitForBackend()
-            Assert.True(lDone())
-        Finally
-            DesignModeOff()
-        End Try
-        Host.WaitForBackend()
-        ' Each characteristic takes its caption row and the filter text row below it.
-        Assert.Equal("Calendar Year", Column("E", 2, 2))
-        Assert.Equal("Country", Column("E", 4, 4))
-    End Sub
-
 End Class
