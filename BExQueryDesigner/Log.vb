@@ -5,7 +5,7 @@ Imports System.Diagnostics
 Namespace Global.dramevel.bi.et.common.appl
 
     ''' <summary>
-    ''' The query designer's log: the Debug and Trace halves are those of the log library (025), the
+    ''' The query designer's log: the Debug and Trace halves are those of the log library (dramevelbietwadlog), the
     ''' entries go to the common trace (BExTrace).
     ''' </summary>
     Public Class Log

@@ -1,7 +1,7 @@
 Imports dramevel.bi.et.precalculation
 
 ''' <summary>
-''' The precalculation (013) as its host runs it: Excel.Application of its own, the macro workbook opened and the add-in
+''' The precalculation (dramevelbietprecalculation) as its host runs it: Excel.Application of its own, the macro workbook opened and the add-in
 ''' logged on in the caller's server session, a workbook refreshed and handed back. No host program runs beside it.
 ''' </summary>
 Public Class PrecalculationTests

@@ -1,7 +1,7 @@
 Imports dramevel.bi.et.common.BExControls.BExBCTwoColumnDD
 
 ''' <summary>
-''' The 012 controls, each shown once on a form under Xvfb and driven through its own job.
+''' The BExControls controls, each shown once on a form under Xvfb and driven through its own job.
 ''' </summary>
 Public Class ControlsTests
 

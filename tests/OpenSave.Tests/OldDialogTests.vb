@@ -1,7 +1,7 @@
 Imports DataWarehouseServer
 Imports dramevel.bi.et.common.BExDialogOpenSave
 
-''' <summary>The older open and save dialogs of 008, called from outside by their public classes.</summary>
+''' <summary>The older open and save dialogs of BExDialogOpenSave, called from outside by their public classes.</summary>
 <Collection("Server")>
 Public Class OldDialogTests
 

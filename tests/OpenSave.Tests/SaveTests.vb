@@ -1,6 +1,6 @@
 Imports DataWarehouseServer
 
-''' <summary>Save as new, add to a role, delete and folders: the dialogs of 007 as the analyzer and the query designer call them.</summary>
+''' <summary>Save as new, add to a role, delete and folders: the dialogs of BExOpenSaveServices as the analyzer and the query designer call them.</summary>
 <Collection("Server")>
 Public Class SaveTests
 

@@ -1,7 +1,7 @@
 Imports SAP.Connector
 
 ''' <summary>
-''' The query designer's component calls through 001's RZX0 adapter, as the designer sends them, against the
+''' The query designer's component calls through BExCommunication's RZX0 adapter, as the designer sends them, against the
 ''' server stand-in: a query of two elements (the query and a restricted key figure it uses) with virtual uids.
 ''' </summary>
 Public Class ComponentTests

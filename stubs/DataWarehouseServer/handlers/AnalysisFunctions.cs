@@ -672,7 +672,7 @@ namespace DataWarehouseServer
                 new XElement("ELTUID2", "0000000000000000000000000"), new XElement("NUM_SCALE", "0"), new XElement("NUM_PREC", kf.Decimals),
                 new XElement("EMPHASIS", ""), new XElement("PLEVEL", ""), new XElement("CUMUL", ""), new XElement("LAGGR", "00"),
                 new XElement("NSUBR", ""), new XElement("FLAT_S_TYP", "K"), new XElement("FLAT_S_DIR", "A")));
-            // The filters on the characteristics (CONTYPE 3), their selections as factors, as 015 BExFilters reads them.
+            // The filters on the characteristics (CONTYPE 3), their selections as factors, as BExApi's BExFilters reads them.
             var filters = s.Filters.Where(f => dp.Cube.Fields.ContainsKey(f.Key)).ToList();
             var properties = new Dictionary<string, string>(s.Properties)
             {
