@@ -619,13 +619,13 @@ Partial Friend Class QDbViewCell
 
     ' Added for 169996
     Public Function Deps() As System.Collections.IList Implements IQDView.Deps
-        If ep Is Nothing Then
-            ep = New System.Collections.ArrayList
+        If mDeps Is Nothing Then
+            mDeps = New System.Collections.ArrayList
         End If
-        ep.Clear()
-        Return ep
+        mDeps.Clear()
+        Return mDeps
     End Function
-    Private ep As ArrayList
+    Private mDeps As ArrayList
     ' ### CODE SNIPPET: [Edit control functions for RowEdit] ###
     Public Overridable Sub TextEditStart() Implements IQDView.TextEditStart
         If (Not mGridCell Is Nothing) Then
