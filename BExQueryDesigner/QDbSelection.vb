@@ -682,7 +682,7 @@ Friend MustInherit Class QDbSelection
 
     End Sub   'UsingRefreshAdd
 
-    Private dy As QDcElement
+    Private mSelectionLineElements As QDcElement
     '******************************************************************************
     '* Class        : QDbSelection (protected)
     '* Method       : Using Refresh Get
@@ -717,15 +717,15 @@ Friend MustInherit Class QDbSelection
 
         ' Kept as a field and emptied on each call. Its content is meaningful only during this
         ' method.
-        If dy Is Nothing Then dy = New QDcElement(QDgGlobal.DisplayClassAndMethod() & "- old elements")
-        dy.Clear()
+        If mSelectionLineElements Is Nothing Then mSelectionLineElements = New QDcElement(QDgGlobal.DisplayClassAndMethod() & "- old elements")
+        mSelectionLineElements.Clear()
         MyBase.UsingRefreshGet(eElementsOld, eElementsNew)
 
         ' New: elements reachable now from both the space and state lines. Old: the elements
         ' currently in the using list.
-        Me.SelectionLinesSpace.ElementsGet(dy, GetType(QDbElement))
-        Me.SelectionLinesState.ElementsGet(dy, GetType(QDbElement))
-        For Each element In dy
+        Me.SelectionLinesSpace.ElementsGet(mSelectionLineElements, GetType(QDbElement))
+        Me.SelectionLinesState.ElementsGet(mSelectionLineElements, GetType(QDbElement))
+        For Each element In mSelectionLineElements
             UsingRefreshAdd(element, eElementsNew)
         Next
 
