@@ -257,7 +257,7 @@ Friend Class QDbRestrictedKeyfigure
 
 #Region " IQDKeyfigure "
 
-    Private dw As Boolean
+    Private mInKeyFigureType As Boolean
 
     Public ReadOnly Property KeyFigureType() As QDeKeyFigureType Implements IQDKeyfigure.KeyFigureType
         Get
@@ -266,12 +266,12 @@ Friend Class QDbRestrictedKeyfigure
             ' Guards against re-entry. If reading Keyfigure's KeyFigureType comes back to this
             ' property, the inner call returns Nil instead of recursing without end. The flag
             ' is cleared once the outer call finishes.
-            If Not dw Then
-                dw = True
+            If Not mInKeyFigureType Then
+                mInKeyFigureType = True
                 If TypeOf Keyfigure Is IQDKeyfigure Then
                     lResult = CType(Keyfigure, IQDKeyfigure).KeyFigureType
                 End If
-                dw = False
+                mInKeyFigureType = False
             End If
             Return lResult
         End Get
