@@ -58,7 +58,7 @@ Friend Class QDbApplicationData
   Public mLastFocusArea As QDeAreaType = QDeAreaType.Nil
   Private disposedValue As Boolean = False        ' To detect redundant calls
 
-  Private u As Integer
+  Private mIdleElapsedCount As Integer
 
   Protected Overridable Sub OnInitialized()
     RaiseEvent Initialized(Me, System.EventArgs.Empty)
@@ -93,7 +93,7 @@ Friend Class QDbApplicationData
   ''' </summary>
   Private Sub IdleElapsedHandler(ByVal sender As Object, ByVal e As ElapsedEventArgs) Handles mIdleTimer.Elapsed
     mIdleTimer.Enabled = False
-    u += 1
+    mIdleElapsedCount += 1
   End Sub
 
   Private Sub InitCommands()
