@@ -598,7 +598,7 @@ Friend MustInherit Class QDbFormula
             If TypeOf lResultToken.ModelObject Is QDbValue Then
 
                 ' special case: numbers
-                lString = CStr(lResultToken.Text)
+                lString = lResultToken.Text
                 lCharArray = lString.ToCharArray
 
                 For I = 0 To lCharArray.Length - 1
@@ -640,7 +640,7 @@ Friend MustInherit Class QDbFormula
                     If TypeOf lResultToken.ModelObject Is QDbValue Then
 
                         ' special case: numbers
-                        lString = CStr(lResultToken.Text)
+                        lString = lResultToken.Text
                         lCharArray = lString.ToCharArray
 
                         For I = 0 To lCharArray.Length - 1

@@ -41,7 +41,7 @@ Friend Class QDcWhereUsedInfo
             Return DirectCast(MyBase.Item(iIndex), QDbWhereUsedInfo)
         End Get
         Set(ByVal Value As QDbWhereUsedInfo)
-            MyBase.Item(iIndex) = DirectCast(Value, QDbWhereUsedInfo)
+            MyBase.Item(iIndex) = Value
         End Set
     End Property
     Default Public Shadows Property Item(ByVal iKey As [String]) As QDbWhereUsedInfo
@@ -49,7 +49,7 @@ Friend Class QDcWhereUsedInfo
             Return DirectCast(MyBase.Item(iKey), QDbWhereUsedInfo)
         End Get
         Set(ByVal Value As QDbWhereUsedInfo)
-            MyBase.Item(iKey) = DirectCast(Value, QDbWhereUsedInfo)
+            MyBase.Item(iKey) = Value
         End Set
     End Property
     Public Shadows Property IndexOf(ByVal iValue As QDbWhereUsedInfo) As [Int32]
