@@ -856,14 +856,12 @@ Friend MustInherit Class QDbCommandBase
 
 #Region "Manipulation of Command Context"
     Protected Function CalculateContext(ByVal iElement As QDbElement) As QDbCommandContext
-        Dim newContext As QDbCommandContext
         Dim newView As IQDView
         Dim newViews As New QDcView(QDgGlobal.DisplayClassAndMethod() & "- Views collection")
         newView = iElement.ToDisplay(QDeAreaType.Nil)
         newViews.Add(newView, False)
         ' Always builds a Report-area context holding only the element's display.
-        newContext = New QDbCommandContext(QDeAreaType.Report, newViews)
-        Return newContext
+        Return New QDbCommandContext(QDeAreaType.Report, newViews)
     End Function
 
     Protected Sub CommandAllowed(ByVal iCommandContext As QDbCommandContext)

@@ -33,12 +33,10 @@ Friend Class QDbCommandCut
     End Sub
 
     Protected Overrides Function ExecuteCommand() As Boolean
-        Dim success As Boolean
 
         ' Execution only places the context on the clipboard with IsCut set; no element is
         ' removed in this method.
-        success = MyBase.ExecuteCommand()
-        Return success
+        Return MyBase.ExecuteCommand()
     End Function
 
 End Class

@@ -268,11 +268,9 @@ Friend Class QDbCommandRemoveModelObject
     ''' <returns>success of the command</returns>
     '''--------------------------------------------------------------------------------
     Public Overrides Function Undo() As Boolean
-        Dim lResult As Boolean
         ' This replays the snapshots taken in ExecuteCommand and fills pRedoBuffer for a later
         ' Redo.
-        lResult = pUndoBuffer.RootElement.Undo(pUndoBuffer, pRedoBuffer)
-        Return lResult
+        Return pUndoBuffer.RootElement.Undo(pUndoBuffer, pRedoBuffer)
     End Function
 
     '''--------------------------------------------------------------------------------

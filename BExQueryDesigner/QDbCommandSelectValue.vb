@@ -68,8 +68,7 @@ Friend Class QDbCommandSelectValue
     '**********************************************************
     Protected Overrides Function ExecuteCommand() As Boolean
 
-        Dim mDone As Boolean = MyBase.ExecuteCommand
-        Return mDone
+        Return MyBase.ExecuteCommand
     End Function
 
     '**********************************************************

@@ -1798,8 +1798,7 @@ Imports Syncfusion.Windows.Forms.Grid
     End Function
 
     Protected Overridable Function SavePreProcess() As Boolean
-        Dim uResult As Boolean = True
-        Return uResult
+        Return True
     End Function
 
     ''' <summary>

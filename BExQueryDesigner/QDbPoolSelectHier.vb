@@ -10,11 +10,9 @@ Friend Class QDbPoolSelectHier
     Private mApplicationData As QDbApplicationData
 
     Protected Overrides Function Create() As Object
-        Dim ev As SelUIHierarchySelector
         ' No BeginInit, EndInit or Initialize here; the selector is returned just as it was
         ' constructed.
-        ev = New SelUIHierarchySelector
-        Return ev
+        Return New SelUIHierarchySelector
     End Function
 
     Public Sub New(ByVal iApplicationData As QDbApplicationData)

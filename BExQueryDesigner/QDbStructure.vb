@@ -230,8 +230,7 @@ Friend Class QDbStructure
     ''' Passes Nil, so the server gets a blank as the structure type filter.
     ''' </summary>
     Public Shared Function Load(ByVal iInfoProvider As QDbInfoProvider) As QDcElement
-        Dim Result As QDcElement = Load(iInfoProvider, QDeInfoObjectType.Nil)
-        Return Result
+        Return Load(iInfoProvider, QDeInfoObjectType.Nil)
     End Function
 
     '##ModelId=3AE026F002EF

@@ -65,8 +65,7 @@ Friend Class QDcUsingList
     mIsReadOnly = True
     ' The lock is set before the base call, so the list stays locked even when the base Add
     ' fails.
-    Dim rc = MyBase.Add(iValue, iWithDuplicates)
-    Return rc
+    Return MyBase.Add(iValue, iWithDuplicates)
   End Function
   Public Overrides Sub Insert(ByVal iIndex As Integer, ByVal iValue As QDbElement)
 
