@@ -239,8 +239,8 @@ Partial Friend Class QDbFormulaLine
         ' The pure assignment is analyzed because we don't need it's aggregation.
         ' (Even if it says ForEach, it is still independent from characteristics)
         ' The general complexity is analyzed for this reason.
-        Dim lComplexity1 As QDsAggregation = Nothing
-        Dim lComplexity2 As QDsAggregation = Nothing
+        Dim lAggregation1 As QDsAggregation = Nothing
+        Dim lAggregation2 As QDsAggregation = Nothing
         eAggregation = QDsAggregation.Empty()
         Dim lResult As QDeFormulaComplexity
         If Me.Operand2 Is Nothing Then
@@ -264,24 +264,24 @@ Partial Friend Class QDbFormulaLine
                 lResult = QDeFormulaComplexity.BasicOperands
             End If
         Else
-            Dim lComplexity3 As QDeFormulaComplexity = OperandComplexity(Me.Operand1, lComplexity1)
-            Dim lComplexity4 As QDeFormulaComplexity = OperandComplexity(Me.Operand2, lComplexity2)
+            Dim lComplexity1 As QDeFormulaComplexity = OperandComplexity(Me.Operand1, lAggregation1)
+            Dim lComplexity2 As QDeFormulaComplexity = OperandComplexity(Me.Operand2, lAggregation2)
             ' Constants return an "empty" complexity. If one operand contains an
             ' empty complexity, we use the Complexity of the second operand.
-            If lComplexity1.General = QDeAggregationType.Nil Then
-                lComplexity1 = lComplexity2
-            ElseIf lComplexity2.General = QDeAggregationType.Nil Then
-                lComplexity2 = lComplexity1
+            If lAggregation1.General = QDeAggregationType.Nil Then
+                lAggregation1 = lAggregation2
+            ElseIf lAggregation2.General = QDeAggregationType.Nil Then
+                lAggregation2 = lAggregation1
             End If
             ' In case both operands consist of multiple objects the result is defined not globally
             ' but this is taken over from the left operand.
-            If lComplexity3 = QDeFormulaComplexity.Complex Or lComplexity4 = QDeFormulaComplexity.Complex Or _
-            lComplexity1.General = QDeAggregationType.None Then
+            If lComplexity1 = QDeFormulaComplexity.Complex Or lComplexity2 = QDeFormulaComplexity.Complex Or _
+            lAggregation1.General = QDeAggregationType.None Then
                 lResult = QDeFormulaComplexity.Complex
             Else
-                If lComplexity1.Equals(lComplexity2) Then
+                If lAggregation1.Equals(lAggregation2) Then
                     lResult = QDeFormulaComplexity.BasicOperands
-                    eAggregation = lComplexity1
+                    eAggregation = lAggregation1
                 Else
                     lResult = QDeFormulaComplexity.Complex
                 End If
