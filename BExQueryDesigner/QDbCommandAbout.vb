@@ -12,7 +12,7 @@ Imports dramevel.bi.et.common.BExControls
 Friend Class QDbCommandAbout : Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("About", -1, "092", "About...")
+        Init("About", QDgConstants.IconId.Nil, "092", "About...")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -8,7 +8,7 @@ Imports dramevel.bi.et.querydesigner.appl
 Friend Class QDbCommandAddConditionLine : Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("AddConditionLine", -1, "464", "Transfer")
+        Init("AddConditionLine", QDgConstants.IconId.Nil, "464", "Transfer")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

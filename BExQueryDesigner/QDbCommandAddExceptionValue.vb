@@ -13,7 +13,7 @@ Friend Class QDbCommandAddExceptionValue
     '''     Part 1 of object constructor - to be replaced by subclasses
     ''' </summary>
     Protected Overrides Sub Init()
-        Init("AddExceptionValue", -1, "464", "Transfer")
+        Init("AddExceptionValue", QDgConstants.IconId.Nil, "464", "Transfer")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)
@@ -69,7 +69,7 @@ Friend Class QDbCommandAddExceptionRestriction
     '''     Part 1 of object constructor - to be replaced by subclasses
     ''' </summary>
     Protected Overrides Sub Init()
-        Init("AddExceptionRestriction", -1, "464", "Transfer")
+        Init("AddExceptionRestriction", QDgConstants.IconId.Nil, "464", "Transfer")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -46,7 +46,7 @@ Friend Class QDbCommandAssignCharacteristic
 
 #Region "Initialization and Disposal"
     Protected Overrides Sub Init()
-        Init("AssignCharacteristic", -1, "466", "Assign Characteristic")
+        Init("AssignCharacteristic", QDgConstants.IconId.Nil, "466", "Assign Characteristic")
 
     End Sub
 

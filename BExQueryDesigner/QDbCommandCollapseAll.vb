@@ -10,7 +10,7 @@ Friend Class QDbCommandCollapseAll
     ''' <summary>Initializes this command instance.</summary>
     ''' <remarks>Default initialization with general constants.</remarks>
     Protected Overrides Sub Init()
-        Init("CollapseAll", -1, "007", "Collapse all")
+        Init("CollapseAll", QDgConstants.IconId.Nil, "007", "Collapse all")
     End Sub
 
     ''' <summary>Initializes this command instance.</summary>

@@ -6,7 +6,7 @@ Friend Class QDbCommandConstantSelection
     ''' <summary>Initializes this command instance.</summary>
     ''' <remarks>Default initialization with general constants.</remarks>
     Protected Overrides Sub Init()
-        Init("ConstantSelection", -1, "330", "Constant selection")
+        Init("ConstantSelection", QDgConstants.IconId.Nil, "330", "Constant selection")
     End Sub
 
     ''' <summary>Initializes this command instance.</summary>

@@ -5,7 +5,7 @@ Friend Class QDbCommandDelete
     ''' <summary>Initializes this command instance.</summary>
     ''' <remarks>Default initialization with general constants.</remarks>
     Protected Overrides Sub Init()
-        Init("Delete", -1, "011", "Delete")
+        Init("Delete", QDgConstants.IconId.Nil, "011", "Delete")
     End Sub
 
     ''' <summary>Initializes this command instance.</summary>

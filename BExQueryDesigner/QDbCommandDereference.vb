@@ -6,7 +6,7 @@ Friend Class QDbCommandDereference
     ''' <summary>Initializes this command instance.</summary>
     ''' <remarks>Default initialization with general constants.</remarks>
     Protected Overrides Sub Init()
-        Init("Dereference", -1, "235", "Remove reference")
+        Init("Dereference", QDgConstants.IconId.Nil, "235", "Remove reference")
     End Sub
 
     ''' <summary>Initializes this command instance.</summary>

@@ -14,7 +14,7 @@ Friend Class QDbCommandEditText
 #Region "New style initialization"
 
     Protected Overrides Sub Init()
-        Init("EditText", -1, "096", "Edit text")
+        Init("EditText", QDgConstants.IconId.Nil, "096", "Edit text")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -342,7 +342,7 @@ Class QDbCommandExpandAll
 
 #Region " Init "
     Protected Overrides Sub Init()
-        Init("ExpandAll", -1, "016", "Expand all")
+        Init("ExpandAll", QDgConstants.IconId.Nil, "016", "Expand all")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

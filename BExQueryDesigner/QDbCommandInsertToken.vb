@@ -14,7 +14,7 @@ Class QDbCommandInsertToken
 
     ' Name specified already
     Protected Overrides Sub Init()
-        Init("InsertToken", -1, "ZZF", "Insert into Formula")
+        Init("InsertToken", QDgConstants.IconId.Nil, "ZZF", "Insert into Formula")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

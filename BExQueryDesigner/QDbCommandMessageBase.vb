@@ -7,7 +7,7 @@ Friend Class QDbCommandMessageBase
     ''' pMessage, which the derived commands read later.
     ''' </summary>
     Protected Overrides Sub Init()
-        Init("MessageBase", -1, "", "MessageBase")
+        Init("MessageBase", QDgConstants.IconId.Nil, "", "MessageBase")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

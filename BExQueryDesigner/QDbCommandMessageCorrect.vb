@@ -8,7 +8,7 @@ Friend Class QDbCommandMessageCorrect
     Protected pCorrectionCommands As ArrayList
 
     Protected Overrides Sub Init()
-        Init("MessageCorrect", -1, "097", "Correct this error")
+        Init("MessageCorrect", QDgConstants.IconId.Nil, "097", "Correct this error")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

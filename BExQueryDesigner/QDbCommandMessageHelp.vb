@@ -2,7 +2,7 @@ Friend Class QDbCommandMessageHelp
     Inherits QDbCommandMessageBase
 
     Protected Overrides Sub Init()
-        Init("MessageHelp", -1, "099", "Error help")
+        Init("MessageHelp", QDgConstants.IconId.Nil, "099", "Error help")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -24,7 +24,7 @@ Friend Class QDbCommandNewSelection
 	''' </remarks>
 	Protected Overrides Sub Init()
 		' Icon id -1 is passed where the other commands pass a QDgConstants.IconId value.
-		Init("NewSelection", -1, "105", "New selection...")
+		Init("NewSelection", QDgConstants.IconId.Nil, "105", "New selection...")
 	End Sub
 
 

@@ -6,7 +6,7 @@ Friend Class QDbCommandNewBase
     ''' keeps this Init.
     ''' </summary>
     Protected Overrides Sub Init()
-        Init("New", -1, "", "?")
+        Init("New", QDgConstants.IconId.Nil, "", "?")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -11,7 +11,7 @@ Friend Class QDbCommandNewCalculated
     Private mCreateCKFAuthtyCheck As Integer = 0 ' stores the result of authority check for create CKF
 
     Protected Overrides Sub Init()
-        Init("NewCalculated", -1, "247", "New calculated keyfigure")
+        Init("NewCalculated", QDgConstants.IconId.Nil, "247", "New calculated keyfigure")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -2,7 +2,7 @@ Friend Class QDbCommandNewCondition
     Inherits QDbCommandNewBase
 
     Protected Overrides Sub Init()
-        Init("NewCondition", -1, "467", "New condition")
+        Init("NewCondition", QDgConstants.IconId.Nil, "467", "New condition")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

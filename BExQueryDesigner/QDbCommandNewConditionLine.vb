@@ -2,7 +2,7 @@ Friend Class QDbCommandNewConditionLine
     Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("NewConditionLine", -1, "463", "New")
+        Init("NewConditionLine", QDgConstants.IconId.Nil, "463", "New")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

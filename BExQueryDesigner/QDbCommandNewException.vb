@@ -2,7 +2,7 @@ Friend Class QDbCommandNewException
     Inherits QDbCommandNewBase
 
     Protected Overrides Sub Init()
-        Init("NewException", -1, "472", "New exception")
+        Init("NewException", QDgConstants.IconId.Nil, "472", "New exception")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

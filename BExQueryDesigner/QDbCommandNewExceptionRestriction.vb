@@ -2,7 +2,7 @@ Friend Class QDbCommandNewExceptionRestriction
     Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("NewExceptionRestriction", -1, "463", "New restriction")
+        Init("NewExceptionRestriction", QDgConstants.IconId.Nil, "463", "New restriction")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

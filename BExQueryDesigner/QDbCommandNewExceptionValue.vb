@@ -2,7 +2,7 @@ Friend Class QDbCommandNewExceptionValue
     Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("NewExceptionValue", -1, "463", "New Exception value")
+        Init("NewExceptionValue", QDgConstants.IconId.Nil, "463", "New Exception value")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -5,7 +5,7 @@ Friend Class QDbCommandNewFormatter
     Inherits QDbCommandNewBase
 
     Protected Overrides Sub Init()
-        Init("NewFormatter", -1, "102", "New formatter...")
+        Init("NewFormatter", QDgConstants.IconId.Nil, "102", "New formatter...")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -6,7 +6,7 @@ Friend Class QDbCommandNewFormula
     Inherits QDbCommandNewBase
 
     Protected Overrides Sub Init()
-        Init("NewFormula", -1, "103", "New formula")
+        Init("NewFormula", QDgConstants.IconId.Nil, "103", "New formula")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -5,7 +5,7 @@ Friend Class QDbCommandNewReference
     Inherits QDbCommandNewBase
 
     Protected Overrides Sub Init()
-        Init("NewReference", -1, "241", "New reference")
+        Init("NewReference", QDgConstants.IconId.Nil, "241", "New reference")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

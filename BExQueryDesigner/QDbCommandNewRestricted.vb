@@ -11,7 +11,7 @@ Friend Class QDbCommandNewRestricted
     Private mCreateRKFAuthtyCheck As Integer = 0 ' stores the result of authority check for create RKF
 
     Protected Overrides Sub Init()
-        Init("NewRestricted", -1, "246", "New restricted keyfigure")
+        Init("NewRestricted", QDgConstants.IconId.Nil, "246", "New restricted keyfigure")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -25,7 +25,7 @@ Friend Class QDbCommandOptions
 	''' This routine will be called by the empty constructor.
 	''' </remarks>
 	Protected Overrides Sub Init()
-		Init("Options", -1, "023", "Options...")
+		Init("Options", QDgConstants.IconId.Nil, "023", "Options...")
 	End Sub
 
 	'''<summary>Initializes with default values.</summary>
@@ -415,7 +415,7 @@ Friend Class QDbCommandPasteAsChild
 	''' </remarks>
 	Protected Overrides Sub Init()
 		' Icon id -1 is passed where other commands pass a QDgConstants.IconId value.
-		Init("PasteAsChild", -1, "ZXW", "Paste As Child")
+		Init("PasteAsChild", QDgConstants.IconId.Nil, "ZXW", "Paste As Child")
 	End Sub
 
 
@@ -495,7 +495,7 @@ Friend Class QDbCommandPredefinedDefault : Inherits QDbCommandBase
 	'********************************************************************
 	'**********************INITIALIZATION**************************
 	Protected Overrides Sub Init()
-		Init("PredefinedDefault", -1, "124", "Query Designer default")
+		Init("PredefinedDefault", QDgConstants.IconId.Nil, "124", "Query Designer default")
 	End Sub
 
 	''' <summary>Initializes with default values.</summary>
@@ -603,7 +603,7 @@ End Class
 ''' </summary>
 Friend Class QDbCommandPredefinedOldQueryDesginer : Inherits QDbCommandPredefinedDefault
 	Protected Overrides Sub Init()
-		Init("PredefinedOldQueryDesigner", -1, "ZXU", "Query Designer 3.x")
+		Init("PredefinedOldQueryDesigner", QDgConstants.IconId.Nil, "ZXU", "Query Designer 3.x")
 	End Sub
 
 	'********************************************************************

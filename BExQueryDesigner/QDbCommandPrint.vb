@@ -11,7 +11,7 @@ Friend Class QDbCommandPrint
 
 
     Protected Overrides Sub Init()
-        Init("Print", -1, "025", "Print...")
+        Init("Print", QDgConstants.IconId.Nil, "025", "Print...")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -16,7 +16,7 @@ Friend Class QDbCommandPublish
 
 
     Protected Overrides Sub Init()
-        Init("Publish", -1, "", "Publish")
+        Init("Publish", QDgConstants.IconId.Nil, "", "Publish")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -7,7 +7,7 @@ Friend Class QDbCommandPublishInBroadcaster
     Inherits QDbCommandPublish
 
     Protected Overrides Sub Init()
-        Init("PublishInBroadcaster", -1, "541", "BEx Broadcaster")
+        Init("PublishInBroadcaster", QDgConstants.IconId.Nil, "541", "BEx Broadcaster")
     End Sub
 
 

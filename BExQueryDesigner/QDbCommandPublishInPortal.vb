@@ -10,7 +10,7 @@ Friend Class QDbCommandPublishInPortal
 
 
     Protected Overrides Sub Init()
-        Init("PublishInPortal", -1, "540", "Into Portal")
+        Init("PublishInPortal", QDgConstants.IconId.Nil, "540", "Into Portal")
     End Sub
 
     Public Sub New(ByVal iApplicationData As QDbApplicationData)

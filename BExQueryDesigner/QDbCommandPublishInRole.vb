@@ -7,7 +7,7 @@ Friend Class QDbCommandPublishInRole
     Inherits QDbCommandPublish
 
     Protected Overrides Sub Init()
-        Init("PublishInRole", -1, "542", "Into Role")
+        Init("PublishInRole", QDgConstants.IconId.Nil, "542", "Into Role")
     End Sub
 
 

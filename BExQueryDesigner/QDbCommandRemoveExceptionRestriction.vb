@@ -8,7 +8,7 @@ Friend Class QDbCommandRemoveExceptionRestriction
 
 
     Protected Overrides Sub Init()
-        Init("RemoveExceptionRestriction", -1, "011", "Delete")
+        Init("RemoveExceptionRestriction", QDgConstants.IconId.Nil, "011", "Delete")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

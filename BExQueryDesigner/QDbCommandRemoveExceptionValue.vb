@@ -7,7 +7,7 @@ Friend Class QDbCommandRemoveExceptionValue
     Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("RemoveExceptionValue", -1, "011", "Delete")
+        Init("RemoveExceptionValue", QDgConstants.IconId.Nil, "011", "Delete")
     End Sub
 
     Protected Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -9,7 +9,7 @@ Friend Class QDbCommandSelectAll
 
 
     Protected Overrides Sub Init()
-        Init("SelectAll", -1, "240", "Select all")
+        Init("SelectAll", QDgConstants.IconId.Nil, "240", "Select all")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -20,7 +20,7 @@ Friend Class QDbCommandSelectConditionLine
 
 
     Protected Overrides Sub Init()
-        Init("SelectConditionLine", -1, "465", "Select Condition Line")
+        Init("SelectConditionLine", QDgConstants.IconId.Nil, "465", "Select Condition Line")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

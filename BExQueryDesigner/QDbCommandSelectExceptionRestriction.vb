@@ -20,7 +20,7 @@ Friend Class QDbCommandSelectExceptionRestriction
 
 
     Protected Overrides Sub Init()
-        Init("SelectExceptionRestriction", -1, "508", "Select characteristic restriction")
+        Init("SelectExceptionRestriction", QDgConstants.IconId.Nil, "508", "Select characteristic restriction")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

@@ -20,7 +20,7 @@ Friend Class QDbCommandSelectExceptionValue
 
 
     Protected Overrides Sub Init()
-        Init("SelectExceptionValue", -1, "505", "Select exception alert")
+        Init("SelectExceptionValue", QDgConstants.IconId.Nil, "505", "Select exception alert")
     End Sub
 
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)

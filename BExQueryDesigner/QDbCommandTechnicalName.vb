@@ -6,7 +6,7 @@ Friend Class QDbCommandTechnicalNameTextKey
     Inherits QDbCommandTechnicalNameToggle
 
     Protected Overrides Sub Init()
-        MyBase.Init("TechnicalNameTextKey", -1, "123", "Text [Key]")
+        MyBase.Init("TechnicalNameTextKey", QDgConstants.IconId.Nil, "123", "Text [Key]")
     End Sub
     Public Sub New(ByVal iApplicationData As QDbApplicationData)
         MyBase.New(iApplicationData)
@@ -99,7 +99,7 @@ Friend Class QDbCommandTechnicalNameUID
     Inherits QDbCommandTechnicalNameToggle
 
     Protected Overrides Sub Init()
-        MyBase.Init("TechnicalNameUID", -1, "439", "UID")
+        MyBase.Init("TechnicalNameUID", QDgConstants.IconId.Nil, "439", "UID")
     End Sub
     Public Sub New(ByVal iApplicationData As QDbApplicationData)
         MyBase.New(iApplicationData)

@@ -2,7 +2,7 @@ Friend Class QDbCommandTechnicalNameKey
     Inherits QDbCommandTechnicalNameToggle
 #Region "Inherited"
   Protected Overrides Sub Init()
-    MyBase.Init("TechnicalNameKey", -1, "120", "[Key]")
+    MyBase.Init("TechnicalNameKey", QDgConstants.IconId.Nil, "120", "[Key]")
   End Sub
 
   Sub New(ByVal iApplicationData As QDbApplicationData)

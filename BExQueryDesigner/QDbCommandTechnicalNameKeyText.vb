@@ -2,7 +2,7 @@ Friend Class QDbCommandTechnicalNameKeyText
     Inherits QDbCommandTechnicalNameToggle
 #Region "Inherited"
   Protected Overrides Sub Init()
-    MyBase.Init("TechnicalNameKeyText", -1, "122", "[Key] Text")
+    MyBase.Init("TechnicalNameKeyText", QDgConstants.IconId.Nil, "122", "[Key] Text")
   End Sub
 
   Sub New(ByVal iApplicationData As QDbApplicationData)

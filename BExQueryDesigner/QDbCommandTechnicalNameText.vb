@@ -2,7 +2,7 @@ Friend Class QDbCommandTechnicalNameText
     Inherits QDbCommandTechnicalNameToggle
 #Region "Inherited"
   Protected Overrides Sub Init()
-    MyBase.Init("TechnicalNameText", -1, "121", "Text")
+    MyBase.Init("TechnicalNameText", QDgConstants.IconId.Nil, "121", "Text")
   End Sub
 
   Sub New(ByVal iApplicationData As QDbApplicationData)

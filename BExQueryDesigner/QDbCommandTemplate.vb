@@ -6,7 +6,7 @@ Friend Class QDbCommandTemplate
     Inherits QDbCommandBase
 
     Protected Overrides Sub Init()
-        Init("CommandBase", -1, "", "?")
+        Init("CommandBase", QDgConstants.IconId.Nil, "", "?")
     End Sub
     Protected Overloads Overrides Sub Init(ByVal iName As String, ByVal iIconId As Integer, ByVal iTextKey As String, ByVal iDefaultText As String)
         MyBase.Init(iName, iIconId, iTextKey, iDefaultText)

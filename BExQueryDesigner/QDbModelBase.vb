@@ -209,7 +209,7 @@ Friend MustInherit Partial Class QDbModelBase
         End Get
     End Property
 
-    Protected pIconId As Integer = -1
+    Protected pIconId As Integer = QDgConstants.IconId.Nil
     Public Overridable Overloads ReadOnly Property IconId() As Integer Implements IQDDisplayable.IconId
         Get
             Return pIconId

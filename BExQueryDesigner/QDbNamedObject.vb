@@ -38,7 +38,7 @@ Friend Class QDbNamedObject
     Protected WithEvents pName As New QDpName(Me)
 
     Protected pText As New QDpText(Me, "Text")
-    Protected pIconId As Integer = -1
+    Protected pIconId As Integer = QDgConstants.IconId.Nil
 
 #Region " CTOR "
 

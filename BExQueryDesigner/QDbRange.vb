@@ -540,7 +540,7 @@ Partial Friend Class QDbRange
         Get
             ' -1 stays when no row of the table matches. Examples are an excluded hierarchy
             ' interval, or a variable with the Pattern operator.
-            Dim lIconId As Integer = -1
+            Dim lIconId As Integer = QDgConstants.IconId.Nil
             'Variable Flag
             Dim lVariable As Boolean = LowIsVariable OrElse HighIsVariable
             'Hierarchy activ

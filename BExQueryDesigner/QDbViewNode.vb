@@ -79,8 +79,8 @@ Friend Class QDbViewNode
     ''' -1 selects the folder pair, which differs between open and closed. Any other id is used
     ''' for every state.
     ''' </summary>
-    Private Sub InitIconId(Optional ByVal iIconId As Integer = -1)
-        If iIconId = -1 Then
+    Private Sub InitIconId(Optional ByVal iIconId As Integer = QDgConstants.IconId.Nil)
+        If iIconId = QDgConstants.IconId.Nil Then
             Me.NodeStyle.OpenImgIndex = QDgConstants.IconId.OpenFolder
             Me.NodeStyle.ClosedImgIndex = QDgConstants.IconId.ClosedFolder
             Me.NodeStyle.NoChildrenImgIndex = QDgConstants.IconId.ClosedFolder

@@ -18,7 +18,7 @@ Friend Class QDbViewToken
     Private mMessage As QDbMessage
     Private mText As String = ""
     Private mName As String = ""
-    Private mIconId As Integer = -1
+    Private mIconId As Integer = QDgConstants.IconId.Nil
     Private mExpandOnNextRefresh As Boolean
     Private mFocusOnNextRefresh As Boolean
     Private mEditOnNextRefresh As Boolean
