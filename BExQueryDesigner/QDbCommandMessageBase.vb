@@ -54,7 +54,7 @@ Friend Class QDbCommandMessageBase
             End If
             If pMessage IsNot Nothing Then
                 ' A MessageType of 0 or below hides the commands.
-                lVisible = pMessage.MessageType > 0
+                lVisible = pMessage.MessageType > QDeMessageType.Success
             End If
             ' Bug 218527 item 2
             ' Hide the messagebase-commands (e.g. 'correct') for messages in selection-area

@@ -139,14 +139,14 @@ Partial Friend Class QDbMessageManager
             For Each errorMessage As QDbMessage In errorList Or MessageList
                 If Not errorMessage.ModelObject Is Nothing Then
                     If TypeOf errorMessage.ModelObject Is QDbQuery Then
-                        ErrorInQuery = (errorMessage.MessageType > 1 AndAlso errorMessage.MessageType <= 4)
+                        ErrorInQuery = (errorMessage.MessageType > QDeMessageType.Information AndAlso errorMessage.MessageType <= QDeMessageType.Abort)
                     ElseIf TypeOf errorMessage.ModelObject Is QDbElement Then
                         If Not elementsUsedInQuery Is Nothing AndAlso elementsUsedInQuery.Contains(CType(errorMessage.ModelObject, IQDCollectionEntry)) Then
-                            ErrorInQuery = (errorMessage.MessageType > 1 AndAlso errorMessage.MessageType <= 4)
+                            ErrorInQuery = (errorMessage.MessageType > QDeMessageType.Information AndAlso errorMessage.MessageType <= QDeMessageType.Abort)
                         End If
                     End If
                 Else
-                    ErrorInQuery = (errorMessage.MessageType > 1 AndAlso errorMessage.MessageType <= 4)
+                    ErrorInQuery = (errorMessage.MessageType > QDeMessageType.Information AndAlso errorMessage.MessageType <= QDeMessageType.Abort)
                 End If
                 If ErrorInQuery Then Exit For
             Next errorMessage

@@ -833,7 +833,7 @@ Friend MustInherit Class QDbSelection
         ' The requested type is narrowed to the parts that actually hold lines. Lines are
         ' displayed only when exactly Space or exactly State remains. Example: a Row area
         ' requests State, and an empty state leaves nothing to display.
-        If lFilterType > -1 Then
+        If lFilterType > QDeFilterType.Nil Then
             Log.Trace.Assert(lFilterType > 0, QDgGlobal.DisplayClassAndMethod() & "- Wrong type")
             Dim xSelectionLines As QDcSelectionLine = Nothing
 
