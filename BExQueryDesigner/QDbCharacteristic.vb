@@ -526,10 +526,10 @@ Friend Class QDbCharacteristic
     Dim cErrors As Integer
     Dim tExp As New RSZ_X_ATTRIBUTESTable
     Dim oExp As RSZ_X_ATTRIBUTES
-    Dim o As QDbAttributeMeta
+    Dim oAttributeMeta As QDbAttributeMeta
     Dim eSapConnector As RfcException
 
-    o = Nothing
+    oAttributeMeta = Nothing
 
     eSapConnector = Nothing
     Try
@@ -541,12 +541,12 @@ Friend Class QDbCharacteristic
     If QDbMessageManager.GetServerError(cErrors, eSapConnector, 1, "") Then
       For Each oExp In tExp
         If Not DirectCast(mAttributes, QDcValue).Contains(oExp.ATTRINM) Then
-          o = New QDbAttributeMeta(Me, oExp.ATTRINM)
+          oAttributeMeta = New QDbAttributeMeta(Me, oExp.ATTRINM)
         Else
-          o = mAttributes(oExp.ATTRINM)
+          oAttributeMeta = mAttributes(oExp.ATTRINM)
         End If
-        o.FromTable(oExp)
-        o.OnRedisplayNecessary(QDaChangeDetailEventArgs.TextOnly)
+        oAttributeMeta.FromTable(oExp)
+        oAttributeMeta.OnRedisplayNecessary(QDaChangeDetailEventArgs.TextOnly)
       Next
       mAttributes.Loaded = True
     End If
