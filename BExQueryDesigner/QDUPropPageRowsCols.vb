@@ -29,8 +29,8 @@ Friend Class QDuPropPageRowsCols
     ''' and makes it readonly if a change is not granted.</summary>
     ''' <remarks></remarks>
     Protected Overrides Sub ToDialog()
-        Dim oDisplayAsHegcaretcalPropMulti As New QDpPropertyMulti
-        Dim oVdisplayAsHegcaretcalPropMulti As New QDpPropertyMulti
+        Dim oDisplayAsHierarchyPropMulti As New QDpPropertyMulti
+        Dim oHierarchyExpandLevelPropMulti As New QDpPropertyMulti
 
         Dim oAreaRowsCols As QDbAreaRowsCols
         Dim mReadOnly As Boolean
@@ -42,19 +42,19 @@ Friend Class QDuPropPageRowsCols
                 ' views, or no command context, the page stays editable.
                 mReadOnly = mReadOnly OrElse Not oAreaRowsCols.IsChangeGranted
 
-                oDisplayAsHegcaretcalPropMulti.Add(oAreaRowsCols.DisplayAsHierarchy)
-                oVdisplayAsHegcaretcalPropMulti.Add(oAreaRowsCols.UniversalPresentationHierarchyExpandLevel)
+                oDisplayAsHierarchyPropMulti.Add(oAreaRowsCols.DisplayAsHierarchy)
+                oHierarchyExpandLevelPropMulti.Add(oAreaRowsCols.UniversalPresentationHierarchyExpandLevel)
             Next
 
             BeginInit()
 
             oHierarchyExpandLevel.DataProvider = QDmMetaBase.MetaCharacteristicRowsCols
-            oDisplayAsHierarchy.FromPropertyMulti(oDisplayAsHegcaretcalPropMulti)
+            oDisplayAsHierarchy.FromPropertyMulti(oDisplayAsHierarchyPropMulti)
             ' The handler is called directly so the expand level gets its empty value and
             ' read-only state before its values are loaded below.
             DisplayAsHierarchyValueChangedHandler(oDisplayAsHierarchy, QDaEventArgs.Empty)
 
-            oHierarchyExpandLevel.FromPropertyMulti(oVdisplayAsHegcaretcalPropMulti)
+            oHierarchyExpandLevel.FromPropertyMulti(oHierarchyExpandLevelPropMulti)
             ' With no expand levels to choose from, the hierarchy checkbox is read-only too.
             oDisplayAsHierarchy.ReadOnly = oHierarchyExpandLevel.Items.Count <= 0
 
