@@ -194,7 +194,7 @@ Friend Class QDgEnum
         Dim abapValue As String = ""
         ' CDate(Nothing) is the first day of year 1, which equals Date.MinValue. The fields
         ' below are added to it as offsets.
-        Dim date_Renamed As Date = CDate(Nothing)
+        Dim lDate As Date = CDate(Nothing)
 
         If iAbapValue IsNot Nothing Then
             abapValue = iAbapValue.Trim
@@ -204,7 +204,7 @@ Friend Class QDgEnum
             ' An all-zero date reads as Date.MinValue. ToAbap(Date) writes MinValue as "", so
             ' this value comes back blank rather than as "00000000".
             If abapValue = "00000000" Then
-                Return date_Renamed
+                Return lDate
             End If
 
             ' Only exactly eight characters after trimming are parsed as year, month and day.
@@ -213,11 +213,11 @@ Friend Class QDgEnum
                 ' 03 adds 2 months and day 15 adds 14 days. Val yields 0 for non-digit text,
                 ' which becomes an offset of -1, and a year of 0000 makes AddYears throw
                 ' ArgumentOutOfRangeException.
-                date_Renamed = date_Renamed.AddYears(CInt(Val(abapValue.Substring(0, 4))) - 1)
-                date_Renamed = date_Renamed.AddMonths(CInt(Val(abapValue.Substring(4, 2))) - 1)
+                lDate = lDate.AddYears(CInt(Val(abapValue.Substring(0, 4))) - 1)
+                lDate = lDate.AddMonths(CInt(Val(abapValue.Substring(4, 2))) - 1)
                 ' Days are not range-checked. A day past the end of the month rolls into the
                 ' next month, because the value is added rather than validated.
-                date_Renamed = date_Renamed.AddDays(CInt(Val(abapValue.Substring(6, 2))) - 1)
+                lDate = lDate.AddDays(CInt(Val(abapValue.Substring(6, 2))) - 1)
             Else
                 ' No field is parsed on this path, so if the call returns, the result is the
                 ' default date.
@@ -225,7 +225,7 @@ Friend Class QDgEnum
             End If
         End If
 
-        Return date_Renamed
+        Return lDate
     End Function
 
     ''' <summary>
@@ -254,7 +254,7 @@ Friend Class QDgEnum
     ''' <remarks></remarks>
     Public Shared Function ToTime(ByVal iAbapValue As String) As TimeSpan
         Dim abapValue As String = ""
-        Dim time_Renamed As TimeSpan = TimeSpan.Zero
+        Dim lTime As TimeSpan = TimeSpan.Zero
 
         If iAbapValue IsNot Nothing Then
             abapValue = iAbapValue.Trim
@@ -267,7 +267,7 @@ Friend Class QDgEnum
                 ' For example, "143005" gives 14 hours 30 minutes 5 seconds. The pairs are not
                 ' range-checked, so "000075" gives 1 minute 15 seconds. CDbl throws
                 ' InvalidCastException on a non-numeric pair.
-                time_Renamed = TimeSpan.FromHours(CDbl(abapValue.Substring(0, 2))) _
+                lTime = TimeSpan.FromHours(CDbl(abapValue.Substring(0, 2))) _
                            + TimeSpan.FromMinutes(CDbl(abapValue.Substring(2, 2))) _
                            + TimeSpan.FromSeconds(CDbl(abapValue.Substring(4, 2)))
             Else
@@ -277,7 +277,7 @@ Friend Class QDgEnum
             End If
         End If
 
-        Return time_Renamed
+        Return lTime
     End Function
 
     ''' <summary>
