@@ -29,10 +29,10 @@ Partial Friend MustInherit Class QDpPropertyBase
 
     Public Overloads Overrides Function Equals(ByVal iProperty As Object) As Boolean
         If TypeOf iProperty Is QDpPropertyBase Then
-            Dim property1 As QDpPropertyBase = CType(iProperty, QDpPropertyBase)
+            Dim lProperty As QDpPropertyBase = CType(iProperty, QDpPropertyBase)
             ' Value and owner must be the same instances; equal boxed values held in different
             ' objects compare unequal.
-            If Me.pValue IsNot property1.pValue OrElse pPropertyName <> property1.pPropertyName OrElse Me.pOwner IsNot property1.pOwner Then
+            If Me.pValue IsNot lProperty.pValue OrElse pPropertyName <> lProperty.pPropertyName OrElse Me.pOwner IsNot lProperty.pOwner Then
                 Return False
             End If
             Return True
