@@ -121,7 +121,7 @@ Partial Friend Class QDfSave
 
                 ' A connection failure is turned into a nonzero code so the name counts as
                 ' rejected and the exception is passed on for reporting.
-                iReturnCode = 20000
+                iReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
 
             sCheckCharacters = (iReturnCode = 0)
@@ -148,7 +148,7 @@ Partial Friend Class QDfSave
             Catch ex As Global.SAP.Connector.RfcException
                 cRfcException = ex
 
-                iReturnCode = 20000
+                iReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
 
             sCheckCharacters2 = (iReturnCode = 0)
@@ -213,7 +213,7 @@ Partial Friend Class QDfSave
             Catch ex As Global.SAP.Connector.RfcException
                 cRfcException = ex
 
-                iReturnCode = 20000
+                iReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             QDbMessageManager.GetServerError(iReturnCode, cRfcException, eMessageList, 1, "")
 
@@ -286,7 +286,7 @@ Partial Friend Class QDfSave
             Catch ex As Global.SAP.Connector.RfcException
                 cRfcException = ex
 
-                iReturnCode = 20000
+                iReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             QDbMessageManager.GetServerError2(iReturnCode, cRfcException, eErrorList, 1, "")
 
