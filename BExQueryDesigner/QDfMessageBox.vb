@@ -358,9 +358,7 @@ Partial Friend Class QDfMessageBox
       Next
     End Sub 'Show
     Public Function GetButton(ByVal iButtonId As Int32) As Button
-      Dim lButton As Button
-      lButton = CType(mButtons(iButtonId), Button)
-      Return lButton
+      Return CType(mButtons(iButtonId), Button)
     End Function 'GetButton
   End Class 'ButtonBox
 #End Region 'ButtonBox

@@ -223,9 +223,7 @@ Friend Class QDgCapabilities
 
     'New feature in SP21 for enabling new inverse formula element
     Public Shared Function IsInverseFormula() As Boolean
-        Dim lResult As Boolean = False
-        lResult = ServerReleaseCheck("QD_INVERSE_FORMULA")
-        Return lResult
+        Return ServerReleaseCheck("QD_INVERSE_FORMULA")
     End Function
 
     Public Shared Function IsSwitchVisible() As Boolean

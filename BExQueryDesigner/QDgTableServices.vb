@@ -44,8 +44,7 @@ Friend Class QDgTableServices
         ' Get the Properties of SAPStructure, can be any row of the IRT
         Dim aPropertyDescriptorColl As PropertyDescriptorCollection = TypeDescriptor.GetProperties(itTable.CreateNewRow)
         ' Find the property description
-        Dim lDescriptor As PropertyDescriptor = aPropertyDescriptorColl.Find(iColumnName, True)
-        Return lDescriptor
+        Return aPropertyDescriptorColl.Find(iColumnName, True)
     End Function
 
     ''' <summary>
