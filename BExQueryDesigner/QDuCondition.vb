@@ -497,11 +497,11 @@ Friend Class QDuCondition
 
     Public Sub ToDialog()
 
-        Dim lProperty1 As New QDpPropertyMulti()
-        Dim lProperty2 As New QDpPropertyMulti()
-        Dim lProperty3 As New QDpPropertyMulti()
-        Dim lProperty4 As New QDpPropertyMulti()
-        Dim lProperty5 As New QDpPropertyMulti()
+        Dim lStructureMember1Multi As New QDpPropertyMulti()
+        Dim lStructureMember2Multi As New QDpPropertyMulti()
+        Dim lOperatorMulti As New QDpPropertyMulti()
+        Dim lLowMulti As New QDpPropertyMulti()
+        Dim lHighMulti As New QDpPropertyMulti()
         Dim lControlList As IList
         Dim lControl As Control = Nothing
 
@@ -523,11 +523,11 @@ Friend Class QDuCondition
 
         ' We add all properties
         '------------------------------
-        lProperty1.Add(mCondition.EditedConditionLine.StructureMember1)
-        lProperty2.Add(mCondition.EditedConditionLine.StructureMember2)
-        lProperty3.Add(mCondition.EditedConditionLine.Operator)
-        lProperty4.Add(mCondition.EditedConditionLine.Low)
-        lProperty5.Add(mCondition.EditedConditionLine.High)
+        lStructureMember1Multi.Add(mCondition.EditedConditionLine.StructureMember1)
+        lStructureMember2Multi.Add(mCondition.EditedConditionLine.StructureMember2)
+        lOperatorMulti.Add(mCondition.EditedConditionLine.Operator)
+        lLowMulti.Add(mCondition.EditedConditionLine.Low)
+        lHighMulti.Add(mCondition.EditedConditionLine.High)
 
         ' We set the controls (column numbers) which are represented by these properites
         '------------------------------
@@ -535,21 +535,21 @@ Friend Class QDuCondition
         ' simulate an empty structure which could be taken from empty property multis
         QDmMetaBase.MetaStructure.Structure = mStructure1
         oStructure1.DataProvider = QDmMetaBase.MetaStructure
-        oStructure1.FromPropertyMulti(lProperty1)
+        oStructure1.FromPropertyMulti(lStructureMember1Multi)
 
         If Not mStructure2 Is Nothing Then
             QDmMetaBase.MetaStructure.Structure = mStructure2
             oStructure2.DataProvider = QDmMetaBase.MetaStructure
-            oStructure2.FromPropertyMulti(lProperty2)
+            oStructure2.FromPropertyMulti(lStructureMember2Multi)
         End If
 
         ' set the operator
         oOperator.DataProvider = QDmMetaBase.MetaOperator
-        oOperator.FromPropertyMulti(lProperty3)
+        oOperator.FromPropertyMulti(lOperatorMulti)
 
         ' set the values operator
-        oValueFrom.FromPropertyMulti(lProperty4)
-        oValueTo.FromPropertyMulti(lProperty5)
+        oValueFrom.FromPropertyMulti(lLowMulti)
+        oValueTo.FromPropertyMulti(lHighMulti)
 
         ' set the property initial enabled status
         '----------------------------------------------
