@@ -117,7 +117,6 @@ Partial Friend Class QDfMessageBox
     Dim lDefaultButtonIndex As Int32
     Dim lGraph As Graphics
         Dim oImg As Image
-    Dim lDialogResult As System.Windows.Forms.DialogResult
 
     lMsgBox.Text = iCaption
     ' Buttons are added in a fixed order, and that order is what the default button index refers
@@ -148,8 +147,7 @@ Partial Friend Class QDfMessageBox
     lMsgBox.mDefaultButton = lButtonBox.GetButton(lDefaultButtonIndex)
 
     '--------------------------------------------------------- Show message
-    lDialogResult = lMsgBox.ShowDialog()
-    Return lDialogResult
+    Return lMsgBox.ShowDialog()
   End Function 'Show
 #End Region 'Show
 

@@ -282,7 +282,6 @@ Friend Class QDgDebug
     Public Shared Function DebugClassName(ByVal iType As Type) As String
         Dim lClassName As String
         Dim lChar As Char
-        Dim lText As String
         Dim lStringBuilder As System.Text.StringBuilder = New System.Text.StringBuilder(50)
 
         ' The name must have at least three characters, or Substring throws
@@ -299,8 +298,7 @@ Friend Class QDgDebug
             lStringBuilder.Append(lChar)
         Next
 
-        lText = lStringBuilder.ToString.Trim
-        Return lText
+        Return lStringBuilder.ToString.Trim
     End Function
 
     Public Shared Sub ToStackTrace()
