@@ -63,7 +63,7 @@ Public Class BExCWCommands
 	''' Same as Add; a duplicate key throws as well.
 	''' </summary>
 	Public Sub Add1(ByVal iSelNodeValue As BExCWCommand)
-		Add(CType(iSelNodeValue, BExCWCommand))
+		Add(iSelNodeValue)
 	End Sub
 
 	''' <summary>
@@ -98,7 +98,7 @@ Public Class BExCWCommands
 	End Property
 
 	Public Sub Remove1(ByVal iSelectionValue As BExCWCommand)
-		Remove(CType(iSelectionValue, BExCWCommand))
+		Remove(iSelectionValue)
 	End Sub
 
 End Class

@@ -63,7 +63,7 @@ Public Class BExCWSteps
 	''' Same as Add; a duplicate key throws as well.
 	''' </summary>
 	Public Sub Add1(ByVal iSelNodeValue As BExCWStep)
-		Add(CType(iSelNodeValue, BExCWStep))
+		Add(iSelNodeValue)
 	End Sub
 
 	''' <summary>
@@ -98,7 +98,7 @@ Public Class BExCWSteps
 	End Property
 
 	Public Sub Remove1(ByVal iSelectionValue As BExCWStep)
-		Remove(CType(iSelectionValue, BExCWStep))
+		Remove(iSelectionValue)
 	End Sub
 
 End Class

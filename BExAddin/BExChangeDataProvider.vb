@@ -299,11 +299,11 @@ Partial Public Class BExChangeDataProvider
 			If pTechnicalNames Then
 				' With technical names on, the query shows as "Sales [ZQ1]" and the InfoCube as
 				' "Cube[ZC1]", the latter without a space.
-				tbxQueryView.Text = CStr(pQueryDescription.ObjText & " [" & pQueryDescription.ObjTechName & "]")
-				tbxInfoCube.Text = CStr(pQueryDescription.AttributeText & "[" & pQueryDescription.AttributeKey & "]")
+				tbxQueryView.Text = pQueryDescription.ObjText & " [" & pQueryDescription.ObjTechName & "]"
+				tbxInfoCube.Text = pQueryDescription.AttributeText & "[" & pQueryDescription.AttributeKey & "]"
 			Else
-				tbxQueryView.Text = CStr(pQueryDescription.ObjText)
-				tbxInfoCube.Text = CStr(pQueryDescription.AttributeText)
+				tbxQueryView.Text = pQueryDescription.ObjText
+				tbxInfoCube.Text = pQueryDescription.AttributeText
 			End If
 			Select Case pQueryDescription.ObjType
 				Case BExObjectType.QueryView

@@ -754,7 +754,7 @@ Public NotInheritable Class BExConnect
 
             ' Precalculation is switched on before the variables are set on the active workbook,
             ' and both happen before the refresh below.
-            With BExExcelApplication.BExApplication(CStr(ActiveWorkbookName))
+            With BExExcelApplication.BExApplication(ActiveWorkbookName)
                 .Precalculation = True
                 .SetVariables(CType(iVariables, System.Data.DataTable))
             End With

@@ -328,9 +328,9 @@ Public Class BExItemFilter : Inherits BExExcelItem
          iContextMenu = New BExItemFilterContextMenu(Me)
 
          If BExMenu.DesignMode = False Then
-            iContextMenu.ShowContextMenu(Range(iSheetName, iRangeAddress).Areas, CType(iCellX, Integer), CType(iCellY, Integer))
+            iContextMenu.ShowContextMenu(Range(iSheetName, iRangeAddress).Areas, iCellX, iCellY)
          Else
-            iContextMenu.ShowDesignContextMenu(Range(iSheetName, iRangeAddress).Areas, CType(iCellX, Integer), CType(iCellY, Integer))
+            iContextMenu.ShowDesignContextMenu(Range(iSheetName, iRangeAddress).Areas, iCellX, iCellY)
          End If
          ' Cancelling stops Excel from showing its own context menu as well.
          cCancel = True

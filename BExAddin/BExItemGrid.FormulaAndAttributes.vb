@@ -130,14 +130,14 @@ Partial Public Class BExItemGrid
 
                             ' A reference is built only while the target column stays within
                             ' the 256 columns of the older sheet size.
-                            If CInt(lDoneFirst) + lColumno < 257 Then ' 2003 n
+                            If lDoneFirst + lColumno < 257 Then ' 2003 n
 
                                 For Each lDimensionIndex In DataProvider.Result.Grid.RowDimensionIndices
                                     lRowHeaderContainsRefence = True
 
                                     ' This is the matching limit for the older sheet size of
                                     ' 65536 rows.
-                                    If CInt(lDoneFirsty) + lDimensionIndex.Index < 65535 - 1 Then
+                                    If lDoneFirsty + lDimensionIndex.Index < 65535 - 1 Then
 
                                         If lDimensionDescriptionF = "" Then
                                             ' address(True, False) locks only the row, as in

@@ -1442,7 +1442,7 @@ Partial Friend NotInheritable Class BExMenu
         Try
             ' Only the part of the tag before the first "/" selects the case. Item entries are
             ' tagged "Item/<name>", and "Item" matches no case, so they reach Case Else.
-            lCommand = CType(iCtrl, Office.CommandBarButton).Tag.Split("/"c)
+            lCommand = iCtrl.Tag.Split("/"c)
             ' Setting this before the Select means every handled case suppresses Office's default
             ' action for the control, including the OnAction macro.
             cCancelDefault = True

@@ -347,7 +347,7 @@ Public Class BExUpgradeService
                         Else
                             ' This takes the single character right after "SAPBEXqueries!" plus
                             ' the query id, which is the item type code.
-                            lFrmtText = CStr(lNameObject.name).Substring(CStr(lBExPrefix & iPrefix).Length, 1)
+                            lFrmtText = CStr(lNameObject.name).Substring((lBExPrefix & iPrefix).Length, 1)
 
                             Select Case lFrmtText
 
@@ -373,7 +373,7 @@ Public Class BExUpgradeService
                                 Case "f"
                                     Try
                                         'This is the Navblock Dim name range
-                                        lOneItem = CreateNavblockItem(lItemsSheet, iPrefix, iDPName, liItemsList.Count + 1, lTablesRange, CStr(lNameObject.name).Substring(CStr(lBExPrefix & iPrefix).Length() + 1))
+                                        lOneItem = CreateNavblockItem(lItemsSheet, iPrefix, iDPName, liItemsList.Count + 1, lTablesRange, CStr(lNameObject.name).Substring((lBExPrefix & iPrefix).Length() + 1))
                                         liItemsList.Add(lOneItem)
                                     Catch e As Exception
                                         Trace.WriteLine("============================ ERRORS!! ===========================")
@@ -386,7 +386,7 @@ Public Class BExUpgradeService
 
                                 Case "c"
                                     'This is the condition/ exception item creation part of the software
-                                    lPrefix = CStr(lNameObject.name).Substring(CStr(lBExPrefix & iPrefix).Length() + 1)   'Get the condition id from this pattern match
+                                    lPrefix = CStr(lNameObject.name).Substring((lBExPrefix & iPrefix).Length() + 1)   'Get the condition id from this pattern match
 
                                     'Loop through the filters sheet and find the row matching this condition ID
                                     'if it is not 0 then create an exception, else create a condition
