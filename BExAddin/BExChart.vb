@@ -12,20 +12,15 @@ Friend MustInherit Class BExChart
 
                 Dim lObjSheets As Object
                 Dim lObjCharts As Object
-                Dim lObjChartObject As Object
                 lObjSheets = iItem.Application.Workbook.Sheets(iChart.SheetName)
                 lObjCharts = lObjSheets.ChartObjects(iChart.ChartName)
                 ' ChartObjects returns the container on the worksheet, so the chart is taken from
                 ' it. A chart sheet is returned directly because it already is the chart.
-                lObjChartObject = lObjCharts.chart
-                Return lObjChartObject
+                Return lObjCharts.chart
 
             Else
-                Dim lObjSheets As Object
-
                 Try
-                    lObjSheets = iItem.Application.Workbook.Charts(iChart.ChartName)
-                    Return lObjSheets
+                    Return iItem.Application.Workbook.Charts(iChart.ChartName)
                 Catch comEx As Runtime.InteropServices.COMException
                     Return Nothing
                 End Try

@@ -208,8 +208,7 @@ Friend NotInheritable Class BExDataGridComboButtonStyle
     End Sub
 
     Protected Overrides Function GetMinimumHeight() As Int32
-        Dim l As Int32 = pCombo.PreferredHeight + pYMargin
-        Return l
+        Return pCombo.PreferredHeight + pYMargin
     End Function
 
     Protected Overrides Function GetPreferredHeight(ByVal iG As Graphics, ByVal iValue As Object) As Int32

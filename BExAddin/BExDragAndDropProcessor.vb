@@ -711,8 +711,7 @@ Public NotInheritable Class BExDragAndDropProcessor
             End Try
 
             windowProcedure = CType(pWindowList(iWindowHandle), WindowProcedureTuple)
-            Dim retP As Integer = BExWinAPI.CallWindowProc(windowProcedure.OriginalProcedure, iWindowHandle, iMessage, iwParam, ilParam)
-            Return retP
+            Return BExWinAPI.CallWindowProc(windowProcedure.OriginalProcedure, iWindowHandle, iMessage, iwParam, ilParam)
         End If
 
     End Function

@@ -68,9 +68,7 @@ Partial Public Class BExItemCheckbox
 
     Protected Overrides ReadOnly Property PropertiesForm() As System.Windows.Forms.Form
         Get
-            Dim oPropertiesForm As System.Windows.Forms.Form = Nothing
-            oPropertiesForm = New BExItemCheckboxProperties(Me)
-            Return oPropertiesForm
+            Return New BExItemCheckboxProperties(Me)
         End Get
     End Property
 

@@ -146,7 +146,6 @@ Imports Microsoft.Office.Core
     Protected Overrides Function GetAttributes() As BExDeSer_ItemProp()
         Dim iList As ArrayList
         Dim iProp As BExDeSer_ItemProp
-        Dim iReturn() As BExDeSer_ItemProp
 
         iList = New ArrayList
         ' Base and clip-area attributes come first; the flags below follow.
@@ -185,8 +184,7 @@ Imports Microsoft.Office.Core
         End If
         iList.Add(iProp)
 
-        iReturn = DirectCast(iList.ToArray(GetType(BExDeSer_ItemProp)), BExDeSer_ItemProp())
-        Return iReturn
+        Return DirectCast(iList.ToArray(GetType(BExDeSer_ItemProp)), BExDeSer_ItemProp())
     End Function
 
 

@@ -216,8 +216,7 @@ Friend NotInheritable Class BExPictureService
     ''' </summary>
     Public Shared ReadOnly Property Name(ByVal iImage As BExSharedImageList.BExImage) As String
         Get
-            Dim result As String = BExSharedImageList.FileName(iImage)
-            Return result
+            Return BExSharedImageList.FileName(iImage)
         End Get
     End Property
 

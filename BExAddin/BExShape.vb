@@ -175,9 +175,7 @@ Imports dramevel.bi.et.common
         pParent = iParent
     End Sub
     Public Shared Function CreateShapeFromExistingExcelObject(ByVal iShape As Object, ByVal iCommand As String, ByVal iId As String, ByVal iParent As BExItem) As BExShape
-        Dim lShape As BExShape
-        lShape = New BExShape(iShape, iCommand, iId, iParent)
-        Return lShape
+        Return New BExShape(iShape, iCommand, iId, iParent)
     End Function
 
 #End Region
