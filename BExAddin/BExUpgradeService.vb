@@ -56,7 +56,7 @@ Public Class BExUpgradeService
     Friend Shared Function GetDeserPageFromHiddenSheets(ByVal iWorkbook As Object) As BExDeSer_Page
         ' Both hidden sheets start their tables at row 4. A query's repository row doubles as its
         ' key in every table.
-        Dim lCurrentRow As Integer = 4
+        Dim lCurrentRow As Integer = psRowOffset
         Dim lArrayListProviders As New ArrayList
         Dim lArrayListItems As New ArrayList
         Dim lOneDataProvider As New BExDeSer_DataProvider()
@@ -392,12 +392,12 @@ Public Class BExUpgradeService
                                     'if it is not 0 then create an exception, else create a condition
                                     lStartRowIdx = 0
 
-                                    Do While CStr(lFilterSheet.cells(4 + lStartRowIdx, psConOffset).value) <> ""
-                                        If (CStr(lFilterSheet.cells(4 + lStartRowIdx, psConOffset).value) = lPrefix) Then
+                                    Do While CStr(lFilterSheet.cells(psRowOffset + lStartRowIdx, psConOffset).value) <> ""
+                                        If (CStr(lFilterSheet.cells(psRowOffset + lStartRowIdx, psConOffset).value) = lPrefix) Then
                                             'Found the row with the Condition Prefix
                                             'Check if it is a condition or an exception
 
-                                            If (CStr(lFilterSheet.cells(4 + lStartRowIdx, 161).value) <> "0") And Not lExcepCreated Then 'Its an exception because the value is not 0
+                                            If (CStr(lFilterSheet.cells(psRowOffset + lStartRowIdx, 161).value) <> "0") And Not lExcepCreated Then 'Its an exception because the value is not 0
                                                 Try
                                                     'Create the exception list item
                                                     lConItem = CreateExceptionListItem(lFilterSheet, iPrefix, iDPName, liItemsList.Count + 1, lTablesRange)
@@ -756,20 +756,20 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("ATR table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psAtrOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 111).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psAtrOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 111).value) = CStr(iIndex)) Then
                 'Process this row as its the one being looked for
-                lOneAtr.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, psAtrOffset).value
-                lOneAtr.ATTRINM = iRepositorySheet.cells(4 + lArrayIndex, 113).value
-                lOneAtr.ATTRITXT = iRepositorySheet.cells(4 + lArrayIndex, 114).value
-                lOneAtr.POSIT = iRepositorySheet.cells(4 + lArrayIndex, 115).value
-                lOneAtr.HIDDEN = iRepositorySheet.cells(4 + lArrayIndex, 116).value
-                lOneAtr.IOBJPRSNT = iRepositorySheet.cells(4 + lArrayIndex, 117).value
-                lOneAtr.FLAT_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 118).value
-                lOneAtr.FLAT_S_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 119).value
-                lOneAtr.FLAT_S_TYP = iRepositorySheet.cells(4 + lArrayIndex, 120).value
-                lOneAtr.FLAT_S_DIR = iRepositorySheet.cells(4 + lArrayIndex, 121).value
-                lOneAtr.ELTUID = iRepositorySheet.cells(4 + lArrayIndex, 122).value
+                lOneAtr.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, psAtrOffset).value
+                lOneAtr.ATTRINM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 113).value
+                lOneAtr.ATTRITXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 114).value
+                lOneAtr.POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 115).value
+                lOneAtr.HIDDEN = iRepositorySheet.cells(psRowOffset + lArrayIndex, 116).value
+                lOneAtr.IOBJPRSNT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 117).value
+                lOneAtr.FLAT_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 118).value
+                lOneAtr.FLAT_S_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 119).value
+                lOneAtr.FLAT_S_TYP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 120).value
+                lOneAtr.FLAT_S_DIR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 121).value
+                lOneAtr.ELTUID = iRepositorySheet.cells(psRowOffset + lArrayIndex, 122).value
                 liAtrList.Add(lOneAtr)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -787,22 +787,22 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("CEL table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psCelOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 131).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psCelOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 131).value) = CStr(iIndex)) Then
                 'Process this row as its the one being looked for
-                lOneCel.ELTUID1 = iRepositorySheet.cells(4 + lArrayIndex, psCelOffset).value
-                lOneCel.ELTUID2 = iRepositorySheet.cells(4 + lArrayIndex, 133).value
-                lOneCel.NUM_SCALE = iRepositorySheet.cells(4 + lArrayIndex, 134).value
-                lOneCel.NUM_PREC = iRepositorySheet.cells(4 + lArrayIndex, 135).value
-                lOneCel.EMPHASIS = iRepositorySheet.cells(4 + lArrayIndex, 136).value
-                lOneCel.PLEVEL = iRepositorySheet.cells(4 + lArrayIndex, 137).value
-                lOneCel.CUMUL = iRepositorySheet.cells(4 + lArrayIndex, 138).value
-                lOneCel.LAGGR = iRepositorySheet.cells(4 + lArrayIndex, 139).value
-                lOneCel.NSUBR = iRepositorySheet.cells(4 + lArrayIndex, 140).value
-                lOneCel.FLAT_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 141).value
-                lOneCel.FLAT_S_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 142).value
-                lOneCel.FLAT_S_TYP = iRepositorySheet.cells(4 + lArrayIndex, 143).value
-                lOneCel.FLAT_S_DIR = iRepositorySheet.cells(4 + lArrayIndex, 144).value
+                lOneCel.ELTUID1 = iRepositorySheet.cells(psRowOffset + lArrayIndex, psCelOffset).value
+                lOneCel.ELTUID2 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 133).value
+                lOneCel.NUM_SCALE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 134).value
+                lOneCel.NUM_PREC = iRepositorySheet.cells(psRowOffset + lArrayIndex, 135).value
+                lOneCel.EMPHASIS = iRepositorySheet.cells(psRowOffset + lArrayIndex, 136).value
+                lOneCel.PLEVEL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 137).value
+                lOneCel.CUMUL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 138).value
+                lOneCel.LAGGR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 139).value
+                lOneCel.NSUBR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 140).value
+                lOneCel.FLAT_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 141).value
+                lOneCel.FLAT_S_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 142).value
+                lOneCel.FLAT_S_TYP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 143).value
+                lOneCel.FLAT_S_DIR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 144).value
                 liCelList.Add(lOneCel)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -821,16 +821,16 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("CON table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psConOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 156).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psConOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 156).value) = CStr(iIndex)) Then
                 'Process this row as its the one being looked for
-                lOneCon.ELTUID = iRepositorySheet.cells(4 + lArrayIndex, psConOffset).value
-                lOneCon.DESCRIPTION = iRepositorySheet.cells(4 + lArrayIndex, 158).value
-                lOneCon.ACTIVE = iRepositorySheet.cells(4 + lArrayIndex, 159).value
-                lOneCon.CONTYPE = iRepositorySheet.cells(4 + lArrayIndex, 160).value
-                lOneCon.EXCABSREL = iRepositorySheet.cells(4 + lArrayIndex, 161).value
-                lOneCon.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 162).value
-                lOneCon.STATIC = iRepositorySheet.cells(4 + lArrayIndex, 163).value
+                lOneCon.ELTUID = iRepositorySheet.cells(psRowOffset + lArrayIndex, psConOffset).value
+                lOneCon.DESCRIPTION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 158).value
+                lOneCon.ACTIVE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 159).value
+                lOneCon.CONTYPE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 160).value
+                lOneCon.EXCABSREL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 161).value
+                lOneCon.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 162).value
+                lOneCon.STATIC = iRepositorySheet.cells(psRowOffset + lArrayIndex, 163).value
                 liConList.Add(lOneCon)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -849,63 +849,63 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("DIM table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, pSDimOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 31).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, pSDimOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 31).value) = CStr(iIndex)) Then
                 'Process this row as its the one being looked for
-                lOneDim.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, pSDimOffset).value
-                lOneDim.IOBJTXT = iRepositorySheet.cells(4 + lArrayIndex, 33).value
-                lOneDim.SUMABLE = iRepositorySheet.cells(4 + lArrayIndex, 34).value
-                lOneDim.IS_STRUCTURE = iRepositorySheet.cells(4 + lArrayIndex, 35).value
-                lOneDim.AXIS = iRepositorySheet.cells(4 + lArrayIndex, 36).value
-                lOneDim.POSIT = iRepositorySheet.cells(4 + lArrayIndex, 37).value
-                lOneDim.CHAVL_EXT = iRepositorySheet.cells(4 + lArrayIndex, 38).value
-                lOneDim.CHAVL_TXT = iRepositorySheet.cells(4 + lArrayIndex, 39).value
-                lOneDim.CHAVL = iRepositorySheet.cells(4 + lArrayIndex, 40).value
-                lOneDim.NODE_IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 41).value
-                lOneDim.CUMUL = iRepositorySheet.cells(4 + lArrayIndex, 42).value
-                lOneDim.PLEVEL = iRepositorySheet.cells(4 + lArrayIndex, 43).value
-                lOneDim.NOSUMS = iRepositorySheet.cells(4 + lArrayIndex, 44).value
-                lOneDim.IOBJPRSNT = iRepositorySheet.cells(4 + lArrayIndex, 45).value
-                lOneDim.STRT_LVL = iRepositorySheet.cells(4 + lArrayIndex, 46).value
-                lOneDim.HRY_ACTIVE = iRepositorySheet.cells(4 + lArrayIndex, 47).value
-                lOneDim.HIENM = iRepositorySheet.cells(4 + lArrayIndex, 48).value
-                lOneDim.VERSION = iRepositorySheet.cells(4 + lArrayIndex, 49).value
-                lOneDim.DATETO = iRepositorySheet.cells(4 + lArrayIndex, 50).value
-                lOneDim.S_TYP = iRepositorySheet.cells(4 + lArrayIndex, 51).value
-                lOneDim.S_OBJ = iRepositorySheet.cells(4 + lArrayIndex, 52).value
-                lOneDim.S_DIR = iRepositorySheet.cells(4 + lArrayIndex, 53).value
-                lOneDim.S_ELTUID1 = iRepositorySheet.cells(4 + lArrayIndex, 54).value
-                lOneDim.S_ELTUID2 = iRepositorySheet.cells(4 + lArrayIndex, 55).value
-                lOneDim.HS_TYP = iRepositorySheet.cells(4 + lArrayIndex, 56).value
-                lOneDim.HS_OBJ = iRepositorySheet.cells(4 + lArrayIndex, 57).value
-                lOneDim.HS_DIR = iRepositorySheet.cells(4 + lArrayIndex, 58).value
-                lOneDim.HS_ELTUID1 = iRepositorySheet.cells(4 + lArrayIndex, 59).value
-                lOneDim.HS_ELTUID2 = iRepositorySheet.cells(4 + lArrayIndex, 60).value
-                lOneDim.HPLEVEL = iRepositorySheet.cells(4 + lArrayIndex, 61).value
-                lOneDim.NODEID = iRepositorySheet.cells(4 + lArrayIndex, 62).value
-                lOneDim.COND_NR = iRepositorySheet.cells(4 + lArrayIndex, 63).value
-                lOneDim.CONTAINS_KYF = iRepositorySheet.cells(4 + lArrayIndex, 64).value
-                lOneDim.GISTP = iRepositorySheet.cells(4 + lArrayIndex, 65).value
-                lOneDim.GISATTRINM = iRepositorySheet.cells(4 + lArrayIndex, 66).value
-                lOneDim.ACTIVE_SELECTION = iRepositorySheet.cells(4 + lArrayIndex, 67).value
-                lOneDim.ACTIVE_CONDITION = iRepositorySheet.cells(4 + lArrayIndex, 68).value
-                lOneDim.HRY_NODE_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 69).value
-                lOneDim.HIENMFLAG = iRepositorySheet.cells(4 + lArrayIndex, 70).value
-                lOneDim.VERSIONFLAG = iRepositorySheet.cells(4 + lArrayIndex, 71).value
-                lOneDim.DATETOFLAG = iRepositorySheet.cells(4 + lArrayIndex, 72).value
-                lOneDim.FLAT_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 73).value
-                lOneDim.FLAT_S_POSIT = iRepositorySheet.cells(4 + lArrayIndex, 74).value
-                lOneDim.FLAT_S_TYP = iRepositorySheet.cells(4 + lArrayIndex, 75).value
-                lOneDim.FLAT_S_DIR = iRepositorySheet.cells(4 + lArrayIndex, 76).value
-                lOneDim.ALEAFNODSP = iRepositorySheet.cells(4 + lArrayIndex, 77).value
-                lOneDim.ALEAFNODCH = iRepositorySheet.cells(4 + lArrayIndex, 78).value
-                lOneDim.SPOC = iRepositorySheet.cells(4 + lArrayIndex, 79).value
-                lOneDim.ELTUID = iRepositorySheet.cells(4 + lArrayIndex, 80).value
-                lOneDim.FLAG1 = iRepositorySheet.cells(4 + lArrayIndex, 81).value
-                lOneDim.FLAG2 = iRepositorySheet.cells(4 + lArrayIndex, 82).value
-                lOneDim.FLAG3 = iRepositorySheet.cells(4 + lArrayIndex, 83).value
-                lOneDim.FLAG4 = iRepositorySheet.cells(4 + lArrayIndex, 84).value
-                lOneDim.FLAG5 = iRepositorySheet.cells(4 + lArrayIndex, 85).value
+                lOneDim.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, pSDimOffset).value
+                lOneDim.IOBJTXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 33).value
+                lOneDim.SUMABLE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 34).value
+                lOneDim.IS_STRUCTURE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 35).value
+                lOneDim.AXIS = iRepositorySheet.cells(psRowOffset + lArrayIndex, 36).value
+                lOneDim.POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 37).value
+                lOneDim.CHAVL_EXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 38).value
+                lOneDim.CHAVL_TXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 39).value
+                lOneDim.CHAVL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 40).value
+                lOneDim.NODE_IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 41).value
+                lOneDim.CUMUL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 42).value
+                lOneDim.PLEVEL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 43).value
+                lOneDim.NOSUMS = iRepositorySheet.cells(psRowOffset + lArrayIndex, 44).value
+                lOneDim.IOBJPRSNT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 45).value
+                lOneDim.STRT_LVL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 46).value
+                lOneDim.HRY_ACTIVE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 47).value
+                lOneDim.HIENM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 48).value
+                lOneDim.VERSION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 49).value
+                lOneDim.DATETO = iRepositorySheet.cells(psRowOffset + lArrayIndex, 50).value
+                lOneDim.S_TYP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 51).value
+                lOneDim.S_OBJ = iRepositorySheet.cells(psRowOffset + lArrayIndex, 52).value
+                lOneDim.S_DIR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 53).value
+                lOneDim.S_ELTUID1 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 54).value
+                lOneDim.S_ELTUID2 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 55).value
+                lOneDim.HS_TYP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 56).value
+                lOneDim.HS_OBJ = iRepositorySheet.cells(psRowOffset + lArrayIndex, 57).value
+                lOneDim.HS_DIR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 58).value
+                lOneDim.HS_ELTUID1 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 59).value
+                lOneDim.HS_ELTUID2 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 60).value
+                lOneDim.HPLEVEL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 61).value
+                lOneDim.NODEID = iRepositorySheet.cells(psRowOffset + lArrayIndex, 62).value
+                lOneDim.COND_NR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 63).value
+                lOneDim.CONTAINS_KYF = iRepositorySheet.cells(psRowOffset + lArrayIndex, 64).value
+                lOneDim.GISTP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 65).value
+                lOneDim.GISATTRINM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 66).value
+                lOneDim.ACTIVE_SELECTION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 67).value
+                lOneDim.ACTIVE_CONDITION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 68).value
+                lOneDim.HRY_NODE_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 69).value
+                lOneDim.HIENMFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 70).value
+                lOneDim.VERSIONFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 71).value
+                lOneDim.DATETOFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 72).value
+                lOneDim.FLAT_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 73).value
+                lOneDim.FLAT_S_POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 74).value
+                lOneDim.FLAT_S_TYP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 75).value
+                lOneDim.FLAT_S_DIR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 76).value
+                lOneDim.ALEAFNODSP = iRepositorySheet.cells(psRowOffset + lArrayIndex, 77).value
+                lOneDim.ALEAFNODCH = iRepositorySheet.cells(psRowOffset + lArrayIndex, 78).value
+                lOneDim.SPOC = iRepositorySheet.cells(psRowOffset + lArrayIndex, 79).value
+                lOneDim.ELTUID = iRepositorySheet.cells(psRowOffset + lArrayIndex, 80).value
+                lOneDim.FLAG1 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 81).value
+                lOneDim.FLAG2 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 82).value
+                lOneDim.FLAG3 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 83).value
+                lOneDim.FLAG4 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 84).value
+                lOneDim.FLAG5 = iRepositorySheet.cells(psRowOffset + lArrayIndex, 85).value
                 liDimList.Add(lOneDim)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -927,16 +927,16 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("DRILL table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psDrillOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 101).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psDrillOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 101).value) = CStr(iIndex)) Then
                 'Process this row as its the drill item
-                lOneDrill.POSIT = iRepositorySheet.cells(4 + lArrayIndex, psDrillOffset).value
-                lOneDrill.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 103).value
-                lOneDrill.CHAVL = iRepositorySheet.cells(4 + lArrayIndex, 104).value
-                lOneDrill.NIOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 105).value
-                lOneDrill.VERSION = iRepositorySheet.cells(4 + lArrayIndex, 106).value
-                lOneDrill.DRILLSTATE = iRepositorySheet.cells(4 + lArrayIndex, 107).value
-                lOneDrill.DRILL_IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 108).value
+                lOneDrill.POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, psDrillOffset).value
+                lOneDrill.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 103).value
+                lOneDrill.CHAVL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 104).value
+                lOneDrill.NIOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 105).value
+                lOneDrill.VERSION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 106).value
+                lOneDrill.DRILLSTATE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 107).value
+                lOneDrill.DRILL_IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 108).value
                 liDrillList.Add(lOneDrill)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -954,40 +954,40 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("FAC table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psFacOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 206).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psFacOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 206).value) = CStr(iIndex)) Then
                 'Process this row as its the factor item
-                lOneFac.ELTUID = iRepositorySheet.cells(4 + lArrayIndex, psFacOffset).value
-                lOneFac.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, 208).value
-                lOneFac.ATTRINM = iRepositorySheet.cells(4 + lArrayIndex, 209).value
-                lOneFac.TERM = iRepositorySheet.cells(4 + lArrayIndex, 210).value
-                lOneFac.FACTOR = iRepositorySheet.cells(4 + lArrayIndex, 211).value
-                lOneFac.FACTORTYPE = iRepositorySheet.cells(4 + lArrayIndex, 212).value
-                lOneFac.SELOPTLINE = iRepositorySheet.cells(4 + lArrayIndex, 213).value
-                lOneFac.SIGN = iRepositorySheet.cells(4 + lArrayIndex, 214).value
-                lOneFac.OPT = iRepositorySheet.cells(4 + lArrayIndex, 215).value
-                lOneFac.LOW = iRepositorySheet.cells(4 + lArrayIndex, 216).value
-                lOneFac.HIGH = iRepositorySheet.cells(4 + lArrayIndex, 217).value
-                lOneFac.LOWEXT = iRepositorySheet.cells(4 + lArrayIndex, 218).value
-                lOneFac.HIGHEXT = iRepositorySheet.cells(4 + lArrayIndex, 219).value
-                lOneFac.LOWFLAG = iRepositorySheet.cells(4 + lArrayIndex, 220).value
-                lOneFac.SHIFTLOW = iRepositorySheet.cells(4 + lArrayIndex, 221).value
-                lOneFac.HIGHFLAG = iRepositorySheet.cells(4 + lArrayIndex, 222).value
-                lOneFac.SHIFTHIGH = iRepositorySheet.cells(4 + lArrayIndex, 223).value
-                lOneFac.LOWTXTLG = iRepositorySheet.cells(4 + lArrayIndex, 224).value
-                lOneFac.HIGHTXTLG = iRepositorySheet.cells(4 + lArrayIndex, 225).value
-                lOneFac.WAERS = iRepositorySheet.cells(4 + lArrayIndex, 226).value
-                lOneFac.MEEHT = iRepositorySheet.cells(4 + lArrayIndex, 227).value
-                lOneFac.HIENM = iRepositorySheet.cells(4 + lArrayIndex, 228).value
-                lOneFac.HIENMFLAG = iRepositorySheet.cells(4 + lArrayIndex, 229).value
-                lOneFac.HIETXTLG = iRepositorySheet.cells(4 + lArrayIndex, 230).value
-                lOneFac.VERSION = iRepositorySheet.cells(4 + lArrayIndex, 231).value
-                lOneFac.VERSIONFLAG = iRepositorySheet.cells(4 + lArrayIndex, psProperties).value
-                lOneFac.DATETO = iRepositorySheet.cells(4 + lArrayIndex, 233).value
-                lOneFac.DATETOFLAG = iRepositorySheet.cells(4 + lArrayIndex, 234).value
-                lOneFac.DATETOEXT = iRepositorySheet.cells(4 + lArrayIndex, 235).value
-                lOneFac.CHAPRSNT = iRepositorySheet.cells(4 + lArrayIndex, 236).value
-                lOneFac.ALERTLEVEL = iRepositorySheet.cells(4 + lArrayIndex, 237).value
+                lOneFac.ELTUID = iRepositorySheet.cells(psRowOffset + lArrayIndex, psFacOffset).value
+                lOneFac.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 208).value
+                lOneFac.ATTRINM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 209).value
+                lOneFac.TERM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 210).value
+                lOneFac.FACTOR = iRepositorySheet.cells(psRowOffset + lArrayIndex, 211).value
+                lOneFac.FACTORTYPE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 212).value
+                lOneFac.SELOPTLINE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 213).value
+                lOneFac.SIGN = iRepositorySheet.cells(psRowOffset + lArrayIndex, 214).value
+                lOneFac.OPT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 215).value
+                lOneFac.LOW = iRepositorySheet.cells(psRowOffset + lArrayIndex, 216).value
+                lOneFac.HIGH = iRepositorySheet.cells(psRowOffset + lArrayIndex, 217).value
+                lOneFac.LOWEXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 218).value
+                lOneFac.HIGHEXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 219).value
+                lOneFac.LOWFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 220).value
+                lOneFac.SHIFTLOW = iRepositorySheet.cells(psRowOffset + lArrayIndex, 221).value
+                lOneFac.HIGHFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 222).value
+                lOneFac.SHIFTHIGH = iRepositorySheet.cells(psRowOffset + lArrayIndex, 223).value
+                lOneFac.LOWTXTLG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 224).value
+                lOneFac.HIGHTXTLG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 225).value
+                lOneFac.WAERS = iRepositorySheet.cells(psRowOffset + lArrayIndex, 226).value
+                lOneFac.MEEHT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 227).value
+                lOneFac.HIENM = iRepositorySheet.cells(psRowOffset + lArrayIndex, 228).value
+                lOneFac.HIENMFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 229).value
+                lOneFac.HIETXTLG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 230).value
+                lOneFac.VERSION = iRepositorySheet.cells(psRowOffset + lArrayIndex, 231).value
+                lOneFac.VERSIONFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, psProperties).value
+                lOneFac.DATETO = iRepositorySheet.cells(psRowOffset + lArrayIndex, 233).value
+                lOneFac.DATETOFLAG = iRepositorySheet.cells(psRowOffset + lArrayIndex, 234).value
+                lOneFac.DATETOEXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 235).value
+                lOneFac.CHAPRSNT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 236).value
+                lOneFac.ALERTLEVEL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 237).value
                 liFacList.Add(lOneFac)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -1005,18 +1005,18 @@ Public Class BExUpgradeService
 
         Trace.WriteLine("MEM table read Begin...")
 
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psMemOffset).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 91).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psMemOffset).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 91).value) = CStr(iIndex)) Then
                 'Process this row as its the one being looked for
-                lOneMem.IOBJNM = iRepositorySheet.cells(4 + lArrayIndex, psMemOffset).value
-                lOneMem.CHAVL = iRepositorySheet.cells(4 + lArrayIndex, 93).value
-                lOneMem.CHAVLTXT = iRepositorySheet.cells(4 + lArrayIndex, 94).value
-                lOneMem.POSIT = iRepositorySheet.cells(4 + lArrayIndex, 95).value
-                lOneMem.HIDDEN = iRepositorySheet.cells(4 + lArrayIndex, 96).value
-                lOneMem.MEM_TYPE = iRepositorySheet.cells(4 + lArrayIndex, 97).value
-                lOneMem.PARENT = iRepositorySheet.cells(4 + lArrayIndex, 98).value
-                lOneMem.DRILLSTATE = iRepositorySheet.cells(4 + lArrayIndex, 99).value
-                lOneMem.HASDEFAULTDOCU = iRepositorySheet.cells(4 + lArrayIndex, 100).value
+                lOneMem.IOBJNM = iRepositorySheet.cells(psRowOffset + lArrayIndex, psMemOffset).value
+                lOneMem.CHAVL = iRepositorySheet.cells(psRowOffset + lArrayIndex, 93).value
+                lOneMem.CHAVLTXT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 94).value
+                lOneMem.POSIT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 95).value
+                lOneMem.HIDDEN = iRepositorySheet.cells(psRowOffset + lArrayIndex, 96).value
+                lOneMem.MEM_TYPE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 97).value
+                lOneMem.PARENT = iRepositorySheet.cells(psRowOffset + lArrayIndex, 98).value
+                lOneMem.DRILLSTATE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 99).value
+                lOneMem.HASDEFAULTDOCU = iRepositorySheet.cells(psRowOffset + lArrayIndex, 100).value
                 liMemList.Add(lOneMem)      'Add to the arraylist
             End If
             lArrayIndex = lArrayIndex + 1
@@ -1041,11 +1041,11 @@ Public Class BExUpgradeService
         pDataProviderGenuniid = ""
         pDataProviderInfocube = ""
         pDataProviderInfocubeText = ""
-        Do While CStr(iRepositorySheet.cells(4 + lArrayIndex, psProperties).value) <> ""
-            If (CStr(iRepositorySheet.cells(4 + lArrayIndex, 231).value) = CStr(iIndex)) Then
+        Do While CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, psProperties).value) <> ""
+            If (CStr(iRepositorySheet.cells(psRowOffset + lArrayIndex, 231).value) = CStr(iIndex)) Then
                 'Process this row as its the prpty item
-                lOnePrpt.ID = iRepositorySheet.cells(4 + lArrayIndex, psProperties).value
-                lOnePrpt.VALUE = iRepositorySheet.cells(4 + lArrayIndex, 233).value
+                lOnePrpt.ID = iRepositorySheet.cells(psRowOffset + lArrayIndex, psProperties).value
+                lOnePrpt.VALUE = iRepositorySheet.cells(psRowOffset + lArrayIndex, 233).value
                 liPrptList.Add(lOnePrpt)      'Add to the arraylist
 
                 'Determine if it is one of the caption parameters & if yes assign appropriately
