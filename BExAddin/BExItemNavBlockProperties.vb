@@ -614,13 +614,13 @@ Imports dramevel.bi.et.Communication
                     ' A new ListViewItem is built because an item can belong to only one ListView
                     ' at a time. The tag and both subitems are copied so the InfoObject key in
                     ' SubItems(1) survives the move.
-                    Dim menuitem1 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem(aItem)
-                    menuitem1.Tag = ltvSelectedDimensions.SelectedItems.Item(lIntCount).Tag
+                    Dim lItemCopy As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem(aItem)
+                    lItemCopy.Tag = ltvSelectedDimensions.SelectedItems.Item(lIntCount).Tag
                     ' The original row is still in the list at this point, so the copy goes one
                     ' slot further than its target. With a row at index 2 of 5, the new index is 3
                     ' and the copy is inserted at 4. Once the original is removed, the copy sits
                     ' at 3. A last row gets a new index equal to Count and is left where it is.
-                    ltvSelectedDimensions.Items.Insert(lintNewIndex + 1, menuitem1)
+                    ltvSelectedDimensions.Items.Insert(lintNewIndex + 1, lItemCopy)
                     oArrRemove.Add(ltvSelectedDimensions.SelectedItems.Item(lIntCount))
                 End If
             Next
@@ -643,9 +643,9 @@ Imports dramevel.bi.et.Communication
 
                 aItem(0) = ltvSelectedDimensions.SelectedItems.Item(i).SubItems(0).Text
                 aItem(1) = ltvSelectedDimensions.SelectedItems.Item(i).SubItems(1).Text
-                Dim menuitem1 As New System.Windows.Forms.ListViewItem(aItem)
-                menuitem1.Tag = ltvSelectedDimensions.SelectedItems.Item(i).Tag
-                ltvDimensionPool.Items.AddRange(New System.Windows.Forms.ListViewItem() {menuitem1})
+                Dim lItemCopy As New System.Windows.Forms.ListViewItem(aItem)
+                lItemCopy.Tag = ltvSelectedDimensions.SelectedItems.Item(i).Tag
+                ltvDimensionPool.Items.AddRange(New System.Windows.Forms.ListViewItem() {lItemCopy})
                 oArrRemove.Add(ltvSelectedDimensions.SelectedItems.Item(i))
             Next
             For Each lVar As ListViewItem In oArrRemove
@@ -665,9 +665,9 @@ Imports dramevel.bi.et.Communication
 
                 aItem(0) = ltvDimensionPool.SelectedItems.Item(i).SubItems(0).Text
                 aItem(1) = ltvDimensionPool.SelectedItems.Item(i).SubItems(1).Text
-                Dim menuitem1 As New System.Windows.Forms.ListViewItem(aItem)
-                menuitem1.Tag = ltvDimensionPool.SelectedItems.Item(i).Tag
-                Me.ltvSelectedDimensions.Items.AddRange(New System.Windows.Forms.ListViewItem() {menuitem1})
+                Dim lItemCopy As New System.Windows.Forms.ListViewItem(aItem)
+                lItemCopy.Tag = ltvDimensionPool.SelectedItems.Item(i).Tag
+                Me.ltvSelectedDimensions.Items.AddRange(New System.Windows.Forms.ListViewItem() {lItemCopy})
                 oArrRemove.Add(ltvDimensionPool.SelectedItems.Item(i))
             Next
             For Each lVar As ListViewItem In oArrRemove
@@ -695,13 +695,13 @@ Imports dramevel.bi.et.Communication
 
                     aItem(0) = ltvSelectedDimensions.SelectedItems.Item(lIntCount).SubItems(0).Text
                     aItem(1) = ltvSelectedDimensions.SelectedItems.Item(lIntCount).SubItems(1).Text
-                    Dim menuitem1 As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem(aItem)
-                    menuitem1.Tag = ltvSelectedDimensions.SelectedItems.Item(lIntCount).Tag
+                    Dim lItemCopy As System.Windows.Forms.ListViewItem = New System.Windows.Forms.ListViewItem(aItem)
+                    lItemCopy.Tag = ltvSelectedDimensions.SelectedItems.Item(lIntCount).Tag
                     ' The copy is inserted before the original, which then moves one down and is
                     ' removed afterwards. With a single row at index 2, the new index is 2 and the
                     ' copy goes in at 1, just above its former neighbour. A top row gets a new
                     ' index of 0 and is left where it is.
-                    ltvSelectedDimensions.Items.Insert(lintNewIndex - 1, menuitem1)
+                    ltvSelectedDimensions.Items.Insert(lintNewIndex - 1, lItemCopy)
                     oArrRemove.Add(ltvSelectedDimensions.SelectedItems.Item(lIntCount))
                 End If
             Next
