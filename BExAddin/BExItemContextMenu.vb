@@ -680,7 +680,7 @@ Partial Public Class BExItemContextMenu
         End If
     End Sub
 
-    Protected Sub Build1MenuSortEnhanced(ByVal iDimension As BExDimension)
+    Protected Sub BuildMenuSortEnhanced(ByVal iDimension As BExDimension)
         If AddMenuItemCaption(BExAddInTexts.Sort(iDimension.Text), BExItemContextMenu.BExEntries.SortEnhanced) Then
             AddMenuItemSort(iDimension, BExDimension.BExSortType.TEXT, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByKey)
             AddMenuItemSort(iDimension, BExDimension.BExSortType.KEY, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByText)
