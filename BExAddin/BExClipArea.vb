@@ -734,7 +734,7 @@ Imports dramevel.bi.et.common
                ' Placement 3 is xlFreeFloating, so the button neither moves nor resizes when
                ' cells around it change. The same value is set again each time a button is made
                ' visible.
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Bottom, myShape.Name)
            Else
@@ -758,7 +758,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.BottomDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.BottomDisabled), pItem.Application.WorkbookName)
@@ -778,13 +778,13 @@ Imports dramevel.bi.et.common
            ' offset 11, the value ScrollBottom sets.
            If (pOffsetY + pItem.Range.Rows.Count < myMaxCount) Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Bottom), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.BottomDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Bottom), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.BottomDisabled), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -808,7 +808,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Down, myShape.Name)
            Else
@@ -827,7 +827,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.DownDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.DownDisabled), pItem.Application.WorkbookName)
@@ -844,13 +844,13 @@ Imports dramevel.bi.et.common
            End If
            If (pOffsetY + pItem.Range.Rows.Count < myMaxCount) Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Down), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.DownDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Down), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = (BExShape.Item(pShapeList.Item(ScrollShape.DownDisabled), pItem.Application.Workbook.Name))
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -872,7 +872,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Up, myShape.Name)
            Else
@@ -891,7 +891,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.UpDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.UpDisabled), pItem.Application.WorkbookName)
@@ -901,7 +901,7 @@ Imports dramevel.bi.et.common
            'ensure right arrow is shown
            If pOffsetY > 0 Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Up), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.UpDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
@@ -928,7 +928,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Top, myShape.Name)
            Else
@@ -947,7 +947,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.TopDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.TopDisabled), pItem.Application.WorkbookName)
@@ -957,13 +957,13 @@ Imports dramevel.bi.et.common
            'ensure right arrow is shown
            If pOffsetY > 0 Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Top), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.TopDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Top), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = (BExShape.Item(pShapeList.Item(ScrollShape.TopDisabled), pItem.Application.Workbook.Name))
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -985,7 +985,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Leftmost, myShape.Name)
            Else
@@ -1004,7 +1004,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.LeftMostDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.LeftMostDisabled), pItem.Application.WorkbookName)
@@ -1014,13 +1014,13 @@ Imports dramevel.bi.et.common
            'ensure right arrow is shown
            If pOffsetX > 0 Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Leftmost), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.LeftMostDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Leftmost), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.LeftMostDisabled), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -1042,7 +1042,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Left, myShape.Name)
            Else
@@ -1061,7 +1061,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.LeftDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.LeftDisabled), pItem.Application.WorkbookName)
@@ -1071,13 +1071,13 @@ Imports dramevel.bi.et.common
            'ensure right arrow is shown
            If pOffsetX > 0 Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Left), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.LeftDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Left), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.LeftDisabled), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -1099,7 +1099,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Right, myShape.Name)
            Else
@@ -1118,7 +1118,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.RightDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.RightDisabled), pItem.Application.WorkbookName)
@@ -1129,12 +1129,12 @@ Imports dramevel.bi.et.common
            If pOffsetX + pItem.Range.Columns.Count < pItem.DataProvider.Result.Grid.Columns Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Right), pItem.Application.Workbook.Name)
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                BExShape.Item(pShapeList.Item(ScrollShape.RightDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Right), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.RightDisabled), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
@@ -1157,7 +1157,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                AddHandler myShape.Clicked, AddressOf OnScroll
                pShapeList.Add(ScrollShape.Rightmost, myShape.Name)
            Else
@@ -1176,7 +1176,7 @@ Imports dramevel.bi.et.common
                    "", _
                    True, _
                    BExShape.BExShapePlacement.Move)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                pShapeList.Add(ScrollShape.RightmostDisabled, myShape.Name)
            Else
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.RightmostDisabled), pItem.Application.WorkbookName)
@@ -1186,13 +1186,13 @@ Imports dramevel.bi.et.common
            'ensure right button is shown
            If pOffsetX + pItem.Range.Columns.Count < pItem.DataProvider.Result.Grid.Columns Then
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.Rightmost), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoTrue
                BExShape.Item(pShapeList.Item(ScrollShape.RightmostDisabled), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
            Else
                BExShape.Item(pShapeList.Item(ScrollShape.Rightmost), pItem.Application.Workbook.Name).Visible = Microsoft.Office.Core.MsoTriState.msoFalse
                myShape = BExShape.Item(pShapeList.Item(ScrollShape.RightmostDisabled), pItem.Application.Workbook.Name)
-               myShape.Control.Placement = 3
+               myShape.Control.Placement = BExShape.BExShapePlacement.FreeFloating
                myShape.Visible = Microsoft.Office.Core.MsoTriState.msoCTrue
            End If
 
