@@ -1082,14 +1082,14 @@ Public Class SelGetMetaData
             ' quoted external values. Keys "A" and "F" with no texts give TechName "A - F" and
             ' DisplayText "'A' - 'F'".
             If lFavourite.Operator = SELTOperatorType.Between Or lFavourite.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lFavourite.LowText)
-                Dim tHighText As String = CStr(lFavourite.HighText)
-                lFavourite.TechName = CStr(lFavourite.LowExternalValue) & " - " & CStr(lFavourite.HighExternalValue)
+                Dim tLowText As String = lFavourite.LowText
+                Dim tHighText As String = lFavourite.HighText
+                lFavourite.TechName = lFavourite.LowExternalValue & " - " & lFavourite.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lFavourite.LowExternalValue) & "'"
+                    tLowText = "'" & lFavourite.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lFavourite.HighExternalValue) & "'"
+                    tHighText = "'" & lFavourite.HighExternalValue & "'"
                 End If
                 lFavourite.DisplayText = tLowText & " - " & tHighText
             End If
@@ -1142,14 +1142,14 @@ Public Class SelGetMetaData
             lFavourite.TechName = lPersSet.LOW_EXT
             lFavourite.DisplayText = lFavourite.LowText
             If lFavourite.Operator = SELTOperatorType.Between Or lFavourite.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lFavourite.LowText)
-                Dim tHighText As String = CStr(lFavourite.HighText)
-                lFavourite.TechName = CStr(lFavourite.LowExternalValue) & " - " & CStr(lFavourite.HighExternalValue)
+                Dim tLowText As String = lFavourite.LowText
+                Dim tHighText As String = lFavourite.HighText
+                lFavourite.TechName = lFavourite.LowExternalValue & " - " & lFavourite.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lFavourite.LowExternalValue) & "'"
+                    tLowText = "'" & lFavourite.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lFavourite.HighExternalValue) & "'"
+                    tHighText = "'" & lFavourite.HighExternalValue & "'"
                 End If
                 lFavourite.DisplayText = tLowText & " - " & tHighText
             End If
@@ -1269,14 +1269,14 @@ Public Class SelGetMetaData
             lPersonalValue.TechName = lPersSet.LOW_EXT
             lPersonalValue.DisplayText = lPersonalValue.LowText
             If lPersonalValue.Operator = SELTOperatorType.Between Or lPersonalValue.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lPersonalValue.LowText)
-                Dim tHighText As String = CStr(lPersonalValue.HighText)
-                lPersonalValue.TechName = CStr(lPersonalValue.LowExternalValue) & " - " & CStr(lPersonalValue.HighExternalValue)
+                Dim tLowText As String = lPersonalValue.LowText
+                Dim tHighText As String = lPersonalValue.HighText
+                lPersonalValue.TechName = lPersonalValue.LowExternalValue & " - " & lPersonalValue.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lPersonalValue.LowExternalValue) & "'"
+                    tLowText = "'" & lPersonalValue.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lPersonalValue.HighExternalValue) & "'"
+                    tHighText = "'" & lPersonalValue.HighExternalValue & "'"
                 End If
                 lPersonalValue.DisplayText = tLowText & " - " & tHighText
             End If
@@ -1338,14 +1338,14 @@ Public Class SelGetMetaData
             lPersonalValue.TechName = lPersSet.LOW_EXT
             lPersonalValue.DisplayText = lPersonalValue.LowText
             If lPersonalValue.Operator = SELTOperatorType.Between Or lPersonalValue.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lPersonalValue.LowText)
-                Dim tHighText As String = CStr(lPersonalValue.HighText)
-                lPersonalValue.TechName = CStr(lPersonalValue.LowExternalValue) & " - " & CStr(lPersonalValue.HighExternalValue)
+                Dim tLowText As String = lPersonalValue.LowText
+                Dim tHighText As String = lPersonalValue.HighText
+                lPersonalValue.TechName = lPersonalValue.LowExternalValue & " - " & lPersonalValue.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lPersonalValue.LowExternalValue) & "'"
+                    tLowText = "'" & lPersonalValue.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lPersonalValue.HighExternalValue) & "'"
+                    tHighText = "'" & lPersonalValue.HighExternalValue & "'"
                 End If
                 lPersonalValue.DisplayText = tLowText & " - " & tHighText
             End If
@@ -1421,14 +1421,14 @@ Public Class SelGetMetaData
             ' set, and TechName is set only for ranges.
             lPersonalValue.DisplayText = lPersonalValue.LowText
             If lPersonalValue.Operator = SELTOperatorType.Between Or lPersonalValue.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lPersonalValue.LowText)
-                Dim tHighText As String = CStr(lPersonalValue.HighText)
-                lPersonalValue.TechName = CStr(lPersonalValue.LowExternalValue) & " - " & CStr(lPersonalValue.HighExternalValue)
+                Dim tLowText As String = lPersonalValue.LowText
+                Dim tHighText As String = lPersonalValue.HighText
+                lPersonalValue.TechName = lPersonalValue.LowExternalValue & " - " & lPersonalValue.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lPersonalValue.LowExternalValue) & "'"
+                    tLowText = "'" & lPersonalValue.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lPersonalValue.HighExternalValue) & "'"
+                    tHighText = "'" & lPersonalValue.HighExternalValue & "'"
                 End If
                 lPersonalValue.DisplayText = tLowText & " - " & tHighText
             End If
@@ -1518,14 +1518,14 @@ Public Class SelGetMetaData
             lHistory.TechName = lPersSet.LOW_EXT
             lHistory.DisplayText = lHistory.LowText
             If lHistory.Operator = SELTOperatorType.Between Or lHistory.Operator = SELTOperatorType.NotBetween Then
-                Dim tLowText As String = CStr(lHistory.LowText)
-                Dim tHighText As String = CStr(lHistory.HighText)
-                lHistory.TechName = CStr(lHistory.LowExternalValue) & " - " & CStr(lHistory.HighExternalValue)
+                Dim tLowText As String = lHistory.LowText
+                Dim tHighText As String = lHistory.HighText
+                lHistory.TechName = lHistory.LowExternalValue & " - " & lHistory.HighExternalValue
                 If tLowText Is Nothing OrElse Trim(tLowText).Length < 1 Then
-                    tLowText = "'" & CStr(lHistory.LowExternalValue) & "'"
+                    tLowText = "'" & lHistory.LowExternalValue & "'"
                 End If
                 If tHighText Is Nothing OrElse Trim(tHighText).Length < 1 Then
-                    tHighText = "'" & CStr(lHistory.HighExternalValue) & "'"
+                    tHighText = "'" & lHistory.HighExternalValue & "'"
                 End If
                 lHistory.DisplayText = tLowText & " - " & tHighText
             End If
