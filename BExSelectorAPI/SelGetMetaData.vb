@@ -225,7 +225,7 @@ Public Class SelGetMetaData
         Else
             lDataSet = New SelDataTable(New DataTable, cInfoObject.TechName)
         End If
-        pValues = New SelSelectionValues(CType(lDataSet.DataTable, DataTable), New SelDataColumns(cInfoObject.TechName), "", "dummy")
+        pValues = New SelSelectionValues(lDataSet.DataTable, New SelDataColumns(cInfoObject.TechName), "", "dummy")
     End Sub
 
     '// //////////////////////////////////////////////////////////////////////////////////////////////////////
@@ -241,7 +241,7 @@ Public Class SelGetMetaData
         'with data, remove attribute columns
         If lDataSet IsNot Nothing Then
             lDataSet.ImportColumnNames(pColumns)
-            pSearchResults = New SelSelectionValues(CType(lDataSet.DataTable, DataTable), New SelDataColumns(cInfoObject.TechName), "", "dummy")
+            pSearchResults = New SelSelectionValues(lDataSet.DataTable, New SelDataColumns(cInfoObject.TechName), "", "dummy")
         Else
             pSearchResults = New SelSelectionValues(New DataTable, New SelDataColumns(cInfoObject.TechName), "", "dummy")
         End If
@@ -263,7 +263,7 @@ Public Class SelGetMetaData
             lDataSet.ImportColumnNames(pHierColumns)
             ' The column at index 1 is read after renaming, so a received table with fewer
             ' than two columns throws here.
-            pHierSearchResults = New SelSelectionValues(CType(lDataSet.DataTable, DataTable), New SelDataColumns(cInfoObject.TechName), lDataSet.DataTable.Columns(1).ColumnName, "dummy")
+            pHierSearchResults = New SelSelectionValues(lDataSet.DataTable, New SelDataColumns(cInfoObject.TechName), lDataSet.DataTable.Columns(1).ColumnName, "dummy")
         End If
     End Sub
 
@@ -615,7 +615,7 @@ Public Class SelGetMetaData
             ' reply, not a fixed definition.
             lDataSet.ReadXml(lXmlTextReader, XmlReadMode.InferSchema)
 
-            Return New SelDataTable(CType(lDataSet.Tables("RSMD_RS_S_HIERNODE"), DataTable), "")
+            Return New SelDataTable(lDataSet.Tables("RSMD_RS_S_HIERNODE"), "")
         Catch e As Exception
             Throw New SelSelectorException(e)
         End Try

@@ -147,7 +147,7 @@ Public Class SelUIFormSettingsDialog
                 ' testing.
                 Dim lPoint As New Point(iEvents.X, iEvents.Y)
 
-                lPoint = CType(lsvSelectedAttributes.PointToClient(lPoint), Point)
+                lPoint = lsvSelectedAttributes.PointToClient(lPoint)
 
                 lDestItem = lsvSelectedAttributes.GetItemAt(lPoint.X, lPoint.Y)
 
@@ -377,7 +377,7 @@ Public Class SelUIFormSettingsDialog
         If pContext.SelectionObject.AllowedTextTypes.ShortText Then
             With lTextType
                 .Key = CInt(SELTTextType.Short)
-                .Text = SELConvert.ToScreenTextTypeText(CInt(SELTTextType.Short))
+                .Text = SELConvert.ToScreenTextTypeText(SELTTextType.Short)
                 .Value = SELTTextType.Short
             End With
             cmbTextType.Items.Add(lTextType)
@@ -386,7 +386,7 @@ Public Class SelUIFormSettingsDialog
         If pContext.SelectionObject.AllowedTextTypes.MediumText Then
             With lTextType
                 .Key = CInt(SELTTextType.Medium)
-                .Text = SELConvert.ToScreenTextTypeText(CInt(SELTTextType.Medium))
+                .Text = SELConvert.ToScreenTextTypeText(SELTTextType.Medium)
                 .Value = SELTTextType.Medium
             End With
             cmbTextType.Items.Add(lTextType)
@@ -396,7 +396,7 @@ Public Class SelUIFormSettingsDialog
 
             With lTextType
                 .Key = CInt(SELTTextType.Long)
-                .Text = SELConvert.ToScreenTextTypeText(CInt(SELTTextType.Long))
+                .Text = SELConvert.ToScreenTextTypeText(SELTTextType.Long)
                 .Value = SELTTextType.Long
             End With
             cmbTextType.Items.Add(lTextType)
