@@ -369,8 +369,8 @@ Public Class SelUIFormSettingsDialog
         ' display.
         With lTextType
             .Key = 0
-            .Text = SELConvert.ToScreenTextTypeText(0)
-            .Value = CType(0, SELTTextType)
+            .Text = SELConvert.ToScreenTextTypeText(SELTTextType.None)
+            .Value = SELTTextType.None
         End With
         cmbTextType.Items.Add(lTextType)
 
