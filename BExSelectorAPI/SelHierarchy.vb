@@ -73,8 +73,7 @@ Partial Friend Class SelHierarchy : Inherits SelCollectionEntryBase : Implements
     ''' </summary>
     Public Property IsStandard() As Boolean Implements ISelHierarchy.IsStandard
         Get
-            Dim lIsStandard As Boolean = pIsStandard
-            Return lIsStandard
+            Return pIsStandard
         End Get
         Set(ByVal iIsStandard As Boolean)
             pIsStandard = iIsStandard

@@ -258,7 +258,6 @@ Partial Public Class SelUICtrlDDBox
 	''' Same rules as GetDisplayText for one value, with no trailing separator.
 	''' </summary>
 	Private Function GetSingleValueDisplayText(ByVal iValue As ISelFullSelectedValue) As String
-		Dim tTemp As String
 		Dim tHigh, tLow, tText As String
 		If iValue Is Nothing Then
 			Return Nothing
@@ -280,8 +279,7 @@ Partial Public Class SelUICtrlDDBox
 			End If
 			tText = tLow + " - " + tHigh
 		End If
-		tTemp = tText
-		Return tTemp
+		Return tText
 	End Function
 
 	''' <summary>

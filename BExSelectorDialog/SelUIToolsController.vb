@@ -273,8 +273,7 @@ Friend Class SelUIToolRangesController
     Dim lVariables As ISelVariables = SelUIUtil.FilterVariables(pReadParams.VarType, _
           pReadParams.VarSelType, mContext.ValueSource.Variables, _
           mContext.SelectionObject.IsDate, mContext.SelectionObject.IsVersion)
-    Dim lRows As SelUITableRows = CreateTableRows(lVariables)
-    Return lRows
+    Return CreateTableRows(lVariables)
   End Function
 
 #End Region
@@ -429,8 +428,7 @@ Friend Class SelUIToolPersonalSelectionController
       mContext.ValueSource.LoadFavourites(mContext.SelectionObject, SelUIUtil.GetFilterConditions(SelUIToolType.Favorites, mContext), "U")
     End If
 
-    Dim lTreeNodes As SelUITreeNodes = CreateTreeNodes(mContext.ValueSource.Favourites)
-    Return lTreeNodes
+    Return CreateTreeNodes(mContext.ValueSource.Favourites)
   End Function
 
 #End Region
@@ -456,9 +454,7 @@ Friend Class SelUIToolPersonalSelectionController
         If lValueSource.HierHistory Is Nothing Then
           lValueSource.LoadHierHistory(mContext.SelectionObject, mContext.SelectionObject.ActiveHierarchy, SelUIUtil.GetFilterConditions(SelUIToolType.History, mContext))
         End If
-        Dim lTreeNodes As SelUITreeNodes = CreateTreeNodes(lValueSource.HierHistory)
-
-        Return lTreeNodes
+        Return CreateTreeNodes(lValueSource.HierHistory)
       End If
     Else
       If Not mContext.SelectionObject.AllowHistory Or mContext.ValueSource.SupportsHistory = SELTSupport.SELSUPPORT_NOTSUPP Then
@@ -473,8 +469,7 @@ Friend Class SelUIToolPersonalSelectionController
 
         ' Unlike hierarchy history, flat history is reloaded on every call.
         lValueSource.LoadHistory(mContext.SelectionObject, SelUIUtil.GetFilterConditions(SelUIToolType.History, mContext))
-        Dim lTreeNodes As SelUITreeNodes = CreateTreeNodes(lValueSource.History)
-        Return lTreeNodes
+        Return CreateTreeNodes(lValueSource.History)
       End If
     End If
   End Function
@@ -487,16 +482,14 @@ Friend Class SelUIToolPersonalSelectionController
     Dim lPeriodic As ISelPersonalValues = mContext.ValueSource.LoadFavouriteChildren(mContext.SelectionObject, SelUIUtil.GetFilterConditions(SelUIToolType.History, mContext), lPersonalValue.ValueSetId)
 
     ' Child nodes take the parent's NodeID as their parent ID.
-    Dim lTreeNodes As SelUITreeNodes = CreateTreeNodes(lPeriodic, pReadParams.ParentNode.NodeID)
-    Return lTreeNodes
+    Return CreateTreeNodes(lPeriodic, pReadParams.ParentNode.NodeID)
   End Function
 #End Region
 
   Private Function GetPersonalValue(ByVal pNode As SelUITreeNode) As ISelPersonalValue
     If pNode Is Nothing Then Return Nothing
     Dim lSelectionItem As SelUISelectionItem = CType(pNode.Tag, SelUISelectionItem)
-    Dim lPersonalValue As ISelPersonalValue = CType(lSelectionItem.Tag, ISelPersonalValue)
-    Return lPersonalValue
+    Return CType(lSelectionItem.Tag, ISelPersonalValue)
   End Function
 
 
