@@ -149,7 +149,7 @@ Public Class BExServerError
         End If
     End Sub
 
-    Private Sub ListView1_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstErrors.DoubleClick
+    Private Sub lstErrors_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstErrors.DoubleClick
         Dim lFilename As String
         Dim lMessage As BExMessage
         If Me.lstErrors.SelectedItems.Count = 0 Then Exit Sub
