@@ -103,10 +103,10 @@ Public Class BExTechTextDisplay
     ''' -----------------------------------------------------------------------------
     Private Sub InitDisplayMenu()
         'Set text of buttons
-        tbiDescription.Text() = BExAddInTexts.Text
-        tbiTechnicalName.Text() = BExAddInTexts.Key
-        tbiDescTechName.Text() = BExAddInTexts.TextAndKey
-        tbiTechNameDesc.Text() = BExAddInTexts.KeyAndText
+        tbiDescription.Text() = BExVariableTexts.Text
+        tbiTechnicalName.Text() = BExVariableTexts.Key
+        tbiDescTechName.Text() = BExVariableTexts.TextAndKey
+        tbiTechNameDesc.Text() = BExVariableTexts.KeyAndText
 
         'Generate Menu Objects
         ctxDisplayMenu = New ContextMenu(New MenuItem() {tbiDescription, tbiTechnicalName, tbiDescTechName, tbiTechNameDesc})
