@@ -59,7 +59,7 @@ Partial Public Class SelUICtrlDDBox
 	Private Sub RaiseContextNeeded()
 		' The host is asked for a context only when there is none or its attribute metadata is not
 		' loaded; the shared data cache is cleared before that.
-		If pContext Is Nothing OrElse Not CType(pContext.SelectionObject, ISelAttribute).MetaDataLoaded Then
+		If pContext Is Nothing OrElse Not pContext.SelectionObject.MetaDataLoaded Then
 			ClearAllCache()
 			RaiseEvent ContextNeeded(Me)
 		End If
@@ -173,7 +173,7 @@ Partial Public Class SelUICtrlDDBox
 	Private Sub OnDropDown()
 		If (pContext.SelectionObject.AllowHistory) Then
 			FillHistoryValues()
-		ElseIf DirectCast(pContext.SelectionObject, api.ISelAttribute).AllowValues Then
+		ElseIf pContext.SelectionObject.AllowValues Then
 			FillAllValues()
 		ElseIf pContext.SelectionObject.AllowVariables Then
 			FillAllVariables()
@@ -296,10 +296,10 @@ Partial Public Class SelUICtrlDDBox
 			End If
 			tHierarchy = pContext.SelectionObject.ActiveHierarchy
 			If pContext.ValueSource.HierHistory Is Nothing OrElse pContext.ValueSource.HierHistory.Count < 1 Then
-				Select Case pContext.ValueSource.LoadHierarchies(CType(pContext.SelectionObject, ISelAttribute).TechName, pContext.SelectionObject.Hierarchies)
+				Select Case pContext.ValueSource.LoadHierarchies(pContext.SelectionObject.TechName, pContext.SelectionObject.Hierarchies)
 					Case SELTProcessResult.Failed
 					Case SELTProcessResult.UsingDefault
-						SelUIUtil.DefaultValueSource.LoadHierarchies(CType(pContext.SelectionObject, ISelAttribute).TechName, pContext.SelectionObject.Hierarchies)
+						SelUIUtil.DefaultValueSource.LoadHierarchies(pContext.SelectionObject.TechName, pContext.SelectionObject.Hierarchies)
 				End Select
 				SelUIUtil.GetBestMatchedHierarchy(tHierarchy, pContext.SelectionObject.Hierarchies)
 				pContext.ValueSource.LoadHierHistory(pContext.SelectionObject, tHierarchy, SelUIUtil.GetDDFilterConditions(Me.pContext))
@@ -347,7 +347,7 @@ Partial Public Class SelUICtrlDDBox
 	Private Sub FillAllValues()
 		Dim tGetMetaDataProvider As ISelGetMetaData
 		' only for Value selector
-		If Not DirectCast(pContext.SelectionObject, ISelAttribute).AllowValues Then
+		If Not pContext.SelectionObject.AllowValues Then
 			Return
 		End If
 		If pContext.ValueSource.SupportsValues = SELTSupport.NOTSupported Then
@@ -441,7 +441,7 @@ Partial Public Class SelUICtrlDDBox
 					tSelectedValueText = tSelectedValue.DisplayText
 				End If
 				.Text = SelUIGlobal.DisplayText(tSelectedValue.InternalValue, tSelectedValueText, SelUIUtil.ToUIDisplayMode(Me.pContext.DisplayFormat))
-				.Value = SELConvert.ToSelectedValue(tSelectedValue, CType(Me.pContext.SelectionObject, ISelAttribute).TechName, SELTOperatorType.None, SELTSignType.Unknown)
+				.Value = SELConvert.ToSelectedValue(tSelectedValue, Me.pContext.SelectionObject.TechName, SELTOperatorType.None, SELTSignType.Unknown)
 			End With
 			cbxValueHelp.Items.Add(tDropDownEntry)
 			tCount = tCount + 1
@@ -493,14 +493,14 @@ Partial Public Class SelUICtrlDDBox
 			End If
 			Return
 		End If
-		If Not CType(pContext.SelectionObject, ISelAttribute).MetaDataLoaded Then
-			Select Case pContext.ValueSource.LoadInfoObject(CType(pContext.SelectionObject, ISelAttribute).TechName, pContext.SelectionObject)
+		If Not pContext.SelectionObject.MetaDataLoaded Then
+			Select Case pContext.ValueSource.LoadInfoObject(pContext.SelectionObject.TechName, pContext.SelectionObject)
 				Case SELTProcessResult.Failed
 				Case SELTProcessResult.UsingDefault
-					SelUIUtil.DefaultValueSource.LoadInfoObject(CType(pContext.SelectionObject, ISelAttribute).TechName, pContext.SelectionObject)
+					SelUIUtil.DefaultValueSource.LoadInfoObject(pContext.SelectionObject.TechName, pContext.SelectionObject)
 			End Select
 		End If
-		If CType(pContext.SelectionObject, api.ISelAttribute).AllowValueHelp Then
+		If pContext.SelectionObject.AllowValueHelp Then
 			Me.edtValueString.Visible = False
 			Me.cbxValueHelp.Visible = True
 			Me.cmdValueHelp.Visible = True
@@ -521,7 +521,7 @@ Partial Public Class SelUICtrlDDBox
 	Private Sub RefreshSelections()
 		If Not pValues Is Nothing AndAlso pValues.Count > 0 Then
 			pContext.Selections = pValues
-			If CType(pContext.SelectionObject, api.ISelAttribute).AllowValueHelp Then
+			If pContext.SelectionObject.AllowValueHelp Then
 				cbxValueHelp.Text = GetDisplayText(pContext.Selections)
 				pValidationRequired = False
 			Else
@@ -630,7 +630,7 @@ Partial Public Class SelUICtrlDDBox
 		pValues.Clear()
 		If edtValueString.Text IsNot Nothing AndAlso edtValueString.Text <> String.Empty Then
 			tFullSelectedValue = New SelSelectedValue
-			tFullSelectedValue.InfoObjectName = DirectCast(pContext.SelectionObject, api.ISelAttribute).TechName
+			tFullSelectedValue.InfoObjectName = pContext.SelectionObject.TechName
 			tFullSelectedValue.LowFlag = SELTLowHighFlag.Unassigned
 			tFullSelectedValue.ValueLowExt = edtValueString.Text
 			tFullSelectedValue.ValueLowExtNC = edtValueString.Text
@@ -652,7 +652,7 @@ Partial Public Class SelUICtrlDDBox
 		pValues.Clear()
 		If cbxValueHelp.Text IsNot Nothing AndAlso cbxValueHelp.Text <> String.Empty Then
 			tFullSelectedValue = New SelSelectedValue
-			tFullSelectedValue.InfoObjectName = DirectCast(pContext.SelectionObject, api.ISelAttribute).TechName
+			tFullSelectedValue.InfoObjectName = pContext.SelectionObject.TechName
 			tFullSelectedValue.LowFlag = SELTLowHighFlag.Unassigned
 			tFullSelectedValue.ValueLowExt = cbxValueHelp.Text
 			tFullSelectedValue.ValueLowExtNC = cbxValueHelp.Text
@@ -691,7 +691,7 @@ Partial Public Class SelUICtrlDDBox
 	''' </summary>
 	Public Property Selections() As ISelFullSelectedValues Implements ISelSelector.Selections
 		Get
-			If Not (pContext Is Nothing) AndAlso Not CType(pContext.SelectionObject, ISelAttribute).AllowValueHelp Then
+			If Not (pContext Is Nothing) AndAlso Not pContext.SelectionObject.AllowValueHelp Then
 				FillTextSelections()
 			Else
 				ValidateValuesIfNeeded()

@@ -44,7 +44,7 @@ Public Class SelUIDialog
 
     Private Sub RaiseContextNeeded()
         ' only renew if not already set ...
-        If mContext Is Nothing OrElse Not CType(mContext.SelectionObject, ISelAttribute).MetaDataLoaded Then
+        If mContext Is Nothing OrElse Not mContext.SelectionObject.MetaDataLoaded Then
             ClearAllCache()
             RaiseEvent ContextNeeded(Me)
         End If
@@ -130,23 +130,23 @@ Public Class SelUIDialog
 
         ' Only PROCESS_DEFAULT falls back to the default source. PROCESS_NODATA, PROCESS_OK
         ' and any other result load nothing more.
-        Select Case cContext.ValueSource.LoadInfoObject(CType(cContext.SelectionObject, ISelAttribute).TechName, _
+        Select Case cContext.ValueSource.LoadInfoObject(cContext.SelectionObject.TechName, _
         cContext.SelectionObject)
             Case SELTProcessResult.PROCESS_NODATA
             Case SELTProcessResult.PROCESS_OK
             Case SELTProcessResult.PROCESS_DEFAULT
-                mDefaultValueSource.LoadInfoObject(CType(cContext.SelectionObject, ISelAttribute).TechName, _
+                mDefaultValueSource.LoadInfoObject(cContext.SelectionObject.TechName, _
                                                    cContext.SelectionObject)
         End Select
 
         ' Hierarchies are loaded only when the attribute allows hierarchy selection.
         If cContext.SelectionObject.HierMultiplicity > SELTMultiplicity.NONE Then
-            Select Case cContext.ValueSource.LoadHierarchies(CType(cContext.SelectionObject, ISelAttribute).TechName, _
+            Select Case cContext.ValueSource.LoadHierarchies(cContext.SelectionObject.TechName, _
                    cContext.SelectionObject.Hierarchies)
                 Case SELTProcessResult.PROCESS_NODATA
                 Case SELTProcessResult.PROCESS_OK
                 Case SELTProcessResult.PROCESS_DEFAULT
-                    mDefaultValueSource.LoadHierarchies(CType(cContext.SelectionObject, ISelAttribute).TechName, _
+                    mDefaultValueSource.LoadHierarchies(cContext.SelectionObject.TechName, _
                                                         cContext.SelectionObject.Hierarchies)
             End Select
         End If
@@ -286,7 +286,7 @@ Public Class SelUIDialog
     End Property
     Public Function ShowSelector() As Boolean Implements api.ISelSelector.ShowSelector
         ' free all resources (needed for excel to free the BW connection) ...
-        If CType(Context.SelectionObject, ISelAttribute).AllowValueHelp = True Then
+        If Context.SelectionObject.AllowValueHelp = True Then
             GetUserSelection()
             SelUIThreadController.DisposeAll()
             SelUIUtil.InitAll()

@@ -197,10 +197,8 @@ Friend Class SelUIToolRangesController
   Private Sub CreateViews()
     mViews = New SelUIViews
     Dim lAllowRestrictions As Boolean = mContext.SelectionObject.AllowRestrictions
-    ' CType to an interface throws InvalidCastException when the selection object does not
-    ' implement ISelAttribute. If AllowValues is false, no view is added and mCurrentView stays
-    ' unset.
-    If CType(mContext.SelectionObject, ISelAttribute).AllowValues Then
+    ' If AllowValues is false, no view is added and mCurrentView stays unset.
+    If mContext.SelectionObject.AllowValues Then
       Dim lCustomRangeView As New SelUIView(SelUIViewType.CustomRange, SELTexts.Range, lAllowRestrictions)
       mViews.Add(lCustomRangeView)
     End If

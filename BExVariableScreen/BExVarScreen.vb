@@ -1065,7 +1065,7 @@ Public NotInheritable Class BExVarScreen
                 selContext.SelectionObject.HierMultiplicity = SELTMultiplicity.NONE
                 selContext.SelectionObject.RangeMultiplicity = SELTMultiplicity.MULTIPLE_VALUES
                 ' Only the combined values-and-intervals case allows exclusion.
-                DirectCast(selContext.SelectionObject, ISelAttribute).AllowExcludeOption = True
+                selContext.SelectionObject.AllowExcludeOption = True
 
             Else
                 'Otherwise set the SelectorType equals to 1,
@@ -1166,7 +1166,7 @@ Public NotInheritable Class BExVarScreen
 
         'Set the selector context.
         pSelDropDown.SelectorContext = selContext
-        DirectCast(pSelDropDown.SelectorContext.SelectionObject, ISelAttribute).MetaDataLoaded = False
+        pSelDropDown.SelectorContext.SelectionObject.MetaDataLoaded = False
     End Sub
 
     ''' <summary>
