@@ -63,8 +63,8 @@ Friend Class SelUITableRow
             End If
 
             ' An empty low text makes SelUIKeyTextValue show the quoted key instead.
-            mValue = New SelUIKeyTextValue(SelUIUtil.ToTechnicalName(CType(pSelectionRow, ISelSelectedValue).ValueLowExt, pSelectionRow.ValueLowExtNC, iInfoObject.UseConcatenatedValue, iInfoObject.IsCompoundCharacteristic), _
-                CType(pSelectionRow, ISelSelectedValue).ValueLowText)
+            mValue = New SelUIKeyTextValue(SelUIUtil.ToTechnicalName(pSelectionRow.ValueLowExt, pSelectionRow.ValueLowExtNC, iInfoObject.UseConcatenatedValue, iInfoObject.IsCompoundCharacteristic), _
+                pSelectionRow.ValueLowText)
             mAttributeValues = New SelUIKeyTextValueList
             mTag = pSelectionRow
         End With
