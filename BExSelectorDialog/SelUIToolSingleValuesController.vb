@@ -851,7 +851,7 @@ Friend Class SelUIToolSingleValuesController
         End If
 
         If CurrentHierarchy.IsFlatList Then
-            pMetaData.LoadSearchResults(mContext.SelectionObject, CType(Me.CurrentSearchConditions, ISelSelectionConditions), mContext.SelectionObject.Attributes, True)
+            pMetaData.LoadSearchResults(mContext.SelectionObject, Me.CurrentSearchConditions, mContext.SelectionObject.Attributes, True)
             pRows = CreateTableRows(pMetaData.SearchResults)
         Else
             pMetaData.LoadHierSearchResults(mContext.SelectionObject, Me.CurrentSearchConditions, mContext.SelectionObject.Attributes, mCurrentHierarchy.FullHierarchy)
