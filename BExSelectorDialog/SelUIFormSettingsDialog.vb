@@ -699,7 +699,7 @@ Public Class SelUIFormSettingsDialog
         Dim lDestItemIdx As Integer
         Dim lListCopy As ArrayList = New ArrayList
         Dim lItem As ListViewItem
-        Dim lItem1 As ListViewItem
+        Dim lMovedItem As ListViewItem
         Dim lItemSel As ListViewItem
 
         lLowerBound = 0
@@ -748,16 +748,16 @@ Public Class SelUIFormSettingsDialog
                 Continue For
             End If
 
-            lItem1 = CType(pSelItem.Clone, ListViewItem)
+            lMovedItem = CType(pSelItem.Clone, ListViewItem)
 
             If lListCopy.Count = lDestItemIdx Then
-                lListCopy.Add(lItem1)
+                lListCopy.Add(lMovedItem)
             End If
 
             lListCopy.Add(CType(lItem.Clone, ListViewItem))
 
             If lListCopy.Count = lDestItemIdx Then
-                lListCopy.Add(lItem1)
+                lListCopy.Add(lMovedItem)
             End If
         Next
 

@@ -1241,8 +1241,8 @@ Public NotInheritable Class BExVarScreen
                     selectedValues = ddl.Selections
                     For Each selectedValue In selectedValues
 
-                        Dim value1 As New BExValues.VariableValue
-                        With value1
+                        Dim ddlValue As New BExValues.VariableValue
+                        With ddlValue
                             .HighInt = selectedValue.ValueHighIntNC
                             .LowInt = selectedValue.ValueLowIntNC
                             .Operator = selectedValue.ValueOperator
@@ -1263,7 +1263,7 @@ Public NotInheritable Class BExVarScreen
                             If variable.VarType = BExVariable.VariableType.HIER_VARIABLE Then
                                 .HighInt = selectedValue.NodeIObjName
                             End If
-                            variable.VariableValues.SetValue(value1)
+                            variable.VariableValues.SetValue(ddlValue)
                         End With
 
                     Next selectedValue
