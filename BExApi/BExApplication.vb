@@ -549,7 +549,7 @@ Public Class BExApplication
                 If myNodeList.Count > 0 Then
 
                     'take the first child (Page Definition)'
-                    myPageString = CType(myNodeList.Item(0).OuterXml, String)
+                    myPageString = myNodeList.Item(0).OuterXml
 
                     ' Reads the page as an element fragment. The resolver is cleared so no
                     ' external entities or DTDs are fetched while deserializing.

@@ -210,7 +210,7 @@ Public Class BExDimensions
         ' structures at Posit 1 get 16 and 17. Bands do not overlap while every Posit lies between
         ' 1 and N.
         Dim lDimension As BExDimension
-        Dim lSortDim As System.Collections.SortedList = New Collections.SortedList(CInt(pDic.Count))
+        Dim lSortDim As System.Collections.SortedList = New Collections.SortedList(pDic.Count)
 
         For Each lDimension In pDic.Values
             If lDimension.IsStructure Then

@@ -20,7 +20,7 @@ Public Class BExNodeTypes
     Public Function GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
         ' Hashtable enumeration order is unspecified, so node types do not come back in server
         ' order.
-        Return CType(pNodeTypes.Values, IEnumerable).GetEnumerator()
+        Return pNodeTypes.Values.GetEnumerator()
     End Function
 
     Friend Sub CreateFromDeSer(ByVal iNodeType() As BExDeSer_NodeType)

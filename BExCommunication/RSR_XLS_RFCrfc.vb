@@ -30,7 +30,7 @@ Friend Class RSR_XLS_RFCrfc
                If Value Is Nothing Then
                    psFUGR.Connection = Nothing
                Else
-                   psFUGR.Connection = CType(pConnection.Connection, SAP.Connector.Connection)
+                   psFUGR.Connection = pConnection.Connection
                End If
            End Set
        End Property

@@ -42,9 +42,7 @@ Public Class RZX2rfc
             If Value Is Nothing Then
                 Me.pFUGR.Connection = Nothing
             Else
-                ' DirectCast throws InvalidCastException unless the wrapped Connection is an SAP
-                ' .NET Connector Connection. No conversion is attempted.
-                Me.pFUGR.Connection = DirectCast(Me.pConnection.Connection, Global.SAP.Connector.Connection)
+                Me.pFUGR.Connection = Me.pConnection.Connection
             End If
 
         End Set

@@ -366,7 +366,7 @@ Namespace variables
 
                 'Create Messages
                 If TypeOf iVariableContainer.Messages Is BExDeSer_Message() Then
-                    If CType(iVariableContainer.Messages, BExDeSer_Message()).Length > 0 Then
+                    If iVariableContainer.Messages.Length > 0 Then
                         pMessages.CreateFromDeSer(iVariableContainer.Messages)
                     End If
                 End If
@@ -656,7 +656,7 @@ Namespace variables
 
             ' Enumerates the list that is current at call time. A reload replaces pVariables, so
             ' an enumeration already running continues over the old variables.
-            Return CType(pVariables.Values, IEnumerable).GetEnumerator
+            Return pVariables.Values.GetEnumerator
 
         End Function
 
