@@ -28,7 +28,6 @@ Public Class BExFormats
     ''' Copies the six range fields of an RFC record into the record type that BExFormat wraps.
     ''' </summary>
     Private Overloads Shared Function ConvertToDeSer(ByVal iRange As RSR_XLS_RFC.RRX_RANGES) As BExDeSer_Ranges
-        Dim returnValue As BExDeSer_Ranges
         Dim pRange As BExDeSer_Ranges
 
         pRange.CONTENT = iRange.Content
@@ -38,8 +37,7 @@ Public Class BExFormats
         pRange.Y1 = iRange.Y1
         pRange.Y2 = iRange.Y2
 
-        returnValue = pRange
-        Return returnValue
+        Return pRange
 
     End Function
     ''' <summary>

@@ -23,14 +23,12 @@ Public Class BExTexts
     ''' Copies the three text fields of an RFC record into the record type that BExText wraps.
     ''' </summary>
     Private Overloads Shared Function ConvertToDeSer(ByVal iText As RSR_XLS_RFC.RRX_TEXT) As BExDeSer_Text
-        Dim returnValue As BExDeSer_Text
         Dim pText As BExDeSer_Text
 
         pText.FS = iText.Fs
         pText.TXT = iText.Txt
         pText.TXTID = iText.Txtid
-        returnValue = pText
-        Return returnValue
+        Return pText
 
     End Function
     ''' <summary>
