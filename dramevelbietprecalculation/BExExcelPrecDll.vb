@@ -320,12 +320,12 @@ Public Class BexExcelPrecDll
     ''' </summary>
     Private Sub PrepareVariables(ByVal iDataTable As DataTable)
         If Not iDataTable Is Nothing AndAlso iDataTable.Rows.Count > 0 Then
-            Dim lResultVar2 As String
-            Dim lResults2 As Object
+            Dim lWorksheetName As String
+            Dim lWorksheet As Object
 
             'insert the input values from the input datatable into a precalc worksheet.
-            lResultVar2 = ExcelApp.run("SAPBEXP.xla!AddWorksheet")
-            lResults2 = ExcelApp.activeworkbook.worksheets(lResultVar2)
+            lWorksheetName = ExcelApp.run("SAPBEXP.xla!AddWorksheet")
+            lWorksheet = ExcelApp.activeworkbook.worksheets(lWorksheetName)
 
             Dim lValues(,) As String
             Dim lRowcount As Integer = 0
