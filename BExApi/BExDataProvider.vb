@@ -538,8 +538,8 @@ Public Class BExDataProvider
         pName = iDeSer.NAME
         ' Flags are read as "X" for True and anything else for False, matching what Serialize
         ' writes.
-        pProvideResultOffline = CType(IIf(iDeSer.ProvideResultOffline = "X", True, False), Boolean)
-        pReferenceQueryView = CType(IIf(iDeSer.ReferenceQueryView = "X", True, False), Boolean)
+        pProvideResultOffline = (iDeSer.ProvideResultOffline = "X")
+        pReferenceQueryView = (iDeSer.ReferenceQueryView = "X")
         ' Request and result are always replaced by new objects, so references obtained
         ' earlier no longer belong to this provider.
         pRequest = New BExRequest(Me)

@@ -221,7 +221,7 @@ Public Class CommunicationFactory
         ' a build under both limits reports 001 and not 002.
         lRejectDueToVersion = lMinVersion > lBExVersion
         lWarning = lActVersion > lBExVersion
-        lShowMessage = CBool(If(lRejectDueToVersion Or lWarning, 1, 0))
+        lShowMessage = lRejectDueToVersion Or lWarning
         '=== Prepare Information
         If lShowMessage Then
             eMessageClass = "RS_FRONTEND_INIT"
