@@ -35,9 +35,7 @@ Public Class BExCurrencyTranslation
                 Next
             End If
 
-            Dim lTranslationArray As BExTranslation() = CType(lTranslationList.ToArray(GetType(BExTranslation)), BExTranslation())
-
-            Return lTranslationArray
+            Return CType(lTranslationList.ToArray(GetType(BExTranslation)), BExTranslation())
         End Get
     End Property
 

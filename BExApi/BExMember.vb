@@ -111,9 +111,7 @@ Public Class BExMember
         Get
             ' The factor entry with FACTOR 1 is taken as the root of the formula tree.
             If Type <> BExMemberType.Calculation Then Return ""
-            Dim f As BExDeSer_Fac = GetFacEntry(1)
-            Dim t As BExMembers.BExTerm = CreateTermFromFacEntry(f)
-            Return t.toString()
+            Return CreateTermFromFacEntry(GetFacEntry(1)).toString()
         End Get
     End Property
 
