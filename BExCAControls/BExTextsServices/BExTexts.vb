@@ -22,7 +22,7 @@ Public Class BExTexts
         '***************************************************
         Dim lRetType As Integer
         Dim lRetMessages As RSWAD.BICS_PROV_T_MESSAGE
-        Dim lMessage As String
+        Dim lMaxMessageType As String
         Dim lTextsObjs As New RSZW_X_TEXTTable
         Dim lTexts As New RSZW_X_TEXTRESOURCETable
 
@@ -40,15 +40,15 @@ Public Class BExTexts
             lText.TXTTYPE = cTextTypes.REPORT
             lTexts.Add(lText)
             'Call RSBEX_TEXTS_GET
-            Dim lLanguage As String = ""
-            Dim lTextpoolName As String = ""
+            Dim lAuthNoChange As String = ""
+            Dim lAuthNoDelete As String = ""
             Dim lTextValue As String
-            lMessage = ""
+            lMaxMessageType = ""
             lRetMessages = New BICS_PROV_T_MESSAGE
-            CommunicationFactory.RSWAD.RSBEX_TEXTS_GET(lLanguage, lTextpoolName, lMessage, lTextValue, lRetType, lTextsObjs, lTexts, lRetMessages)
+            CommunicationFactory.RSWAD.RSBEX_TEXTS_GET(lAuthNoChange, lAuthNoDelete, lMaxMessageType, lTextValue, lRetType, lTextsObjs, lTexts, lRetMessages)
             ' Fatal messages and the return type are handled here, before the result table is
             ' checked.
-            BExCATerminalIllness.processFatalMessages(lRetMessages, lRetType, lMessage, "RSBEX_TEXTS_GET")
+            BExCATerminalIllness.processFatalMessages(lRetMessages, lRetType, lMaxMessageType, "RSBEX_TEXTS_GET")
         End If
         ' Only the row count of the object table decides the result; row contents are not read.
         If lTextsObjs Is Nothing OrElse lTextsObjs.Count = 0 Then

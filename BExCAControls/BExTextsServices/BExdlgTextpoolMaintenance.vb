@@ -332,8 +332,8 @@ Namespace BExTextsServices
         End Property
 
         ''' <summary>
-        ''' The server call is filtered to a single text type, cTXTTYPEBEX. The two name outputs
-        ''' double as permission flags.
+        ''' The server call is filtered to a single text type, cTXTTYPEBEX. The two authority outputs
+        ''' are the permission flags.
         ''' </summary>
         Private Shared Function RetrieveBExTexts(ByRef e_no_change As Boolean _
                                     , ByRef e_no_delete As Boolean _
@@ -347,35 +347,35 @@ Namespace BExTextsServices
             i_t_ilm_text.Add(lAddIlmText)
 
             'Get all objects from CT for the BEx text type
-            Dim lWADName As String = ""
-            Dim lWADTextname As String = ""
+            Dim lAuthNoChange As String = ""
+            Dim lAuthNoDelete As String = ""
             'this string variable must be initialised with empty string for correct operation
-            Dim lLOG_SYS As String = ""
+            Dim lMaxMessageType As String = ""
             Dim lReturn_Code As Integer
 
-            Dim lsyserschr As New RSWAD.BICS_PROV_T_MESSAGE
+            Dim lMessages As New RSWAD.BICS_PROV_T_MESSAGE
 
 
             CommunicationFactory.RSWAD.RSBEX_TEXTS_GET( _
-                    lWADName _
-                    , lWADTextname _
-                    , lLOG_SYS _
+                    lAuthNoChange _
+                    , lAuthNoDelete _
+                    , lMaxMessageType _
                     , Nothing _
                     , lReturn_Code _
                     , it_text_filteritems _
                     , i_t_ilm_text _
-                    , lsyserschr _
+                    , lMessages _
                     )
 
-            BExCATerminalIllness.processFatalMessages(lsyserschr _
+            BExCATerminalIllness.processFatalMessages(lMessages _
                         , lReturn_Code _
-                        , lLOG_SYS _
+                        , lMaxMessageType _
                         , "RSBEX_TEXTS_GET")
 
-            ' A non-empty returned name means the permission is denied, e.g. lWADName = "X" sets
+            ' A non-empty returned flag means the permission is denied, e.g. lAuthNoChange = "X" sets
             ' e_no_change = True.
-            e_no_change = lWADName <> String.Empty
-            e_no_delete = lWADTextname <> String.Empty
+            e_no_change = lAuthNoChange <> String.Empty
+            e_no_delete = lAuthNoDelete <> String.Empty
 
             Return it_text_filteritems
         End Function
