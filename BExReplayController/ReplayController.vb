@@ -517,15 +517,15 @@ endw2:
         If iControlPath = iControl.Name Then
             Return iControl
         End If
-        Dim lYI As Integer
+        Dim lIndex As Integer
         Dim lTail As String
         Dim lHead As String
-        SplitRootTail(iControlPath, lHead, lYI, lTail)
+        SplitRootTail(iControlPath, lHead, lIndex, lTail)
         ' The recorded index is tried first. If the child there has a different name, the children
         ' are searched by name, so a path still resolves after siblings are reordered. Without an
-        ' "[n]" suffix, lYI stays 0.
-        If lYI < iControl.Controls.Count AndAlso iControl.Controls.Item(lYI).Name = lHead Then
-            Return GetControlRecurse(iControl.Controls.Item(lYI), lTail)
+        ' "[n]" suffix, lIndex stays 0.
+        If lIndex < iControl.Controls.Count AndAlso iControl.Controls.Item(lIndex).Name = lHead Then
+            Return GetControlRecurse(iControl.Controls.Item(lIndex), lTail)
         End If
         For Each lCx As Control In iControl.Controls
             If lCx.Name = lHead Then
@@ -542,10 +542,10 @@ endw2:
 
     ''' <summary>
     ''' Splits off the first segment and its index: "pnlTop[2]/txtName[0]" gives root "pnlTop",
-    ''' count 2 and tail "txtName[0]".
+    ''' index 2 and tail "txtName[0]".
     ''' </summary>
     Private Shared Function SplitRootTail(ByVal iString As String, _
-    ByRef eRoot As String, ByRef eCnt As Integer, ByRef eTail As String) As Boolean
+    ByRef eRoot As String, ByRef eIndex As Integer, ByRef eTail As String) As Boolean
         Dim lI As Integer
         lI = iString.IndexOf("/")
         If lI = -1 Then
@@ -560,7 +560,7 @@ endw2:
             lJ = eRoot.IndexOf("[")
             Dim test As String
             test = eRoot.Substring(lJ + 1, eRoot.Length - lJ - 2)
-            eCnt = Integer.Parse(eRoot.Substring(lJ + 1, eRoot.Length - lJ - 2))
+            eIndex = Integer.Parse(eRoot.Substring(lJ + 1, eRoot.Length - lJ - 2))
             eRoot = eRoot.Substring(0, lJ)
             Return True
         Else
