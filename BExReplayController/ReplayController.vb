@@ -558,8 +558,6 @@ endw2:
         If eRoot.EndsWith("]") Then
             Dim lJ As Integer
             lJ = eRoot.IndexOf("[")
-            Dim test As String
-            test = eRoot.Substring(lJ + 1, eRoot.Length - lJ - 2)
             eIndex = Integer.Parse(eRoot.Substring(lJ + 1, eRoot.Length - lJ - 2))
             eRoot = eRoot.Substring(0, lJ)
             Return True
