@@ -15,8 +15,8 @@ Public Class BExCAServices
         For i = 0 To i_t_xmime_entries.Count - 1
             With i_t_xmime_entries(i)
                 Dim fn As String = .NAME
-                Dim ppp As String = BExFileServices.ExtractPathFull(fn)
-                BExFileServices.AssurePathExistsFN(ppp)
+                Dim lDirectory As String = BExFileServices.ExtractPathFull(fn)
+                BExFileServices.AssurePathExistsFN(lDirectory)
                 Dim fs As New FileStream(fn, FileMode.Create)
                 Dim f As New BufferedStream(fs, 2045)
                 Dim actLength As Integer
@@ -58,14 +58,14 @@ Public Class BExCAServices
     End Function
     Public Shared Function UCChars2UCNumberEntities(ByVal istr As String) As String
         Dim stringWriter As New StringWriter()
-        Dim andex1, andex2 As Integer
+        Dim lRunStart, lLength As Integer
         Dim format As String
 
         Dim s As New StringBuilder()
-        andex1 = 0
-        andex2 = istr.Length
+        lRunStart = 0
+        lLength = istr.Length
         Dim index As Integer
-        For index = 0 To andex2 - 1
+        For index = 0 To lLength - 1
             If Char.IsSurrogate(istr.Chars(index)) Then
                 'Surrogate do not appear in XML, leave it bad for now
                 Trace.Fail("Surrogate Characters not supported yet, please contact Contoso")
@@ -73,14 +73,14 @@ Public Class BExCAServices
             Dim lUrrentChar As Integer = AscW(istr.Chars(index))
             Dim escape As Boolean = True
             If escape <> (9 <= lUrrentChar And lUrrentChar <= 13) AndAlso escape <> (32 <= lUrrentChar And lUrrentChar <= 47) AndAlso escape <> (48 <= lUrrentChar And lUrrentChar <= 125) Then
-                If index - andex1 > 0 Then stringWriter.Write(istr.Substring(andex1, index - andex1))
+                If index - lRunStart > 0 Then stringWriter.Write(istr.Substring(lRunStart, index - lRunStart))
                 format = String.Format("&#{0:d};", AscW(istr.Chars(index)))
                 stringWriter.Write(format)
-                andex1 = index + 1
+                lRunStart = index + 1
 
             End If
         Next index
-        If index - andex1 > 0 Then stringWriter.Write(istr.Substring(andex1, index - andex1))
+        If index - lRunStart > 0 Then stringWriter.Write(istr.Substring(lRunStart, index - lRunStart))
         stringWriter.Flush()
         Return stringWriter.GetStringBuilder().ToString()
     End Function

@@ -66,8 +66,8 @@ Public Class BExTreeAdv
                 ' bottom-right with a 5 px margin. For example, a 300x200 client and a 120x22 text
                 ' give p = (175, 173).
                 Dim sz As SizeF = iGraphics.MeasureString(txt, ft, ClientSize.Width)
-                Dim zz As System.Drawing.Size = sz.ToSize()
-                Dim p As New System.Drawing.PointF(ClientSize.Width - zz.Width - Offset, ClientSize.Height - zz.Height - Offset)
+                Dim lTextSize As System.Drawing.Size = sz.ToSize()
+                Dim p As New System.Drawing.PointF(ClientSize.Width - lTextSize.Width - Offset, ClientSize.Height - lTextSize.Height - Offset)
                 Dim rect As New RectangleF(p, sz)
                 ' check for enough space to draw it
                 If (p.X > Offset AndAlso p.Y > Offset) Then

@@ -246,8 +246,8 @@ Public Class EscapingServices : Inherits Uri
         Dim nbytes As Integer = 0
         ' Base64 text is longer than its decoded bytes (4 characters per 3 bytes), so this
         ' capacity covers the output.
-        Dim mo As New MemoryStream(iBase64String.Length)
-        Dim w As BinaryWriter = New BinaryWriter(mo)
+        Dim lStream As New MemoryStream(iBase64String.Length)
+        Dim w As BinaryWriter = New BinaryWriter(lStream)
         Dim ci As XmlTextReader = New XmlTextReader(New StringReader("<root>" & iBase64String & "</root>"))
         ci.MoveToContent()
 
@@ -258,8 +258,8 @@ Public Class EscapingServices : Inherits Uri
             w.Write(c, 0, nbytes)
         Loop While (nbytes >= cBufferSize)
         w.Flush()
-        mo.Position = 0
-        Return mo
+        lStream.Position = 0
+        Return lStream
     End Function
 
 

@@ -135,8 +135,8 @@ Namespace BExDidYouKnow
                 mIndex = 0
             End If
             Dim li As Integer = CType(mAllMsgNumbers.Item(CType(mSeenMsgNumbers.Item(mIndex), Integer)), Integer)
-            Dim dum As Boolean
-            Dim l_short_string As String = BExTextPool.BWMessage(mMsgClass, li, "--", dum, Nothing)
+            Dim lDocuExists As Boolean
+            Dim l_short_string As String = BExTextPool.BWMessage(mMsgClass, li, "--", lDocuExists, Nothing)
 
             Dim l_subject As String = BExTextPool.BWTextReport("RSWADWADTEXTS", "I30", "Did you know:") & " " & l_short_string
             Dim l_long_string As String = BExTextPool.BWTextLong(BExTextPool.EnumMessageType.longtext, mMsgClass, li, l_short_string, Nothing)

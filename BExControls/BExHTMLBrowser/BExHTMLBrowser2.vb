@@ -389,8 +389,8 @@ Public Class BExHTMLBrowser2
         'prepare filename
         mFilename = mTempDir & NextFileName()
         'prepare command
-        Dim rr As New System.Text.RegularExpressions.Regex("%26")
-        url = rr.Replace(url, "&")
+        Dim lEscapedAmpersand As New System.Text.RegularExpressions.Regex("%26")
+        url = lEscapedAmpersand.Replace(url, "&")
         oDataInterface.SAPHTMLResponse2File(mFilename, url, postdata, appid, True, "")
         mByPass = True 'bypass Nav processing
         mValidLegalURL = mFilename
