@@ -868,7 +868,7 @@ Public Class BExBCHistoryTextBox
             End If
             Dim placementcounter As Integer = 0
             If lIBexCBItemKeyText Is Nothing Then
-                If Not lStr = CStr(Nothing) Then
+                If Not lStr = Nothing Then
                     Dim sd As Font = e.Font
                     Dim size2 As SizeF = e.Graphics.MeasureString(" ", sd)
 
