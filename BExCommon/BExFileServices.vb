@@ -568,7 +568,6 @@ Public Class BExFileServices
     Public Shared Function ExecuteBatch(ByVal fn As String, Optional ByVal iMaskByQuotes As Boolean = True) As Integer
         Try
             PushToLocalDir(ExtractPath(fn))
-            Dim iRet As Integer
             Dim sExecuteString As String
             If iMaskByQuotes Then
                 ' The quotes keep a path with spaces as a single command token.
@@ -579,8 +578,7 @@ Public Class BExFileServices
                 sExecuteString = ResolveFilename(fn) ' mentioned as must by the Excel guys'
             End If
             ' Shell blocks for up to 30000 ms with a hidden window.
-            iRet = Shell(sExecuteString, AppWinStyle.Hide, True, 30000)
-            Return iRet
+            Return Shell(sExecuteString, AppWinStyle.Hide, True, 30000)
         Catch ex As Exception
             BExTrace.WriteException("ExecutePath", ex)
             Return -1
@@ -633,11 +631,7 @@ Public Class BExFileServices
     ''' </summary>
     Public Shared Function ExecuteBatchRelative(ByVal iFilename As String) As Integer
         Try
-            Dim iRet As Integer
-            Dim sExecuteString As String
-            sExecuteString = iFilename
-            iRet = Shell(sExecuteString, AppWinStyle.Hide, True, 30000)
-            Return iRet
+            Return Shell(iFilename, AppWinStyle.Hide, True, 30000)
         Catch ex As Exception
             BExTrace.WriteException("ExecutePath", ex)
             Throw ex
