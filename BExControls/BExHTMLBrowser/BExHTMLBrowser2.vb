@@ -81,7 +81,7 @@ Public Class BExHTMLBrowser2
             Document = AxVBBrowse1.Document
         End Get
     End Property
-    Private Shared cnttest As Integer = 0
+    Private Shared sSetHTMLCount As Integer = 0
     Public Sub SetHTML(ByVal iHTMLString As String)
         'For IE6/Mozila/FF compatibility.
         'Mozila allows calling document.Clear and wwite to the document without navigate!
@@ -92,8 +92,8 @@ Public Class BExHTMLBrowser2
         If h Is Nothing Then
             Me.Navigate("about:blank")
         End If
-        cnttest = cnttest + 1
-        If cnttest Mod 3 = 1 Then
+        sSetHTMLCount = sSetHTMLCount + 1
+        If sSetHTMLCount Mod 3 = 1 Then
             Me.Navigate("file://c:/empty.html")
         End If
         BExTrace.WriteLine(TraceLevel.Verbose, "$Browser2.SETHML")
