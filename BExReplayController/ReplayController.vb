@@ -60,8 +60,8 @@ Private Shared msCurrentRecordingToken As String
         Replay = New TraceSwitch(cREPLAY, "Turns on Replay")
         ' Setting Level after construction overrides any configured switch value, so neither
         ' recording nor replay is active until AnalyseEnvCommandline decides.
-        Record.Level = 0
-        Replay.Level = 0
+        Record.Level = TraceLevel.Off
+        Replay.Level = TraceLevel.Off
         sReplaySteps = New ReplayStepList
     End Sub
 
