@@ -64,7 +64,7 @@ Public Class BExImageServices
     End Structure
 
     ''' <summary>
-    ''' These values match IPictureDisp.Type. SAPLoadIcon compares against 3 and 1 as literals.
+    ''' These values match IPictureDisp.Type. SAPLoadIcon compares against PICTYPE_ICON and PICTYPE_BITMAP.
     ''' </summary>
     Enum PICTYPE
         PICTYPE_UNINITIALIZED = -1
@@ -530,16 +530,16 @@ Public Class BExImageServices
 
         Dim tobjBitmap As Bitmap
         Dim tobjIcon As Icon
-        ' These numbers match PICTYPE_ICON (3) and PICTYPE_BITMAP (1) in the enum above. No other
+        ' The branches below take PICTYPE_ICON and PICTYPE_BITMAP. No other
         ' picture type is converted here. A library call that returns no picture gets a blank placeholder.
         If tpicIcon Is Nothing Then
             tobjBitmap = New Bitmap(16, 16)
             tobjIcon = Icon.FromHandle(tobjBitmap.GetHicon())
-        ElseIf tpicIcon.Type = 3 Then 'PICTYPE_ICON
+        ElseIf tpicIcon.Type = PICTYPE.PICTYPE_ICON Then
             tptrIcon = New IntPtr(tpicIcon.Handle)
             tobjIcon = Icon.FromHandle(tptrIcon)
             tobjBitmap = tobjIcon.ToBitmap()
-        ElseIf tpicIcon.Type = 1 Then 'PICTYPE_BITMAP
+        ElseIf tpicIcon.Type = PICTYPE.PICTYPE_BITMAP Then
             tptrIcon = New IntPtr(tpicIcon.Handle)
             tobjBitmap = Image.FromHbitmap(tptrIcon)
             ' A bitmap from the library keeps the magenta background that GetPicture painted, so
