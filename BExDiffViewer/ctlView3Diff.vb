@@ -191,7 +191,7 @@ Public Class ctlView3Diff
         If Me.cmbDiff.SelectedIndex = -1 Then
             mForced = True
             ' The default three-way view is Original <> Parsed.
-            Me.cmbDiff.SelectedIndex = 2
+            Me.cmbDiff.SelectedIndex = CType(cmbDiffIndexes.Orig2Parse, Integer)
             mForced = False
         End If
         Dim lout As New StringWriter
