@@ -385,7 +385,7 @@ L1:
                     ' step fires every second entry; the integer division rounds down.
                     ' BeginInvoke is used because this runs on the collector thread, not the
                     ' form's thread.
-                    If li < 20 * lNumberEntries \ iFileEntryList.Count Then
+                    If li < SZFSettings.cENCSTEPS * lNumberEntries \ iFileEntryList.Count Then
                         li += 1
                         iFrm.BeginInvoke(New FHPerformStep(AddressOf iFrm.PerformStep), New Object() {FrmSendErrorLog.EnumStep.Zip, li})
                     End If
