@@ -106,18 +106,18 @@ Public Class FrmBExPrompt
         pnlButtons.Controls.Remove(btnOK)
 
         'Set buttons visible
-        If (iStyle And cStyleButtons) = 0 Then
+        If (iStyle And cStyleButtons) = MsgBoxStyle.OkOnly Then
             btnOne = btnOK
         End If
-        If (iStyle And cStyleButtons) = 1 Then
+        If (iStyle And cStyleButtons) = MsgBoxStyle.OkCancel Then
             btnOne = btnOK
             btnTwo = btnCancel
         End If
-        If (iStyle And cStyleButtons) = 4 Then
+        If (iStyle And cStyleButtons) = MsgBoxStyle.YesNo Then
             btnOne = btnYes
             btnTwo = btnNo
         End If
-        If (iStyle And cStyleButtons) = 3 Then
+        If (iStyle And cStyleButtons) = MsgBoxStyle.YesNoCancel Then
             btnOne = btnYes
             btnTwo = btnNo
             btnThree = btnCancel
