@@ -200,24 +200,24 @@ Public Class BExParameter
         Dim lNew As New BExParameter
         Dim lDictEnum As IDictionaryEnumerator
         Dim lDict As IDictionaryEnumerator
-        Dim l As Object
+        Dim lName As Object
         Dim lKey As Object
-        Dim lDict2 As Hashtable
-        Dim lDict3 As Hashtable
+        Dim lValues As Hashtable
+        Dim lNewValues As Hashtable
 
         lDictEnum = pParameter.GetEnumerator()
         Do While lDictEnum.MoveNext()
-            l = lDictEnum.Key
-            lDict = CType(pParameter(l), Hashtable).GetEnumerator()
-            lDict2 = pParameter(l)
+            lName = lDictEnum.Key
+            lDict = CType(pParameter(lName), Hashtable).GetEnumerator()
+            lValues = pParameter(lName)
             ' Each name gets a new inner table, so later Add calls on either object do not affect
             ' the other.
-            lDict3 = New Hashtable()
+            lNewValues = New Hashtable()
             Do While lDict.MoveNext()
                 lKey = lDict.Key
-                lDict3.Add(lKey, lDict2.Item(lKey))
+                lNewValues.Add(lKey, lValues.Item(lKey))
             Loop
-            lNew.pParameter.Add(l, lDict3)
+            lNew.pParameter.Add(lName, lNewValues)
 
         Loop
         Clone = lNew
