@@ -87,9 +87,9 @@ Public Class BExHTMLBrowser2
         'Mozila allows calling document.Clear and wwite to the document without navigate!
         'In IE, Write to the first document and then Clear/Write does not work
         'in BExGetURL we are also support to write this way ...
-        Dim h As Object
-        h = AxVBBrowse1.Document
-        If h Is Nothing Then
+        Dim lDocument As Object
+        lDocument = AxVBBrowse1.Document
+        If lDocument Is Nothing Then
             Me.Navigate("about:blank")
         End If
         sSetHTMLCount = sSetHTMLCount + 1
