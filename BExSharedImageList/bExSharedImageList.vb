@@ -1541,19 +1541,19 @@ Public NotInheritable Class BExSharedImageList
     ''' </summary>
     Private Shared Sub Check()
         Dim ImageType As Type = GetType(BExImage)
-        Dim k1 As Integer
+        Dim lImageValue As Integer
 
         ' Enum.GetValues returns the values boxed as BExImage; each is converted to Integer to
         ' match the CInt keys of the sorted lists.
-        For Each k1 In System.Enum.GetValues(ImageType)
-            If Not psOrderedSmallImageList.Contains(k1) Then
-                Throw New Exception(CType(k1, BExImage).ToString() & " is not contained in the image list!")
+        For Each lImageValue In System.Enum.GetValues(ImageType)
+            If Not psOrderedSmallImageList.Contains(lImageValue) Then
+                Throw New Exception(CType(lImageValue, BExImage).ToString() & " is not contained in the image list!")
             End If
         Next
 
-        For Each k1 In System.Enum.GetValues(ImageType)
-            If Not psOrderedSmallImageList.Contains(k1) Then
-                Throw New Exception(CType(k1, BExImage).ToString & " is not contained in the image list!")
+        For Each lImageValue In System.Enum.GetValues(ImageType)
+            If Not psOrderedSmallImageList.Contains(lImageValue) Then
+                Throw New Exception(CType(lImageValue, BExImage).ToString & " is not contained in the image list!")
             End If
         Next
 
