@@ -90,7 +90,7 @@ Public Class BExOHLinkListView
     End Sub
 #End Region
 
-    Private smObjType As BExObjects.BExObjectType = CType(0, BExObjects.BExObjectType)
+    Private smObjType As BExObjects.BExObjectType = BExObjects.BExObjectType.Undefined
 
     Public Sub New()
         MyBase.new()

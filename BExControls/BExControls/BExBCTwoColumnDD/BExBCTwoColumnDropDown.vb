@@ -115,7 +115,7 @@ Public Class BExBCTwoColumnDropDown
             Dim lCharSize As SizeF = e.Graphics.MeasureString(" ", lFont)
             lBrushText = New SolidBrush(e.ForeColor)
             ' In DropDown style the edit portion shows only the key and copies it into Text.
-            If (e.State And DrawItemState.ComboBoxEdit) <> CType(0, DrawItemState) Then
+            If (e.State And DrawItemState.ComboBoxEdit) <> DrawItemState.None Then
                 If DropDownStyle = ComboBoxStyle.DropDown Then
                     e.Graphics.DrawString(lItem.getKey, Font, Brushes.Black, e.Bounds.X, e.Bounds.Y)
                     Me.Text = lItem.getKey
@@ -127,9 +127,9 @@ Public Class BExBCTwoColumnDropDown
             End If
             ' The highlight colour applies only to list entries, never to the edit portion; an
             ' IBExCBItemColor background is used unless it is Color.Empty.
-            If (e.State And DrawItemState.Selected) <> CType(0, DrawItemState) AndAlso (e.State And DrawItemState.ComboBoxEdit) = CType(0, DrawItemState) Then
+            If (e.State And DrawItemState.Selected) <> DrawItemState.None AndAlso (e.State And DrawItemState.ComboBoxEdit) = DrawItemState.None Then
                 lBrush = New SolidBrush(SystemColors.ActiveCaption)
-            ElseIf (e.State And DrawItemState.ComboBoxEdit) = CType(0, DrawItemState) AndAlso TypeOf lItem Is IBExCBItemColor AndAlso Not CType(lItem, IBExCBItemColor).BackColor.Equals(Color.Empty) Then
+            ElseIf (e.State And DrawItemState.ComboBoxEdit) = DrawItemState.None AndAlso TypeOf lItem Is IBExCBItemColor AndAlso Not CType(lItem, IBExCBItemColor).BackColor.Equals(Color.Empty) Then
                 lBrush = New SolidBrush(CType(lItem, IBExCBItemColor).BackColor)
             Else
                 lBrush = New SolidBrush(e.BackColor)
