@@ -41,7 +41,7 @@ Friend Class FrmSendErrorLog
     ''' <summary>
     ''' Starts outside every step so that the first PerformStep call always recolours a label.
     ''' </summary>
-    Private mLES As EnumStep = EnumStep.NotInitialized
+    Private mLastStep As EnumStep = EnumStep.NotInitialized
 
     Public Sub UpdatePGBar(ByVal NewPGValue As Integer)
         ProgressBar.Value = NewPGValue
@@ -54,9 +54,9 @@ Friend Class FrmSendErrorLog
     Public Sub PerformStep(ByVal iES As EnumStep, ByVal iNr As Integer)
         ' Labels are recoloured only when the step changes, but the bar advances on every call.
         ' With the default Step of 10 and Maximum 260, 26 calls fill the bar.
-        If Not mLES = iES Then
-            mLES = iES
-            Select Case mLES
+        If Not mLastStep = iES Then
+            mLastStep = iES
+            Select Case mLastStep
                 Case EnumStep.CollectInfo
                     lbl1.ForeColor = Color.YellowGreen
                     lbl2.ForeColor = Color.White
