@@ -191,7 +191,7 @@ Friend Class OSCtrlSearchOption
     Private Sub Init(ByVal piPos As Integer)
         'basics
         btnValueHelp.ImageList = BExSharedImageList.SmallImageList
-        btnValueHelp.ImageIndex = 13
+        btnValueHelp.ImageIndex = BExSharedImageList.BExImage.CMD_F4_DATE
         btnValueHelp.Visible = False
         edtText.Top = 0
         cbxAttribute.AccessibleName = OSGlobal.TextPool("112", "Attribut") & " " & piPos.ToString

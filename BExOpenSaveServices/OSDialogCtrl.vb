@@ -669,7 +669,7 @@ Partial Friend Class OSDialogCtrl
                 Else
                     'BW Folder.
                     'Always the standard folder symbol.
-                    .ImageIndex = 43
+                    .ImageIndex = dramevel.bi.et.common.BExSharedImageList.BExImage.OT_FOLDER
                 End If
             Else
                 'Object.

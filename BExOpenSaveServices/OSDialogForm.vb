@@ -950,7 +950,7 @@ Partial Friend Class OSDialogForm
 
         mPathTreeView.Indent = 10
         mPathTreeView.ImageList = BExSharedImageList.SmallImageList
-        mPathTreeView.ImageIndex = 43
+        mPathTreeView.ImageIndex = BExSharedImageList.BExImage.OT_FOLDER
 
         'Initialize mViewSelector
         mViewSelector.SmallImageView = False
@@ -1000,27 +1000,27 @@ Partial Friend Class OSDialogForm
         mViewSelector.LargeImageList = BExSharedImageList.LargeImageList
 
         btnUp.ImageList = BExSharedImageList.SmallImageList
-        btnUp.ImageIndex = 169
+        btnUp.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_FOLDER_UP
         btnDelete.ImageList = BExSharedImageList.SmallImageList
-        btnDelete.ImageIndex = 10
+        btnDelete.ImageIndex = BExSharedImageList.BExImage.CMD_DELETE
         btnNewFolder.ImageList = BExSharedImageList.SmallImageList
-        btnNewFolder.ImageIndex = 168
+        btnNewFolder.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_CREATE_FOLDER
         btnAddToFavos.ImageList = BExSharedImageList.SmallImageList
-        btnAddToFavos.ImageIndex = 167
+        btnAddToFavos.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_ADD_TO_FAVOS
         btnRefresh.ImageList = BExSharedImageList.SmallImageList
-        btnRefresh.ImageIndex = 23
+        btnRefresh.ImageIndex = BExSharedImageList.BExImage.CMD_REFRESH
         btnViews.ImageList = BExSharedImageList.SmallImageList
-        btnViews.ImageIndex = 170
+        btnViews.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_TOGGLE_VIEWS
         btnViewList.ImageList = BExSharedImageList.SmallImageList
-        btnViewList.ImageIndex = 172
+        btnViewList.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_VIEW_LIST
         btnViewDetails.ImageList = BExSharedImageList.SmallImageList
-        btnViewDetails.ImageIndex = 171
+        btnViewDetails.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_VIEW_DETAILS
         btnViewProperties.ImageList = BExSharedImageList.SmallImageList
-        btnViewProperties.ImageIndex = 173
+        btnViewProperties.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_VIEW_PROPERTIES
         btnDisplay.ImageList = BExSharedImageList.SmallImageList
-        btnDisplay.ImageIndex = 30
+        btnDisplay.ImageIndex = BExSharedImageList.BExImage.CMD_TOGGLE_KEYTEXT_DISPLAY
         btnToggleShowProps.ImageList = BExSharedImageList.SmallImageList
-        btnToggleShowProps.ImageIndex = 173
+        btnToggleShowProps.ImageIndex = BExSharedImageList.BExImage.TLB_OSD_VIEW_PROPERTIES
     End Sub
 
     ''' <summary>
@@ -1236,17 +1236,17 @@ Partial Friend Class OSDialogForm
     Private Function GetViewImageIndex(ByVal pViewID As String) As Int32
         Select Case pViewID
             Case "HI"
-                Return 255
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_HISTORY
             Case "FA"
-                Return 253
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_FAVOS
             Case "FO"
-                Return 256
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_INFOAREA
             Case "RO"
-                Return 257
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_ROLES
             Case "SE"
-                Return 258
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_SEARCH
             Case Else
-                Return 254
+                Return BExSharedImageList.BExImage.OS_OBJVIEW_FOLDER
         End Select
     End Function
 
@@ -1262,7 +1262,7 @@ Partial Friend Class OSDialogForm
 
         resultNode.Tag = pFolderInfo
         resultNode.Text = GetNodeDisplayText(pFolderInfo.NodeData, OSNodeDataComponent.ObjectSelf, mController.CurrentDisplay)
-        resultNode.ImageIndex = 43
+        resultNode.ImageIndex = BExSharedImageList.BExImage.OT_FOLDER
         resultNode.SelectedImageIndex = resultNode.ImageIndex
 
         Return resultNode

@@ -117,7 +117,7 @@ Public Class UndoDropdown
                 opmnuREDO.ImageList = BExSharedImageList.SmallImageList
                 ' Same index as the btnRedo image in UndoDropdown_Load, so the menu icon matches
                 ' the button.
-                opmnuREDO.ImageIndex = 123
+                opmnuREDO.ImageIndex = BExSharedImageList.BExImage.TLB_STD_REDO
             End If
         End Set
     End Property
@@ -134,7 +134,7 @@ Public Class UndoDropdown
                 opmnuUNDO.ImageList = BExSharedImageList.SmallImageList
                 ' Same index as the btnUndo image in UndoDropdown_Load, so the menu icon matches
                 ' the button.
-                opmnuUNDO.ImageIndex = 126
+                opmnuUNDO.ImageIndex = BExSharedImageList.BExImage.TLB_STD_UNDO
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class UndoDropdown
     End Sub
 
     Private Sub UndoDropdown_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        btnRedo.Image = BExSharedImageList.SmallImageList.Images(123)
-        btnUndo.Image = BExSharedImageList.SmallImageList.Images(126)
+        btnRedo.Image = BExSharedImageList.SmallImageList.Images(BExSharedImageList.BExImage.TLB_STD_REDO)
+        btnUndo.Image = BExSharedImageList.SmallImageList.Images(BExSharedImageList.BExImage.TLB_STD_UNDO)
         ' SetData writes to mStepSplitter, so a non-empty chain must not arrive before Load has
         ' run.
         mStepSplitter = New UDStepSplitter

@@ -175,8 +175,8 @@ Public Class UndoDropdownDark
     End Sub
 
     Private Sub UndoDropdown_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        btnRedo.Image = dramevel.bi.et.common.BExSharedImageList.SmallImageList.Images(123) 'BExPNG.redo
-        btnUndo.Image = dramevel.bi.et.common.BExSharedImageList.SmallImageList.Images(126) 'BExPNG.undo
+        btnRedo.Image = dramevel.bi.et.common.BExSharedImageList.SmallImageList.Images(dramevel.bi.et.common.BExSharedImageList.BExImage.TLB_STD_REDO) 'BExPNG.redo
+        btnUndo.Image = dramevel.bi.et.common.BExSharedImageList.SmallImageList.Images(dramevel.bi.et.common.BExSharedImageList.BExImage.TLB_STD_UNDO) 'BExPNG.undo
     End Sub
 
 End Class

@@ -172,7 +172,7 @@ Public Class UndoDropdownPanel
             Me.opmnuREDO = Value
             If Not Me.opmnuREDO Is Nothing Then
                 Me.opmnuREDO.ImageList = dramevel.bi.et.common.BExSharedImageList.SmallImageList
-                Me.opmnuREDO.ImageIndex = 123
+                Me.opmnuREDO.ImageIndex = dramevel.bi.et.common.BExSharedImageList.BExImage.TLB_STD_REDO
             End If
         End Set
     End Property
@@ -186,7 +186,7 @@ Public Class UndoDropdownPanel
             Me.opmnuUNDO = Value
             If Not Me.opmnuUNDO Is Nothing Then
                 Me.opmnuUNDO.ImageList = dramevel.bi.et.common.BExSharedImageList.SmallImageList
-                Me.opmnuUNDO.ImageIndex = 126
+                Me.opmnuUNDO.ImageIndex = dramevel.bi.et.common.BExSharedImageList.BExImage.TLB_STD_UNDO
             End If
         End Set
     End Property
