@@ -946,11 +946,11 @@ Partial Friend Class OSDialogCtrl
         With Me.mListView.Columns
             .Clear()
             If mShowInfoProv Then
-                .Add(OSGlobal.TextPool("068", "Name"), CInt(Convert.ToInt16(210)), HorizontalAlignment.Left)
-                .Add(OSGlobal.TextPool("020", "Info Provider"), CInt(Convert.ToInt16(140)), HorizontalAlignment.Left)
+                .Add(OSGlobal.TextPool("068", "Name"), 210, HorizontalAlignment.Left)
+                .Add(OSGlobal.TextPool("020", "Info Provider"), 140, HorizontalAlignment.Left)
                 .Add(OSGlobal.TextPool("021", "Last Changed"), mcLastChangedColWidth, HorizontalAlignment.Left)
             Else
-                .Add(OSGlobal.TextPool("068", "Name"), CInt(Convert.ToInt16(350)), HorizontalAlignment.Left)
+                .Add(OSGlobal.TextPool("068", "Name"), 350, HorizontalAlignment.Left)
                 .Add(OSGlobal.TextPool("021", "Last Changed"), mcLastChangedColWidth, HorizontalAlignment.Left)
             End If
         End With
