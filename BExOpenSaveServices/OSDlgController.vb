@@ -107,7 +107,7 @@ Friend NotInheritable Class OSDlgController
         ' With more than one selectable sub type the start value is 0, which
         ' SelectedSubObjTypeIsAll and CurrentSearchAttributes treat as all types.
         If mContext.SelectableSubObjectTypes.Length > 1 Then
-            mSelectedSubObjType = CType(0, BExObjectType)
+            mSelectedSubObjType = BExObjectType.Undefined
         Else 
             mSelectedSubObjType = mContext.ObjectType
         End If
@@ -763,13 +763,13 @@ Friend NotInheritable Class OSDlgController
     End Property
     Public ReadOnly Property SelectedSubObjTypeIsAll() As Boolean
         Get
-            Return SelectedSubObjType = CType(0, BExObjectType)
+            Return SelectedSubObjType = BExObjectType.Undefined
         End Get
     End Property
     Public ReadOnly Property CurrentSearchAttributes() As OSAttributeList
         Get
             Dim ot As BExObjectType = SelectedSubObjType
-            If ot = CType(0, BExObjectType) Then
+            If ot = BExObjectType.Undefined Then
                 Return CommonSearchAttributes
             Else
                 Return ObjTypeInfo(ot).SearchAttributes
