@@ -52,12 +52,12 @@ Implements IWADHostServicesProvider
         Return True
     End Function
 
-    Function obtainDataprovider1(ByVal iDPName As String, ByVal iDocumentNode As System.Xml.XmlNode) As BExAnalyzer.BExDataProvider Implements IWADHostServicesProvider.obtainDataprovider
+    Function obtainDataproviderByName(ByVal iDPName As String, ByVal iDocumentNode As System.Xml.XmlNode) As BExAnalyzer.BExDataProvider Implements IWADHostServicesProvider.obtainDataprovider
         ' iDPName and iDocumentNode are ignored.
         Return WADHostServiceProviderImpl.obtainDataprovider("0D_DX_M01_Q0005_PH", "0D_DX_M01")
     End Function
 
-    Function obtainDataprovider2(ByVal iNode As System.Xml.XmlElement) As BExAnalyzer.BExDataProvider Implements IWADHostServicesProvider.obtainDataprovider
+    Function obtainDataproviderByNode(ByVal iNode As System.Xml.XmlElement) As BExAnalyzer.BExDataProvider Implements IWADHostServicesProvider.obtainDataprovider
         Return WADHostServiceProviderImpl.obtainDataprovider("0QUERYVIEW_1")
     End Function
 
