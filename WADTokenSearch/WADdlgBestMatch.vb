@@ -10,7 +10,7 @@ Public Class WADdlgBestMatch
         InitializeComponent()
     End Sub
 
-    Private Sub WADxBestMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADdlgBestMatch_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.btnCorrect.Text = WADText("834", "Change")
         Me.btnIgnore.Text = WADText("801", "Ignore")
         Me.btnIgnoreAll.Text = WADText("805", "Ignore All")
@@ -68,7 +68,7 @@ Public Class WADdlgBestMatch
         lsvParameters_Resize(Nothing, Nothing)
 
     End Sub
-    Private Sub lsvParameters_DoubleClick1(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvParameters.DoubleClick
+    Private Sub lsvParameters_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvParameters.DoubleClick
         If Me.lsvParameters.SelectedItems IsNot Nothing Then
             ' With nothing selected, Correct and double-click leave the dialog open.
             If Me.lsvParameters.SelectedItems.Count = 0 Then
@@ -91,7 +91,7 @@ Public Class WADdlgBestMatch
     End Sub
 
     Private Sub btnCorrect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCorrect.Click
-        lsvParameters_DoubleClick1(Nothing, Nothing)
+        lsvParameters_DoubleClick(Nothing, Nothing)
     End Sub
 
     Private Sub lsvParameters_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles lsvParameters.Resize
