@@ -232,8 +232,7 @@ Public Class UDController
 
         ' The caller adds its view contexts through the returned args and then passes them to
         ' SaveStep.
-        Dim lSnapShot = New UDSnapShot(iPrimObject, iOperationID, iOperationText, iParameters)
-        Return New UDSerializeStepEventArgs(iPrimObject, lSnapShot)
+        Return New UDSerializeStepEventArgs(iPrimObject, New UDSnapShot(iPrimObject, iOperationID, iOperationText, iParameters))
 
 
     End Function

@@ -58,9 +58,7 @@ Public Class WADdlgBestMatch
                 ' item shows as "88%".
                 Dim quality As Double = CType(iResultWeights.Item(resultString), Integer) / 10.0
                 'Add all other objects as items
-                Dim item As TokenListViewItem = Nothing
-                item = New TokenListViewItem(resultString, quality)
-                Me.lsvParameters.Items.Add(item)
+                Me.lsvParameters.Items.Add(New TokenListViewItem(resultString, quality))
             End If
         Next
 
