@@ -1012,18 +1012,18 @@ Friend NotInheritable Class OSDlgController
         mCache.ViewNodeData.Add(pViewID, pViewNodeData)
 
         ' update the corresponding folder info in the viewpath.
-        Dim x As String
+        Dim lCaption As String
         Dim path As Collection
         Dim firstFolderInfo As OSFolderInfo
         path = CType(mFolderPaths.Item(pViewID), Collection)
         ' Item 1 is the dummy root made by CreateDummyPathRoot. Its NodeData is replaced by the
         ' server's view node, but the caption text is kept.
         firstFolderInfo = CType(path.Item(1), OSFolderInfo)
-        x = firstFolderInfo.NodeData.Text
+        lCaption = firstFolderInfo.NodeData.Text
         firstFolderInfo.NodeData = pViewNodeData
         ' The caption is written into pViewNodeData itself, which is the same object just stored
         ' in mCache.ViewNodeData.
-        firstFolderInfo.NodeData.Text = x
+        firstFolderInfo.NodeData.Text = lCaption
     End Sub
 
     Private Function FillCacheWithProperties(ByVal pIParams As OSGetNodesIParams, ByVal pProperties As OSParameterList) As OSGetNodesEParams

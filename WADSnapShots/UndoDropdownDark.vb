@@ -67,7 +67,7 @@ Public Class UndoDropdownDark
         End If
         oChainNextPosition = iChain.NextPosition
         Dim iTopIndex As Integer = -1
-        Dim di As System.Drawing.Color
+        Dim lColor As System.Drawing.Color
         Dim myDesc As String
         For Each o In iChain
             iTopIndex += 1
@@ -75,14 +75,14 @@ Public Class UndoDropdownDark
             ' The last applied step is YellowGreen, earlier applied steps are Gainsboro, and
             ' undone steps are Beige.
             If iTopIndex = iChain.NextPosition - 1 Then
-                di = Color.YellowGreen
+                lColor = Color.YellowGreen
             ElseIf iTopIndex < iChain.NextPosition Then
-                di = Color.Gainsboro
+                lColor = Color.Gainsboro
             Else
-                di = Color.Beige
+                lColor = Color.Beige
             End If
             myDesc = dramevel.bi.et.common.BExTextServices.ReplaceSAPParameters(oStepInformation.OperationText, oStepInformation.Parameters)
-            cmbAll.Add(0, New dramevel.bi.et.common.BExControls2.BExComboItem(oStepInformation.UserPosition.ToString, UndoDropdownPanel.MakeUserString(oStepInformation, myDesc), di), oStepInformation.UserPosition.ToString)
+            cmbAll.Add(0, New dramevel.bi.et.common.BExControls2.BExComboItem(oStepInformation.UserPosition.ToString, UndoDropdownPanel.MakeUserString(oStepInformation, myDesc), lColor), oStepInformation.UserPosition.ToString)
         Next
 
         mUpdating = True 'changes in combobox led to further changes by event handler (triggers recursion) 
