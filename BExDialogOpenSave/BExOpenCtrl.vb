@@ -306,10 +306,10 @@ Friend Class BExOpenCtrl
 	End Sub
 
 	Sub ClearTree()
-		ocxTreeAr(2).ClearButHeader()
-		ocxTreeAr(0).ClearButHeader()
-		ocxTreeAr(3).ClearButHeader()
-		ocxTreeAr(4).ClearButHeader()
+		ocxTreeAr(BExOpenGlobals.gcTreeViewRoles).ClearButHeader()
+		ocxTreeAr(BExOpenGlobals.gcTreeViewHistory).ClearButHeader()
+		ocxTreeAr(BExOpenGlobals.gcTreeViewFavorites).ClearButHeader()
+		ocxTreeAr(BExOpenGlobals.gcTreeViewInfoAreas).ClearButHeader()
 		dtaPROPERTIES.Clear()
 	End Sub
 
@@ -797,7 +797,7 @@ Friend Class BExOpenCtrl
 			' Open mode selects only objects, plus IC folders in the info-area tree (4). Other
 			' folders are deselected and pSelectedNode keeps its previous value.
 			If iNode.IsFolder Then
-				If iNode.Items("ObjType").Text = "IC" And pTreeView = 4 Then
+				If iNode.Items("ObjType").Text = "IC" And pTreeView = BExOpenGlobals.gcTreeViewInfoAreas Then
 					pSelectedNode = iNode
 				Else
 					iNode.Selected = False
@@ -849,7 +849,7 @@ Friend Class BExOpenCtrl
 		Dim lCommunicationRoles As New RZX2standalone()
 		Dim lINPUT As New RSZW_IPAR_OOBJGET()
 
-		TreeView(2)
+		TreeView(BExOpenGlobals.gcTreeViewRoles)
 		' A loaded view is not fetched again until its flag is cleared by Init, a delete or
 		' CreateNewFavorite. Only the selection is replayed.
 		If pRolesLoaded Then
@@ -883,9 +883,9 @@ Friend Class BExOpenCtrl
 			Exit Sub
 		End If
 
-		ocxTreeAr(2).ScreenUpdate = False
-		ocxTreeAr(2).ClearButHeader()
-		ShowFoundNodes(lTreeNodes, 2)
+		ocxTreeAr(BExOpenGlobals.gcTreeViewRoles).ScreenUpdate = False
+		ocxTreeAr(BExOpenGlobals.gcTreeViewRoles).ClearButHeader()
+		ShowFoundNodes(lTreeNodes, BExOpenGlobals.gcTreeViewRoles)
 		pRolesLoaded = True
 		interruptedByServer = False
 		RaiseEvent Wait(False)
@@ -1026,7 +1026,7 @@ Friend Class BExOpenCtrl
 		If interruptedByServer Then Exit Sub
 		' Only roles (2) and info areas (4) load children on demand. AL and IC lists have nothing
 		' to expand.
-		If Not pTreeView = 4 And Not pTreeView = 2 Then Exit Sub
+		If Not pTreeView = BExOpenGlobals.gcTreeViewInfoAreas And Not pTreeView = BExOpenGlobals.gcTreeViewRoles Then Exit Sub
 		If pObjectType = "AL" Or pObjectType = "IC" Then Exit Sub 'Keine Knoten zum Erweitern bei allowlist
 
 		RaiseEvent Wait(True)
@@ -1036,9 +1036,9 @@ Friend Class BExOpenCtrl
 		'--- Initialisierungen bezüglich Info-Objekt-Tree
 		lINPUT = New RSZW_IPAR_OOBJGET()
 		llist_INPUT.Add(lINPUT)
-		If pTreeView = 2 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewRoles Then
 			lINPUT.OBJVIEW = "04" 'ENUM_TREEVIEW.ROLES
-		ElseIf pTreeView = 4 Then
+		ElseIf pTreeView = BExOpenGlobals.gcTreeViewInfoAreas Then
 			lINPUT.OBJVIEW = "06" 'ENUM_TREEVIEW.INFO_AREA
 		End If
 		lNode = ocxTreeAr(pTreeView).NodesK(iNodeKey) 'Knoten, in dem erweitert werden soll
@@ -1087,7 +1087,7 @@ Friend Class BExOpenCtrl
 		Dim lTreeNodes As New RSZW_TREENODESTable()
 		Dim lINPUT As RSZW_IPAR_OOBJGET
 
-		TreeView(4)
+		TreeView(BExOpenGlobals.gcTreeViewInfoAreas)
 		If pInfoAreasLoaded Then
 			SimulateNodeChange()
 			Exit Sub
@@ -1117,8 +1117,8 @@ Friend Class BExOpenCtrl
 			Exit Sub
 		End If
 
-		ocxTreeAr(4).ScreenUpdate = False
-		ocxTreeAr(4).ClearButHeader()
+		ocxTreeAr(BExOpenGlobals.gcTreeViewInfoAreas).ScreenUpdate = False
+		ocxTreeAr(BExOpenGlobals.gcTreeViewInfoAreas).ClearButHeader()
 		FillTree(lTreeNodes, False)
 
 		pInfoAreasLoaded = True
@@ -1129,7 +1129,7 @@ Friend Class BExOpenCtrl
 
 	Private Sub DisplayHistory(Optional ByRef eNothingfound As Boolean = False)
 		Dim lNothingfound As Boolean
-		TreeView(0)
+		TreeView(BExOpenGlobals.gcTreeViewHistory)
 
 		GetAndShowHistory(Nothing, lNothingfound)
 		eNothingfound = lNothingfound
@@ -1191,7 +1191,7 @@ Friend Class BExOpenCtrl
 		If lTreeNodes.Count = 0 Then
 			eNothingfound = True
 		End If
-		ShowFoundNodes(lTreeNodes, 0)
+		ShowFoundNodes(lTreeNodes, BExOpenGlobals.gcTreeViewHistory)
 		RaiseEvent Wait(False)
 		interruptedByServer = False
 		pHistoryLoaded = True
@@ -1200,7 +1200,7 @@ Friend Class BExOpenCtrl
 
 
 	Private Sub DisplayFavorites()
-		TreeView(3)
+		TreeView(BExOpenGlobals.gcTreeViewFavorites)
 		GetAndShowFavorites()
 	End Sub
 
@@ -1241,7 +1241,7 @@ Friend Class BExOpenCtrl
 			RaiseEvent Wait(False)
 			Exit Sub
 		End If
-		ShowFoundNodes(lTreeNodes, 3)
+		ShowFoundNodes(lTreeNodes, BExOpenGlobals.gcTreeViewFavorites)
 		interruptedByServer = False
 		RaiseEvent Wait(False)
 		pFavoritesLoaded = True
@@ -1320,7 +1320,7 @@ Friend Class BExOpenCtrl
 			Exit Sub
 		End If
 
-		ShowFoundNodes(lTreeNodes, 1)
+		ShowFoundNodes(lTreeNodes, BExOpenGlobals.gcTreeViewSearch)
 
 		interruptedByServer = False
 		RaiseEvent Wait(False)
@@ -1359,7 +1359,7 @@ Friend Class BExOpenCtrl
 
 		' TreeView above has already set pTreeView to iView, so this runs only when filling the
 		' search tree (1).
-		If pTreeView = 1 Then ocxButtonBar.ColorButton("N")
+		If pTreeView = BExOpenGlobals.gcTreeViewSearch Then ocxButtonBar.ColorButton("N")
 
 		For Each lTree_Node In iNodes
 			lKey = lTree_Node.NODEID
@@ -1462,7 +1462,7 @@ Friend Class BExOpenCtrl
 		' only from roles. VW always deletes completely; other types delete only from roles. In
 		' history (0) and info areas (4), only the listed types can be deleted, and always
 		' completely.
-		If pTreeView = 2 Or pTreeView = 3 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewRoles Or pTreeView = BExOpenGlobals.gcTreeViewFavorites Then
 			If pObjectType = "QU" Or pObjectType = "DP" Or pObjectType = "HT" Or pObjectType = "IL" Then
 				Dim lAnswerForm As New DeleteQuestionForm()
 
@@ -1484,7 +1484,7 @@ Friend Class BExOpenCtrl
 			Else
 				DeleteObjectFromRoles(eSuccessful, True)
 			End If
-		ElseIf (pTreeView = 4 Or pTreeView = 0) And _
+		ElseIf (pTreeView = BExOpenGlobals.gcTreeViewInfoAreas Or pTreeView = BExOpenGlobals.gcTreeViewHistory) And _
 			  (pObjectType = "QU" Or pObjectType = "DP" Or pObjectType = "VW" Or _
 				pObjectType = "HT" Or pObjectType = "IL" Or pObjectType = "WB") Then
 			DeleteObjectCompletely(eSuccessful, True)
@@ -1492,11 +1492,11 @@ Friend Class BExOpenCtrl
 
 		' After a delete, favorites and roles are fetched again. DeleteObjectCompletely resets the
 		' other views.
-		If pTreeView = 3 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewFavorites Then
 			pFavoritesLoaded = False
 			DisplayFavorites()
 		End If
-		If pTreeView = 2 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewRoles Then
 			pRolesLoaded = False
 			DisplayRoles()
 		End If
@@ -1508,9 +1508,9 @@ Friend Class BExOpenCtrl
 	''' </summary>
 	Public Function IsDeleteActive() As Boolean
 		IsDeleteActive = False
-		If pTreeView = 3 Or pTreeView = 2 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewFavorites Or pTreeView = BExOpenGlobals.gcTreeViewRoles Then
 			IsDeleteActive = True
-		ElseIf (pTreeView = 4 Or pTreeView = 0) And _
+		ElseIf (pTreeView = BExOpenGlobals.gcTreeViewInfoAreas Or pTreeView = BExOpenGlobals.gcTreeViewHistory) And _
 			  (pObjectType = "QU" Or pObjectType = "DP" Or pObjectType = "VW" Or _
 				pObjectType = "HT" Or pObjectType = "IL") Then
 			IsDeleteActive = True
@@ -1533,8 +1533,8 @@ Friend Class BExOpenCtrl
 		' stays 0, not Yes, and the method returns without deleting. MsgBox style 4 shows Yes and
 		' No.
 		If iSafetyQuestion Then
-			If pTreeView = 3 Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES_QUESTION", "Do you want to remove the marked object from your Favorites?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES", "Remove Object from Favorites"))
-			If pTreeView = 2 Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT_QUESTION", "Do you want to remove the marked object from your Roles?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT", "Remove Object from Roles"))
+			If pTreeView = BExOpenGlobals.gcTreeViewFavorites Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES_QUESTION", "Do you want to remove the marked object from your Favorites?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES", "Remove Object from Favorites"))
+			If pTreeView = BExOpenGlobals.gcTreeViewRoles Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT_QUESTION", "Do you want to remove the marked object from your Roles?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT", "Remove Object from Roles"))
 			If lResult <> MsgBoxResult.Yes Then Exit Sub
 		End If
 		RaiseEvent Wait(True)
@@ -1674,19 +1674,19 @@ Friend Class BExOpenCtrl
 		' The other views' caches are cleared so they fetch again. The current view keeps its flag
 		' because its node was removed locally. Example: deleting in info areas (4) reloads
 		' history, favorites and roles on next display.
-		If pTreeView = 4 Then
+		If pTreeView = BExOpenGlobals.gcTreeViewInfoAreas Then
 			pHistoryLoaded = False
 			pFavoritesLoaded = False
 			pRolesLoaded = False
-		ElseIf pTreeView = 0 Then
+		ElseIf pTreeView = BExOpenGlobals.gcTreeViewHistory Then
 			pInfoAreasLoaded = False
 			pFavoritesLoaded = False
 			pRolesLoaded = False
-		ElseIf pTreeView = 2 Then
+		ElseIf pTreeView = BExOpenGlobals.gcTreeViewRoles Then
 			pHistoryLoaded = False
 			pFavoritesLoaded = False
 			pInfoAreasLoaded = False
-		ElseIf pTreeView = 3 Then
+		ElseIf pTreeView = BExOpenGlobals.gcTreeViewFavorites Then
 			pHistoryLoaded = False
 			pRolesLoaded = False
 			pInfoAreasLoaded = False

@@ -216,7 +216,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
                 finishOkClick()
             Else
                 'show the result list
-                ocxOpenCtrl.ShowFoundNodes(lEtNodesRZX2, 1)
+                ocxOpenCtrl.ShowFoundNodes(lEtNodesRZX2, BExOpenGlobals.gcTreeViewSearch)
                 lblView.Text = BExCommunication.BExTextPool.R3Text("ID_OS30_CAP_SEARCH_RESULT", "Search Result")
             End If
         Else
