@@ -1530,11 +1530,10 @@ Friend Class BExOpenCtrl
 		If lNode Is Nothing Then Exit Sub
 
 		' The question is asked only in roles (2) and favorites (3). In any other view lResult
-		' stays 0, not Yes, and the method returns without deleting. MsgBox style 4 shows Yes and
-		' No.
+		' stays 0, not Yes, and the method returns without deleting.
 		If iSafetyQuestion Then
-			If pTreeView = BExOpenGlobals.gcTreeViewFavorites Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES_QUESTION", "Do you want to remove the marked object from your Favorites?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES", "Remove Object from Favorites"))
-			If pTreeView = BExOpenGlobals.gcTreeViewRoles Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT_QUESTION", "Do you want to remove the marked object from your Roles?"), 4, BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT", "Remove Object from Roles"))
+			If pTreeView = BExOpenGlobals.gcTreeViewFavorites Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES_QUESTION", "Do you want to remove the marked object from your Favorites?"), MsgBoxStyle.YesNo, BExTextPool.R3Text("ID_OS30_MSG_DELETE_FAVORITES", "Remove Object from Favorites"))
+			If pTreeView = BExOpenGlobals.gcTreeViewRoles Then lResult = MsgBox(BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT_QUESTION", "Do you want to remove the marked object from your Roles?"), MsgBoxStyle.YesNo, BExTextPool.R3Text("ID_OS30_MSG_DELETE_OBJECT", "Remove Object from Roles"))
 			If lResult <> MsgBoxResult.Yes Then Exit Sub
 		End If
 		RaiseEvent Wait(True)
@@ -1612,7 +1611,7 @@ Friend Class BExOpenCtrl
 		If iSafetyQuestion Then
 			' Only an explicit No aborts. &1 is replaced by the node text.
 			If MsgBox(BExTextPool.R3Text("ID_OS_MSG_WANTDELETE", "Do you want to delete &1 ?", _
-					   New String() {pSelectedNode.Text}), 4, BExTextPool.R3Text("ID_OS_MSG_DELETE", "Delete")) = MsgBoxResult.No Then
+					   New String() {pSelectedNode.Text}), MsgBoxStyle.YesNo, BExTextPool.R3Text("ID_OS_MSG_DELETE", "Delete")) = MsgBoxResult.No Then
 				Trace.Write("Delete aborted")
 				Exit Sub
 			End If

@@ -341,8 +341,7 @@ Friend Class FavoritesTreeForm
 			Exit Sub
 		End If
 		
-		' 4 + 32 asks a Yes/No question with the question icon.
-		Dim answer = MsgBox(BExTextPool.R3Text("ID_OS30_DELETE_FAVO_FOLDER_CONFIRM", "Do you really want to delete the folder?"), 4 + 32, BExTextPool.R3Text("ID_OS30_DELETE_FOLDER_TITLE", "Remove Folder / Role"))
+		Dim answer = MsgBox(BExTextPool.R3Text("ID_OS30_DELETE_FAVO_FOLDER_CONFIRM", "Do you really want to delete the folder?"), MsgBoxStyle.YesNo + MsgBoxStyle.Question, BExTextPool.R3Text("ID_OS30_DELETE_FOLDER_TITLE", "Remove Folder / Role"))
 		If answer = MsgBoxResult.No Then
 			Exit Sub
 		End If
