@@ -1269,7 +1269,7 @@ Friend Class BExOpenCtrl
 		If pSearchDlg Is Nothing Then pSearchDlg = New BExSearchForm()
 		pSearchDlg.ObjectType = pObjectType
 		pSearchDlg.ShowDialog()
-		If pSearchDlg.OKCode = 0 Then
+		If pSearchDlg.OKCode = BExLocalOpenSaveDialogConstants.cOkClicked Then
 			DoSearch(pSearchDlg.SearchParams)
 			cShowTechname = pSearchDlg.SearchParams.SearchByName
 			cOkPressed = True
@@ -1470,7 +1470,7 @@ Friend Class BExOpenCtrl
 				lAnswerForm.ShowDialog()
 				lResult = lAnswerForm.OKCode
 				' OKCode 1 means cancel.
-				If lResult = 1 Then
+				If lResult = BExLocalOpenSaveDialogConstants.cCancelClicked Then
 					lAnswerForm.Dispose()
 					Exit Sub
 				ElseIf lAnswerForm.rdbDeleteCompletely.Checked Then
@@ -1824,7 +1824,7 @@ Friend Class BExOpenCtrl
 		lFavoritesTree.ShowDialog()
 		lFavoritesTreeOKCode = lFavoritesTree.OKCode
 		' OKCode 1 means cancel.
-		If lFavoritesTreeOKCode = 1 Then
+		If lFavoritesTreeOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked Then
 			lFavoritesTree.Close()
 			lFavoritesTree.Dispose()
 			Exit Sub

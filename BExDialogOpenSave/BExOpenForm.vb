@@ -25,7 +25,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
     ''' Result code read by the caller: 0 after OK or New, 1 after Cancel. It starts at 2, which the
     ''' Closing handler turns into 1 if the form closes without either button.
     ''' </summary>
-    Private pOKCode As Short = 2
+    Private pOKCode As Short = BExLocalOpenSaveDialogConstants.cOkInitial
 
     Private pObjectType As String
 
@@ -154,7 +154,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
             pSelectedItem.text = ""
             pClickedButton = ""
             InitSelectedItem()
-            pOKCode = 1
+            pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
             Me.Hide()
             System.Windows.Forms.Application.DoEvents()
         End If
@@ -251,7 +251,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
         SaveInHistory()
         ' Hide rather than Close keeps the form alive, so the caller can still read SelectedItem,
         ' OKCode and ClickedButton. The Closed handler sets the selection to Nothing.
-        pOKCode = 0
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
         ocxOpenCtrl_Wait(False)
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
@@ -316,8 +316,8 @@ Imports BExCommunication = dramevel.bi.et.Communication
 
         ' Closing from the window frame without OK or Cancel reports a cancel. A code already set
         ' to 0 or 1 is kept.
-        If pOKCode = 2 Then
-            pOKCode = 1
+        If pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial Then
+            pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
         End If
 
         iEventArgs.Cancel = lCancel
@@ -717,7 +717,7 @@ Imports BExCommunication = dramevel.bi.et.Communication
         finishOkClick()
 
         pClickedButton = "03"
-        pOKCode = 0
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
     End Sub
 
 

@@ -59,7 +59,7 @@ Friend Class BExSaveForm
     ''' OKCode values: 2 means the form is open and undecided, 1 means cancelled or closed, 0 means
     ''' saved.
     ''' </summary>
-    Private pOKCode As Short = 2
+    Private pOKCode As Short = BExLocalOpenSaveDialogConstants.cOkInitial
     Private pNewObject As Boolean
     Private pShowFavorites As Boolean
     Private pDisableInput As Boolean
@@ -161,7 +161,7 @@ Friend Class BExSaveForm
         pSavedObject.Overwritten = False
         ' Cancel always reports OKCode 1 with an empty SavedObject, whatever was typed or
         ' selected.
-        pOKCode = 1
+        pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
     End Sub
@@ -193,7 +193,7 @@ Friend Class BExSaveForm
         If lCheck = True Then
             ' Input history is stored only for a save that is accepted. Hide keeps the form alive,
             ' so the caller can still read OKCode and SavedObject.
-            pOKCode = 0
+            pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
             ctlDescription.HistorySaveToHistory()
             ctlTechname.HistorySaveToHistory()
             Me.Hide()
@@ -337,7 +337,7 @@ Friend Class BExSaveForm
     '-----------------------------------------------------------------------
     Private Sub BExSaveForm_Load(ByVal iEventSender As Object, ByVal iEventArgs As System.EventArgs) Handles MyBase.Load
 
-        pOKCode = 2     'Form initialized
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial     'Form initialized
         ' pSavedObject is Nothing until Load runs; OcxOpenCtrl_TreeNodeClicked returns early in
         ' that case.
         pSavedObject = New SavedObject
@@ -359,7 +359,7 @@ Friend Class BExSaveForm
     '**************************************************************************
     Public Sub init()
         '**************************************************************************
-        pOKCode = 2
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial
         InitToolbar()
         ocxOpenCtrl.Mode = False
         ocxOpenCtrl.ShowFavorites = pShowFavorites
@@ -469,9 +469,9 @@ Friend Class BExSaveForm
         Dim lCancel As Boolean = iEventArgs.Cancel
         ' Closing the window while OKCode is still 2 counts as a cancel, and SavedObject is
         ' blanked as in cmdCancel_Click.
-        If pOKCode = 2 Then
+        If pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial Then
             'If skipped the Form will be cancelled ...
-            pOKCode = 1
+            pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
             pSavedObject.text = ""
             pSavedObject.TreeID = ""
             pSavedObject.Techname = ""
@@ -620,7 +620,7 @@ Friend Class BExSaveForm
         lForm.ShowDialog()
         lOKCode1 = lForm.OKCode
         ' OKCode 1 from FolderNameForm means the user cancelled; the server is not called.
-        If lOKCode1 = 1 Then lForm.Dispose() : Exit Sub
+        If lOKCode1 = BExLocalOpenSaveDialogConstants.cCancelClicked Then lForm.Dispose() : Exit Sub
         lMsg = lForm.ctlFolderName.Text
         lForm.Dispose()
 

@@ -153,7 +153,7 @@ Friend Class BExSearchForm
         edtInfoCube.HistorySaveToHistory()
 
         ' 0 signals a search and 1 signals cancel. The caller reads OKCode after the form closes.
-        pOKCode = 0
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
         HideForm()
 
         System.Windows.Forms.Application.DoEvents()
@@ -170,7 +170,7 @@ Friend Class BExSearchForm
     End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-        pOKCode = 1
+        pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
         HideForm()
         System.Windows.Forms.Application.DoEvents()
     End Sub
@@ -198,7 +198,7 @@ Friend Class BExSearchForm
 
         If pActivated Then Exit Sub
         pActivated = True
-        pOKCode = 1
+        pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
 
         'Set Valuesfrom the respective Registry Keys
         cmbUser.Clear()

@@ -52,7 +52,7 @@ Friend Class FavoritesTreeForm
 	''' the caller still reads OKCode and the selection once ShowDialog returns.
 	''' </summary>
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-		pOKCode = 1
+		pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
 		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 	End Sub
 	
@@ -61,7 +61,7 @@ Friend Class FavoritesTreeForm
 	End Sub
 	
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
-		pOKCode = 0
+		pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
 		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
 	
@@ -99,7 +99,7 @@ Friend Class FavoritesTreeForm
 		' A code of 1 from the name dialog leaves the tree untouched. Any other code sends the
 		' typed name to the server.
 		Select Case getTextDlg.OKCode
-		Case 1
+		Case BExLocalOpenSaveDialogConstants.cCancelClicked
 			getTextDlg.Dispose()
 		Case Else
 			FolderName = getTextDlg.ctlFolderName.Text
@@ -230,7 +230,7 @@ Friend Class FavoritesTreeForm
 		Dim iParent As IBExTreeNode
 		Dim i As Integer
 		' Stays 2 until a button is pressed or the window is closed.
-		pOKCode = 2
+		pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial
 		Call InitToolbar()
 		
 		FavoritesTree.ScreenUpdate = False
@@ -310,8 +310,8 @@ Friend Class FavoritesTreeForm
 		Dim Cancel As Boolean = iEventArgs.Cancel
 		' Closing the window before any choice counts as cancel. Codes already set by the buttons
 		' are kept.
-		If pOKCode = 2 Then
-			pOKCode = 1
+		If pOKCode = BExLocalOpenSaveDialogConstants.cOkInitial Then
+			pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
 		End If
 		iEventArgs.Cancel = Cancel
 	End Sub

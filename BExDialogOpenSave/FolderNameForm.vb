@@ -12,7 +12,7 @@ Partial Friend Class FolderNameForm
     ''' <summary>
     ''' Starts at 1 (cancelled); the button handlers set this: 0 after OK with a non-blank name, 1 after Cancel.
     ''' </summary>
-    Private pOKCode As Short = 1
+    Private pOKCode As Short = BExLocalOpenSaveDialogConstants.cCancelClicked
 	
     Public Property GlobalData() As BExGlobal
         Get
@@ -31,7 +31,7 @@ Partial Friend Class FolderNameForm
     End Property
 	
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-        pOKCode = 1
+        pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
         ' Hiding rather than closing keeps the form and its text box readable by the caller.
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
@@ -43,7 +43,7 @@ Partial Friend Class FolderNameForm
             MsgBox(R3Text("ID_OS30_NO_FOLDER_NAME", "Enter a folder name"), MsgBoxStyle.OKOnly, R3Text("ID_OS30_INPUT_CREATE_FOLDER", "Create New Folder"))
             Exit Sub
         Else
-            pOKCode = 0
+            pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
             Me.Hide()
             System.Windows.Forms.Application.DoEvents()
         End If

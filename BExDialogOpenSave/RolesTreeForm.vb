@@ -79,21 +79,21 @@ Friend Class RolesTreeForm
     Private Sub cmdOK_Click(ByVal iEventSender As System.Object, ByVal iEventArgs As System.EventArgs) Handles cmdOK.Click
         ' Restores the default cursor in case a subfolder fetch left the wait cursor on.
         Wait(False)
-        pOKCode = 0
+        pOKCode = BExLocalOpenSaveDialogConstants.cOkClicked
         ' Hides rather than closes, so the caller can still read OKCode and SelectedNodeUID.
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
-        pOKCode = 1
+        pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
         Me.Hide()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
     Private Sub RolesTreeForm_Closing(ByVal iEventSender As System.Object, ByVal iEventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         iEventArgs.Cancel = iEventArgs.Cancel
-        If Me.Visible Then pOKCode = 1
+        If Me.Visible Then pOKCode = BExLocalOpenSaveDialogConstants.cCancelClicked
     End Sub
 
     Private Sub RolesTree_ExpandNoChildren(ByVal iNodeKey As String)
