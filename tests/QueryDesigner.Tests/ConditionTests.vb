@@ -9,7 +9,7 @@ Public Class ConditionTests
     Public Sub ConditionWithALineIsSavedWithTheQueryAndOpensAgain()
         Dim lCondition As QDbCondition = CType(NewWithLine("NewCondition", Pick("oStructure1", "Revenue")), QDbCondition)
         Dim lLine As QDbConditionLine = lCondition.ConditionLines.Cast(Of QDbConditionLine)().Single()
-        Assert.Equal("Revenue", CType(QDgGlobal.Elements(lLine.StructureMember1.Value), QDbElement).Text.Value)
+        Assert.Equal("Revenue", QDgGlobal.Elements(lLine.StructureMember1.Value).Text.Value)
 
         SaveAndOpen("ZQD_COND")
         Dim lSaved As QDbCondition = Designer.App().Query.Conditions.Using.OfType(Of QDbCondition)().Single()

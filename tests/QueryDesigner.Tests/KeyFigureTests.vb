@@ -82,7 +82,7 @@ Public Class KeyFigureTests
         Designer.NewQuery("ZSALES_C1")
         Dim lTokens As New QDcFormulaToken("Digits")
         For Each lDigit As String In {"1", "2"}
-            lTokens.Add(New QDbFormulaToken(CType(QDgGlobal.CreateValue(dramevel.bi.et.selector.api.QDeLowHighFlag.Constant, lDigit, CType(QDmMetaBase.MetaFormula, QDbCharacteristic)), IQDDisplayable)))
+            lTokens.Add(New QDbFormulaToken(CType(QDgGlobal.CreateValue(dramevel.bi.et.selector.api.QDeLowHighFlag.Constant, lDigit, QDmMetaBase.MetaFormula), IQDDisplayable)))
         Next
         lTokens.Add(New QDbFormulaTokenBracketOpen())
 
