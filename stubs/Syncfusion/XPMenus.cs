@@ -194,7 +194,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
             ToolStripItem t;
             if (b is ParentBarItem p)
             {
-                ToolStripDropDownItem d = !toolbar ? new ToolStripMenuItem() : p.ParentStyle == ParentBarItemStyle.DropDown ? new ToolStripSplitButton() : (ToolStripDropDownItem)new ToolStripDropDownButton();
+                ToolStripDropDownItem d = !toolbar ? new ToolStripMenuItem() : p.ParentStyle == ParentBarItemStyle.DropDown ? new ToolStripSplitButton() : new ToolStripDropDownButton();
                 if (d is ToolStripSplitButton split) split.ButtonClick += (s, e) => b.Clicked(0);
                 d.DropDownItems.Add(new ToolStripMenuItem(" "));
                 d.DropDownOpening += (s, e) =>
@@ -207,7 +207,7 @@ namespace Syncfusion.Windows.Forms.Tools.XPMenus
             }
             else
             {
-                t = toolbar ? (ToolStripItem)new ToolStripButton() : new ToolStripMenuItem();
+                t = toolbar ? new ToolStripButton() : new ToolStripMenuItem();
                 t.Click += (s, e) => b.Clicked(0);
             }
             EventHandler sync = (s, e) =>
