@@ -610,7 +610,7 @@ Friend Class QDbCalculatedKeyfigure
           dramevel.bi.et.Communication.CommunicationFactory.RZX0.rszxComponentAuthtyCheck(lParentQuery.InfoProvider.Name.Value, Me.Name.Value, "", "", QDgEnum.ToAbap(ElementType), "01", lRetCode)
         Catch ex As SAP.Connector.RfcException
           lSystemError = ex
-          lRetCode = 20000
+          lRetCode = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
         If Not QDbMessageManager.GetServerError(lRetCode, lSystemError, 1, "") Then
           ' processing stopped. No permission to create.

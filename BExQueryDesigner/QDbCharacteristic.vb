@@ -484,7 +484,7 @@ Friend Class QDbCharacteristic
       Catch eSapConnector
         ' A connector exception is turned into error count 20000. GetServerError then reports it
         ' like a server error.
-        cErrors = 20000
+        cErrors = CommunicationFactory.CRfcError.RfcErrorCall
       End Try
       If QDbMessageManager.GetServerError(cErrors, eSapConnector, 1, "") Then
         cValues.BeginInit()
@@ -536,7 +536,7 @@ Friend Class QDbCharacteristic
       ' A connector exception is mapped to error count 20000, as in LoadValues.
       CommunicationFactory.RZX0.rszxAttributesGet(BaseCharacteristic.Name.Value, "", tExp, cErrors)
     Catch eSapConnector
-      cErrors = 20000
+      cErrors = CommunicationFactory.CRfcError.RfcErrorCall
     End Try
     If QDbMessageManager.GetServerError(cErrors, eSapConnector, 1, "") Then
       For Each oExp In tExp

@@ -243,10 +243,10 @@ Friend Class QDbCommandSelectorBase
                 mSelected = pSelector.ShowSelector()
             Catch mEx As api.SelSelectorException
                 mSelectorError = mEx
-                mServerError = 20000
+                mServerError = Communication.CommunicationFactory.CRfcError.RfcErrorCall
             Catch mEx As RfcException
                 mSelectorError = mEx
-                mServerError = 20000
+                mServerError = Communication.CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             ' Results are applied only when GetServerError returns True and the user confirmed
             ' the dialog.

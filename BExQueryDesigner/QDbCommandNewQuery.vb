@@ -52,7 +52,7 @@ Friend Class QDbCommandNewQuery
                 Communication.CommunicationFactory.RZX0.rszxComponentAuthtyCheck(lInfoProviderName, "", "", "", QDgEnum.ToAbap(QDeElementType.Query), "01", lReturnCode)
             Catch lException As RfcException
                 lRfcException = lException
-                lReturnCode = 20000
+                lReturnCode = Communication.CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             ' Only a positive result loads the InfoProvider and resets the screen. On a
             ' negative result the dialog result is still returned.

@@ -95,10 +95,10 @@ Friend MustInherit Class QDbCommandOpen
                 lOSOpenResult = lOSServices.OpenObject(iObjectType, Nothing, Nothing, iTitle, lMessages)
             Catch qEx As BExOpenSaveServices.OSServerErrorException
                 lOSException = qEx
-                lSubRc = 20000
+                lSubRc = Communication.CommunicationFactory.CRfcError.RfcErrorCall
             Catch rEx As Global.SAP.Connector.RfcException
                 lOSException = rEx
-                lSubRc = 20000
+                lSubRc = Communication.CommunicationFactory.CRfcError.RfcErrorCall
             End Try
 
             ' Evaluate any system exceptions raised by the communication

@@ -95,7 +95,7 @@ Friend Class QDbCommandSaveAsElement
                     Communication.CommunicationFactory.RZX0.rszxComponentAuthtyCheck(ApplicationData.InfoProvider.Name.Value, _
                                                 lText, "", "", QDgEnum.ToAbap(lSaveAsElement.ElementType), "01", lHidden)
                 Catch lSe
-                    lHidden = 20000
+                    lHidden = Communication.CommunicationFactory.CRfcError.RfcErrorCall
                 End Try
                 ' The save continues only when GetServerError returns True for the code from
                 ' the check.
@@ -167,7 +167,7 @@ Friend Class QDbCommandSaveAsElement
             ' One failed element makes the overall result False. The loop still continues
             ' unless the authorization marker ended it.
             lSuccess = lSuccess AndAlso lSuccess1
-            If lHidden = 20000 Then
+            If lHidden = Communication.CommunicationFactory.CRfcError.RfcErrorCall Then
                 Exit For
             End If
         Next

@@ -1097,7 +1097,7 @@ Imports Syncfusion.Windows.Forms.Grid
             CommunicationFactory.RZX0.rszxComponentGet(iName, iCompUid, iGenUniId, False, QDgEnum.ToAbap(iElementType), Nothing, Nothing, Nothing, uCompUid, uLocked, uTables, uSubrc, uFrontendVersion)
         Catch ex As SAP.Connector.RfcException
             uException = ex
-            uSubrc = 20000
+            uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
         If QDbMessageManager.GetServerError(uSubrc, uException, 2, "") Then
             QDgDebug.WriteTime()
@@ -1131,7 +1131,7 @@ Imports Syncfusion.Windows.Forms.Grid
             CommunicationFactory.RZX0.rszxComponentGet(Nothing, Nothing, Nothing, True, QDgEnum.ToAbap(iElementType), iInfoProvider.Name.Value, Nothing, Nothing, uCompUid, uLocked, uTables, uSubrc, "")
         Catch ex As SAP.Connector.RfcException
             uException = ex
-            uSubrc = 20000
+            uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
         If QDbMessageManager.GetServerError(uSubrc, uException, 1, "") Then
             QDgDebug.WriteTime()
@@ -1723,7 +1723,7 @@ Imports Syncfusion.Windows.Forms.Grid
                             CommunicationFactory.RZX0.rszxComponentSetNew(Uid, Nothing, Nothing, iRole, iNode, uTables, uGenUniId, uSubrc)
                         Catch ex As SAP.Connector.RfcException
                             uException = ex
-                            uSubrc = 20000
+                            uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
                         End Try
                         uOk = QDbMessageManager.GetServerError(uSubrc, uException, 1, "")
                     Else
@@ -2876,7 +2876,7 @@ Imports Syncfusion.Windows.Forms.Grid
                 CommunicationFactory.RZX0.rszxComponentDelete(Uid, "E", TypeOf Me Is QDbVariable, uSubrc)
             Catch ex As SAP.Connector.RfcException
                 uException = ex
-                uSubrc = 20000
+                uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             If QDbMessageManager.GetServerError(uSubrc, uException, 1, "") Then
                 uDeleted = True
@@ -3550,7 +3550,7 @@ Imports Syncfusion.Windows.Forms.Grid
                 CommunicationFactory.RZX0.rszxComponentEnqueue(Name.Value, Uid, "", "E", uLocked, uEltTasks, uSubrc)
             Catch ex As SAP.Connector.RfcException
                 uException = ex
-                uSubrc = 20000
+                uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             If QDbMessageManager.GetServerError(uSubrc, uException, 1, "") Then
                 uElement = Nothing
@@ -3577,7 +3577,7 @@ Imports Syncfusion.Windows.Forms.Grid
                 CommunicationFactory.RZX0.rszxComponentDequeue("", Uid, "", "E", uSubrc)
             Catch ex As SAP.Connector.RfcException
                 uException = ex
-                uSubrc = 20000
+                uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
             ' The element stays enqueued when releasing the server lock fails.
             pIsEnqueued = Not QDbMessageManager.GetServerError(uSubrc, uException, 1, "")
@@ -3602,7 +3602,7 @@ Imports Syncfusion.Windows.Forms.Grid
                     CommunicationFactory.RZX0.rszxComponentTimestampChk(Name.Value, Uid, "", mTimeStamp, uTimeStamp, uOutdated, uSubrc)
                 Catch ex As SAP.Connector.RfcException
                     uException = ex
-                    uSubrc = 20000
+                    uSubrc = CommunicationFactory.CRfcError.RfcErrorCall
                 End Try
                 If Not QDbMessageManager.GetServerError(uSubrc, uException, 1, "") Then
                     uOutdated = True

@@ -432,7 +432,7 @@ Friend Class QDbFilter
     Catch lException
       ' A thrown RFC exception leaves no return code from the backend, so a nonzero code is
       ' forced here and GetServerError sees the failure.
-      lReturn = 20000
+      lReturn = dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall
 
     End Try
 

@@ -50,7 +50,7 @@ Friend MustInherit Class QDbFormula
                 Try
                     Communication.CommunicationFactory.RZX0.rszxQueryDesignerInit(lRSZ_X_OPERATORTable, lMessageId)
                 Catch lRfcException
-                    lMessageId = 20000
+                    lMessageId = Communication.CommunicationFactory.CRfcError.RfcErrorCall
                 End Try
                 If QDbMessageManager.GetServerError(lMessageId, lRfcException, 1, "") _
                         AndAlso lRSZ_X_OPERATORTable.Count > 0 Then

@@ -90,7 +90,7 @@ Friend Class QDbHierarchyMeta
                 comcf.RZX0.rszxHiernodePropGet(isHierInfoTable, esHierInfoTable, rc)
             Catch xEx As sapc.RfcException
                 ex = xEx
-                rc = 20000
+                rc = comcf.CRfcError.RfcErrorCall
             End Try
             ' Only on success is an object built and cached. Otherwise Nothing is returned and
             ' nothing is cached, so a later call asks the server again.

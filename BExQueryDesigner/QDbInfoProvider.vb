@@ -287,7 +287,7 @@ Friend Class QDbInfoProvider
             lException = Ex
             ' A communication failure is turned into a nonzero return code so GetServerError
             ' handles transport and server errors in one place.
-            lReturncode = 20000
+            lReturncode = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         ' On failure nothing below runs: the old content stays, IsLoaded and

@@ -1083,13 +1083,13 @@ Partial Friend Class QDbMessageManager
                 Catch ex2 As SAP.Connector.RfcException
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 7, ex2.ErrorCode, ex2.Message)
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 993)
-                    err = 20000
+                    err = dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall
                     GetMoreMessages = False
                 End Try
                 ' An empty result counts as failure code 4. For example, err 0 with no rows
                 ' becomes message 6.
-                If ErrorList1.Count = 0 AndAlso err < 20000 Then err = 4
-                If err > 0 AndAlso err < 20000 Then
+                If ErrorList1.Count = 0 AndAlso err < dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall Then err = 4
+                If err > 0 AndAlso err < dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall Then
                     eErrorList.Add(Nothing, QDeAreaType.Nil, QDeMessageType.Abort, 6)
                     GetMoreMessages = False
                 ElseIf err <= 0 Then

@@ -1061,7 +1061,7 @@ Friend Class QDbQuery
                     Communication.CommunicationFactory.RZX0.rszxQueryCheck(Me.Uid, False, aToTablesHash, aReturncode)
                 Catch ex As Global.SAP.Connector.RfcException
                     aRfcException = ex
-                    aReturncode = 20000
+                    aReturncode = Communication.CommunicationFactory.CRfcError.RfcErrorCall
                 End Try
                 aResult = QDbMessageManager.GetServerError(aReturncode, aRfcException)
             Else

@@ -341,7 +341,7 @@ Friend Class QDbRestrictedKeyfigure
 
                 Catch ex As RfcException
                     lServerException = ex
-                    lNewAuthty = 20000 ' If an exception occurs we do not allow the save
+                    lNewAuthty = CommunicationFactory.CRfcError.RfcErrorCall ' If an exception occurs we do not allow the save
                 End Try
 
                 ' Process Return Code

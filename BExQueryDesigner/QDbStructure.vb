@@ -204,7 +204,7 @@ Friend Class QDbStructure
             ' An RFC failure becomes error code 20000, so GetServerError handles transport and
             ' server errors in one path.
             ee = e
-            lErrorCode = 20000
+            lErrorCode = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         ' Elements are read only when GetServerError returns True. CreateElements may return other

@@ -835,7 +835,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
             ' Any RfcException is mapped to return code 20000 and handed to GetServerError
             ' together with the exception. The result is processed only when GetServerError
             ' returns True.
-            vServerReturnCode = 20000
+            vServerReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         If QDbMessageManager.GetServerError(vServerReturnCode, vException, QueryTableName.Variable, "") Then
@@ -1021,7 +1021,7 @@ Friend Class QDbVariable : Inherits QDbDrilldown : Implements IQDValueType, IQDC
                 Try
                     CommunicationFactory.RZX0.rszxComponentAuthtyCheck(vQuery.InfoProvider.Name.Value, Name.Value, "", "", QDgEnum.ToAbap(ElementType), "01", vServerReturnCode)
                 Catch vException
-                    vServerReturnCode = 20000
+                    vServerReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
                 End Try
                 If Not QDbMessageManager.GetServerError(vServerReturnCode, vException, QueryTableName.Variable, "") Then
                     'set ready to save false

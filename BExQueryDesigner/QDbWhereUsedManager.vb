@@ -116,7 +116,7 @@ Partial Friend Class QDbWhereUsedManager
             lException = ex
             ' A connector failure is turned into return code 20000 so it goes through the same
             ' GetServerError check as a server code.
-            lReturnCode = 20000
+            lReturnCode = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         If QDbMessageManager.GetServerError(lReturnCode, lException, 1, "") Then

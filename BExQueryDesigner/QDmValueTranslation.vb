@@ -126,7 +126,7 @@ Friend Class QDbValueTranslationTypeCurrency
                 lRfcException = ex
                 ' The RFC exception is not rethrown. It is handed to GetServerError together
                 ' with this code, which decides whether the result below is used.
-                lErrorCode = 20000  'special errorcode: occures if Exp2. not on RFCEXCEPTION
+                lErrorCode = CommunicationFactory.CRfcError.RfcErrorCall  'special errorcode: occures if Exp2. not on RFCEXCEPTION
             End Try
 
             ' The result is used only when GetServerError returns True and at least one row
@@ -294,7 +294,7 @@ Friend Class QDbValueTranslationTypeUnit
 
             Catch ex As RfcException
                 lRfcException = ex
-                lErrorCode = 20000  'special errorcode: occures if Exp2. not on RFCEXCEPTION
+                lErrorCode = CommunicationFactory.CRfcError.RfcErrorCall  'special errorcode: occures if Exp2. not on RFCEXCEPTION
             End Try
 
             If QDbMessageManager.GetServerError(lErrorCode, lRfcException, 1) AndAlso eMemberTextGetTextTable.Count > 0 Then

@@ -148,7 +148,7 @@ Friend Class QDuPropItemTextBoxNamedObject
             cServer.rszxMultiMemberTextGet(Nothing, cTextTable, cParam, cDependencyTable, iError)
         Catch ex As Global.SAP.Connector.RfcException
             cException = ex
-            iError = 20000
+            iError = dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         If QDbMessageManager.GetServerError2(iError, cException, eErrorList, 1, "") Then

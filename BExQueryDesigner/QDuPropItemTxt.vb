@@ -195,7 +195,7 @@ Friend Class QDuPropItemDate
                 lRfcException = ex
                 ' A caught RfcException gets a fixed return code, so GetServerError below
                 ' still runs and receives the exception.
-                iRetCode = 20000
+                iRetCode = CommunicationFactory.CRfcError.RfcErrorCall
             End Try
 
             QDbMessageManager.GetServerError(iRetCode, lRfcException, lMessage, 1, "")

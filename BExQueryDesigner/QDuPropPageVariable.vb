@@ -981,7 +981,7 @@ Friend Class QDuPropPageVariable
                                     myError)
                         Catch ex As SAP.Connector.RfcException
                             lRfcException = ex
-                            myError = 20000
+                            myError = dramevel.bi.et.Communication.CommunicationFactory.CRfcError.RfcErrorCall
                         End Try
                         ' The caught exception and its substitute code are passed to
                         ' GetServerError. The query fields are written only when it returns True.

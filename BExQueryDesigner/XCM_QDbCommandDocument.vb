@@ -90,7 +90,7 @@ Friend Class QDbCommandDocument
         Try
             CommunicationFactory.RZX0.rszxDocuUrlGet(lElementType, iName, lUrl)
         Catch lException
-            lRc = 20000
+            lRc = CommunicationFactory.CRfcError.RfcErrorCall
         End Try
 
         If _
