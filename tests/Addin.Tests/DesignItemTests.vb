@@ -132,8 +132,13 @@ Public Class DesignItemTests
         Host.ClickButton("BEx Design Toolbox", "BExDesignMode")
         Dim lGrid As Object = Insert(3, 2, "BExItemGrid")
         ' Create: the query picked in the open dialog gets a new data provider, named though the combo's selection is empty.
-        Dim lCreated As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("SE"), ViewTests.TypeText("edtSearchString", "Sales by*"),
-                                                                ViewTests.Click("btnStartSearch"), ViewTests.SelectEntry("Sales by Country"), ViewTests.Click("btnOK"))
+        ' The search view clears its search string once it has loaded, at times after the string was typed: typed again and
+        ' searched until the list shows the query.
+        Dim lSearched As Func(Of Form, Boolean) =
+            Function(f) ViewTests.SelectEntry("Sales by Country")(f) OrElse
+                        (Host.Find(f, "edtSearchString").Text <> "Sales by*" AndAlso ViewTests.TypeText("edtSearchString", "Sales by*")(f) AndAlso
+                         ViewTests.Click("btnStartSearch")(f) AndAlso False)
+        Dim lCreated As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("SE"), lSearched, ViewTests.Click("btnOK"))
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemGridProperties", ViewTests.Click("cmdDataProviderCreate"),
             Function(f) CType(Host.Find(f, "cbxDataProviderName"), ComboBox).Items.Count > 1 AndAlso ViewTests.Click("cmdOkay")(f))
         ClickDesignShape(lGrid)
