@@ -135,9 +135,14 @@ Public Class DesignItemTests
         ' The search view clears its search string once it has loaded, at times after the string was typed: typed again and
         ' searched until the list shows the query.
         Dim lSearched As Func(Of Form, Boolean) =
-            Function(f) ViewTests.SelectEntry("Sales by Country")(f) OrElse
-                        (Host.Find(f, "edtSearchString").Text <> "Sales by*" AndAlso ViewTests.TypeText("edtSearchString", "Sales by*")(f) AndAlso
-                         ViewTests.Click("btnStartSearch")(f) AndAlso False)
+            Function(f)
+                If ViewTests.SelectEntry("Sales by Country")(f) Then Return True
+                If Host.Find(f, "edtSearchString").Text <> "Sales by*" Then
+                    ViewTests.TypeText("edtSearchString", "Sales by*")(f)
+                    ViewTests.Click("btnStartSearch")(f)
+                End If
+                Return False
+            End Function
         Dim lCreated As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("SE"), lSearched, ViewTests.Click("btnOK"))
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExItemGridProperties", ViewTests.Click("cmdDataProviderCreate"),
             Function(f) CType(Host.Find(f, "cbxDataProviderName"), ComboBox).Items.Count > 1 AndAlso ViewTests.Click("cmdOkay")(f))
