@@ -32,6 +32,11 @@ Friend Class QDbViewManager
 
     ' redisplay event handler - called on redisplay necessary
     Private Shared Sub OnRedisplayNeeded(ByVal iSource As Object, ByVal iChangeDetails As QDaChangeDetailEventArgs)
+        ' The query check raises notices on its own thread; the queue is only touched on the window's thread.
+        If QDbMessageManager.MainWindow IsNot Nothing AndAlso QDbMessageManager.MainWindow.InvokeRequired Then
+            QDbMessageManager.MainWindow.BeginInvoke(New IQDDisplayable.RedisplayNecessaryEventHandler(AddressOf OnRedisplayNeeded), iSource, iChangeDetails)
+            Return
+        End If
         ' Notices that arrive while redisplay is blocked are dropped, not saved for later.
         If msRedisplayBlockCount = 0 Then
             Dim lView As IQDView

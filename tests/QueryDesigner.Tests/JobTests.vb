@@ -43,6 +43,20 @@ Public Class JobTests
         Assert.Contains(108, lNumbers)
     End Sub
     <Fact>
+    Public Sub RedisplayNoticeRaisedOnTheCheckThreadIsQueuedOnTheWindowsThread()
+        Designer.NewQuery("ZSALES_C1")
+        Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
+        Dim lView As QDbViewNode = Designer.Nodes(lTree.Root).First(Function(n) TypeOf n.ModelObject Is QDbKeyFigure)
+        Dim lQueue As QDcView = CType(GetType(QDbViewManager).GetField("msNeedRefresh", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), QDcView)
+        ' a notice raised on another thread, as QDbMessageManager.LocalCheckQuery raises them
+        Dim lCheck As New Threading.Thread(Sub() CType(lView.ModelObject, QDbNamedObject).OnRedisplayNecessary(QDaChangeDetailEventArgs.TextOnly))
+        lCheck.Start()
+        lCheck.Join()
+        Assert.False(lQueue.Contains(lView))
+        System.Windows.Forms.Application.DoEvents()
+        Assert.True(lQueue.Contains(lView))
+    End Sub
+    <Fact>
     Public Sub SaveAsRefusesAnEmptyNameThenSavesAndTheQueryOpensAgain()
         Designer.NewQuery("ZSALES_C1")
         Dim lDriver As New Designer(Designer.Shown("OSDialogForm"), Designer.TypeText("edtTechName", ""), Designer.TypeText("edtDescription", "Saved by the designer"),
