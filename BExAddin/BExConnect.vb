@@ -1046,7 +1046,7 @@ Public NotInheritable Class BExConnect
 
         Dim mStartTicks As Int64 = Now.Ticks
         ' DB: The next line of code avoids multible logons
-        If psAlreadyInstantiated Then Return False
+        If psAlreadyInstantiated AndAlso psConnect IsNot Me Then Return False
 
         Try
             Dim mThisAssembly As System.Reflection.Assembly
