@@ -21,7 +21,7 @@ Friend Class RolesTreeForm
     Dim pShowChangeableOnly As Boolean
 
     Private Sub InitTree()
-        Me.RolesTree.Columns.AddColumns("Level", "Image", "Text", "UID", "Techname", "IsFolder")
+        Me.RolesTree.Columns.AddColumns("Level", "Image", "Text", "UID", "ObjType", "Techname", "IsFolder")
         Me.RolesTree.HierarchyColumnIndex = 2
         Me.RolesTree.Structures.Item("Level").Hidden = True
         Dim lRet As Integer

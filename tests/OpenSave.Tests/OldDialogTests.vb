@@ -83,4 +83,24 @@ Public Class OldDialogTests
             Assert.Equal(1, lDialog.OKCode)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RolesTreeTakesARootFolderFromTheServer()
+        Dim lType As Type = GetType(BEXOpenDialog).Assembly.GetType("dramevel.bi.et.common.BExDialogOpenSave.RolesTreeForm")
+        Using lForm As Form = CType(Activator.CreateInstance(lType, True), Form)
+            lType.GetMethod("InitTree", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lForm, Nothing)
+            Dim lNodes As New RZX2.RSZW_TREENODESTable
+            Dim lRow As New RZX2.RSZW_TREENODES
+            lRow.NODEID = "0000000001"
+            lRow.PARENTID = ""
+            lRow.OBJTYPE = "QU"
+            lRow.OBJTEXT = "Sales"
+            lRow.ISFOLDER = "X"
+            lRow.ICONID = "0"
+            lNodes.Add(lRow)
+            lType.GetMethod("FillTree", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lForm, New Object() {lNodes})
+            Dim lTree As xBExTableTree = CType(lType.GetProperty("RolesTree").GetValue(lForm, Nothing), xBExTableTree)
+            Assert.Equal("Sales", lTree.NodesK("0000000001").Items("Text").Text)
+        End Using
+    End Sub
 End Class
