@@ -67,8 +67,10 @@ Public Class WADdlgBIText
                 Return BITextType.NONE
             ElseIf rbnTemplateText.Checked = True Then
                 Return BITextType.TEMPLATETEXT
+            ElseIf rbnReportText.Checked = True Then
+                Return BITextType.SAPBWTEXT
             Else
-                Return BITextType.TEMPLATETEXT
+                Return BITextType.BEXTEXT
             End If
         End Get
     End Property

@@ -25,4 +25,23 @@ Public Class TextPoolTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ReportTextChosenInTheTextDialogIsKept()
+        Dim lText As String = "plain"
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Using lCloser As New DialogCloser(Sub(f)
+                                                  If f.GetType.Name <> "WADdlgBIText" Then Return
+                                                  CType(Find(f, "rbnReportText"), RadioButton).Checked = True
+                                                  Find(f, "txtReportName").Text = "ZREPORT"
+                                                  CType(Find(f, "btnOK"), Button).PerformClick()
+                                              End Sub)
+                Assert.True(WADdlgBIText.Run(Nothing, lText, Nothing))
+            End Using
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+        Assert.Contains("program=""ZREPORT""", lText)
+    End Sub
+
 End Class
