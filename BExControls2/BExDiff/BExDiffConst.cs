@@ -376,7 +376,7 @@ namespace dramevel.bi.et.BExDiff
 		public Node Rotate()
 		{
 			// Rotate swaps A and B in place and returns the same object, so these assignments
-			// leave the references unchanged; tail is not rotated.
+			// leave the references unchanged.
 			if (mid != null)
 			{
 				mid = mid.Rotate();
@@ -388,6 +388,10 @@ namespace dramevel.bi.et.BExDiff
 			if (after != null)
 			{
 				after = after.Rotate();
+			}
+			if (tail != null)
+			{
+				tail = tail.Rotate();
 			}
 			return this;
 		}

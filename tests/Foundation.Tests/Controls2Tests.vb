@@ -56,4 +56,15 @@ Public Class Controls2Tests
         Assert.Equal("0PLANT", lBox.xComboItems(0).Key)
     End Sub
 
+    <Fact>
+    Public Sub RotatedTreeShowsTheTailFromTheSwappedTexts()
+        Dim lNode As New Node(New Match(New Section(0, 1), New Section(0, 1)))
+        lNode.tail = New Match(New Section(2, 3), New Section(2, 6))
+        lNode.Rotate()
+        Dim lOut As New StringWriter
+        lNode.DiffOut("ABCDEFG", "ABCD", lOut)
+        Assert.Contains("A:CDEFG [2,6,5]", lOut.ToString)
+        Assert.Contains("B:CD [2,3,2]", lOut.ToString)
+    End Sub
+
 End Class
