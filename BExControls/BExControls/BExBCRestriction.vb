@@ -140,11 +140,13 @@ Namespace BExControls
                     ValidChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZ"
                 Case IBExBCRestriction.BExBCRestrictionMode.None
                     ValidChars = ""
-                ' Lowercase, Charlist, Uppercase and UpperLowerCaseAZ09 have no table entry here,
+                ' Lowercase, Charlist and Uppercase have no table entry here,
                 ' so they return iValidChars as passed.
                 Case IBExBCRestriction.BExBCRestrictionMode.Lowercase
                 Case IBExBCRestriction.BExBCRestrictionMode.lowercaseAZ
                     ValidChars = "abcdefghijklmnopqrstuvwxyz"
+                Case IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09
+                    ValidChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789_"
                 Case IBExBCRestriction.BExBCRestrictionMode.Escaped
                     ValidChars = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ_()-+!%&/()=?\#;:,.*"
             End Select
@@ -201,9 +203,7 @@ Namespace BExControls
                 Case IBExBCRestriction.BExBCRestrictionMode.Lowercase
                     Return iStr.ToLower()
 
-                ' No folding here, so both cases pass the filter as typed. This mode has no
-                ' built-in list in the lookup overload, so the allowed set comes from iValidChars
-                ' alone; an empty one removes every character.
+                ' No folding here, so both cases pass the filter as typed.
                 Case IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09
                     Dim lCleansed As New System.Text.StringBuilder(iStr.Length)
 

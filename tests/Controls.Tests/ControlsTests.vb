@@ -229,4 +229,9 @@ Public Class ControlsTests
         Assert.Equal("ZQ_SALES2024", BExBCRestriction.CleanseStr("zq_sales-2024 !", IBExBCRestriction.BExBCRestrictionMode.BIS_BW, Nothing))
     End Sub
 
+    <Fact>
+    Public Sub MixedCaseTextKeepsLettersAndDigitsWithoutOwnList()
+        Assert.Equal("Sales_2024Q1", BExBCRestriction.CleanseStr("Sales_2024 Q1!", IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09, Nothing))
+    End Sub
+
 End Class
