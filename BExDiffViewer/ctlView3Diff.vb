@@ -131,7 +131,7 @@ Public Class ctlView3Diff
         ' Each side is coloured by its text's position in CList, so the page matches the gradient
         ' of the combo entry.
         mDiffObjects(lDiffIndex).Mismatches2HTMLBelow(lout, rbtDelta.Checked, _
-            CList(mIndex1(lDiffIndex)).Name, CList(mIndex2(lDiffIndex)).Name)
+            CFromIndex(mIndex1(lDiffIndex)).Name, CFromIndex(mIndex2(lDiffIndex)).Name)
         Dim lTextDoc As New BExTextDoc(lout)
 
         ctlDiff.BExBrowserInplace1.Navigate(lTextDoc.AsLocalURL, False)

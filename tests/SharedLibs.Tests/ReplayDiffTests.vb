@@ -69,4 +69,22 @@ Public Class ReplayDiffTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub DiffViewerShowsAPairOfTheFourteenthText()
+        BExFileServices.CurrentRootFN = NewTempDir()
+        Dim lTexts(13) As String
+        For i As Integer = 0 To 13
+            lTexts(i) = "one" & vbCrLf & "text " & i.ToString
+        Next
+        Using lForm As New frmDiff
+            lForm.Diff(lTexts, Nothing)
+            Dim lCombo As ComboBox = CType(lForm.Controls.Find("cmbDiff", True)(0), ComboBox)
+            lCombo.SelectedIndex = lCombo.Items.Count - 1
+            Dim lPages() As String = IO.Directory.GetFiles(BExFileServices.ResolveFilename("scratch"))
+            Assert.Contains(lPages, Function(p) IO.File.ReadAllText(p).Contains("text&nbsp;13"))
+            lForm.Show()
+            System.Windows.Forms.Application.DoEvents()
+        End Using
+    End Sub
+
 End Class
