@@ -70,8 +70,7 @@ Namespace BExControls
                 ByVal iTextBox As System.Windows.Forms.ComboBox, _
                 ByVal iRestrictionMode As IBExBCRestriction.BExBCRestrictionMode, _
                 Optional ByVal iValidChars As String = Nothing) As String
-            ' Unlike the TextBox overload, this one sets no control property. UpperLowerCaseAZ09
-            ' has no branch here, so it returns iValidChars.
+            ' Unlike the TextBox overload, this one sets no control property.
             ValidChars = iValidChars
 
             Select Case iRestrictionMode
@@ -100,6 +99,8 @@ Namespace BExControls
                 Case IBExBCRestriction.BExBCRestrictionMode.Lowercase
                 Case IBExBCRestriction.BExBCRestrictionMode.lowercaseAZ
                     ValidChars = "abcdefghijklmnopqrstuvwxyz"
+                Case IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09
+                    ValidChars = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789_"
                 Case IBExBCRestriction.BExBCRestrictionMode.Escaped
                     ValidChars = "abcdefghijklmnopqrstuvwxyzABCDEFGHIJKLMNOPQRSTUVWXYZ_()-+!%&/()=?\#;:,.*"
             End Select

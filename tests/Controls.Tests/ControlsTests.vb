@@ -234,4 +234,13 @@ Public Class ControlsTests
         Assert.Equal("Sales_2024Q1", BExBCRestriction.CleanseStr("Sales_2024 Q1!", IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09, Nothing))
     End Sub
 
+    <Fact>
+    Public Sub MixedCaseHistoryBoxRejectsAKeyOutsideLettersAndDigits()
+        Dim lBox As New BExBCHistoryTextBox
+        lBox.RestrictionMode = IBExBCRestriction.BExBCRestrictionMode.UpperLowerCaseAZ09
+        Dim lKey As New KeyPressEventArgs("!"c)
+        GetType(BExBCHistoryTextBox).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lBox, New Object() {lKey})
+        Assert.True(lKey.Handled)
+    End Sub
+
 End Class
