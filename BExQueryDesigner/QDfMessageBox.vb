@@ -144,6 +144,8 @@ Partial Friend Class QDfMessageBox
 
     '-------------------------------- Make the proper button to the default
     lDefaultButtonIndex = iDefaultButton \ &H100
+    ' A default button past the last button shown falls back to the first one.
+    If lDefaultButtonIndex >= lButtonBox.Count Then lDefaultButtonIndex = 0
     lMsgBox.mDefaultButton = lButtonBox.GetButton(lDefaultButtonIndex)
 
     '--------------------------------------------------------- Show message
@@ -324,6 +326,11 @@ Partial Friend Class QDfMessageBox
         Return lHeight
       End Get
     End Property 'Height
+    Public ReadOnly Property Count() As Int32
+      Get
+        Return mButtons.Count
+      End Get
+    End Property 'Count
 #End Region 'Readily configured properties
 
     Public Sub New(ByVal iOwner As QDfMessageBox)

@@ -1,0 +1,22 @@
+''' <summary>
+''' The designer's message box, the task pane's details and a variable's replacement source, each used as the designer
+''' uses them.
+''' </summary>
+<Collection("Designer")>
+Public Class Issue48bTests
+
+    <Fact>
+    Public Sub MessageBoxWithOneButtonAndTheSecondAsDefaultIsShown()
+        Designer.App()
+        Dim lDriver As New Designer(Designer.Shown("QDfMessageBox"),
+                                    Function()
+                                        Dim lOk As Button = Designer.TopForm().Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.DialogResult = DialogResult.OK AndAlso b.Visible)
+                                        If lOk Is Nothing Then Return False
+                                        lOk.BeginInvoke(New MethodInvoker(AddressOf lOk.PerformClick))
+                                        Return True
+                                    End Function)
+        Dim lResult As DialogResult = QDgGlobal.MessageBox("Saved", "Save", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button2)
+        Assert.True(lDriver.Done, lDriver.ToString())
+        Assert.Equal(DialogResult.OK, lResult)
+    End Sub
+End Class
