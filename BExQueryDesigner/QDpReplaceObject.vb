@@ -115,18 +115,18 @@ Friend Class QDpReplaceObject : Inherits QDpEnumeratorBase
                 If TypeOf pOwner Is QDbVariable Then
                     lVariable = CType(pOwner, QDbVariable)
                     ' Switching the source clears the links kept for the other source. "Q"
-                    ' sets parameter selection "Q" and drops the query ids. "V" sets "P" and
-                    ' drops the reference.
+                    ' sets parameter selection "Q" and drops the reference. "V" sets "P" and
+                    ' drops the query ids.
                     If lVariable.ProcessingType.Value = "1" Then
                         If Value.ToString = "Q" Then
                             lVariable.ParameterSelection.Value = "Q"
+                            lVariable.ReferenceUID = ""
+                            lVariable.ReferenceAction = ""
+                        ElseIf Value.ToString = "V" Then
+                            lVariable.ParameterSelection.Value = "P"
                             lVariable.QueryCompId = ""
                             lVariable.QueryInfoCube = ""
                             lVariable.QueryGenUniId = ""
-                        ElseIf Value.ToString = "V" Then
-                            lVariable.ParameterSelection.Value = "P"
-                            lVariable.ReferenceUID = ""
-                            lVariable.ReferenceAction = ""
                         End If
                     End If
                 End If

@@ -19,4 +19,20 @@ Public Class Issue48bTests
         Assert.True(lDriver.Done, lDriver.ToString())
         Assert.Equal(DialogResult.OK, lResult)
     End Sub
+
+    <Fact>
+    Public Sub VariableSwitchedFromVariableToQueryDropsTheReferenceToTheVariable()
+        Designer.App()
+        Dim lVariable As New QDbVariable()
+        lVariable.ProcessingType.Value = "1"
+        lVariable.VariableType.Value = "1"
+        lVariable.ReplaceObject.Value = "V"
+        lVariable.ReferenceAction = "01"
+        lVariable.ReferenceUID = "ZQD_SOURCE"
+
+        lVariable.ReplaceObject.Value = "Q"
+
+        Assert.Equal("Q", lVariable.ReplaceObject.Value)
+        Assert.Equal("", lVariable.ReferenceUID)
+    End Sub
 End Class
