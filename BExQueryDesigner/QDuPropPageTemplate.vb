@@ -68,7 +68,7 @@ Partial Friend Class QDuPropPageTemplate
                 oLastChanged.Text = oElement.Description(QDeDescriptionType.LastChanged)
                 oGroupLastChanged.Visible = oElement.Reusable
             Else
-                oTextBoxTechnicalName.ReadOnly = False
+                oTextBoxTechnicalName.ReadOnly = True
             End If
 
             ' general
