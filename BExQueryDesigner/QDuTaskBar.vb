@@ -134,7 +134,7 @@ Friend Class QDuTaskBar
 
     ''' <summary>
     ''' Fires only after InitCommandManager has set mCommandManager. With no views, or a view with
-    ''' no ModelObject, the element title keeps its previous text.
+    ''' no ModelObject, the element title and the details keep their previous text.
     ''' </summary>
     Private Sub ContextChangedHandler(ByVal iSender As Object, ByVal iCommandContext As QDbCommandContext) Handles mCommandManager.ContextChanged
         Dim lText As String = ""
@@ -160,6 +160,7 @@ Friend Class QDuTaskBar
                 If lSingle Then
                     lDetailsText = lView.ModelObject.Description(QDeDescriptionType.TaskBarDetails)
                 End If
+                oTasksDetails.Items(0).Text = lDetailsText
             End If
         End If
 

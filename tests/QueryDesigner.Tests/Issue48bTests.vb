@@ -35,4 +35,17 @@ Public Class Issue48bTests
         Assert.Equal("Q", lVariable.ReplaceObject.Value)
         Assert.Equal("", lVariable.ReferenceUID)
     End Sub
+
+    <Fact>
+    Public Sub DetailsOfTheSelectedElementAreTheTaskBarsDetails()
+        Designer.NewQuery("ZSALES_C1")
+        Designer.WaitForCheck()
+        Dim lTree As QDuHeaderTree = Designer.Trees().Single(Function(t) t.DisplayContext.AreaType = QDeAreaType.InfoProvider)
+        Dim lNode As QDbViewNode = Designer.Nodes(lTree.Root).First(Function(n) TypeOf n.ModelObject Is QDbKeyFigure)
+        Designer.SelectNode(lNode)
+        Designer.WaitForCheck()
+        Dim lDetails As String = lNode.ModelObject.Description(QDeDescriptionType.TaskBarDetails)
+        Assert.NotEqual("", lDetails)
+        Assert.Equal(lDetails, Designer.App().MainWindow.oTaskBar.oTasksDetails.Items(0).Text)
+    End Sub
 End Class
