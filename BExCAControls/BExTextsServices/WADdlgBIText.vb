@@ -160,7 +160,7 @@ Public Class WADdlgBIText
                 ' the new one.
                 ClearBITextAttributes()
                 mbiTextNode.SetAttribute("program", txtReportName.Text)
-                mbiTextNode.SetAttribute("localkey", txtReportKey.Text)
+                mbiTextNode.SetAttribute("key", txtReportKey.Text)
                 ' The inner text is only replaced while mOrigTextIsValid is True. Otherwise the
                 ' text already held by a loaded node is kept. SetOrgText resets the flag to False.
                 If mOrigTextIsValid Then

@@ -34,6 +34,7 @@ Public Class TextPoolTests
                                                   If f.GetType.Name <> "WADdlgBIText" Then Return
                                                   CType(Find(f, "rbnReportText"), RadioButton).Checked = True
                                                   Find(f, "txtReportName").Text = "ZREPORT"
+                                                  Find(f, "txtReportKey").Text = "K1"
                                                   CType(Find(f, "btnOK"), Button).PerformClick()
                                               End Sub)
                 Assert.True(WADdlgBIText.Run(Nothing, lText, Nothing))
@@ -42,6 +43,7 @@ Public Class TextPoolTests
             CommunicationFactory.LogOff()
         End Try
         Assert.Contains("program=""ZREPORT""", lText)
+        Assert.Contains(" key=""K1""", lText)
     End Sub
 
 End Class
