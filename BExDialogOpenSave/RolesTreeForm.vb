@@ -137,7 +137,7 @@ Friend Class RolesTreeForm
 
         ' The guard keeps RemoveAt from running on an empty result table.
         If ETRoleNodes.Count > 0 Then
-            ETRoleNodes.RemoveAt(1)
+            ETRoleNodes.RemoveAt(0)
         End If
 
         'Roles filtert
