@@ -586,8 +586,8 @@ Friend Class QDpZeroSuppressionUsage
 
 	''' <summary>
 	''' This takes the designer value of the suppression. None always gives "0". With Active
-	''' ("1"), Rows gives "3", Cols "1" and RowsAndCols "4". With ActiveAllValues ("2"), they
-	''' give "6", "2" and "8". An unknown suppression gives "".
+	''' ("1"), Rows gives "6", Cols "2" and RowsAndCols "8". With ActiveAllValues ("2"), they
+	''' give "3", "1" and "4". An unknown suppression gives "".
 	''' </summary>
 	Public Overridable Function ToAbap(ByVal iZeroSuppression As QDpZeroSuppression) As String
 		Dim lValue As String = Value
@@ -596,7 +596,7 @@ Friend Class QDpZeroSuppressionUsage
 		Select Case lSuppression
 			Case "0"
 				lResult = "0"
-			Case "1"
+			Case "2"
 				If lValue = "0" Then
 					lResult = "3"
 				ElseIf lValue = "1" Then
@@ -604,7 +604,7 @@ Friend Class QDpZeroSuppressionUsage
 				ElseIf lValue = "2" Then
 					lResult = "4"
 				End If
-			Case "2"
+			Case "1"
 				If lValue = "0" Then
 					lResult = "6"
 				ElseIf lValue = "1" Then

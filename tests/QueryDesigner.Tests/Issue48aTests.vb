@@ -1,0 +1,20 @@
+''' <summary>
+''' Parts of the designer reached directly, in the designer session (the logon and the shared meta data they rest on).
+''' </summary>
+<Collection("Designer")>
+Public Class Issue48aTests
+
+    <Fact>
+    Public Sub ZeroSuppressionWrittenByTheUsageReadsBackAsTheSameSuppression()
+        Designer.App()
+        Dim lSuppression As New QDpZeroSuppression(Nothing)
+        Dim lUsage As New QDpZeroSuppressionUsage(Nothing)
+        lSuppression.Value = QDpZeroSuppression.Active
+        lUsage.Value = QDpZeroSuppressionUsage.Rows
+
+        Dim lRead As New QDpZeroSuppression(Nothing)
+        lRead.AbapValue = lUsage.ToAbap(lSuppression)
+
+        Assert.Equal(QDpZeroSuppression.Active, lRead.Value)
+    End Sub
+End Class
