@@ -425,9 +425,9 @@ Friend MustInherit Class QDbFormula
                 lElementType = QDeElementType.Cell
             End If
             ' REUSABLE is tested after ISCELL, so a row with both flags becomes
-            ' RestrictedKeyfigure.
+            ' CalculatedKeyfigure.
             If isEltDir.REUSABLE = QDgEnum.ToAbap(True) Then
-                lElementType = QDeElementType.RestrictedKeyfigure
+                lElementType = QDeElementType.CalculatedKeyfigure
             End If
 
             If lElementType = QDeElementType.Nil Then

@@ -17,4 +17,18 @@ Public Class Issue48aTests
 
         Assert.Equal(QDpZeroSuppression.Active, lRead.Value)
     End Sub
+
+    <Fact>
+    Public Sub ReusableFormulaRowWithoutASubtypeIsACalculatedKeyFigure()
+        Designer.App()
+        Dim lUid As String = QDgGlobal.NewVirtualUid()
+        Dim lRow As New RSZ_X_ELTDIR With {.ELTUID = lUid, .DEFTP = "FML", .REUSABLE = "X", .TXTLG = "Margin"}
+
+        Dim lFormula As QDbFormula = QDbFormula.Create(lRow, New Hashtable, False)
+        Try
+            Assert.IsType(Of QDbCalculatedKeyfigure)(lFormula)
+        Finally
+            If lFormula IsNot Nothing Then lFormula.Dispose()
+        End Try
+    End Sub
 End Class
