@@ -136,7 +136,7 @@ Class QDcMessage
     ' ------------------------------------------------------------------------------------------------------------------------ Add
     Public Function Add(ByVal iMessage As String, Optional ByVal iType As QDeMessageType = QDeMessageType.Information, Optional ByVal iModelObject As QDbModelBase = Nothing, Optional ByVal iAreaType As QDeAreaType = QDeAreaType.Nil, Optional ByVal iMsgV1 As String = "", Optional ByVal iMsgV2 As String = "", Optional ByVal iMsgV3 As String = "", Optional ByVal iMsgV4 As String = "") As QDbMessage
 
-        Add = New QDbMessage(iModelObject, iAreaType, iType, 0, iMsgV1, iMsgV2, iMsgV3, iMsgV4)
+        Add = New QDbMessage(iModelObject, iAreaType, iType, "R9E", "0", iMessage, False, iMsgV1, iMsgV2, iMsgV3, iMsgV4)
         AddSorted(Add, True)
 
     End Function

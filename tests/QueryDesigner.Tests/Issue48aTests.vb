@@ -31,4 +31,14 @@ Public Class Issue48aTests
             If lFormula IsNot Nothing Then lFormula.Dispose()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub PlainTextMessageAddedToAListShowsItsText()
+        Designer.App()
+        Dim lList As New QDcMessage("Issue48aTests")
+
+        Dim lMessage As QDbMessage = lList.Add("Query saved on the server")
+
+        Assert.EndsWith("Query saved on the server", lMessage.Text)
+    End Sub
 End Class
