@@ -11,6 +11,7 @@ Partial Friend Class QDbMessageManager
     Private Shared msServerErrorsFetched As Boolean
 
     Private Shared mCheckThread As System.Threading.Thread
+    Private Shared ReadOnly msMessageListSync As New Object
 
     ''' <summary>
     ''' True once server messages were put into MessageList. While set, local check results and
@@ -135,6 +136,9 @@ Partial Friend Class QDbMessageManager
 
             elementsUsedInQuery = iQuery.UsingDeep()
 
+            ' Message on the UI thread clears and adds to the same list; both hold this lock while they
+            ' walk, change or replace it.
+            SyncLock msMessageListSync
             'If a error for this query (or an element of used in this query ) exists, then no success messages shoult be output
             For Each errorMessage As QDbMessage In errorList Or MessageList
                 If Not errorMessage.ModelObject Is Nothing Then
@@ -186,6 +190,7 @@ Partial Friend Class QDbMessageManager
             Else
                 MessageList = errorList
             End If
+            End SyncLock
 
             ' This runs on the check thread, so the form's thread-safe display call is used.
             iForm.DisplayErrorsThreadSafe()
@@ -1180,12 +1185,15 @@ Partial Friend Class QDbMessageManager
     Shared Sub Message(ByVal iAreaType As QDeAreaType, ByVal iType As QDeMessageType, ByVal iNumber As Integer, Optional ByVal iClass As String = "R9E", _
                        Optional ByVal iMsgV1 As String = "", Optional ByVal iMsgV2 As String = "", Optional ByVal iMsgV3 As String = "", Optional ByVal iMsgV4 As String = "", _
                        Optional ByVal iDocuDisplayImmediately As Boolean = False)
+        ' The check thread walks and merges the same list under this lock.
+        SyncLock msMessageListSync
         If Not ServerErrorsFetched Then
             MessageList.Clear()
         End If
         Dim msg As QDbMessage = MessageList.Add(Nothing, iAreaType, iType, iClass, iNumber, iMsgV1, iMsgV2, iMsgV3, iMsgV4)
         msg.DocuDisplayImmediately = iDocuDisplayImmediately
         ServerErrorsFetched = True
+        End SyncLock
         MainWindow.DisplayErrorsThreadSafe()
     End Sub
 
