@@ -2,7 +2,7 @@
 ''' Parts of the designer reached directly, in the designer session (the logon and the shared meta data they rest on).
 ''' </summary>
 <Collection("Designer")>
-Public Class Issue48aTests
+Public Class ModelTests
 
     <Fact>
     Public Sub ZeroSuppressionWrittenByTheUsageReadsBackAsTheSameSuppression()
@@ -35,7 +35,7 @@ Public Class Issue48aTests
     <Fact>
     Public Sub PlainTextMessageAddedToAListShowsItsText()
         Designer.App()
-        Dim lList As New QDcMessage("Issue48aTests")
+        Dim lList As New QDcMessage("ModelTests")
 
         Dim lMessage As QDbMessage = lList.Add("Query saved on the server")
 

@@ -3,7 +3,7 @@
 ''' uses them.
 ''' </summary>
 <Collection("Designer")>
-Public Class Issue48bTests
+Public Class DesignerPartTests
 
     <Fact>
     Public Sub MessageBoxWithOneButtonAndTheSecondAsDefaultIsShown()
