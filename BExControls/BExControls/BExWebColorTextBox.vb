@@ -33,6 +33,7 @@ Public Event ColorSelected(ByVal e As Object, ByVal args As System.EventArgs)
         Me.txtColorString.Text = iColor
         RaiseEvent ColorSelected(Me, New System.EventArgs())
     End If
+    Return If(iColor Is Nothing, DialogResult.Cancel, DialogResult.OK)
 
 
 End Function

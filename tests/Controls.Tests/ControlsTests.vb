@@ -149,9 +149,10 @@ Public Class ControlsTests
         AddHandler lBox.ColorSelected, Sub(s, e) lSelected = True
 
         AcceptDialogSoon(lForm)
-        lBox.SelectObject()
+        Dim lResult As DialogResult = lBox.SelectObject()
         lForm.Close()
 
+        Assert.Equal(DialogResult.OK, lResult)
         Assert.True(lSelected)
         Assert.Equal("#336699", lBox.ColorString)
     End Sub
