@@ -225,6 +225,9 @@ Namespace CACommonGuiServices
             ' children marks a folder.
             IsRoot = iNode.Children.Count > 0
         End Function
+        Private Sub ocxTree_SelChange(ByVal sender As System.Object, ByVal iArgs As BExTree.IBExTreeItemEventArgs) Handles ocxTree.SelChange
+            ocxTree_SelChange(iArgs.Node, iArgs.ItemIndex)
+        End Sub
         Private Sub ocxTree_SelChange(ByVal Node As BExTree.IBExTreeNode, ByVal Index As Integer)
             If TypeName(Node) = "SAPTableTree" Then
                 Exit Sub

@@ -176,17 +176,22 @@ Public Class CAServiceDialogTests
         lDialog.SetObjectInfo("IO", "Customer", "0CUSTOMER")
         lDialog.UseList = lUseList
         Dim lFolders As Integer = -1
-        Dim lHeading As String = Nothing
+        Dim lHeading As String = Nothing, lSelected As String = Nothing
         Using lCloser As New DialogCloser(Sub(f)
                                               If f.GetType.Name <> "frmUseList" Then Return
                                               lHeading = Find(f, "lblHeading").Text
                                               Dim lTree As Object = Find(f, "ocxTree")
                                               lFolders = lTree.Nodes.Count
+                                              ' the row of Query two, then a folder, which keeps the row
+                                              lTree.GetNodeByKey("L2").Selected = True
+                                              lTree.GetNodeByKey("QU").Selected = True
+                                              lSelected = CObj(f).SelectedObjID
                                           End Sub)
             lDialog.Run()
         End Using
         Assert.Contains("Customer", lHeading)
         Assert.Equal(2, lFolders)
+        Assert.Equal("Q2", lSelected)
     End Sub
 
     <Fact>
