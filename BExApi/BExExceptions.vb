@@ -238,6 +238,7 @@ Public Class BExException
         MyBase.new()
         pRequest = iRequest
         pExcTerms = New BExExceptionTerms
+        pChaRests = New BExCharacteristicRestrictions
     End Sub
 
 

@@ -95,4 +95,21 @@ Public Class NavigationTests
         Return String.Join("|", lRows)
     End Function
 
+    <Fact>
+    Public Sub ExceptionOfAStoredQueryListsItsRestrictions()
+        Using New AnalysisServer
+            Dim lTables As New Hashtable From {
+                {IRZX0.QueryTableName.RszEltDir, New RZX0.RSZ_X_ELTDIRTable From {New RZX0.RSZ_X_ELTDIR With {.ELTUID = "!1", .DEFTP = "REP"}, New RZX0.RSZ_X_ELTDIR With {.ELTUID = "!2", .DEFTP = "SEL", .SUBDEFTP = "EXC", .TXTLG = "High"}}},
+                {IRZX0.QueryTableName.RszEltXRef, New RZX0.RSZ_X_ELTXREFTable From {New RZX0.RSZ_X_ELTXREF With {.SELTUID = "!1", .TELTUID = "!2", .LAYTP = "NIL"}}},
+                {IRZX0.QueryTableName.RszSelect, New RZX0.RSZ_X_SELECTTable From {New RZX0.RSZ_X_SELECT With {.ELTUID = "!2", .IOBJNM = "1EXCEPTION", .CONTYPE = "2", .ACTIVE = "X"}}},
+                {IRZX0.QueryTableName.RszRange, New RZX0.RSZ_X_RANGETable}, {IRZX0.QueryTableName.RszUidServer, New RZX0.RSZ_X_UID_SERVERTable},
+                {IRZX0.QueryTableName.RszCompDir, New RZX0.RSZ_X_COMPDIRTable From {New RZX0.RSZ_X_COMPDIR With {.COMPUID = "!1", .COMPID = "ZSALES_QEXC"}}},
+                {IRZX0.QueryTableName.RszCompIc, New RZX0.RSZ_X_COMPICTable From {New RZX0.RSZ_X_COMPIC With {.COMPUID = "!1", .INFOCUBE = "ZSALES_C1"}}}}
+            CommunicationFactory.RZX0.rszxComponentSetNew("!1", Nothing, Nothing, Nothing, "0000000000", lTables, Nothing, 0)
+            Dim lException As BExException = AnalysisServer.OpenQuery("ZSALES_QEXC").DataProviders("DP_1").Request.Exceptions.Cast(Of BExException)().Single()
+            Assert.Equal("High", lException.Text)
+            Assert.Equal(0, lException.Restrictions.Count)
+        End Using
+    End Sub
+
 End Class
