@@ -145,9 +145,9 @@ Namespace CACommonGuiServices
         End Sub
         Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
             OKCode = 0
-            ' Hides instead of closing, so the form is not disposed and the caller can still read
-            ' the selection.
-            Me.Hide()
+            ' Ends the modal loop by its dialog result: the form is hidden, not disposed, so the
+            ' caller can still read the selection.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
         End Sub
         Private Function ObjTypeToText(ByVal iType As String, ByVal iSingular As Boolean) As String
             ' Unknown type codes are shown as the raw code.

@@ -195,6 +195,25 @@ Public Class CAServiceDialogTests
     End Sub
 
     <Fact>
+    Public Sub WhereUsedListClosedLeavesTheWindowBelowUsable()
+        Dim lOwner As New Form
+        lOwner.Show()
+        Dim lDialog As New CACommonGuiServices.UseListDialog
+        lDialog.UseList = New RZX2.RSZW_USELISTTable
+        Dim lTimer As New Timer With {.Interval = 300}
+        AddHandler lTimer.Tick, Sub()
+                                    lTimer.Stop()
+                                    Dim lList As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form).First(Function(f) f.GetType.Name = "frmUseList")
+                                    CType(Find(lList, "cmdOK"), Button).PerformClick()
+                                End Sub
+        lTimer.Start()
+        lDialog.Run()
+        Dim lUsable As Boolean = lOwner.Enabled
+        lOwner.Close()
+        Assert.True(lUsable)
+    End Sub
+
+    <Fact>
     Public Sub DidYouKnowShowsAMessageOfTheClass()
         CommunicationFactory.LogOn(TestDestination())
         Try
