@@ -163,11 +163,11 @@ Partial Public Class BExExcelApplication : Inherits dramevel.bi.et.analyzer.api.
         ' unmatched code becomes Left.
         Select Case iStyle.HorizontalAlignment
             Case -4108
-                xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Right
+                xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Center
             Case -4131
                 xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Left
             Case -4152
-                xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Center
+                xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Right
             Case Else
                 xStyle.HorizontalAlignment = BExSemanticStyle.BExHorizontalAlignment.Left
         End Select

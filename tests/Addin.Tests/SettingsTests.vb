@@ -100,12 +100,14 @@ Public Class SettingsTests
                             lStyle = lStyles.Add("SAPBEXresData")
                         End Try
                         lStyle.Interior.Color = RGB(10, 20, 30)
+                        lStyle.HorizontalAlignment = -4108 ' xlCenter
                         ' What the workbook settings' Apply does with the theme chosen there.
                         GetType(BExExcelApplication).GetMethod("UpdateThemeFromCurrentStyles", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(BExExcelApplication.BExApplication(CStr(Host.App.ActiveWorkbook.Name)), {lTheme})
                         Return True
                     End Function)
         Dim lBack As dramevel.bi.et.common.BExSemanticStyle.BExColor = lTheme.Styles(dramevel.bi.et.common.BExTheme.BExStyle.ResData).BackColor
         Assert.Equal({10, 20, 30}, {CInt(lBack.Red), CInt(lBack.Green), CInt(lBack.Blue)})
+        Assert.Equal(dramevel.bi.et.common.BExSemanticStyle.BExHorizontalAlignment.Center, lTheme.Styles(dramevel.bi.et.common.BExTheme.BExStyle.ResData).HorizontalAlignment)
     End Sub
 
 End Class
