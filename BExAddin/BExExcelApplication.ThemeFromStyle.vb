@@ -87,6 +87,8 @@ Partial Public Class BExExcelApplication : Inherits dramevel.bi.et.analyzer.api.
         Catch ex As InvalidCastException
             ' cast to BExSemanticStyle failure
         End Try
+        ' A style whose name could not be read has no theme style to copy into.
+        If xStyle Is Nothing Then Exit Sub
 
         ' Each remaining border has its own Try, so one bad edge does not stop the others. A
         ' failure part way through leaves the channels already written and skips the rest.

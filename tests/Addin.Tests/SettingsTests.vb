@@ -110,4 +110,22 @@ Public Class SettingsTests
         Assert.Equal(dramevel.bi.et.common.BExSemanticStyle.BExHorizontalAlignment.Center, lTheme.Styles(dramevel.bi.et.common.BExTheme.BExStyle.ResData).HorizontalAlignment)
     End Sub
 
+    ''' <summary>A workbook style whose name cannot be read; its borders can.</summary>
+    Private Class StyleWithoutName
+        Public Color As Integer
+        Public ReadOnly Property Name() As String
+            Get
+                Throw New Runtime.InteropServices.COMException()
+            End Get
+        End Property
+        Public Function Borders(ByVal iIndex As Integer) As Object
+            Return Me
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub ThemeFromAStyleWhoseNameCannotBeReadIsLeftAlone()
+        GetType(BExExcelApplication).GetMethod("UpdateThemeFromStyle", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {New dramevel.bi.et.common.BExTheme("Unnamed"), New StyleWithoutName()})
+    End Sub
+
 End Class
