@@ -96,9 +96,8 @@ Imports System.Security
     ''' Secondly, all 3rd-labeled components are made available in the global assembly cache to avoid collisions under .Net by installing more than one BExAnalyzer.
     ''' </remarks>
     Public Overloads Sub Install()
-        ' The order matters because failures are handled differently. A COM registration failure
-        ' is only logged and the next steps still run. A counter failure propagates and skips the
-        ' GAC step.
+        ' A COM registration or counter failure is logged and propagates, and skips the steps
+        ' after it.
         RegisterComComponents()
         CreatePerformanceCounter()
 
@@ -127,10 +126,11 @@ Imports System.Security
             End If
 
         Catch ex As Exception
-            ' The exception is swallowed with a fixed message (event ID 1, category 0), so
-            ' installation continues without COM registration.
+            ' Event ID 1, category 0. The rethrow fails the installation.
             psLog.WriteEntry( _
-              "Registration of com components did not succeed", EventLogEntryType.Error, 1, 0S)
+              "Registration of com components did not succeed: " & ex.Message & " " & ex.StackTrace, _
+              EventLogEntryType.Error, 1, 0S)
+            Throw
         End Try
     End Sub
 

@@ -21,4 +21,12 @@ Public Class ConnectTests
         Assert.True(lStarted)
     End Sub
 
+    <Fact>
+    Public Sub RegisteringTheAddInReportsAFailedRegistration()
+        ' The COM registration is not implemented here; the installer's constructor opens its log.
+        Dim lType As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin.BExInstaller")
+        Activator.CreateInstance(lType)
+        Assert.Throws(Of Reflection.TargetInvocationException)(Sub() lType.GetMethod("RegisterComComponents", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing))
+    End Sub
+
 End Class
