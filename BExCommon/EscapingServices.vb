@@ -144,14 +144,14 @@ Public Class EscapingServices : Inherits Uri
     ''' Conversion of UNICODE string into UTF-16 as byte array Big endian
     ''' </summary>
     ''' -----------------------------------------------------------------------------
-    Public Shared Function string2ByteArrWideBE(ByVal iStr As String) As Byte
+    Public Shared Function string2ByteArrWideBE(ByVal iStr As String) As Byte()
         Dim i As Integer
         Dim c(2 * iStr.Length - 1) As Byte
         For i = 0 To iStr.Length - 1
             c(2 * i) = CByte(AscW(iStr.Chars(i)) \ 256)
             c(2 * i + 1) = CByte(AscW(iStr.Chars(i)) Mod 256)
         Next i
-
+        Return c
     End Function
     Public Shared Function file2Base64StringFN(ByVal iFn As String) As String
     End Function

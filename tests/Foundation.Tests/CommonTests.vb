@@ -145,6 +145,12 @@ Public Class CommonTests
     End Sub
 
     <Fact>
+    Public Sub TextBecomesBigEndianUtf16Bytes()
+        Dim lBytes As Object = EscapingServices.string2ByteArrWideBE("A" & ChrW(&H1E9E))
+        Assert.Equal(New Byte() {0, 65, &H1E, &H9E}, lBytes)
+    End Sub
+
+    <Fact>
     Public Sub GlobalStartsUnderMono()
         Assert.Equal(&HFF00FF, BExGlobal.SAPColor(BExGlobal.RBtColor.srvBackColor))
     End Sub
