@@ -184,12 +184,13 @@ Namespace VBColl
             tiIndex = IndexOf(tItem)
 
             If iIndexKey.GetType Is GetType(Int32) Then
-               mCollection.Remove(CType(iIndexKey, Int32))
+               ' A position has no key to give back, so the value is replaced in place and the
+               ' item keeps its key.
+               CType(mCollection, IList)(CInt(iIndexKey) - 1) = Value
             Else
                mCollection.Remove(CType(iIndexKey, String))
+               InsertAt(tiIndex, CStr(iIndexKey), Value)
             End If
-
-            InsertAt(tiIndex, CStr(iIndexKey), Value)
          End Set
 
       End Property

@@ -151,6 +151,17 @@ Public Class CommonTests
     End Sub
 
     <Fact>
+    Public Sub ValueSetByPositionKeepsItsKey()
+        Dim lColl As New VBColl.VBCollection
+        lColl.Add("a", "KA")
+        lColl.Add("b", "1")
+        lColl(0) = "A"
+        Assert.Equal("A", lColl("KA"))
+        Assert.Equal("b", lColl("1"))
+        Assert.Equal(0, lColl.IndexOfKey("KA"))
+    End Sub
+
+    <Fact>
     Public Sub GlobalStartsUnderMono()
         Assert.Equal(&HFF00FF, BExGlobal.SAPColor(BExGlobal.RBtColor.srvBackColor))
     End Sub
