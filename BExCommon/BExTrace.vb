@@ -678,10 +678,11 @@ Public Class BExTrace
     ''' <summary>
     ''' Application.MessageLoop is per thread. Text written before a message loop runs on this
     ''' thread is queued. The first write from a thread with a loop drains the queue in order, then
-    ''' writes its own text.
+    ''' writes its own text. In a run where no such write comes, the queue is written at exit.
     ''' </summary>
     Private Shared Sub InternalWriteTrace(ByVal iStr As String)
         If Application.MessageLoop Then
+            msMessageLoopSeen = True
             While mTRaceQueue.Count > 0
                 System.Diagnostics.Trace.Write(CType(mTRaceQueue.Dequeue, String))
             End While
@@ -692,6 +693,7 @@ Public Class BExTrace
     End Sub
     Private Shared Sub InternalWriteLineTrace(ByVal iStr As String)
         If Application.MessageLoop Then
+            msMessageLoopSeen = True
             While mTRaceQueue.Count > 0
                 System.Diagnostics.Trace.Write(CType(mTRaceQueue.Dequeue, String))
             End While
@@ -977,6 +979,25 @@ Public Class BExTrace
     ''' once; each single call is atomic.
     ''' </summary>
     Private Shared mTRaceQueue As Queue = System.Collections.Queue.Synchronized(New Queue)
+    ''' <summary>
+    ''' Set by the first write from a thread with a message loop; from then on such writes drain
+    ''' the queue.
+    ''' </summary>
+    Private Shared msMessageLoopSeen As Boolean = False
+    Shared Sub New()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, AddressOf WriteTraceQueueAtExit
+    End Sub
+    ''' <summary>
+    ''' In a run without a message loop (a batch or console process) nothing else drains the
+    ''' queue, so its text is written when the process ends.
+    ''' </summary>
+    Private Shared Sub WriteTraceQueueAtExit(ByVal sender As Object, ByVal e As EventArgs)
+        If msMessageLoopSeen OrElse mTRaceQueue.Count = 0 Then Exit Sub
+        While mTRaceQueue.Count > 0
+            System.Diagnostics.Trace.Write(CType(mTRaceQueue.Dequeue, String))
+        End While
+        System.Diagnostics.Trace.Flush()
+    End Sub
     Public Shared oDemoMode As Integer = 0
     Friend Shared gActiveComponent As String
     ''' <summary>

@@ -161,6 +161,29 @@ Public Class CommonTests
         Assert.Equal(0, lColl.IndexOfKey("KA"))
     End Sub
 
+    ''' <summary>The case runs itself in a runner process of its own, which has no message loop.</summary>
+    <Fact>
+    Public Sub TraceOfARunWithoutWindowReachesItsFile()
+        Dim lFile As String = Environment.GetEnvironmentVariable("TRACE_CASE_FILE")
+        If lFile IsNot Nothing Then
+            BExTrace.TrcApp.Level = TraceLevel.Info
+            Trace.Listeners.Add(New TextWriterTraceListener(lFile))
+            BExTrace.WriteLine("written without a window")
+            Return
+        End If
+        lFile = Path.Combine(NewFolder(), "case.trc")
+        Dim lRun As New ProcessStartInfo("mono", String.Format("""{0}"" ""{1}"" -noshadow -appdomains denied -method {2}.TraceOfARunWithoutWindowReachesItsFile", _
+            Environment.GetCommandLineArgs()(0), GetType(CommonTests).Assembly.Location, GetType(CommonTests).FullName))
+        lRun.UseShellExecute = False
+        lRun.RedirectStandardOutput = True
+        lRun.RedirectStandardError = True
+        lRun.EnvironmentVariables("TRACE_CASE_FILE") = lFile
+        Dim lProcess As Process = Process.Start(lRun)
+        lProcess.StandardOutput.ReadToEnd()
+        lProcess.WaitForExit()
+        Assert.True(File.Exists(lFile) AndAlso File.ReadAllText(lFile).Contains("written without a window"))
+    End Sub
+
     <Fact>
     Public Sub GlobalStartsUnderMono()
         Assert.Equal(&HFF00FF, BExGlobal.SAPColor(BExGlobal.RBtColor.srvBackColor))
