@@ -291,7 +291,7 @@ Partial Public Class BExItemCheckbox
             If Not lClassModule.CodeModule.Find(lCodeName & "_Click()", 1, 1, lClassModule.CodeModule.CountOfLines, 1000) Then
                 lClassModule.CodeModule.InsertLines(1, "public sub " & lCodeName & "_Click()")
                 lClassModule.CodeModule.InsertLines(2, "  set BEx1 = Application.Run(""BExAnalyzer.xla!GetBEx"")")
-                lClassModule.CodeModule.InsertLines(3, "  call BEx1.RaiseSubmitClick(Parent.Name)")
+                lClassModule.CodeModule.InsertLines(3, "  call BEx1.RaiseButtonClick(Parent.Name, """ & lCodeName & """)")
                 lClassModule.CodeModule.InsertLines(4, "End sub")
             End If
 
@@ -312,7 +312,7 @@ Partial Public Class BExItemCheckbox
             If Not lClassModule.CodeModule.Find(lCodeName & "_Click()", 1, 1, lClassModule.CodeModule.CountOfLines, 1000) Then
                 lClassModule.CodeModule.InsertLines(1, "public sub " & lCodeName & "_Click()")
                 lClassModule.CodeModule.InsertLines(2, "  set BEx1 = Application.Run(""BExAnalyzer.xla!GetBEx"")")
-                lClassModule.CodeModule.InsertLines(3, "  call BEx1.RaiseClearClick(Parent.Name)")
+                lClassModule.CodeModule.InsertLines(3, "  call BEx1.RaiseButtonClick(Parent.Name, """ & lCodeName & """)")
                 lClassModule.CodeModule.InsertLines(4, "End sub")
             End If
 
@@ -433,7 +433,8 @@ Partial Public Class BExItemCheckbox
     ''' Forgets the checked values and removes every filter on the item's dimension, then
     ''' re-executes and re-renders the query. Does nothing when not connected.
     ''' </summary>
-    Private Sub OnClearButtonClick() Handles oBExApplication.ClearClick
+    Private Sub OnClearButtonClick(ByVal iButtonName As String) Handles oBExApplication.ButtonClick
+        If iButtonName <> Name & "_Clear" Then Exit Sub
         Trace.WriteLine("OnClearButtonClick BExItemCheckBox")
         If CommunicationFactory.Connected = False Then
         End If
@@ -468,7 +469,8 @@ Partial Public Class BExItemCheckbox
     ''' Sends pCheckedBoxes as the new filter values for the dimension, then re-executes and
     ''' re-renders the query. Does nothing when not connected.
     ''' </summary>
-    Private Sub OnSubmitButtonClick() Handles oBExApplication.SubmitClick
+    Private Sub OnSubmitButtonClick(ByVal iButtonName As String) Handles oBExApplication.ButtonClick
+        If iButtonName <> Name & "_Submit" Then Exit Sub
         Dim lcheckedvalues As IList = New ArrayList
         Trace.WriteLine("OnSubmitButtonClick BExItemCheckBox")
         If CommunicationFactory.Connected = False Then

@@ -274,6 +274,23 @@ Public Class DesignItemTests
     End Sub
 
     <Fact>
+    Public Sub CheckboxGroupSubmitAndClearTouchOnlyTheCharacteristicOfTheirItem()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lYear As Object = InsertOn("BExItemCheckBox", 10, "Calendar Year")
+        Dim lCountry As Object = InsertOn("BExItemCheckBox", 6, "Country")
+        Dim lControl As Func(Of Object, String, Object) = Function(i, n) Host.OnHost(Function() Host.App.ActiveSheet.OLEObjects(i.Name & n))
+        ' The item on Calendar Year hears each click first. 2025 ticked there but not submitted, the submit of France
+        ' filters Country alone (France in all years), and the clear of the item on Country removes that filter.
+        UseControl(lControl(lYear, "_2025"), "Value", True)
+        UseControl(lControl(lCountry, "_FR"), "Value", True)
+        UseControl(lControl(lCountry, "_Submit"), "Value", True)
+        Assert.Equal("Country,France,Overall Result", Column("A", 1, 3))
+        Assert.Equal("Revenue,135.25", Column("B", 1, 2))
+        UseControl(lControl(lCountry, "_Clear"), "Value", True)
+        Assert.Equal("Country,Germany,France,Italy,United States,Overall Result", Column("A", 1, 6))
+    End Sub
+
+    <Fact>
     Public Sub RadioButtonFiltersOnlyTheCharacteristicOfItsItem()
         ' The item on Calendar Year comes first; a click on France of the item on Country filters Country alone.
         Host.OpenQuery("ZSALES_Q001")
