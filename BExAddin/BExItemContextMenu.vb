@@ -364,11 +364,8 @@ Partial Public Class BExItemContextMenu
     End Sub
 
     Protected Sub AddMenuItemExplain(ByVal iCoordinate As Point)
-        Dim x As System.Drawing.Point = New Drawing.Point(Item.DataProvider.Result.Grid.CellColumn(iCoordinate.X, iCoordinate.Y), Item.DataProvider.Result.Grid.CellRow(iCoordinate.X, iCoordinate.Y))
-
-        x = iCoordinate
-
         If (Item.DataProvider IsNot Nothing) Then
+            Dim x As System.Drawing.Point = New Drawing.Point(Item.DataProvider.Result.Grid.CellColumn(iCoordinate.X, iCoordinate.Y), Item.DataProvider.Result.Grid.CellRow(iCoordinate.X, iCoordinate.Y))
             Dim lExecuter As BExThreads.BExExecuter
             lExecuter = New ExplainKeyfigure(Item.DataProvider, x)
             AddMenuItem(New BExMenuItem(lExecuter, BExMenuItem.BExVisibility.Always, BExAddInTexts.Explain, 0, True), False)

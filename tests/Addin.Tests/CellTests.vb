@@ -55,17 +55,33 @@ Public Class CellTests
     ''' </summary>
     Friend Shared Sub ChooseInContextMenu(ByVal iAddress As String, ByVal iText As String, Optional ByVal iCaption As String = Nothing)
         Host.OnHost(Function()
-                        Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                        Dim lCommand As Object = MenuCommand(iAddress, iText, iCaption)
                         Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
-                        Dim lAddin As Assembly = lGrid.GetType().Assembly
-                        Dim lMenu As Object = Activator.CreateInstance(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemGridContextMenu"), lFlags, Nothing, {lGrid}, Nothing)
-                        lMenu.GetType().GetMethod("BuildMenu", lFlags).Invoke(lMenu, {Host.App.ActiveSheet.Range(iAddress).Areas})
-                        Dim lEntries As ArrayList = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu").GetField("pMenuDefList", lFlags).GetValue(lMenu)
-                        Dim lCommand As Object = (From e As Object In lEntries.Cast(Of Object)().SkipWhile(Function(c) iCaption IsNot Nothing AndAlso c.Text <> iCaption) Where e.Text = iText Select e.Command).First()
-                        Dim lThreads As Type = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
+                        Dim lThreads As Type = lGrid.GetType().Assembly.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
                         If Not lCommand.UserInteractionThread Then lCommand = Activator.CreateInstance(lThreads.GetNestedType("ProcessExecuteAndRenderExecuter"), {lGrid.Application, lCommand})
                         Return lThreads.GetMethod("Execute", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, {lCommand})
                     End Function)
+    End Sub
+
+    ''' <summary>On the host's thread: builds the grid's context menu for the cell as the right-click does; returns the command of the entry with the text (after the caption, if given).</summary>
+    Private Shared Function MenuCommand(ByVal iAddress As String, ByVal iText As String, Optional ByVal iCaption As String = Nothing) As Object
+        Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
+        Dim lAddin As Assembly = lGrid.GetType().Assembly
+        Dim lMenu As Object = Activator.CreateInstance(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemGridContextMenu"), lFlags, Nothing, {lGrid}, Nothing)
+        lMenu.GetType().GetMethod("BuildMenu", lFlags).Invoke(lMenu, {Host.App.ActiveSheet.Range(iAddress).Areas})
+        Dim lEntries As ArrayList = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu").GetField("pMenuDefList", lFlags).GetValue(lMenu)
+        Return (From e As Object In lEntries.Cast(Of Object)().SkipWhile(Function(c) iCaption IsNot Nothing AndAlso c.Text <> iCaption) Where e.Text = iText Select e.Command).First()
+    End Function
+
+    <Fact>
+    Public Sub ExplainOfADataCellNamesItsCellOfTheResultSet()
+        Host.OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A2", "Drill Calendar Year across")
+        Host.WaitForBackend()
+        ' C2, Germany's revenue of 2025, is the third column of the grid but column 1, row 1 of the result set.
+        Dim lCommand As Object = Host.OnHost(Function() MenuCommand("C2", "Explain"))
+        Assert.Equal(New Point(1, 1), lCommand.GetType().GetField("pCoordinate", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(lCommand))
     End Sub
 
     <Fact>
