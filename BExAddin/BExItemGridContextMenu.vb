@@ -156,6 +156,9 @@ Imports dramevel.bi.et.selector.BExSelectorDialog
       Dim lCoordinate As Point = Item.GetItemCoordinates(iAreas.item(1).Column, iAreas.item(1).Row)
       Dim lDimension As BExDimension = Item.DataProvider.Request.Dimensions.Item(Item.DataProvider.Result.Grid.CellIObjnm(lCoordinate))
 
+      ' Without a matching dimension, structure member cells get only the common entries.
+      If lDimension Is Nothing Then Exit Sub
+
       AddMenuItemAddLocalFormula(lDimension)
 
       ' The member is looked up by the cell value, and only local formula members can be
