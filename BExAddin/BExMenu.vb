@@ -393,8 +393,8 @@ Partial Friend NotInheritable Class BExMenu
         ' first access.
         For lCount As Integer = 1 To psSubMenu.Controls.Count
             Dim lKey As String = psSubMenu.Controls.Item(lCount).Tag
-            ' Tags identify entries here, not captions. The "save workbook" entry carries this tag
-            ' in CreateSubMenu.
+            ' Tags identify entries here, not captions. The "save workbook as" entry carries this
+            ' tag in CreateSubMenu.
             If lKey = cSaveNewWorkbook Then
                 psSubMenu.Controls.Item(lCount).Enabled = iEnable
                 If BExCommunication.CommunicationFactory.Connected Then
@@ -1608,8 +1608,8 @@ Partial Friend NotInheritable Class BExMenu
         psSubMenu.Caption = lText.Insert(0, "&")
         SetSubMenuEntry(psSubMenu, BExAddInTexts.OpenQuery, BExImage.OpenQuery, cOpenQueryHandler, cOpenQueryHandler, False)
         SetSubMenuEntry(psSubMenu, BExAddInTexts.OpenWorkbook, BExImage.FileOpen, cOpenWorkbookHandler, cOpenWorkbookHandler, False)
-        SetSubMenuEntry(psSubMenu, BExAddInTexts.SaveWorkbook, BExImage.FileSave, cSaveNewWorkbook, cSaveNewWorkbook, False)
-        SetSubMenuEntry(psSubMenu, BExAddInTexts.SaveWorkbookAs, BExImage.FileSaveAs, cSaveExistingWorkbook, cSaveExistingWorkbook, False)
+        SetSubMenuEntry(psSubMenu, BExAddInTexts.SaveWorkbook, BExImage.FileSave, cSaveExistingWorkbook, cSaveExistingWorkbook, False)
+        SetSubMenuEntry(psSubMenu, BExAddInTexts.SaveWorkbookAs, BExImage.FileSaveAs, cSaveNewWorkbook, cSaveNewWorkbook, False)
         ' Entries with an empty macro have no OnAction. They are told apart only by their tag,
         ' which AdjustToolbarsSubMenu relies on.
         SetSubMenuEntry(psSubMenu, BExAddInTexts.Refresh, BExImage.ImportRefresh, "", cButtonRefreshQuery, True)

@@ -59,4 +59,22 @@ Public Class WorkbookTests
         Assert.Equal("changed", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Cells(40, 1).Value)))
     End Sub
 
+    <Fact>
+    Public Sub SaveWorkbookAsOfTheMainMenuAsksForANewWorkbookAlsoForOneFromTheServer()
+        Host.OpenQuery("ZSALES_Q001")
+        SaveNewAndClose("Menu Sales Book")
+        OpenFromFavourites("Menu Sales Book")
+        Dim lSaved As Func(Of Boolean) = ViewTests.DriveDialog("OSDialogForm", ViewTests.View("FA"), ViewTests.TypeText("edtDescription", "Menu Sales Copy"), ViewTests.Click("btnOK"))
+        ' The entry of the add-in's menu in the host's menu bar runs its macro.
+        Host.OnHost(Function()
+                        For Each lMenu As Object In Host.App.CommandBars(1).Controls
+                            For Each lEntry As Object In If(TypeName(lMenu) = "CommandBarPopup", lMenu.Controls, New Object() {})
+                                If lEntry.Caption = "&Save Workbook As..." Then Return Host.App.Run(lEntry.OnAction)
+                            Next
+                        Next
+                        Return Nothing
+                    End Function)
+        Assert.True(lSaved())
+    End Sub
+
 End Class
