@@ -56,9 +56,9 @@ Friend Class QDfEditBase
  Dim mDeferCommand As Integer
 
  Public Sub BeginInitCommand() Implements IQDPropPageContainer.BeginInitCommand
+  ' Only the outermost Begin discards the changes collected so far.
+  If mDeferCommand = 0 Then mProperties.Clear()
   mDeferCommand = mDeferCommand + 1
-  ' Every Begin, nested or not, discards the changes collected so far.
-  mProperties.Clear()
  End Sub
 
  Public Sub EndInitCommand() Implements IQDPropPageContainer.EndInitCommand

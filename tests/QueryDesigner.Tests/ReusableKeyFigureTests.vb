@@ -37,6 +37,32 @@ Public Class ReusableKeyFigureTests
         Assert.Equal("DE", Assert.Single(lLine.Ranges.Cast(Of QDbRange)()).Low.Name)
     End Sub
 
+    <Fact>
+    Public Sub SettingsPickedInOneGroupOfChangesInTheEditorAreAllKept()
+        Dim lCkf As QDbElement = NewKeyFigure("NewCalculated", "ZQD_GROUPCKF", Group(True), Pick("oAggregationException", "MAX"), Pick("oDecimalPlaces", "2"), Group(False))
+        Assert.Equal("MAX", lCkf.AggregationException.Value)
+        Assert.Equal("2", lCkf.DecimalPlaces.Value)
+    End Sub
+
+    ''' <summary>Step: begins (or ends) a group of changes on the open editor; each pick inside it is a group of its own.</summary>
+    Private Shared Function Group(ByVal iBegin As Boolean) As Func(Of Boolean)
+        Return Function()
+                   If iBegin Then CType(Designer.TopForm(), IQDPropPageContainer).BeginInitCommand() Else CType(Designer.TopForm(), IQDPropPageContainer).EndInitCommand()
+                   Return True
+               End Function
+    End Function
+
+    ''' <summary>Step: picks the entry with this key in the drop-down of the editor's field, once it is enabled.</summary>
+    Private Shared Function Pick(ByVal iField As String, ByVal iKey As String) As Func(Of Boolean)
+        Return Function()
+                   Dim lBox As ComboBox = Designer.Find(iField).Controls.Find("oDropDown", True).OfType(Of ComboBox)().Single()
+                   Dim lItem As Object = lBox.Items.OfType(Of IQDNamedObject)().FirstOrDefault(Function(i) i.Key = iKey)
+                   If lItem Is Nothing OrElse Not lBox.Enabled Then Return False
+                   lBox.SelectedItem = lItem
+                   Return True
+               End Function
+    End Function
+
     ''' <summary>
     ''' New query on ZSALES_C1, the command on a key figure of the InfoProvider view, the new key figure's editor driven by
     ''' the steps, saved from the editor as iName, OK; asserts the server holds iName on ZSALES_C1. Returns the key figure.
