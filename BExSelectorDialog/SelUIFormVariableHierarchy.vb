@@ -201,6 +201,7 @@ Friend Partial Class SelUIFormVariableHierarchy
                             OnHierDateChecked()
                         Else
                             Me.rdbHierDate.Checked = True
+                            Me.vhpHierDate.Value = SELConvert.ToDate(qFullSelVal.HierDateTo)
                             OnHierDefaultKeyDateChecked()
                         End If
                         OnHierDateVarChecked()

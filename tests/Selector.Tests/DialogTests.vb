@@ -159,6 +159,28 @@ Public Class DialogTests
     End Sub
 
     <Fact>
+    Public Sub HierarchySelectorKeepsTheStoredKeyDateOnOk()
+        Using New SelectorServer
+            Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.QueryDefinition, "0COUNTRY")
+            lContext.ValueSource.LoadInfoObject("0COUNTRY", lContext.SelectionObject)
+            lContext.ValueSource.LoadHierarchies("0COUNTRY", lContext.SelectionObject.Hierarchies)
+            Dim lResult As New SelSelectedValues("test")
+            lResult.Add(New SelSelectedValue With {.HierNameFlag = SELTLowHighFlag.Value, .HierName = "REGIONS", .HierDateToFlag = SELTLowHighFlag.Value, .HierDateTo = "20200131"})
+            Dim lSelector As New SelUIHierarchySelector
+            lSelector.SelectorContext = lContext
+            lSelector.Selections = lResult
+            ' a time-dependent hierarchy (the stand-in's metadata marks none): the dialog takes it again, showing its key date
+            lContext.SelectionObject.GetType().GetProperty("IsTimeDependent", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(lContext.SelectionObject, True, Nothing)
+            Dim lDialog As Object = Member(lSelector, "pSelHierDialog")
+            lDialog.SelectorContext = Nothing
+            lDialog.SelectorContext = lContext
+            WhenShown(Sub(f) Button(f, "btnOK").PerformClick())
+            Assert.True(lSelector.ShowSelector())
+            Assert.Equal("20200131", lResult(0).HierDateTo)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DropDownSelectorRefusesAnUnknownValue()
         Using New SelectorServer
             Dim lContext As SelContext = SELContextFactory.GetDefaultContext(SELTCaller.AnalyzerFilter, "0COUNTRY")
