@@ -124,7 +124,7 @@ Public Class ConditionTests
     End Sub
 
     ''' <summary>Step: picks the entry with this key or text in the drop-down of the editor's field.</summary>
-    Private Shared Function Pick(ByVal iField As String, ByVal iKey As String) As Func(Of Boolean)
+    Friend Shared Function Pick(ByVal iField As String, ByVal iKey As String) As Func(Of Boolean)
         Return Function()
                    Dim lBox As ComboBox = Designer.Find(iField).Controls.Find("oDropDown", True).OfType(Of ComboBox)().Single()
                    Dim lItem As Object = lBox.Items.OfType(Of IQDNamedObject)().FirstOrDefault(Function(i) i.Key = iKey OrElse i.ToString() = iKey)

@@ -39,7 +39,7 @@ Public Class ReusableKeyFigureTests
 
     <Fact>
     Public Sub SettingsPickedInOneGroupOfChangesInTheEditorAreAllKept()
-        Dim lCkf As QDbElement = NewKeyFigure("NewCalculated", "ZQD_GROUPCKF", Group(True), Pick("oAggregationException", "MAX"), Pick("oDecimalPlaces", "2"), Group(False))
+        Dim lCkf As QDbElement = NewKeyFigure("NewCalculated", "ZQD_GROUPCKF", Group(True), ConditionTests.Pick("oAggregationException", "MAX"), ConditionTests.Pick("oDecimalPlaces", "2"), Group(False))
         Assert.Equal("MAX", lCkf.AggregationException.Value)
         Assert.Equal("2", lCkf.DecimalPlaces.Value)
     End Sub
@@ -48,17 +48,6 @@ Public Class ReusableKeyFigureTests
     Private Shared Function Group(ByVal iBegin As Boolean) As Func(Of Boolean)
         Return Function()
                    If iBegin Then CType(Designer.TopForm(), IQDPropPageContainer).BeginInitCommand() Else CType(Designer.TopForm(), IQDPropPageContainer).EndInitCommand()
-                   Return True
-               End Function
-    End Function
-
-    ''' <summary>Step: picks the entry with this key in the drop-down of the editor's field, once it is enabled.</summary>
-    Private Shared Function Pick(ByVal iField As String, ByVal iKey As String) As Func(Of Boolean)
-        Return Function()
-                   Dim lBox As ComboBox = Designer.Find(iField).Controls.Find("oDropDown", True).OfType(Of ComboBox)().Single()
-                   Dim lItem As Object = lBox.Items.OfType(Of IQDNamedObject)().FirstOrDefault(Function(i) i.Key = iKey)
-                   If lItem Is Nothing OrElse Not lBox.Enabled Then Return False
-                   lBox.SelectedItem = lItem
                    Return True
                End Function
     End Function
