@@ -370,7 +370,7 @@ Public Class BExHWindCharacteristicProperties
         For i = 0 To pDisplayedAttributes.Rows.Count - 1
 
             If Me.lbxDisplayedAttributes.SelectedIndex = i Then
-                lProperty = pDimension.Attributes(Me.lbxDisplayedAttributes.SelectedValue.ToString)
+                lProperty = pDimension.Attributes.Item(Me.lbxDisplayedAttributes.SelectedValue.ToString)
                 ' Presentation and TextType are taken from the attribute in pDimension, as in
                 ' MoveRight.
                 Me.pAttributePool.Rows.Add(New Object() {lProperty.Text, lProperty.AttributeName, lProperty.Presentation, lProperty.TextType})
@@ -404,7 +404,7 @@ Public Class BExHWindCharacteristicProperties
 
         For i = 0 To pAttributePool.Rows.Count - 1
             If Me.lbxAttributePool.SelectedIndex = i Then
-                lProperty = pDimension.Attributes(Me.lbxAttributePool.SelectedValue.ToString)
+                lProperty = pDimension.Attributes.Item(Me.lbxAttributePool.SelectedValue.ToString)
                 Me.pDisplayedAttributes.Rows.Add(New Object() {lProperty.Text, lProperty.AttributeName, lProperty.Presentation, lProperty.TextType})
                 For Each row In pAttributePool.Rows
                     If CType(row("Name"), String) = lProperty.AttributeName Then
@@ -445,7 +445,7 @@ Public Class BExHWindCharacteristicProperties
             Return
         End If
 
-        lBExAttribute = pDimension.Attributes(Me.lbxDisplayedAttributes.SelectedValue.ToString)
+        lBExAttribute = pDimension.Attributes.Item(Me.lbxDisplayedAttributes.SelectedValue.ToString)
 
         i = 0
         For Each dr In pDisplayedAttributes.Rows
@@ -502,9 +502,9 @@ Public Class BExHWindCharacteristicProperties
         End If
 
 
-        lBExAttribute = pDimension.Attributes(Me.lbxDisplayedAttributes.SelectedValue.ToString)
+        lBExAttribute = pDimension.Attributes.Item(Me.lbxDisplayedAttributes.SelectedValue.ToString)
         If lBExAttribute Is Nothing Then
-            lBExAttribute = pDimension.Attributes(Me.lbxDisplayedAttributes.SelectedValue.ToString)
+            lBExAttribute = pDimension.Attributes.Item(Me.lbxDisplayedAttributes.SelectedValue.ToString)
         End If
 
         i = 0
@@ -1136,7 +1136,7 @@ Public Class BExHWindCharacteristicProperties
             If Not pDisplayedAttributes Is Nothing Then
                 If pDisplayedAttributes.Rows.Count > 0 Then
                     For Each dr In pDisplayedAttributes.Rows
-                        lAttribute = pDimension.Attributes(dr("Name").ToString)
+                        lAttribute = pDimension.Attributes.Item(dr("Name").ToString)
                         dr("Text") = lAttribute.Text & " [" & lAttribute.AttributeName & "]"
                     Next dr
                 End If
@@ -1145,7 +1145,7 @@ Public Class BExHWindCharacteristicProperties
             If Not pAttributePool Is Nothing Then
                 If pAttributePool.Rows.Count > 0 Then
                     For Each dr In pAttributePool.Rows
-                        lAttribute = pDimension.Attributes(dr("Name").ToString)
+                        lAttribute = pDimension.Attributes.Item(dr("Name").ToString)
                         dr("Text") = lAttribute.Text & " [" & lAttribute.AttributeName & "]"
                     Next dr
                 End If
@@ -1158,7 +1158,7 @@ Public Class BExHWindCharacteristicProperties
             If Not pDisplayedAttributes Is Nothing Then
                 If pDisplayedAttributes.Rows.Count > 0 Then
                     For Each dr In pDisplayedAttributes.Rows
-                        lAttribute = pDimension.Attributes(dr("Name").ToString)
+                        lAttribute = pDimension.Attributes.Item(dr("Name").ToString)
                         dr("Text") = lAttribute.Text
                     Next dr
                 End If
@@ -1168,7 +1168,7 @@ Public Class BExHWindCharacteristicProperties
             If Not pAttributePool Is Nothing Then
                 If pAttributePool.Rows.Count > 0 Then
                     For Each dr In pAttributePool.Rows
-                        lAttribute = pDimension.Attributes(dr("Name").ToString)
+                        lAttribute = pDimension.Attributes.Item(dr("Name").ToString)
                         dr("Text") = lAttribute.Text
                     Next dr
                 End If
@@ -1262,7 +1262,7 @@ Public Class BExHWindCharacteristicProperties
             ' Pool rows are hidden first and displayed rows are made visible afterwards, so
             ' together the two lists decide the visibility of every listed attribute.
             For Each tDr In pAttributePool.Rows
-                lBExAttribute = pDimension.Attributes(CType(tDr("Name"), String))
+                lBExAttribute = pDimension.Attributes.Item(CType(tDr("Name"), String))
                 If lBExAttribute.Visible Then
                     lBExAttribute.SetVisibility(False)
                 End If
@@ -1273,7 +1273,7 @@ Public Class BExHWindCharacteristicProperties
                 ' reaches pDimension only through SetPresentation, because when presentation and
                 ' text type are unchanged only visibility is set.
                 attributeCount += 1
-                lBExAttribute = pDimension.Attributes(CType(tDr("Name"), String))
+                lBExAttribute = pDimension.Attributes.Item(CType(tDr("Name"), String))
 
                 tPresentation = CType(tDr("Presentation"), BExAttribute.BExPresentation)
                 tTextType = CType(tDr("TextType"), BExDimension.BExDimensionTextType)

@@ -67,4 +67,50 @@ Public Class GridDialogTests
         Assert.True(Host.WaitUntil(Function() QueryTests.SheetHolds(415.75) AndAlso Not QueryTests.SheetHolds("Germany")))
     End Sub
 
+    ''' <summary>Country's properties, opened by a double-click in the rows of the query properties and driven by the steps, with a
+    ''' server that gives Country two displayed attributes; returns the attribute commands sent, each ATTRINM/POSITION/ACTIVE.</summary>
+    Private Shared Function AttributeCommands(ByVal ParamArray iSteps() As Func(Of Form, Boolean)) As List(Of String)
+        Dim lSent As New List(Of String)
+        Dim lServer As Action(Of DataWarehouseServer.Session, DataWarehouseServer.RfcCall) = DataWarehouseServer.Functions.Find("RSR_NET_INTERFACE")
+        DataWarehouseServer.Functions.Register("RSR_NET_INTERFACE",
+            Sub(s, c)
+                If Not c.Text("I_INPUT").Contains(">SET_ATTRIBUTE<") Then
+                    lServer(s, c)
+                    c.Set("E_OUTPUT", c.Text("E_OUTPUT").Replace("<ATR />", "<ATR>" & String.Concat({0, 1}.Select(Function(i) "<RRX_ATR><IOBJNM>0COUNTRY</IOBJNM><ATTRINM>0REGION" & i & "</ATTRINM><POSIT>" & (i + 1) & "</POSIT></RRX_ATR>")) & "</ATR>"))
+                    Return
+                End If
+                Dim lValues As Dictionary(Of String, String) = Xml.Linq.XDocument.Parse(c.Text("I_INPUT")).Root.Elements().ToDictionary(Function(e) e.Element("Name").Value, Function(e) e.Element("Value").Value)
+                lSent.Add(String.Join("/", {"ATTRINM", "POSITION", "ACTIVE"}.Select(Function(n) If(lValues.ContainsKey(n), lValues(n), ""))))
+                c.Set("E_OUTPUT", "") : c.Set("E_SUBRC", 0)
+            End Sub)
+        Try
+            Host.OpenQuery("ZSALES_Q001")
+            Dim lCountry As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindCharacteristicProperties", iSteps)
+            Dim lQuery As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
+                Function(f)
+                    Dim lRows As Control = Host.Find(f, "lbxRows")
+                    f.BeginInvoke(New MethodInvoker(Sub() GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lRows, {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})))
+                    Return True
+                End Function, Function(f) Not System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Any(Function(x) x.Name = "BExHWindCharacteristicProperties"), ViewTests.Click("btnCancel"))
+            Host.DoubleClick("B2")
+            Assert.True(lQuery() AndAlso lCountry())
+            Host.WaitForBackend()
+        Finally
+            DataWarehouseServer.Functions.Register("RSR_NET_INTERFACE", lServer)
+        End Try
+        Return lSent
+    End Function
+
+    <Fact>
+    Public Sub DisplayedAttributeTakenToTheAvailableOnesIsHidden()
+        Dim lTaken As String = Nothing
+        Dim lSent As List(Of String) = AttributeCommands(
+            Function(f)
+                CType(Host.Find(f, "tctrlProperties"), TabControl).SelectedTab = CType(Host.Find(f, "tbpAttributes"), TabPage)
+                lTaken = CStr(CType(Host.Find(f, "lbxDisplayedAttributes"), ListBox).SelectedValue)
+                Return True
+            End Function, ViewTests.Click("btnMoveLeft"), ViewTests.Click("btnOk"))
+        Assert.Equal({lTaken & "//"}, lSent)
+    End Sub
+
 End Class
