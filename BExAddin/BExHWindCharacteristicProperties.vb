@@ -20,6 +20,11 @@ Public Class BExHWindCharacteristicProperties
     ''' Row order here is the display order that SubmitAttributes writes back.
     ''' </summary>
     Private pDisplayedAttributes As DataTable
+    ''' <summary>
+    ''' Set when a move button changes the order of pDisplayedAttributes, so SubmitAttributes sends
+    ''' each displayed attribute with its place.
+    ''' </summary>
+    Private pAttributesMoved As Boolean
     Private pNodeTypes As DataTable
     ''' <summary>
     ''' Toggled by SetTechnicalNames. When set, labels read "Text [Name]".
@@ -98,6 +103,7 @@ Public Class BExHWindCharacteristicProperties
         Me.pDisplayedAttributes.Rows.Remove(changedRow)
 
         Me.pDisplayedAttributes.Rows.InsertAt(changedRow, newIndex - 1)
+        pAttributesMoved = True
     End Sub
 
     ''' <summary>
@@ -124,6 +130,7 @@ Public Class BExHWindCharacteristicProperties
         Me.pDisplayedAttributes.Rows.Remove(changedRow)
 
         Me.pDisplayedAttributes.Rows.InsertAt(changedRow, newIndex + 1)
+        pAttributesMoved = True
     End Sub
 
     Private Sub btnMoveLeft_Click(ByVal iSender As System.Object, _
@@ -473,6 +480,7 @@ Public Class BExHWindCharacteristicProperties
 
             ' The selection follows the row, so repeated clicks keep moving the same attribute.
             Me.pDisplayedAttributes.Rows.InsertAt(dr, i + 1)
+            pAttributesMoved = True
             Me.pDisplayedAttributes.AcceptChanges()
             Me.lbxDisplayedAttributes.SelectedIndex = i + 1
         End If
@@ -532,6 +540,7 @@ Public Class BExHWindCharacteristicProperties
 
             ' The selection follows the row, so repeated clicks keep moving the same attribute.
             Me.pDisplayedAttributes.Rows.InsertAt(dr, i - 1)
+            pAttributesMoved = True
             Me.pDisplayedAttributes.AcceptChanges()
             Me.lbxDisplayedAttributes.SelectedIndex = i - 1
         End If
@@ -1270,8 +1279,8 @@ Public Class BExHWindCharacteristicProperties
             Next
             For Each tDr In pDisplayedAttributes.Rows
                 ' 1-based display position. For example, the third displayed row passes 3. It
-                ' reaches pDimension only through SetPresentation, because when presentation and
-                ' text type are unchanged only visibility is set.
+                ' reaches pDimension through SetPresentation, sent when presentation or text type
+                ' changed or the rows were moved; otherwise only visibility is set.
                 attributeCount += 1
                 lBExAttribute = pDimension.Attributes.Item(CType(tDr("Name"), String))
 
@@ -1279,7 +1288,7 @@ Public Class BExHWindCharacteristicProperties
                 tTextType = CType(tDr("TextType"), BExDimension.BExDimensionTextType)
 
                 If (lBExAttribute.Presentation <> tPresentation) Or _
-                   (lBExAttribute.TextType <> tTextType) Then
+                   (lBExAttribute.TextType <> tTextType) Or pAttributesMoved Then
 
                     lBExAttribute.SetPresentation(tPresentation, tTextType, attributeCount)
                 ElseIf Not lBExAttribute.Visible Then

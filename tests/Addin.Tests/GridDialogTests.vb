@@ -113,4 +113,18 @@ Public Class GridDialogTests
         Assert.Equal({lTaken & "//"}, lSent)
     End Sub
 
+    <Fact>
+    Public Sub DisplayedAttributeMovedUpIsSentAtItsNewPlace()
+        Dim lMoved As String = Nothing
+        Dim lSent As List(Of String) = AttributeCommands(
+            Function(f)
+                CType(Host.Find(f, "tctrlProperties"), TabControl).SelectedTab = CType(Host.Find(f, "tbpAttributes"), TabPage)
+                Dim lDisplayed As ListBox = CType(Host.Find(f, "lbxDisplayedAttributes"), ListBox)
+                lDisplayed.SelectedIndex = 1
+                lMoved = CStr(lDisplayed.SelectedValue)
+                Return True
+            End Function, ViewTests.Click("btnMoveUp"), ViewTests.Click("btnOk"))
+        Assert.Equal(lMoved & "/1/X", lSent.FirstOrDefault())
+    End Sub
+
 End Class
