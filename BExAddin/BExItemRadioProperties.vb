@@ -489,9 +489,6 @@ Imports dramevel.bi.et.analyzer.api
         'This call is required by the Windows Form Designer.
         InitializeComponent()
 
-        'Add any initialization after the InitializeComponent() call
-        Init()
-
     End Sub
 
 #End Region

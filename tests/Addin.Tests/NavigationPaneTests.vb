@@ -38,4 +38,12 @@ Public Class NavigationPaneTests
         Assert.Equal("Country", Host.OnHost(Function() CStr(Host.App.ActiveSheet.Range("E4").Value)))
     End Sub
 
+    <Fact>
+    Public Sub RadioButtonGroupAndTextPropertiesBuildWithoutAnItem()
+        For Each lName As String In {"BExItemRadioProperties"}
+            Dim lType As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin." & lName)
+            CType(lType.GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, Type.EmptyTypes, Nothing).Invoke(Nothing), Form).Dispose()
+        Next
+    End Sub
+
 End Class
