@@ -61,7 +61,6 @@ Public Class BExItemTextElementProperties
     Friend Sub New()
         MyBase.New()
         InitializeComponent()
-        Init()
     End Sub
 
     Private Sub ClickOkay(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOkay.Click

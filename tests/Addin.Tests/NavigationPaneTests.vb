@@ -40,7 +40,7 @@ Public Class NavigationPaneTests
 
     <Fact>
     Public Sub RadioButtonGroupAndTextPropertiesBuildWithoutAnItem()
-        For Each lName As String In {"BExItemRadioProperties"}
+        For Each lName As String In {"BExItemRadioProperties", "BExItemTextElementProperties"}
             Dim lType As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin." & lName)
             CType(lType.GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, Type.EmptyTypes, Nothing).Invoke(Nothing), Form).Dispose()
         Next
