@@ -58,7 +58,6 @@ Partial Public Class BExItemFilterProperties
 
         'Fügen Sie die Initialisierung nach dem Aufruf von InitializeComponent() hinzu
 
-        Init()
     End Sub
 
 

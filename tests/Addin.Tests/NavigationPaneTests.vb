@@ -39,8 +39,8 @@ Public Class NavigationPaneTests
     End Sub
 
     <Fact>
-    Public Sub RadioButtonGroupAndTextPropertiesBuildWithoutAnItem()
-        For Each lName As String In {"BExItemRadioProperties", "BExItemTextElementProperties"}
+    Public Sub RadioButtonGroupTextAndFilterListPropertiesBuildWithoutAnItem()
+        For Each lName As String In {"BExItemRadioProperties", "BExItemTextElementProperties", "BExItemFilterProperties"}
             Dim lType As Type = GetType(dramevel.bi.et.analyzer.addin.BExConnect).Assembly.GetType("dramevel.bi.et.analyzer.addin." & lName)
             CType(lType.GetConstructor(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, Type.EmptyTypes, Nothing).Invoke(Nothing), Form).Dispose()
         Next
