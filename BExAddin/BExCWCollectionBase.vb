@@ -378,9 +378,11 @@ Public Class BExCWCollectionBase
 
 	Public Overridable Overloads Function Clone() As Object Implements ICloneable.Clone
 		Dim lClone As BExCWCollectionBase
-		' The copy is shallow. The clone shares the key table and the inner list with the
-		' original, so changes made through either one show in both.
-		lClone = MemberwiseClone()
+		' The copy is shallow: the clone holds the same entries in its own key table and inner
+		' list, so adding or removing in either one leaves the other as it was.
+		lClone = Activator.CreateInstance(Me.GetType(), New Object() {pDebugId})
+		lClone.mNoErrorOnDuplicateKey = mNoErrorOnDuplicateKey
+		lClone.AddRange(Me)
 		lClone.RemoveEventHandlers()
 		Return lClone
 	End Function

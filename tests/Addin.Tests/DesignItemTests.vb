@@ -364,6 +364,20 @@ Public Class DesignItemTests
     End Sub
 
     <Fact>
+    Public Sub CommandWizardParameterValuesAndTheirCloneChangeApart()
+        Dim lOriginal As New dramevel.bi.et.analyzer.addin.BExCWParamValues()
+        For Each lName As String In {"CMD", "DATA_PROVIDER"}
+            Dim lValue As dramevel.bi.et.analyzer.addin.BExCWParamValue = CType(Activator.CreateInstance(GetType(dramevel.bi.et.analyzer.addin.BExCWParamValue), True), dramevel.bi.et.analyzer.addin.BExCWParamValue)
+            lValue.Name = lName
+            lOriginal.Add(lValue)
+        Next
+        Dim lClone As dramevel.bi.et.analyzer.addin.BExCWParamValues = CType(lOriginal.Clone(), dramevel.bi.et.analyzer.addin.BExCWParamValues)
+        lClone.Remove("CMD")
+        Assert.Equal("CMD,DATA_PROVIDER", String.Join(",", lOriginal.Cast(Of dramevel.bi.et.analyzer.addin.BExCWParamValue)().Select(Function(v) v.Name)))
+        Assert.True(lOriginal.Contains("CMD") AndAlso Not lClone.Contains("CMD") AndAlso lClone.Count = 1)
+    End Sub
+
+    <Fact>
     Public Sub FilterListMovesTwoAdjacentCharacteristicsDownTogether()
         Host.OpenQuery("ZSALES_Q001")
         Dim lItem As Object = Insert(10, 5, "BExItemFilter")
