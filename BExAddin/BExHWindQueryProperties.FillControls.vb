@@ -105,17 +105,17 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
         ' A combo's accessible name follows its selected item, so this should run after the combos
         ' are filled and selected. An empty combo keeps its previous name.
         If Me.cmbTranslations.SelectedIndex >= 0 Then
-            cmbTranslations.AccessibleName = Me.cmbTranslations.Items(Me.cmbTranslations.SelectedIndex).ToString
+            cmbTranslations.AccessibleName = Me.cmbTranslations.GetItemText(Me.cmbTranslations.Items(Me.cmbTranslations.SelectedIndex))
         End If
         If Me.cmbCurrencies.SelectedIndex >= 0 Then
-            cmbCurrencies.AccessibleName = Me.cmbCurrencies.Items(Me.cmbCurrencies.SelectedIndex).ToString
+            cmbCurrencies.AccessibleName = Me.cmbCurrencies.GetItemText(Me.cmbCurrencies.Items(Me.cmbCurrencies.SelectedIndex))
         End If
 
         If cmbUniversalHierarchyColumns.SelectedIndex >= 0 Then
-            cmbUniversalHierarchyColumns.AccessibleName = Me.cmbUniversalHierarchyColumns.Items(Me.cmbUniversalHierarchyColumns.SelectedIndex).ToString
+            cmbUniversalHierarchyColumns.AccessibleName = Me.cmbUniversalHierarchyColumns.GetItemText(Me.cmbUniversalHierarchyColumns.Items(Me.cmbUniversalHierarchyColumns.SelectedIndex))
         End If
         If cmbUniversalHierarchyRows.SelectedIndex >= 0 Then
-            cmbUniversalHierarchyRows.AccessibleName = Me.cmbUniversalHierarchyRows.Items(Me.cmbUniversalHierarchyRows.SelectedIndex).ToString
+            cmbUniversalHierarchyRows.AccessibleName = Me.cmbUniversalHierarchyRows.GetItemText(Me.cmbUniversalHierarchyRows.Items(Me.cmbUniversalHierarchyRows.SelectedIndex))
         End If
 
         ' The button name describes what pressing it does, so while technical names are shown it

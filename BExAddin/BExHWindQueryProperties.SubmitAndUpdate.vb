@@ -63,22 +63,22 @@ Partial Friend NotInheritable Class BExHWindQueryProperties
         ' SelectedIndex is -1 when nothing is chosen, and Items.Item(-1) would throw, so the
         ' tooltip is only set for a real selection.
         If cmbTranslations.SelectedIndex >= 0 Then
-            ttpLocalQueryProp.SetToolTip(cmbTranslations, cmbTranslations.Items.Item(cmbTranslations.SelectedIndex).ToString)
+            ttpLocalQueryProp.SetToolTip(cmbTranslations, cmbTranslations.GetItemText(cmbTranslations.Items.Item(cmbTranslations.SelectedIndex)))
         End If
 
         If cmbCurrencies.SelectedIndex >= 0 Then
-            ttpLocalQueryProp.SetToolTip(cmbCurrencies, cmbCurrencies.Items.Item(cmbCurrencies.SelectedIndex).ToString)
+            ttpLocalQueryProp.SetToolTip(cmbCurrencies, cmbCurrencies.GetItemText(cmbCurrencies.Items.Item(cmbCurrencies.SelectedIndex)))
         End If
         ' The form's own tooltip repeats the caption, so it has to be set after Me.Text; it does
         ' not follow later caption changes from UpdateCaptionDisplay.
         ttpLocalQueryProp.SetToolTip(Me, Me.Text)
 
         If cmbUniversalHierarchyColumns.SelectedIndex >= 0 Then
-            ttpLocalQueryProp.SetToolTip(cmbUniversalHierarchyColumns, cmbUniversalHierarchyColumns.Items.Item(cmbUniversalHierarchyColumns.SelectedIndex).ToString)
+            ttpLocalQueryProp.SetToolTip(cmbUniversalHierarchyColumns, cmbUniversalHierarchyColumns.GetItemText(cmbUniversalHierarchyColumns.Items.Item(cmbUniversalHierarchyColumns.SelectedIndex)))
         End If
 
         If cmbUniversalHierarchyRows.SelectedIndex >= 0 Then
-            ttpLocalQueryProp.SetToolTip(cmbUniversalHierarchyRows, cmbUniversalHierarchyRows.Items.Item(cmbUniversalHierarchyRows.SelectedIndex).ToString)
+            ttpLocalQueryProp.SetToolTip(cmbUniversalHierarchyRows, cmbUniversalHierarchyRows.GetItemText(cmbUniversalHierarchyRows.Items.Item(cmbUniversalHierarchyRows.SelectedIndex)))
         End If
 
         ' The tooltip names the action the button would take next, so it states the opposite of

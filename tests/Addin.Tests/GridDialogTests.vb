@@ -5,16 +5,21 @@ Public Class GridDialogTests
     Public Sub DoubleClickOnADataCellShowsTheQueryProperties()
         Host.OpenQuery("ZSALES_Q001")
         Dim lSeen As String = Nothing
+        Dim lHierarchy As String = Nothing
         Dim lDone As Func(Of Boolean) = ViewTests.DriveDialog("BExHWindQueryProperties",
             Function(f)
                 Dim lRows As ListBox = CType(Host.Find(f, "lbxRows"), ListBox)
                 lSeen = f.Text & ": " & String.Join(",", lRows.Items.Cast(Of Object)().Select(Function(i) lRows.GetItemText(i)))
+                ' The rows hierarchy combo's tooltip and accessible name give the selected row's text.
+                Dim lCombo As Control = Host.Find(f, "cmbUniversalHierarchyRows")
+                lHierarchy = CType(f.GetType().GetProperty("ttpLocalQueryProp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolTip).GetToolTip(lCombo) & "/" & lCombo.AccessibleName
                 Return True
             End Function, ViewTests.Click("btnCancel"))
         ' The host's double-click on B3 (France's revenue), as its grid raises it.
         Host.OnHost(Function() Host.App.GetType().GetMethod("DoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Host.App, {Host.App.ActiveSheet.Range("B3")}))
         Assert.True(lDone())
         Assert.Equal("Local Query Properties of Sales by Country: Country", lSeen)
+        Assert.Equal("Country/Country", lHierarchy)
     End Sub
 
     <Fact>
