@@ -1,7 +1,7 @@
 Imports System.Threading
 Imports System.Reflection
 
-''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, clicks and Back.</summary>
+''' <summary>Jobs in the cells of a query's grid: F4 value help below an input-ready grid, the cell context menu's commands, the local formula dialog, drag and drop, clicks and Back.</summary>
 Public Class CellTests
 
     ''' <summary>When the selector dialog opens, picks the value row with the text once the list shows it, adds it and presses OK.</summary>
@@ -153,6 +153,47 @@ Public Class CellTests
         ChooseInContextMenu("A2", "Sort Ascending by Text")
         Host.WaitForBackend()
         Assert.Equal("Country,France,Germany,Italy,United States,Overall Result", Column("A", 6))
+    End Sub
+
+    ''' <summary>
+    ''' A user's drag of one cell onto another in drag-and-drop mode without the window hooks (user32): the processor asks the items
+    ''' for the drag source as a press on the active cell does and drops it on the other cell as the button's release does.
+    ''' </summary>
+    Private Shared Sub DragAndDrop(ByVal iFrom As String, ByVal iTo As String)
+        Host.OnHost(Function()
+                        Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                        Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
+                        Dim lApplication As Object = lGrid.Application
+                        Dim lProcessor As Object = lApplication.GetType().GetProperty("DragAndDropProcessor", lFlags).GetValue(lApplication)
+                        Dim lType As Type = lProcessor.GetType()
+                        Dim lSource As Object = Activator.CreateInstance(lType.GetNestedType("BExDropSource"))
+                        Dim lFrom As Object = Host.App.ActiveSheet.Range(iFrom)
+                        CType(lType.GetField("DetermineDropSourceEvent", lFlags).GetValue(lProcessor), [Delegate]).DynamicInvoke(CStr(lFrom.Address), CStr(lFrom.Parent.Name), lSource)
+                        lType.GetField("pDragSource", lFlags).SetValue(lProcessor, lSource)
+                        lType.GetField("pDropAllowed", lFlags).SetValue(lProcessor, True)
+                        Return lType.GetMethod("Drop", lFlags).Invoke(lProcessor, {Host.App.ActiveSheet.Range(iTo)})
+                    End Function)
+        Host.WaitForBackend()
+    End Sub
+
+    <Fact>
+    Public Sub RowValuesDroppedOnAnotherCharacteristicMoveTheirCharacteristicBehindItWithoutFiltering()
+        Host.OpenQuery("ZSALES_Q001")
+        ChooseInContextMenu("A2", "Drill Calendar Year across")
+        Host.WaitForBackend()
+        DragAndDrop("A2", "B2")
+        ' Calendar Year first, Country behind it, and no filter on Germany, the dragged value.
+        Assert.Equal("Calendar Year,2025,2025,2025", Column("A", 4))
+        Assert.Equal("Country,Germany,France,United States", Column("B", 4))
+    End Sub
+
+    <Fact>
+    Public Sub RowValuesDroppedOnADataCellFilterOnThemWithoutAnError()
+        Host.OpenQuery("ZSALES_Q001")
+        Dim lDialog As Func(Of String) = Host.CloseNextDialog()
+        DragAndDrop("A3", "B2")
+        Assert.Null(lDialog())
+        Assert.Equal("Country,France,Overall Result,", Column("A", 4))
     End Sub
 
     ''' <summary>When the local formula dialog opens: the formula Price = Revenue / Quantity, OK.</summary>
