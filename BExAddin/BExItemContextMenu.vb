@@ -679,10 +679,10 @@ Partial Public Class BExItemContextMenu
 
     Protected Sub BuildMenuSortEnhanced(ByVal iDimension As BExDimension)
         If AddMenuItemCaption(BExAddInTexts.Sort(iDimension.Text), BExItemContextMenu.BExEntries.SortEnhanced) Then
-            AddMenuItemSort(iDimension, BExDimension.BExSortType.TEXT, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByKey)
-            AddMenuItemSort(iDimension, BExDimension.BExSortType.KEY, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByText)
-            AddMenuItemSort(iDimension, BExDimension.BExSortType.TEXT, BExDimension.BExSortDirection.CBA, "", BExAddInTexts.DescendingByKey)
-            AddMenuItemSort(iDimension, BExDimension.BExSortType.KEY, BExDimension.BExSortDirection.CBA, "", BExAddInTexts.DescendingByText)
+            AddMenuItemSort(iDimension, BExDimension.BExSortType.KEY, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByKey)
+            AddMenuItemSort(iDimension, BExDimension.BExSortType.TEXT, BExDimension.BExSortDirection.ABC, "", BExAddInTexts.AscendingByText)
+            AddMenuItemSort(iDimension, BExDimension.BExSortType.KEY, BExDimension.BExSortDirection.CBA, "", BExAddInTexts.DescendingByKey)
+            AddMenuItemSort(iDimension, BExDimension.BExSortType.TEXT, BExDimension.BExSortDirection.CBA, "", BExAddInTexts.DescendingByText)
         End If
     End Sub
     ''' <summary>

@@ -196,6 +196,30 @@ Public Class CellTests
         Assert.Equal("Country,France,Overall Result,", Column("A", 4))
     End Sub
 
+    <Fact>
+    Public Sub EnhancedSortEntriesSortAsTheirLabelsSay()
+        Host.OpenQuery("ZSALES_Q001")
+        ' The grid's enhanced sort, switched on in its context menu settings: its entries for Country, run as ChooseInContextMenu runs one.
+        Host.OnHost(Function()
+                        Dim lFlags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+                        Dim lGrid As Object = CType(Host.Connect.Application(CStr(Host.App.ActiveWorkbook.Name)).Items, IEnumerable).Cast(Of Object)().First()
+                        Dim lAddin As Assembly = lGrid.GetType().Assembly
+                        Dim lEntry As Type = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu+BExEntries")
+                        Dim lAlways As Object = [Enum].Parse(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu+BExVisibility"), "Always")
+                        lGrid.GetType().GetProperty("ContextMenuEntryVisibility").SetValue(lGrid, lAlways, {[Enum].Parse(lEntry, "SortEnhanced")})
+                        Dim lMenu As Object = Activator.CreateInstance(lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemGridContextMenu"), lFlags, Nothing, {lGrid}, Nothing)
+                        lMenu.GetType().GetMethod("BuildMenuSortEnhanced", lFlags).Invoke(lMenu, {lGrid.DataProvider.Request.Dimensions.Item("0COUNTRY")})
+                        Dim lEntries As ArrayList = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExItemContextMenu").GetField("pMenuDefList", lFlags).GetValue(lMenu)
+                        Dim lCommand As Object = (From e As Object In lEntries.Cast(Of Object)() Where e.Text = "Ascending by Text" Select e.Command).First()
+                        Dim lThreads As Type = lAddin.GetType("dramevel.bi.et.analyzer.addin.BExThreads")
+                        lCommand = Activator.CreateInstance(lThreads.GetNestedType("ProcessExecuteAndRenderExecuter"), {lGrid.Application, lCommand})
+                        Return lThreads.GetMethod("Execute", BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Static).Invoke(Nothing, {lCommand})
+                    End Function)
+        Host.WaitForBackend()
+        ' By text France comes first; by key (DE, FR, IT, US) Germany would.
+        Assert.Equal("Country,France,Germany,Italy,United States,Overall Result", Column("A", 6))
+    End Sub
+
     ''' <summary>When the local formula dialog opens: the formula Price = Revenue / Quantity, OK.</summary>
     Friend Shared Sub EnterPriceFormula()
         Host.WhenFormOpens("BExHWindLocalFormula",
