@@ -352,15 +352,16 @@ Partial Public Class BExItemContextMenu
     End Sub
 
     Protected Sub AddMenuItemExpandToLevel(ByVal iDimension As BExDimension)
-        AddMenuItemCaption(BExAddInTexts.ExpandToLevel, BExItemContextMenu.BExEntries.ExpandToLevel)
-        Dim i As Integer
-        ' One entry per level from 1 to MaxTLevel. With MaxTLevel below 1, the caption stays
-        ' without entries.
-        For i = 1 To iDimension.MaxTLevel
-            Dim lExecuter As BExThreads.BExExecuter
-            lExecuter = New BExThreads.ProcessExpandToLevelExecuter(iDimension, i)
-            AddMenuItem(New BExMenuItem(lExecuter, BExMenuItem.BExVisibility.Always, iDimension.TLevelText(i), 0, True), True)
-        Next i
+        If AddMenuItemCaption(BExAddInTexts.ExpandToLevel, BExItemContextMenu.BExEntries.ExpandToLevel) Then
+            Dim i As Integer
+            ' One entry per level from 1 to MaxTLevel. With MaxTLevel below 1, the caption stays
+            ' without entries.
+            For i = 1 To iDimension.MaxTLevel
+                Dim lExecuter As BExThreads.BExExecuter
+                lExecuter = New BExThreads.ProcessExpandToLevelExecuter(iDimension, i)
+                AddMenuItem(New BExMenuItem(lExecuter, BExMenuItem.BExVisibility.Always, iDimension.TLevelText(i), 0, True), True)
+            Next i
+        End If
     End Sub
 
     Protected Sub AddMenuItemExplain(ByVal iCoordinate As Point)
@@ -654,8 +655,7 @@ Partial Public Class BExItemContextMenu
             i = True
         Next lReciever
 
-        If i Then
-            AddMenuItemCaption(BExAddInTexts.Goto, BExItemContextMenu.BExEntries.Jump)
+        If i AndAlso AddMenuItemCaption(BExAddInTexts.Goto, BExItemContextMenu.BExEntries.Jump) Then
             For Each lReciever In iRequest.RecieverList
                 AddMenuItemJump(lReciever, iRow, iColumn, iInfoObject)
             Next lReciever
