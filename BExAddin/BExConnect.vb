@@ -428,12 +428,11 @@ Public NotInheritable Class BExConnect
             mResult = BExExcelApplication.BExApplication(mWorkbookName) _
                 .DataProviders(mDataprovider).Result.Grid.GetData( _
                             DirectCast(mBexCellsList.ToArray(GetType(String)), String()))
-            ' AllowCurrencySymbol alone permits no decimal point, sign, group separator or
-            ' surrounding spaces. A plain digit string such as "1234" comes back as a Double,
-            ' while "12.5" or "-3" fail the parse and the original result object is returned
-            ' unchanged.
-            If [Double].TryParse(mResult.ToString(), Globalization.NumberStyles.AllowCurrencySymbol, _
-                                 New Globalization.NumberFormatInfo, mFlatValue) Then
+            ' The server writes the values with the decimal separator of the client's culture
+            ' and without group separators, so "1234", "12.5" or "-3" come back as a Double;
+            ' any other text, such as "#NA", is returned unchanged.
+            If [Double].TryParse(mResult.ToString(), Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowCurrencySymbol, _
+                                 Globalization.NumberFormatInfo.CurrentInfo, mFlatValue) Then
                 Return mFlatValue
             Else
                 Return mResult
@@ -487,8 +486,8 @@ Public NotInheritable Class BExConnect
                 .DataProviders(mDataprovider).Result.Grid.SetData( _
                 iValue, _
                           DirectCast(mBexCellsList.ToArray(GetType(String)), String()))
-            ' Same parse rule as in BexGetData: only plain digit strings, optionally with the
-            ' currency symbol, turn into a Double. Any other result is passed back as it came.
+            ' Only plain digit strings, optionally with the currency symbol, turn into a Double.
+            ' Any other result is passed back as it came.
             If [Double].TryParse(mResult.ToString(), Globalization.NumberStyles.AllowCurrencySymbol, _
                                  New Globalization.NumberFormatInfo, mFlatValue) Then
                 Return mFlatValue

@@ -9,7 +9,7 @@ Public Class CellFunctionTests
                                                lCell.Formula = "=BexGetData(""DATA_PROVIDER_1"",""DE"",""4KF0000000000000000000001"")"
                                                Return lCell.Value
                                            End Function)
-        Assert.Equal("200.50", CStr(lValue))
+        Assert.Equal(Of Object)(200.5, lValue)
     End Sub
 
     Private Shared Function Evaluate(ByVal iFormula As String) As Object
