@@ -332,17 +332,17 @@ Namespace VBColl
       End Function
 
       ''' <summary>Removes a item, and return if no error occured. Key is the textual key identifier.</summary>
-      ''' <param name="iIndexKey">Position, the first item has position (index) '1', not '0'.</param>
+      ''' <param name="iIndexKey">Position or key, the first item has position (index) '0', not '1'.</param>
       ''' <returns></returns>
       ''' <remarks></remarks>
       Public Function Remove(ByVal iIndexKey As Object) As Boolean
          '----------------------------------------------------------
          On Error Resume Next
 
-         ' A boxed Int32 here is used as a 1-based position, without the shift the Int32 overload
-         ' applies. Anything else is converted to a string key.
+         ' A boxed Int32 here is a 0-based position, shifted as in the Int32 overload. Anything
+         ' else is converted to a string key.
          If iIndexKey.GetType Is GetType(Int32) Then
-            mCollection.Remove(CType(iIndexKey, Int32))
+            mCollection.Remove(CType(iIndexKey, Int32) + 1)
          Else
             mCollection.Remove(CType(iIndexKey, String))
          End If
@@ -356,7 +356,7 @@ Namespace VBColl
       End Function
 
       ''' <summary>Remove an item. Returns true id succfully removed. No Exception.</summary>
-      ''' <param name="iIndexKey">Position, the first item has position (index) '1', not '0'.</param>
+      ''' <param name="iIndexKey">Position or key, the first item has position (index) '0', not '1'.</param>
       ''' <returns></returns>
       ''' <remarks></remarks>
       Public Function RemoveSafe(ByVal iIndexKey As Object) As Boolean

@@ -161,6 +161,16 @@ Public Class CommonTests
         Assert.Equal(0, lColl.IndexOfKey("KA"))
     End Sub
 
+    <Fact>
+    Public Sub RemoveSafeByPositionRemovesThatItem()
+        Dim lColl As New VBColl.VBCollection
+        lColl.Add("a", "KA")
+        lColl.Add("b", "KB")
+        Assert.True(lColl.RemoveSafe(0))
+        Assert.Equal(1, lColl.Count)
+        Assert.Equal("b", lColl(0))
+    End Sub
+
     ''' <summary>The case runs itself in a runner process of its own, which has no message loop.</summary>
     <Fact>
     Public Sub TraceOfARunWithoutWindowReachesItsFile()
