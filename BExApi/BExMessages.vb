@@ -552,11 +552,12 @@ Public Class BExMessages
   ''' -----------------------------------------------------------------------------
   Default Public ReadOnly Property Item(ByVal iIndex As Integer) As BExMessage
     Get
-      ' The valid range covers only the server messages, from 0 to the server count minus one;
-      ' front-end messages are not reachable through this property. An index out of range
-      ' returns Nothing instead of throwing.
+      ' Positions run as the enumerator yields: server messages first, front-end messages after
+      ' them, from 0 to Count minus one. An index out of range returns Nothing instead of throwing.
       If iIndex >= 0 And iIndex < Me.pBEMessages.Count Then
         Return CType(Me.pBEMessages.Item(iIndex), BExMessage)
+      ElseIf iIndex >= 0 And iIndex < Me.Count Then
+        Return CType(Me.pFEMessages.Item(iIndex - Me.pBEMessages.Count), BExMessage)
       Else
         Return Nothing
       End If

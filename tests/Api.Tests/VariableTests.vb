@@ -60,6 +60,18 @@ Public Class VariableTests
     End Sub
 
     <Fact>
+    Public Sub EachMessageIsReachedByPosition()
+        Dim lMessages As New BExMessages(CType(Nothing, RSR_XLS_RFC.BICS_PROV_T_MESSAGE))
+        lMessages.CreateFromDeSer(New BExDeSer_Message() {New BExDeSer_Message With {.MSGTY = "W", .TEXT = "server"}})
+        lMessages.AddFrontEndMessage("1", "front end", BExMessage.MessageType.Warning, "")
+        Dim lTexts As New List(Of String)
+        For i As Integer = 0 To lMessages.Count - 1
+            lTexts.Add(lMessages(i).Text)
+        Next
+        Assert.Equal(New String() {"server", "front end"}, lTexts.ToArray())
+    End Sub
+
+    <Fact>
     Public Sub EachVariableSetFromATableKeepsOnlyItsOwnValue()
         Dim lTable As New System.Data.DataTable
         For i As Integer = 0 To 19
