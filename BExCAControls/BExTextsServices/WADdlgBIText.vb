@@ -97,6 +97,8 @@ Public Class WADdlgBIText
                  AndAlso xmlDoc.DocumentElement.LocalName = "text" _
                  AndAlso (xmlDoc.DocumentElement.NamespaceURI = "http://xml.sap.com/2005/01/bi/wad/bisp") Then
                     mbiTextNode = xmlDoc.DocumentElement
+                Else
+                    mDirectText = iOldText
                 End If
             Catch ex As Exception
                 'If an exception is thrown, then expect direct text

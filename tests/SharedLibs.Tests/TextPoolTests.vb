@@ -46,4 +46,21 @@ Public Class TextPoolTests
         Assert.Contains(" key=""K1""", lText)
     End Sub
 
+    <Fact>
+    Public Sub PlainTextThatReadsAsXmlIsKeptByTheTextDialog()
+        Dim lText As String = "<b>Sales</b>"
+        CommunicationFactory.LogOn(TestDestination())
+        Try
+            Using lCloser As New DialogCloser(Sub(f)
+                                                  If f.GetType.Name <> "WADdlgBIText" Then Return
+                                                  CType(Find(f, "btnOK"), Button).PerformClick()
+                                              End Sub)
+                Assert.True(WADdlgBIText.Run(Nothing, lText, Nothing))
+            End Using
+        Finally
+            CommunicationFactory.LogOff()
+        End Try
+        Assert.Equal("<b>Sales</b>", lText)
+    End Sub
+
 End Class
