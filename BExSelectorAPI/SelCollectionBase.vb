@@ -300,9 +300,17 @@ Public Class SelCollectionBase
 #End Region
 
   Public Overridable Function Clone() As Object Implements ICloneable.Clone
-    ' MemberwiseClone is shallow, so the clone shares pHashtable and the underlying list with
-    ' the original.
+    ' MemberwiseClone is shallow; the clone then gets a list and a hashtable of its own holding
+    ' the same entries, and watches them as the original does, so adding, removing or disposing
+    ' on the one leaves the other alone.
     Dim lClone As SelCollectionBase = CType(MyBase.MemberwiseClone(), SelCollectionBase)
+    For Each lField As Reflection.FieldInfo In GetType(CollectionBase).GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      If lField.FieldType Is GetType(ArrayList) Then lField.SetValue(lClone, New ArrayList(InnerList))
+    Next
+    lClone.pHashtable = CType(pHashtable.Clone(), Hashtable)
+    For Each lEntry As ISelCollectionEntry In InnerList
+      lClone.AddHandlers(lEntry)
+    Next
     lClone.RemoveEventHandlers()
     Return lClone
   End Function

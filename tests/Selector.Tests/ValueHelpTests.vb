@@ -37,6 +37,19 @@ Public Class ValueHelpTests
     End Sub
 
     <Fact>
+    Public Sub ConditionsClonedAndChangedLeaveTheOriginalAlone()
+        Dim lConditions As New SelSelectionConditions("test")
+        For Each lValue As String In {"DE", "FR"}
+            lConditions.Add(New SelSelectionCondition With {.ObjName = "0COUNTRY", .LowValue = lValue})
+        Next
+        Dim lClone As SelSelectionConditions = CType(lConditions.Clone(), SelSelectionConditions)
+        lClone.Remove(lClone(0))
+        lClone.Dispose()
+        Assert.Equal(2, lConditions.Count)
+        Assert.Equal("FR", lConditions.Item(lConditions(1).Key).LowValue)
+    End Sub
+
+    <Fact>
     Public Sub EnteredValuesAreCheckedAndAnUnknownOneIsRefused()
         Using New SelectorServer
             Dim lContext As SelContext = SelectorServer.Context(SELTCaller.ValueHelpTool, "0COUNTRY")
