@@ -118,7 +118,8 @@ Namespace VBColl
          Dim tObject As Object
 
          ' Compares by reference, not by value, and counts from 0. The Short counter limits
-         ' positions to 32767; past that the increment overflows.
+         ' positions to 32767; past that the increment overflows. An object not held gives -1.
+         IndexOf = -1
          For Each tObject In mCollection
             If iObject Is tObject Then
                IndexOf = tiIndex

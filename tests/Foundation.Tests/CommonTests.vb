@@ -171,6 +171,13 @@ Public Class CommonTests
         Assert.Equal("b", lColl(0))
     End Sub
 
+    <Fact>
+    Public Sub ObjectNotHeldHasNoPosition()
+        Dim lColl As New VBColl.VBCollection
+        lColl.Add(New Object, "KA")
+        Assert.Equal(-1S, lColl.IndexOf(New Object))
+    End Sub
+
     ''' <summary>The case runs itself in a runner process of its own, which has no message loop.</summary>
     <Fact>
     Public Sub TraceOfARunWithoutWindowReachesItsFile()
