@@ -116,7 +116,7 @@ Friend Class QDbCommandInverseFormulaUp
         ' With no selection, outside the formula group area, or for a model without inverse
         ' support, the command stays visible but disabled.
         If iCommandContext.ViewsCount = 0 OrElse iCommandContext.AreaType <> QDeAreaType.FormulaGroup OrElse _
-           Not TypeOf CurrentCommandContext.FirstView.ModelObject Is IQDFormulaInverse Then
+           Not TypeOf iCommandContext.FirstView.ModelObject Is IQDFormulaInverse Then
             MyBase.SetVisibility(True, False, False)
             Return
         End If

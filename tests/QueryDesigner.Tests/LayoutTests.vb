@@ -134,6 +134,45 @@ Public Class LayoutTests
         Assert.Equal({"0COUNTRY", "0CALYEAR"}, Texts(Designer.App().Query.Sheet.Rows))
     End Sub
 
+    <Fact>
+    Public Sub SelectingTheFirstInverseFormulaOfAGroupOffersDownButNotUp()
+        Dim lInverse As List(Of QDbElement) = InverseGroup()
+
+        SelectInGroup(lInverse(0))
+
+        Assert.True(QDbApplicationData.Commands().Item("InverseFormulaDown").Enabled)
+        Assert.False(QDbApplicationData.Commands().Item("InverseFormulaUp").Enabled)
+    End Sub
+
+    ''' <summary>A new query with a formula in its key figure structure and three inverse formulas in the formula's group, made as Create Inverse Formulas makes them.</summary>
+    Private Shared Function InverseGroup() As List(Of QDbElement)
+        Designer.NewQuery("ZSALES_C1")
+        Drag(Node(Tree(QDeAreaType.InfoProvider), "Revenue"))
+        DropOn(Tree(QDeAreaType.Column).Root)
+        Dim lStructure As QDbStructure = CType(Designer.App().Query.Sheet.Columns.Using(0), QDbStructure)
+        Dim lFormula As New QDbStructureMemberFormula()
+        lStructure.UsingAdd(lFormula)
+        Dim lGroup As IQDFormulaInverse = lFormula
+        Dim lInverse As New List(Of QDbElement)
+        For i As Integer = 1 To 3
+            Dim lMember As IQDFormulaInverse = lGroup.CreateInverse()
+            lMember.InversionReference = lStructure.Using(0)
+            lGroup.GroupAdd(lMember)
+            lMember.GroupParent = lGroup
+            lInverse.Add(CType(lMember, QDbElement))
+        Next
+        Return lInverse
+    End Function
+
+    ''' <summary>Selects the inverse formula in its formula's group tree (the formula's properties show it), as a click there does.</summary>
+    Private Shared Sub SelectInGroup(ByVal iInverse As QDbElement)
+        Dim lFormula As QDbElement = CType(CType(iInverse, IQDFormulaInverse).GroupParent, QDbElement)
+        Dim lRoot As QDbViewNode = CType(lFormula.ToDisplay(New QDbDisplayContext(QDeAreaType.FormulaGroup)), QDbViewNode)
+        Dim lViews As New QDcView("LayoutTests")
+        lViews.Add(Designer.Nodes(lRoot).First(Function(n) n.ModelObject Is iInverse))
+        Designer.App().CurrentCommandManager.CalculateContext(lViews, QDeAreaType.FormulaGroup)
+    End Sub
+
     ''' <summary>Runs the command as its menu item does, which only an enabled command offers.</summary>
     Private Shared Sub Run(ByVal iCommand As String)
         Assert.True(QDbApplicationData.Commands().Item(iCommand).Enabled, iCommand & " is disabled")
