@@ -69,7 +69,7 @@ Class QDbCommandInverseFormulaDown
 
                 ' move formula to new NewIndex in collection
                 lListIndex = lInverseFormula.GroupIndexOf(CType(lElement.Item(lIndex + 1), IQDFormulaInverse))
-                lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
+                lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex
                 lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
                 lDoIt = True
 
@@ -78,7 +78,7 @@ Class QDbCommandInverseFormulaDown
                     ' Other selected formulas get the same target index as the first one.
                     If lViewNode IsNot CurrentCommandContext.FirstView Then
                         lFormula = CType(lViewNode.ModelObject, QDbFormula)
-                        lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex + 1
+                        lInverseFormula.GroupIndexOf(CType(lFormula, IQDFormulaInverse)) = lListIndex
                         lFormula.FocusOnNextRefresh = QDeAreaType.FormulaGroup
 
                     End If

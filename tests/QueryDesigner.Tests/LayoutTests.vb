@@ -144,6 +144,17 @@ Public Class LayoutTests
         Assert.False(QDbApplicationData.Commands().Item("InverseFormulaUp").Enabled)
     End Sub
 
+    <Fact>
+    Public Sub InverseFormulaMovedDownTakesOnePlaceInItsGroup()
+        Dim lInverse As List(Of QDbElement) = InverseGroup()
+
+        SelectInGroup(lInverse(0))
+        Run("InverseFormulaDown")
+
+        Dim lGroup As IQDFormulaInverse = CType(lInverse(0), IQDFormulaInverse).GroupParent
+        Assert.Equal({lInverse(1), lInverse(0), lInverse(2)}, lGroup.Group().Cast(Of QDbElement)())
+    End Sub
+
     ''' <summary>A new query with a formula in its key figure structure and three inverse formulas in the formula's group, made as Create Inverse Formulas makes them.</summary>
     Private Shared Function InverseGroup() As List(Of QDbElement)
         Designer.NewQuery("ZSALES_C1")
