@@ -352,16 +352,15 @@ Partial Public Class BExItemContextMenu
     End Sub
 
     Protected Sub AddMenuItemExpandToLevel(ByVal iDimension As BExDimension)
-        If AddMenuItemCaption(BExAddInTexts.ExpandToLevel, BExItemContextMenu.BExEntries.ExpandToLevel) Then
-            Dim i As Integer
-            ' One entry per level from 1 to MaxTLevel. With MaxTLevel below 1, the caption stays
-            ' without entries.
-            For i = 1 To iDimension.MaxTLevel
-                Dim lExecuter As BExThreads.BExExecuter
-                lExecuter = New BExThreads.ProcessExpandToLevelExecuter(iDimension, i)
-                AddMenuItem(New BExMenuItem(lExecuter, BExMenuItem.BExVisibility.Always, iDimension.TLevelText(i), 0, True), True)
-            Next i
-        End If
+        If Not AddMenuItemCaption(BExAddInTexts.ExpandToLevel, BExItemContextMenu.BExEntries.ExpandToLevel) Then Exit Sub
+        Dim i As Integer
+        ' One entry per level from 1 to MaxTLevel. With MaxTLevel below 1, the caption stays
+        ' without entries.
+        For i = 1 To iDimension.MaxTLevel
+            Dim lExecuter As BExThreads.BExExecuter
+            lExecuter = New BExThreads.ProcessExpandToLevelExecuter(iDimension, i)
+            AddMenuItem(New BExMenuItem(lExecuter, BExMenuItem.BExVisibility.Always, iDimension.TLevelText(i), 0, True), True)
+        Next i
     End Sub
 
     Protected Sub AddMenuItemExplain(ByVal iCoordinate As Point)
