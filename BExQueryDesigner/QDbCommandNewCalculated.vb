@@ -41,6 +41,10 @@ Friend Class QDbCommandNewCalculated
         ' command still reports success.
         If lCalculatedKeyfigures Is Nothing Then Return True
 
+        ' The group is loaded before the insert, so the expand of the next refresh finds it loaded and no
+        ' load thread adds to it while it is displayed.
+        lCalculatedKeyfigures.GetValues()
+
         If TypeOf (lModel) Is QDbElement Then
             ' The new key figure goes right after the selected element: selected at index 2
             ' gives position 3. For a selection that is not a QDbElement, the position stays

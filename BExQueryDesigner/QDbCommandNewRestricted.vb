@@ -51,6 +51,10 @@ Friend Class QDbCommandNewRestricted
         ' is still reported.
         If lRestrictedKeyfigures Is Nothing Then Return True
 
+        ' The group is loaded before the insert, so the expand of the next refresh finds it loaded and no
+        ' load thread adds to it while it is displayed.
+        lRestrictedKeyfigures.GetValues()
+
         If TypeOf (lModel) Is QDbElement Then
             ' Inserts right after the selected element: selected at index 4 gives position 5.
             ' For a selection that is not a QDbElement, the position stays 0.
